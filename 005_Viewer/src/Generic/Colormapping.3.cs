@@ -1,0 +1,157 @@
+using System.Collections.Immutable;
+using System.IO;
+using System.Windows.Media;
+
+namespace Viewer.Generic
+{
+  /// <summary>
+  /// Holds only palette data and no state, so reading it from several threads needs no locking.
+  /// </summary>
+  internal static class Colormapping
+  {
+    /// <summary>
+    /// The arrow body builds a new immutable list on every read, so each access allocates every
+    /// entry again. A caller that colours many points should read it once and keep the result
+    /// instead of reading it inside a loop. Every entry has alpha 255, so the colours are fully
+    /// opaque and points drawn with them never blend with what lies behind. The order carries
+    /// meaning: it runs from a dark blue through cyan, green and yellow to a dark red, so a value
+    /// mapped to a lower index gets a cooler colour. A value normalised to t in [0, 1] maps to
+    /// index (int)(t * (Count - 1)). For example, t = 0 gives the first entry and t = 1 gives the
+    /// last. Clamp t first, because a value outside that range gives an index past either end, and
+    /// the list throws on that read. Reordering, inserting or removing entries changes which colour
+    /// every existing mapping yields. Changing the count shifts each computed index, unless callers
+    /// always divide by Count rather than by a fixed number.
+    /// </summary>
+    internal static IImmutableList<Color> Turbo =>
+      ImmutableList.Create<Color>(
+        Color.FromArgb(255, 48, 18, 59),
+        Color.FromArgb(255, 51, 24, 74),
+        Color.FromArgb(255, 53, 30, 88),
+        Color.FromArgb(255, 55, 36, 102),
+        Color.FromArgb(255, 57, 42, 115),
+        Color.FromArgb(255, 59, 47, 128),
+        Color.FromArgb(255, 61, 53, 139),
+        Color.FromArgb(255, 63, 59, 151),
+        Color.FromArgb(255, 64, 64, 162),
+        Color.FromArgb(255, 65, 70, 172),
+        Color.FromArgb(255, 66, 75, 181),
+        Color.FromArgb(255, 68, 81, 191),
+        Color.FromArgb(255, 68, 86, 199),
+        Color.FromArgb(255, 69, 92, 207),
+        Color.FromArgb(255, 70, 97, 214),
+        Color.FromArgb(255, 70, 102, 221),
+        Color.FromArgb(255, 70, 107, 227),
+        Color.FromArgb(255, 71, 113, 233),
+        Color.FromArgb(255, 71, 118, 238),
+        Color.FromArgb(255, 71, 123, 242),
+        Color.FromArgb(255, 70, 128, 246),
+        Color.FromArgb(255, 70, 133, 250),
+        Color.FromArgb(255, 69, 138, 252),
+        Color.FromArgb(255, 68, 143, 254),
+        Color.FromArgb(255, 66, 148, 255),
+        Color.FromArgb(255, 64, 153, 255),
+        Color.FromArgb(255, 61, 158, 254),
+        Color.FromArgb(255, 58, 163, 252),
+        Color.FromArgb(255, 55, 168, 250),
+        Color.FromArgb(255, 51, 173, 247),
+        Color.FromArgb(255, 47, 178, 244),
+        Color.FromArgb(255, 44, 183, 240),
+        Color.FromArgb(255, 40, 188, 235),
+        Color.FromArgb(255, 37, 192, 231),
+        Color.FromArgb(255, 34, 197, 226),
+        Color.FromArgb(255, 31, 201, 221),
+        Color.FromArgb(255, 28, 205, 216),
+        Color.FromArgb(255, 26, 210, 210),
+        Color.FromArgb(255, 25, 213, 205),
+        Color.FromArgb(255, 24, 217, 200),
+        Color.FromArgb(255, 24, 221, 194),
+        Color.FromArgb(255, 24, 224, 189),
+        Color.FromArgb(255, 25, 227, 185),
+        Color.FromArgb(255, 28, 230, 180),
+        Color.FromArgb(255, 31, 233, 175),
+        Color.FromArgb(255, 34, 235, 170),
+        Color.FromArgb(255, 39, 238, 164),
+        Color.FromArgb(255, 44, 240, 158),
+        Color.FromArgb(255, 50, 242, 152),
+        Color.FromArgb(255, 56, 244, 145),
+        Color.FromArgb(255, 63, 246, 138),
+        Color.FromArgb(255, 70, 248, 132),
+        Color.FromArgb(255, 78, 249, 125),
+        Color.FromArgb(255, 85, 250, 118),
+        Color.FromArgb(255, 93, 252, 111),
+        Color.FromArgb(255, 101, 253, 105),
+        Color.FromArgb(255, 109, 254, 98),
+        Color.FromArgb(255, 117, 254, 92),
+        Color.FromArgb(255, 125, 255, 86),
+        Color.FromArgb(255, 132, 255, 81),
+        Color.FromArgb(255, 139, 255, 75),
+        Color.FromArgb(255, 146, 255, 71),
+        Color.FromArgb(255, 153, 254, 66),
+        Color.FromArgb(255, 159, 253, 63),
+        Color.FromArgb(255, 167, 252, 58),
+        Color.FromArgb(255, 172, 251, 56),
+        Color.FromArgb(255, 177, 249, 54),
+        Color.FromArgb(255, 183, 247, 53),
+        Color.FromArgb(255, 188, 245, 52),
+        Color.FromArgb(255, 193, 243, 52),
+        Color.FromArgb(255, 198, 240, 52),
+        Color.FromArgb(255, 203, 237, 52),
+        Color.FromArgb(255, 208, 234, 52),
+        Color.FromArgb(255, 212, 231, 53),
+        Color.FromArgb(255, 217, 228, 54),
+        Color.FromArgb(255, 221, 224, 55),
+        Color.FromArgb(255, 225, 221, 55),
+        Color.FromArgb(255, 229, 217, 56),
+        Color.FromArgb(255, 233, 213, 57),
+        Color.FromArgb(255, 236, 209, 58),
+        Color.FromArgb(255, 239, 205, 58),
+        Color.FromArgb(255, 242, 201, 58),
+        Color.FromArgb(255, 245, 197, 58),
+        Color.FromArgb(255, 247, 193, 58),
+        Color.FromArgb(255, 249, 188, 57),
+        Color.FromArgb(255, 251, 184, 56),
+        Color.FromArgb(255, 252, 179, 54),
+        Color.FromArgb(255, 253, 174, 53),
+        Color.FromArgb(255, 254, 169, 51),
+        Color.FromArgb(255, 254, 164, 49),
+        Color.FromArgb(255, 254, 158, 47),
+        Color.FromArgb(255, 254, 153, 44),
+        Color.FromArgb(255, 254, 147, 42),
+        Color.FromArgb(255, 253, 141, 39),
+        Color.FromArgb(255, 252, 135, 37),
+        Color.FromArgb(255, 251, 129, 34),
+        Color.FromArgb(255, 250, 123, 31),
+        Color.FromArgb(255, 249, 117, 29),
+        Color.FromArgb(255, 247, 111, 26),
+        Color.FromArgb(255, 245, 105, 24),
+        Color.FromArgb(255, 243, 99, 21),
+        Color.FromArgb(255, 241, 93, 19),
+        Color.FromArgb(255, 239, 88, 17),
+        Color.FromArgb(255, 236, 83, 15),
+        Color.FromArgb(255, 234, 78, 13),
+        Color.FromArgb(255, 231, 73, 12),
+        Color.FromArgb(255, 228, 69, 10),
+        Color.FromArgb(255, 225, 65, 9),
+        Color.FromArgb(255, 221, 61, 8),
+        Color.FromArgb(255, 218, 57, 7),
+        Color.FromArgb(255, 214, 53, 6),
+        Color.FromArgb(255, 210, 49, 5),
+        Color.FromArgb(255, 206, 45, 4),
+        Color.FromArgb(255, 202, 42, 4),
+        Color.FromArgb(255, 197, 38, 3),
+        Color.FromArgb(255, 193, 35, 2),
+        Color.FromArgb(255, 188, 32, 2),
+        Color.FromArgb(255, 183, 29, 2),
+        Color.FromArgb(255, 178, 26, 1),
+        Color.FromArgb(255, 172, 23, 1),
+        Color.FromArgb(255, 167, 20, 1),
+        Color.FromArgb(255, 161, 18, 1),
+        Color.FromArgb(255, 155, 15, 1),
+        Color.FromArgb(255, 149, 13, 1),
+        Color.FromArgb(255, 142, 10, 1),
+        Color.FromArgb(255, 136, 8, 2),
+        Color.FromArgb(255, 129, 6, 2),
+        Color.FromArgb(255, 122, 4, 3)
+        );
+  }
+}
