@@ -1,0 +1,53 @@
+#!/usr/bin/env bash
+# Builds every part that is in the build and runs every test: bash build.sh
+# net48 tests run under mono with xunit's console runner (under xvfb-run where it is there, for
+# WinForms); netstandard/net tests run with dotnet test. Ends with the line "N passed, N failed".
+set -u
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+status=0; passed=0; failed=0
+log=$(mktemp)
+
+# Projects built, in order (stand-ins first, then the parts, then the tests).
+projects=(
+  004_IQTransfer/src/IQTransfer.vbproj
+  002_CodeBase/src/CodeBase.vbproj
+  tests/IQTransfer.Tests/IQTransfer.Tests.vbproj
+)
+# net48 test assemblies run under mono.
+mono_tests=(
+  tests/IQTransfer.Tests/bin/Debug/net48/IQTransfer.Tests.dll
+)
+# test projects run with dotnet test.
+dotnet_tests=(
+)
+
+for p in "${projects[@]}"; do
+  echo "== build $p"
+  dotnet build "$p" -nologo -v q -clp:ErrorsOnly || { echo "BUILD FAILED: $p"; status=1; }
+done
+
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+xvfb=""; command -v xvfb-run >/dev/null && xvfb="xvfb-run -a"
+for t in "${mono_tests[@]}"; do
+  echo "== test $t"
+  $xvfb mono "$runner" "$t" -noshadow 2>&1 | tee "$log"
+  line=$(grep -E "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+" "$log" | tail -1)
+  if [ -z "$line" ]; then echo "TESTS DID NOT RUN: $t"; status=1; failed=$((failed + 1)); continue; fi
+  total=$(sed -E 's/.*Total: ([0-9]+).*/\1/' <<<"$line"); err=$(sed -E 's/.*Errors: ([0-9]+).*/\1/' <<<"$line")
+  fl=$(sed -E 's/.*Failed: ([0-9]+).*/\1/' <<<"$line"); sk=$(sed -E 's/.*Skipped: ([0-9]+).*/\1/' <<<"$line")
+  passed=$((passed + total - fl - sk)); failed=$((failed + fl + err))
+  [ "$fl" = 0 ] && [ "$err" = 0 ] || status=1
+done
+for t in "${dotnet_tests[@]}"; do
+  echo "== test $t"
+  dotnet test "$t" -nologo 2>&1 | tee "$log"
+  line=$(grep -E "(Passed|Failed)! +- Failed: +[0-9]+, Passed: +[0-9]+" "$log" | tail -1)
+  if [ -z "$line" ]; then echo "TESTS DID NOT RUN: $t"; status=1; failed=$((failed + 1)); continue; fi
+  fl=$(sed -E 's/.*Failed: +([0-9]+),.*/\1/' <<<"$line"); ps=$(sed -E 's/.*Passed: +([0-9]+),.*/\1/' <<<"$line")
+  passed=$((passed + ps)); failed=$((failed + fl))
+  [ "$fl" = 0 ] || status=1
+done
+rm -f "$log"
+echo "$passed passed, $failed failed"
+exit $status
