@@ -2,10 +2,10 @@ Option Explicit On
 Option Strict On
 
 ''' <summary>
-''' These literal GUIDs, not the constants below, set the class, interface and event IDs that COM
-''' clients bind to. Changing them breaks existing registrations.
+''' The constants below set the class, interface and event IDs that COM clients bind to.
+''' Changing them breaks existing registrations.
 ''' </summary>
-<ComClass("4BC6885C-0651-44BF-83B1-6638FB62DFDC", "A7454C88-023B-4B43-8F1E-D4A0CCFA2400", "A4461F04-C81D-409F-A64D-720E67ACDD5C")>
+<ComClass(CCPMixture.ClassId, CCPMixture.InterfaceId, CCPMixture.EventsId)>
 Public Class CCPMixture
     ' Implements TorneVia 3.0 compliant coding practices
     '

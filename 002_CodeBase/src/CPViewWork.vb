@@ -1435,7 +1435,7 @@ Friend Module CPViewWork
         WorkingFluidObj.FluidNameAlias = GetAliasName(WorkingFluidObj.FluidName)
       Case 1
         WorkingFluidObj.FluidNameAlias = GetAliasName(WorkingFluidObj.FluidName)
-        For i = 0 To WorkingFluidObj.CPNumFluidsInMixture - 1
+        For i = 1 To WorkingFluidObj.CPNumFluidsInMixture
           WorkingFluidObj.CPMixture(i).FluidNameAlias = GetAliasName(WorkingFluidObj.CPMixture(i).FluidName)
         Next i
       Case Else
@@ -1623,11 +1623,11 @@ Friend Module CPViewWork
     With WorkingFluidObj
       ' CPFluidIR above 0 means a pure fluid; otherwise the working fluid is built as a mixture.
       If Len(.FluidName) > 0 Then
-        Select Case WorkingFluidObj.CPFluidIR
+        Select Case WorkingFluidObj.CPFluid_IR
           Case Is > 0
             ' IsLDBFluid and SysPropGetIR read the IR back from the node Name, so keys must keep
             ' the MixKey-plus-IR form.
-            newParent = MainForm.TVW_ProjectFluids.Nodes.Add(Fluid.MixKey(0, 0) & .CPFluidIR, .FluidName)
+            newParent = MainForm.TVW_ProjectFluids.Nodes.Add(Fluid.MixKey(0, 0) & .CPFluid_IR, .FluidName)
             AddNewAlias(newParent.Text, .FluidNameAlias)
           Case Else
 
@@ -1635,7 +1635,7 @@ Friend Module CPViewWork
             strMixKey = Fluid.MixKey(1, .CPMixtureNumber)
             newParent = MainForm.TVW_ProjectFluids.Nodes.Add(strMixKey, .FluidName & " " & MixString())
 
-            For i = 0 To .CPNumFluidsInMixture - 1
+            For i = 1 To .CPNumFluidsInMixture
               ' Fractions are shown in percent, so 0.25 shows as 25%.
               treetext = .CPMixture(i).FluidName & " (" & 100.0F * .CPMixture(i).MixtureFraction & "%)"
               treekey = Fluid.MixKey(2, .CPMixtureNumber) & .CPMixture(i).FluidIR
@@ -1764,22 +1764,22 @@ Friend Module CPViewWork
         .FluidName = RemoveEndParentheticalString(thisTreeNode.Text)
         .FluidNameAlias = GetAliasName(.FluidName)
         j = j + 1
-        .CPFluidIR = 0
+        .CPFluid_IR = 0
         ' CPMixtureNumber is always 1 for a mixture built here.
         .CPMixtureNumber = j
         For intMixRows = 0 To thisTreeNode.Nodes.Count - 1
           .AddMixtureItem()
-          .CPMixture(intMixRows).FluidName = RemoveEndParentheticalString(thisTreeNode.Nodes.Item(intMixRows).Text)
-          .CPMixture(intMixRows).FluidNameAlias = GetAliasName(.CPMixture(intMixRows).FluidName)
-          .CPMixture(intMixRows).FluidIR = Fluid.SysPropGetIR(thisTreeNode.Nodes.Item(intMixRows).Name)
-          .CPMixture(intMixRows).MixtureFraction = CSingle(thisTreeNode.Nodes.Item(intMixRows).Tag, False, False)
-          AddNewAlias(.CPMixture(intMixRows).FluidName, .CPMixture(intMixRows).FluidNameAlias)
+          .CPMixture(intMixRows + 1).FluidName = RemoveEndParentheticalString(thisTreeNode.Nodes.Item(intMixRows).Text)
+          .CPMixture(intMixRows + 1).FluidNameAlias = GetAliasName(.CPMixture(intMixRows + 1).FluidName)
+          .CPMixture(intMixRows + 1).FluidIR = Fluid.SysPropGetIR(thisTreeNode.Nodes.Item(intMixRows).Name)
+          .CPMixture(intMixRows + 1).MixtureFraction = CSingle(thisTreeNode.Nodes.Item(intMixRows).Tag, False, False)
+          AddNewAlias(.CPMixture(intMixRows + 1).FluidName, .CPMixture(intMixRows + 1).FluidNameAlias)
         Next intMixRows
       Else
         .FluidName = RemoveEndParentheticalString(thisTreeNode.Text)
         .FluidNameAlias = GetAliasName(.FluidName)
         .CPMixtureNumber = 0
-        .CPFluidIR = Fluid.SysPropGetIR(thisTreeNode.Name)
+        .CPFluid_IR = Fluid.SysPropGetIR(thisTreeNode.Name)
         AddNewAlias(thisTreeNode.Text, .FluidNameAlias)
         Call TreeNodeClicked(thisTreeNode)
       End If

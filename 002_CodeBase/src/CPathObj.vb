@@ -1,6 +1,6 @@
 Option Explicit On
 
-<ComClass("4BC6885C-0651-44BF-83B1-6638FB62DFDC", "A7454C88-023B-4B43-8F1E-D4A0CCFA2400", "A4461F04-C81D-409F-A64D-720E67ACDD5C")>
+<ComClass(CPathObj.ClassId, CPathObj.InterfaceId, CPathObj.EventsId)>
 Public Class CPathObj '(early binding) Package=5B335C8D-BB59-454A-A5B4-A7EE27462375
 
     Public Const InterfaceId As String = "6f9d7983-1ee7-4442-a888-e907cf75dcba"

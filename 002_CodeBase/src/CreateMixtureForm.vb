@@ -105,23 +105,23 @@ Friend Class CreateMixtureForm
                     End If
 
                     For i = 1 To NumTorneviaFluids
-                        If Not String.IsNullOrWhiteSpace(TorneviaFluids(i).Name) Then
+                        If Not String.IsNullOrWhiteSpace(TorneviaFluid(i).Name) Then
                             ' Database indices 601 through 755 are listed only when LoadLDB is
                             ' True. ShowMixtureData passes False, so those fluids are left out of
                             ' the mixture-building list.
                             If LoadLDB Or (i <= 600 Or i > 755) Then
 
                                 FluidEntry = New ListViewItem
-                                FluidEntry.Text = TorneviaFluids(i).Name
+                                FluidEntry.Text = TorneviaFluid(i).Name
                                 ' Key is MixKey(0, 0) followed by the database index.
                                 ' BTN_Search_Click rebuilds keys the same way to find an item, so
                                 ' both places must keep this form.
                                 FluidEntry.Name = MixKey(0, 0) & CStr(i)
                                 With FluidEntry
-                                    .SubItems.Add(TorneviaFluids(i).Synonym1)
-                                    .SubItems.Add(TorneviaFluids(i).Synonym2)
-                                    .SubItems.Add(TorneviaFluids(i).Formula)
-                                    .SubItems.Add(TorneviaFluids(i).Struct)
+                                    .SubItems.Add(TorneviaFluid(i).Synonym1)
+                                    .SubItems.Add(TorneviaFluid(i).Synonym2)
+                                    .SubItems.Add(TorneviaFluid(i).Formula)
+                                    .SubItems.Add(TorneviaFluid(i).FluidStructure)
                                 End With
                                 .Items.Add(FluidEntry)
                             End If
@@ -270,7 +270,7 @@ Friend Class CreateMixtureForm
 
         ' Clear mixture builder grid.
         ClearGrid()
-        TempMixFluid.CPFluidIR = 0
+        TempMixFluid.CPFluid_IR = 0
         TempMixFluid.CPMixtureNumber = 1
 
         With GRD_Composition
@@ -278,9 +278,9 @@ Friend Class CreateMixtureForm
             For i = 1 To PFluidNode.Nodes.Count
                 NewNode = PFluidNode.Nodes(i - 1)
                 TempMixFluid.AddMixtureItem()
-                With TempMixFluid.CPMixture(i - 1)
+                With TempMixFluid.CPMixture(i)
                     ' Tree node text carries a "(nn%)" suffix that is removed here. Row i of the
-                    ' grid corresponds to CPMixture(i - 1).
+                    ' grid corresponds to CPMixture(i).
                     .FluidName = RemoveEndParentheticalString(NewNode.Text)
                     .FluidIR = CInt(SysPropGetIR(NewNode.Name))
                     ' The node Tag holds a 0 to 1 fraction; the grid shows it times 100, so 0.25
@@ -470,10 +470,10 @@ Friend Class CreateMixtureForm
                 With TempMixFluid
                     ' Add fluid to the mixture set.
                     .AddMixtureItem()
-                    .CPMixture(.CPNumFluidsInMixture - 1).FluidIR = CInt(SysPropGetIR(LVW_AvailableFluids.SelectedItems(0).Name))
-                    .CPMixture(.CPNumFluidsInMixture - 1).FluidName = tmpMixtureName
+                    .CPMixture(.CPNumFluidsInMixture).FluidIR = CInt(SysPropGetIR(LVW_AvailableFluids.SelectedItems(0).Name))
+                    .CPMixture(.CPNumFluidsInMixture).FluidName = tmpMixtureName
                     ' Stored as a fraction: entering 25 stores 0.25.
-                    .CPMixture(.CPNumFluidsInMixture - 1).MixtureFraction = CSingle(TXT_Fraction.Text, False, False) / 100.0!
+                    .CPMixture(.CPNumFluidsInMixture).MixtureFraction = CSingle(TXT_Fraction.Text, False, False) / 100.0!
                 End With
 
                 .CurrentCell = .Item(InitialColumn, InitialRow) ' Select current cell back to what it was before the Find operation.
@@ -540,7 +540,7 @@ Friend Class CreateMixtureForm
 
         With TempMixFluid
             Dim i As Integer
-            For i = 0 To .CPNumFluidsInMixture - 1
+            For i = 1 To .CPNumFluidsInMixture
                 ' Fluid names pass through RemoveFluidComma with ChrW(21), so the fields in the
                 ' comma-separated line stay aligned; import passes names through AddFluidComma.
                 ' Fractions are written as 0 to 1 values, not percents.
@@ -683,9 +683,9 @@ Friend Class CreateMixtureForm
 
                 With TempMixFluid
                     .AddMixtureItem()
-                    .CPMixture(.CPNumFluidsInMixture - 1).FluidIR = OFDImportFluidIR
-                    .CPMixture(.CPNumFluidsInMixture - 1).FluidName = OFDImportFluidName
-                    .CPMixture(.CPNumFluidsInMixture - 1).MixtureFraction = OFDImportFluidFraction
+                    .CPMixture(.CPNumFluidsInMixture).FluidIR = OFDImportFluidIR
+                    .CPMixture(.CPNumFluidsInMixture).FluidName = OFDImportFluidName
+                    .CPMixture(.CPNumFluidsInMixture).MixtureFraction = OFDImportFluidFraction
                 End With
             Else                                                      'If file issue, reset and terminate.
                 ClearGrid()
@@ -758,9 +758,9 @@ Friend Class CreateMixtureForm
 
         With TempMixFluid
             If rowtoremove <= .CPNumFluidsInMixture Then
-                ' Grid row r corresponds to CPMixture(r - 1). This removal must come after the
+                ' Grid row r corresponds to CPMixture(r). This removal must come after the
                 ' grid shift, which relies on the old count.
-                .RemoveMixtureItem(rowtoremove - 1)
+                .RemoveMixtureItem(rowtoremove)
             End If
         End With
 
@@ -844,7 +844,7 @@ Friend Class CreateMixtureForm
                     Dim MixtureNode, MNKey As String
                     Dim NewNode As System.Windows.Forms.TreeNode 
 
-                    For j = 0 To .CPNumFluidsInMixture - 1
+                    For j = 1 To .CPNumFluidsInMixture
                         ' Shows the fraction as a percent, e.g. 0.25 becomes "water (25%)".
                         ' SetupEditMixtures strips this suffix with RemoveEndParentheticalString
                         ' when the mixture is reloaded.
@@ -888,7 +888,7 @@ Friend Class CreateMixtureForm
                     ' become 60 and 40.
                     newfraction = 100 * CSingle(.CurrentCell.Value, False, False) / total
                     .CurrentCell.Value = newfraction
-                    TempMixFluid.CPMixture(.CurrentCell.RowIndex - 1).MixtureFraction = newfraction / 100
+                    TempMixFluid.CPMixture(.CurrentCell.RowIndex).MixtureFraction = newfraction / 100
 
                 Next i
                 .CurrentCell = .Item(initialColumn, initialRow)
@@ -922,7 +922,7 @@ Friend Class CreateMixtureForm
                 For i = 1 To fluidcount
                     .CurrentCell = .Item(2, i)
                     .CurrentCell.Value = newfraction
-                    TempMixFluid.CPMixture(.CurrentCell.RowIndex - 1).MixtureFraction = newfraction / 100
+                    TempMixFluid.CPMixture(.CurrentCell.RowIndex).MixtureFraction = newfraction / 100
                 Next i
 
                 .CurrentCell = .Item(initialColumn, initialRow)
@@ -966,7 +966,7 @@ Friend Class CreateMixtureForm
             .CurrentCell.Value = Nothing
             Dim newfraction As Single = 100 - UpdateTotalFraction
             .CurrentCell.Value = newfraction
-            TempMixFluid.CPMixture(.CurrentCell.RowIndex - 1).MixtureFraction = newfraction / 100
+            TempMixFluid.CPMixture(.CurrentCell.RowIndex).MixtureFraction = newfraction / 100
 
             .CurrentCell = .Item(initialColumn, initialRow)
         End With
@@ -1135,8 +1135,8 @@ Friend Class CreateMixtureForm
         End With
 
         Dim totlmasspercent As Single = UpdateTotalFraction
-        ' Grid row r maps to CPMixture(r - 1); the percent is stored divided by 100.
-        TempMixFluid.CPMixture(GRD_Composition.CurrentCell.RowIndex - 1).MixtureFraction = newFraction / 100
+        ' Grid row r maps to CPMixture(r); the percent is stored divided by 100.
+        TempMixFluid.CPMixture(GRD_Composition.CurrentCell.RowIndex).MixtureFraction = newFraction / 100
         GRD_Composition.Item(2, GRD_Composition.Rows.Count - 1).Value = CStr(totlmasspercent)
 
         If totlmasspercent <= 100 Then

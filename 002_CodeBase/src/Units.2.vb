@@ -4,21 +4,7 @@ Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Partial Module Units
 
-	''' <summary>
-	''' Seconds in a day (86400), shared by the per-day rates below.
-	''' </summary>
-	Private Const DAY_TO_SEC As Double = 24 * 3600
-	''' <summary>
-	''' Holds 5/9; Convert_From_DeltaRankine uses it for the size of a Celsius or Kelvin degree
-	''' relative to a Rankine degree.
-	''' </summary>
-	Private Const TPH_TO_LBMPS As Double = 0.5555555555555556
 
-	''' <summary>
-	''' Convert_From_CFS and Convert_From_Feet_Cubed use this value directly as the
-	''' gallons-per-cubic-foot factor.
-	''' </summary>
-	Private Const LBMPGAL_TO_LBMFT3 As Double = 7.480516993490453
 
 	''' <summary>
 	''' Returns the multiplier that turns a rate in Btu/s into the named unit, for example 2 Btu/s *

@@ -31,15 +31,7 @@ Partial Friend Module Units
    'Note that property values, flow rates, linespacings etc. should be saved in their base units.
    'This avoids accumulated conversion error. Use the value array to recorded values in base units.
 
-   ''' <summary>
-   ''' This is 2.204623 lbm/kg divided by 60. The next two divide the same figure by 3600 and by
-   ''' 86400, so 1 kg/hr is about 0.000612 lbm/s.
-   ''' </summary>
-   Const KGPM_TO_LBMPS As Double = 0.03674371666666667
-   Const KGPH_TO_LBMPS As Double = 0.0006123952777777778
-   Const KGPD_TO_LBMPS As Double = 2.551646990740741E-05
 
-   Const CM2PS_TO_CSTOKE As Double = 100
 
 
 

@@ -7,10 +7,7 @@ Partial Module Units
 	'Length Family
 	'units. Order is important; if the list order is changed, the
 	'UnitFamilySetup routine must also be changed to reflect the new order.
-	Private Const KPA_TO_PSI As Double = 0.1450377
-	Private Const MPA_TO_PSI As Double = 145.0377
 
-	Private Const DYNPCM2_TO_PSI As Double = 1.450377E-05
 
 	'This routine figures out what the given resistance units' equivalent form
 	'is in units of sec^2/ft^5. The returned values (top line) conversion are

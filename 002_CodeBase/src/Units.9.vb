@@ -4,17 +4,8 @@ Option Explicit On
 
 Partial Module Units
 
-    ''' <summary>
-    ''' This is 365 × 24, so a year here has no leap day.
-    ''' </summary>
-    Const YEAR_TO_HR As Double = 8760
 
-    Const LBMPGAL_TO_LBMFT3 As Double = 7.480516993490453
 
-    Const CM2PS_TO_CSTOKE As Double = 100
-    Const KCAL_TO_KWHR As Double = 13548.571407360001
-    Const MJ_TO_KWHR As Double = 3600000
-    Const WHR_TO_KWHR As Double = 0.001
 
     ''' <summary>
     ''' Returns the factor that turns a ft3/lbm value into the named unit. For example, 2 ft3/lbm ×

@@ -223,4 +223,45 @@ Friend Module Version
             GetRandomMultiplier = v
         End If
     End Function
+
+    '_________________________________________________________________________________
+    Friend Function IsJctTypeValidForApp(ByRef JctType As Integer) As Boolean
+        'This function determines if the specified junction type is valid
+        'for the version of the program being run.
+        Dim OKVal As Boolean
+        '_________________________________________________________________________________
+
+        Select Case JctType
+            ' Accepted junction types are 1 through 20, 21, 27 and 28. Types 22 to 26 and anything above
+            ' 28 fall to Case Else and are rejected.
+            Case 1 To 20
+                OKVal = True
+
+            Case 21
+                OKVal = True
+
+            Case 27
+                OKVal = True
+
+            Case 28
+                OKVal = True
+
+            Case Else
+                OKVal = False
+        End Select
+
+        'See if the junction type is allowed based on maximum complexity for the version
+        If ComplexityLevel >= 100 Then
+            ' This check must run after the first Select so that it can override an earlier True. At
+            ' complexity 100 or more, types 13, 14, 18, 19 and 28 are refused even though the list above
+            ' allows them.
+            Select Case JctType
+                Case 13, 14, 18, 19, 28
+                    OKVal = False
+            End Select
+        End If
+
+        Return OKVal
+
+    End Function
 End Module

@@ -388,7 +388,7 @@ ChsErr:
                 With mvarCPMixture(FP1)
                     ' Names pass through RemoveFluidComma here and AddFluidComma on reading. The
                     ' two calls must stay paired.
-                    ReturnString = ReturnString & SetupString & CommonStrings.RemoveFluidComma(.Fluidname, "", True) & SetupString & CommonStrings.RemoveFluidComma(.FluidNameAlias, "", True) & SetupString & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(.Fluid_IR)) & _
+                    ReturnString = ReturnString & SetupString & CommonStrings.RemoveFluidComma(.Fluidname, "", True) & SetupString & CommonStrings.RemoveFluidComma(.FluidNameAlias, "", True) & SetupString & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(.FluidIR)) & _
                                    SetupString & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(.MixtureFraction))
                 End With
             Next
@@ -466,7 +466,7 @@ ChsErr:
                     .Fluidname = CommonStrings.AddFluidComma(.Fluidname, True)
                     Call GetStringData(DataString, IPos, SepType, .FluidNameAlias, iLengthString, True)
                     .FluidNameAlias = CommonStrings.AddFluidComma(.FluidNameAlias, True)
-                    Call GetIntegerData(DataString, IPos, SepType, .Fluid_IR, iLengthString)
+                    Call GetIntegerData(DataString, IPos, SepType, .FluidIR, iLengthString)
                     Call GetSingleData(DataString, IPos, SepType, .MixtureFraction, iLengthString)
                 End With
             Next MasterLoop
@@ -529,7 +529,7 @@ ChsErr:
             ReturnString = ReturnString & SetupString & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(CPNumFluidsInMixture))
             For FP1 = 1 To CPNumFluidsInMixture
                 With mvarCPMixture(FP1)
-                    ReturnString = ReturnString & SetupString & CommonStrings.RemoveFluidComma(.Fluidname, "", True) & SetupString & CommonStrings.RemoveFluidComma(.FluidNameAlias, "", True) & SetupString & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(.Fluid_IR)) & _
+                    ReturnString = ReturnString & SetupString & CommonStrings.RemoveFluidComma(.Fluidname, "", True) & SetupString & CommonStrings.RemoveFluidComma(.FluidNameAlias, "", True) & SetupString & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(.FluidIR)) & _
                                    SetupString & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(.MixtureFraction))
                 End With
             Next
@@ -597,7 +597,7 @@ ChsErr:
                     .Fluidname = CommonStrings.AddFluidComma(.Fluidname, True)
                     Call GetStringData(DataString, IPos, SepType, .FluidNameAlias, iLengthString, True)
                     .FluidNameAlias = CommonStrings.AddFluidComma(.FluidNameAlias, True)
-                    Call GetLongData(DataString, IPos, SepType, .Fluid_IR, iLengthString)
+                    Call GetLongData(DataString, IPos, SepType, .FluidIR, iLengthString)
                     Call GetSingleData(DataString, IPos, SepType, .MixtureFraction, iLengthString)
                 End With
             Next MasterLoop

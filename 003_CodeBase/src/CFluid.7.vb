@@ -847,7 +847,7 @@ Partial Class CFluid
     ''' CurveIndex is not read, so the density table count is the same for every curve. Unlisted
     ''' property types return 0.
     ''' </summary>
-    Friend ReadOnly Property NumCurveFitConsts(ByVal PropertyType As fluidPropertyTypeEnum, Optional ByVal CurveIndex As Integer = -1) As Integer
+    Friend Property NumCurveFitConsts(ByVal PropertyType As fluidPropertyTypeEnum, Optional ByVal CurveIndex As Integer = -1) As Integer
         'Return the number of curve fit constants for a property
         Get
             'Set default value
@@ -897,5 +897,32 @@ Partial Class CFluid
 
             End Select
         End Get
+        Set(ByVal Value As Integer)
+            Select Case PropertyType
+
+                Case fluidPropertyTypeEnum.fluidPropertyBulkModulus
+                    mvarNumBulkModulusCurveFitConstants = Value
+                Case fluidPropertyTypeEnum.fluidPropertyConductivity
+                    mvarNumThermalConductivityCurveFitConstants = Value
+                Case fluidPropertyTypeEnum.fluidPropertyDensity
+                    mvarNumDensityCurveFitConstants = Value
+
+                Case fluidPropertyTypeEnum.fluidPropertyDensityTable
+                    mvarNumDensityTableCurveFitConstants = Value
+                Case fluidPropertyTypeEnum.fluidPropertyEnthalpy
+                    mvarNumEnthalpyCurveFitConstants = Value
+                Case fluidPropertyTypeEnum.fluidPropertyRigidityCoef
+                    mvarNumRigidityCoefCurveFitConstants = Value
+                Case fluidPropertyTypeEnum.fluidPropertySpecificHeat
+                    mvarNumSpecificHeatCurveFitConstants = Value
+                Case fluidPropertyTypeEnum.fluidPropertyVaporPressure
+                    mvarNumVaporPressureCurveFitConstants = Value
+                Case fluidPropertyTypeEnum.fluidPropertyViscosity
+                    mvarNumViscosityCurveFitConstants = Value
+                Case fluidPropertyTypeEnum.fluidPropertyYieldStress
+
+                    mvarNumYieldStressCurveFitConstants = Value
+            End Select
+        End Set
     End Property
 End Class

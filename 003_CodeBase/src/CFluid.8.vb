@@ -11,36 +11,6 @@ Partial Friend Class CFluid
         conctypeSolidsRatio = 3
     End Enum
 
-    '-----------------------------------------------------------------------------------
-    Friend WriteOnly Property NumCurveFitConsts(ByVal PropertyType As fluidPropertyTypeEnum, Optional ByVal CurveIndex As Integer = -1) As Integer
-        Set(ByVal Value As Integer)
-            Select Case PropertyType
-
-                Case fluidPropertyTypeEnum.fluidPropertyBulkModulus
-                    mvarNumBulkModulusCurveFitConstants = Value
-                Case fluidPropertyTypeEnum.fluidPropertyConductivity
-                    mvarNumThermalConductivityCurveFitConstants = Value
-                Case fluidPropertyTypeEnum.fluidPropertyDensity
-                    mvarNumDensityCurveFitConstants = Value
-
-                Case fluidPropertyTypeEnum.fluidPropertyDensityTable
-                    mvarNumDensityTableCurveFitConstants = Value
-                Case fluidPropertyTypeEnum.fluidPropertyEnthalpy
-                    mvarNumEnthalpyCurveFitConstants = Value
-                Case fluidPropertyTypeEnum.fluidPropertyRigidityCoef
-                    mvarNumRigidityCoefCurveFitConstants = Value
-                Case fluidPropertyTypeEnum.fluidPropertySpecificHeat
-                    mvarNumSpecificHeatCurveFitConstants = Value
-                Case fluidPropertyTypeEnum.fluidPropertyVaporPressure
-                    mvarNumVaporPressureCurveFitConstants = Value
-                Case fluidPropertyTypeEnum.fluidPropertyViscosity
-                    mvarNumViscosityCurveFitConstants = Value
-                Case fluidPropertyTypeEnum.fluidPropertyYieldStress
-
-                    mvarNumYieldStressCurveFitConstants = Value
-            End Select
-        End Set
-    End Property
 
     ''' <summary>
     ''' For a type not listed, the getter returns Nothing and the setter changes nothing.

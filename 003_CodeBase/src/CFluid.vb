@@ -74,6 +74,7 @@ Partial Friend Class CFluid
     Friend FluidName As String
     Friend FluidNameAlias As String
     Friend CPMixtureNumber As Integer
+    Friend MixtureFractionType As Integer 'mixture fractions basis: 1 mass, 2 mole
     Private mvarCPNumFluidsInMixture As Integer
     Private mvarCPMixture() As CCPMixture 'if fluid is mixture then this stores pointers to fluids used to create mixture
 

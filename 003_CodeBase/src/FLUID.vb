@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Friend Module FLUID
+Partial Friend Module FLUID
 
     Friend Enum phaseEnum
         phaseSupercritical = -3
@@ -46,8 +46,6 @@ Friend Module FLUID
         allowphaseVaporOnly = 2
     End Enum
 
-
-    Friend Declare Function StmCalc Lib "stmclc32.dll" Alias "_STMCALC@20" (ByRef i As Integer, ByRef j As Integer, ByRef k As Integer, ByRef L As Double, ByRef M As Double) As Double
 
     Friend NumTorneviaFluids As Integer
     Friend TorneviaFluid() As TorneviaDiskFluidInfo

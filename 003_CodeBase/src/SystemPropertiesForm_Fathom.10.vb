@@ -79,7 +79,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
                             ' The fraction is stored as a ratio, so 0.25 shows as "25%".
                             Txt = SystemData.ProjectFluid(FluidInd).CPMixture(c).Fluidname & " (" & ToSTR(100 * SystemData.ProjectFluid(FluidInd).CPMixture(c).MixtureFraction) & "%)"
-                            Key = FLUID.MixKey(2, SystemData.ProjectFluid(FluidInd).CPMixtureNumber) & ToSTR(SystemData.ProjectFluid(FluidInd).CPMixture(c).Fluid_IR)
+                            Key = FLUID.MixKey(2, SystemData.ProjectFluid(FluidInd).CPMixtureNumber) & ToSTR(SystemData.ProjectFluid(FluidInd).CPMixture(c).FluidIR)
                             ' The mixture node's Tag is passed as the parent key, so each
                             ' component is added under it.
                             FluidNode = AddNodeToTreeView(TVW_ProjectFluids, MixtureNode.Tag, Key, Txt, -1, Nothing)
@@ -165,7 +165,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
                         For c = 1 To SystemData.ProjectFluid(FluidInd).CPNumFluidsInMixture
                             Txt = SystemData.ProjectFluid(FluidInd).CPMixture(c).Fluidname & " (" & ToSTR(100 * SystemData.ProjectFluid(FluidInd).CPMixture(c).MixtureFraction) & "%)"
-                            Key = FLUID.MixKey(2, SystemData.ProjectFluid(FluidInd).CPMixtureNumber) & ToSTR(SystemData.ProjectFluid(FluidInd).CPMixture(c).Fluid_IR)
+                            Key = FLUID.MixKey(2, SystemData.ProjectFluid(FluidInd).CPMixtureNumber) & ToSTR(SystemData.ProjectFluid(FluidInd).CPMixture(c).FluidIR)
                             FluidNode = AddNodeToTreeView(TVW_ProjectFluids, MixtureNode.Tag, Key, Txt, -1, Nothing)
                             AddNewAlias(SystemData.ProjectFluid(FluidInd).CPMixture(c).Fluidname)
                             SetAliasName(SystemData.ProjectFluid(FluidInd).CPMixture(c).Fluidname, SystemData.ProjectFluid(FluidInd).CPMixture(c).FluidNameAlias)

@@ -536,7 +536,7 @@ SkipDataOnCloseOKCall:
 
                                     ' The component IR comes from the child node's Name and the
                                     ' fraction from its Tag.
-                                    .CPMixture(j).Fluid_IR = SysPropGetIR(iTreeNode.Nodes.Item(z).Name)
+                                    .CPMixture(j).FluidIR = SysPropGetIR(iTreeNode.Nodes.Item(z).Name)
                                     .CPMixture(j).MixtureFraction = CSingle(iTreeNode.Nodes.Item(z).Tag)
                                 End If
                             Next z
@@ -642,7 +642,7 @@ SkipDataOnCloseOKCall:
                                     .CPMixture(j).Fluidname = RemoveEndParentheticalString((iTreeNode.Nodes.Item(z).Text))
                                     .CPMixture(j).FluidNameAlias = GetAliasName((.CPMixture(j).Fluidname))
 
-                                    .CPMixture(j).Fluid_IR = SysPropGetIR(iTreeNode.Nodes.Item(z).Name)
+                                    .CPMixture(j).FluidIR = SysPropGetIR(iTreeNode.Nodes.Item(z).Name)
                                     .CPMixture(j).MixtureFraction = CSingle(iTreeNode.Nodes.Item(z).Tag)
                                 End If
                             Next z

@@ -106,7 +106,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
             'Setup database option values
             Select Case .FluidType
                 Case FLUIDDBUNSPECIFIED : OPT_Database_Unspecified.Checked = True
-                Case FLUIDDBAFTSTANDARD : OPT_Database_RENVEVIAStandard.Checked = True
+                Case FLUIDDBAFTSTANDARD : OPT_Database_AFTStandard.Checked = True
                 Case FLUIDDBTORNEVIA : OPT_Database_Tornevia.Checked = True
                 ' The TorneVia per-unit type shares the plain TorneVia option.
                 Case FLUIDDBTORNEVIAPUNIT : OPT_Database_Tornevia.Checked = True

@@ -23,10 +23,6 @@ Partial Friend Class SystemPropertiesForm_Fathom
 		End Select
 	End Sub
 	
-	Private Sub LVW_AvailableFluids_ColumnClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles LVW_AvailableFluids.ColumnClick
-		
-	End Sub
-	
 	Private Sub LVW_AvailableFluids_DblClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles LVW_AvailableFluids.DoubleClick
 		' A double-click adds only when the current selection has enabled Add.
 		If BTN_Add.Enabled Then

@@ -1,7 +1,6 @@
 Partial Class SystemPropertiesForm_Fathom
     Inherits System.Windows.Forms.Form
 
-    Public WithEvents OPT_Database_RENVEVIAStandard As System.Windows.Forms.RadioButton
     Public WithEvents OPT_Database_Unspecified As System.Windows.Forms.RadioButton
     Public WithEvents BTN_Add As System.Windows.Forms.Button
     Public WithEvents OPT_Database_Tornevia As System.Windows.Forms.RadioButton

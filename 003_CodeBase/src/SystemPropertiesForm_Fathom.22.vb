@@ -78,7 +78,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
         COMPDATA.SystemData.SlurryType = slrSlurryTypeEnum.slurrytypeAdvanved
 
         'X make sure a DB option is selected
-        If GetOption(_FRM_TabFolder_0, -1) = -1 Then OPT_Database_RENVEVIAStandard.Checked = True
+        If GetOption(_FRM_TabFolder_0, -1) = -1 Then OPT_Database_AFTStandard.Checked = True
 
         PreviousViscModelValue = CMB_ViscModel.RENVEVIAListSelectedValue
         PIPEMod.Load_ViscModel_Text(CMB_ViscModel, False)

@@ -37,29 +37,6 @@ Partial Friend Class SystemPropertiesForm_Fathom
         formusageGroupProperties = 3
     End Enum
 
-    Private mvarFormUsageType As Integer
-#Region "Designer Properties"
-    Public WithEvents BTN_OK As Button
-    Public WithEvents OPT_Database_ASMESteam As RadioButton
-    Public WithEvents OPT_Database_AFTStandard As RadioButton
-    Public WithEvents OPT_Database_Tornevia As RadioButton
-    Public WithEvents OPT_Database_BayerLiquor As RadioButton
-    Public WithEvents TVW_ProjectFluids As TreeView
-    Friend WithEvents OPT_Fittings_None As RadioButton
-    Friend WithEvents OPT_Fittings_FrictionRatio As RadioButton
-    Friend WithEvents OPT_Fittings_EqLen As RadioButton
-
-
-    Public WithEvents CHK_NonNewtonianCorrectionToLosses_JctPolynomial As CheckBox
-    Public WithEvents CHK_NonNewtonianCorrectionToLosses_JctSpecial As CheckBox
-    Public WithEvents CHK_NonNewtonianCorrectionToLosses_JctK As CheckBox
-    Public WithEvents CHK_NonNewtonianCorrectionToLosses_PipeLosses As CheckBox
-    Friend WithEvents CHK_ATKFInTurbulent As CheckBox
-    Public WithEvents OPT_Database_RefProp As RadioButton
-    Friend WithEvents CHK_ATKFImproved As CheckBox
-
-#End Region
-
 #Region "UserDefault_Bar_Click"
 
     Private Sub BTN_SetAsDefault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTN_SetAsDefault.Click

@@ -287,20 +287,20 @@ Partial Class SystemPropertiesForm_Fathom
 		LBL_Optional_BulkModulus.TabIndex = 10
 		LBL_Optional_BulkModulus.Text = "(optional for steady-state)"
 		'
-		'OPT_Database_RENVEVIAStandard
+		'OPT_Database_AFTStandard
 		'
-		OPT_Database_RENVEVIAStandard.BackColor = System.Drawing.SystemColors.Control
-		OPT_Database_RENVEVIAStandard.Cursor = System.Windows.Forms.Cursors.Default
-		OPT_Database_RENVEVIAStandard.ForeColor = System.Drawing.SystemColors.ControlText
-		OPT_Database_RENVEVIAStandard.Location = New System.Drawing.Point(15, 34)
-		OPT_Database_RENVEVIAStandard.Name = "OPT_Database_RENVEVIAStandard"
-		OPT_Database_RENVEVIAStandard.RightToLeft = System.Windows.Forms.RightToLeft.No
-		OPT_Database_RENVEVIAStandard.Size = New System.Drawing.Size(120, 17)
-		OPT_Database_RENVEVIAStandard.TabIndex = 3
-		OPT_Database_RENVEVIAStandard.TabStop = True
-		OPT_Database_RENVEVIAStandard.Tag = "1"
-		OPT_Database_RENVEVIAStandard.Text = "RENVEVIA Sta&ndard"
-		OPT_Database_RENVEVIAStandard.UseVisualStyleBackColor = False
+		OPT_Database_AFTStandard.BackColor = System.Drawing.SystemColors.Control
+		OPT_Database_AFTStandard.Cursor = System.Windows.Forms.Cursors.Default
+		OPT_Database_AFTStandard.ForeColor = System.Drawing.SystemColors.ControlText
+		OPT_Database_AFTStandard.Location = New System.Drawing.Point(15, 34)
+		OPT_Database_AFTStandard.Name = "OPT_Database_AFTStandard"
+		OPT_Database_AFTStandard.RightToLeft = System.Windows.Forms.RightToLeft.No
+		OPT_Database_AFTStandard.Size = New System.Drawing.Size(120, 17)
+		OPT_Database_AFTStandard.TabIndex = 3
+		OPT_Database_AFTStandard.TabStop = True
+		OPT_Database_AFTStandard.Tag = "1"
+		OPT_Database_AFTStandard.Text = "RENVEVIA Sta&ndard"
+		OPT_Database_AFTStandard.UseVisualStyleBackColor = False
 		'
 		'OPT_Database_Unspecified
 		'

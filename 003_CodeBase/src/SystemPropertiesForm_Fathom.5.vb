@@ -290,7 +290,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                 OPT_SlurryCalcMethod_Detailed.Checked = True
         End Select
 
-        OPT_Database_RENVEVIAStandard.Checked = True
+        OPT_Database_AFTStandard.Checked = True
 
         OPT_PropertyVariation_Constant.Checked = True
 
