@@ -122,7 +122,7 @@ Friend Class AFTComboBoxCustomDraw
 
 End Class
 ''' <summary>
-''' Items are AFTListItem objects bound through a BindingList, shown by Name and keyed by Value.
+''' Items are RENVEVIAListItem objects bound through a BindingList, shown by Name and keyed by Value.
 ''' Fill it with BindStart, then the adds, then BindEnd.
 ''' </summary>
 Friend Class AFTComboBox
@@ -133,7 +133,7 @@ Friend Class AFTComboBox
     Private mAFTDefaultNAme As String
 
 
-    Private mAFTList As BindingList(Of AFTListItem) = New BindingList(Of AFTListItem)
+    Private mAFTList As BindingList(Of RENVEVIAListItem) = New BindingList(Of RENVEVIAListItem)
     Private BindStarted As Boolean = False
     Friend Sub BindEnd() Implements AFTListControl.BindEnd
         Me.DataSource = mAFTList
@@ -144,7 +144,7 @@ Friend Class AFTComboBox
     ''' </summary>
     Friend Sub BindStart() Implements AFTListControl.BindStart
         Me.DataSource = Nothing
-        mAFTList = New BindingList(Of AFTListItem)
+        mAFTList = New BindingList(Of RENVEVIAListItem)
         mAFTList.AllowNew = True
         mAFTList.AllowRemove = True
         mAFTList.RaiseListChangedEvents = True
@@ -167,13 +167,13 @@ Friend Class AFTComboBox
 
         Me.BindStart()
         For i = 0 To enumValues.Length - 1
-            Me.AFTList.Add(New AFTListItem(enumValues(i), CInt(enumCodes.GetValue(i))))
+            Me.AFTList.Add(New RENVEVIAListItem(enumValues(i), CInt(enumCodes.GetValue(i))))
         Next i
         Me.BindEnd()
     End Sub
 
     <System.ComponentModel.Browsable(False)>
-    Friend ReadOnly Property AFTList() As BindingList(Of AFTListItem)
+    Friend ReadOnly Property AFTList() As BindingList(Of RENVEVIAListItem)
         Get
             ' Reading AFTList before BindStart reaches Stop, which breaks into the debugger.
             If BindStarted = False Then Stop
@@ -184,18 +184,18 @@ Friend Class AFTComboBox
 
     'Call this method instead of Me.Items.Add().
     Friend Sub AFTListAdd(ByVal Name As String, ByVal value As Integer)
-        AFTList.Add(New AFTListItem(Name, value))
+        AFTList.Add(New RENVEVIAListItem(Name, value))
     End Sub
     Friend Sub AFTListInsert(ByVal LineNum As Integer, ByVal Name As String, ByVal value As Integer)
         ' LineNum must be from 0 to the item count; BindingList rejects anything else.
-        AFTList.Insert(LineNum, New AFTListItem(Name, value))
+        AFTList.Insert(LineNum, New RENVEVIAListItem(Name, value))
     End Sub
 
     'Call this method instead of Me.Items.IndexOf().
     Public Function AFTListGetIndex(ByVal value As Integer) As Integer
         Dim i As Integer
         For i = 0 To Items.Count - 1
-            If CType(Items(i), AFTListItem).Value = value Then
+            If CType(Items(i), RENVEVIAListItem).Value = value Then
                 Return i
             End If
         Next
@@ -208,7 +208,7 @@ Friend Class AFTComboBox
     Public Function AFTListGetIndex(ByVal name As String) As Integer
         Dim i As Integer
         For i = 0 To Items.Count - 1
-            If CType(Items(i), AFTListItem).Name = name Then
+            If CType(Items(i), RENVEVIAListItem).Name = name Then
                 Return i
             End If
         Next
@@ -217,8 +217,8 @@ Friend Class AFTComboBox
     Public Function AFTListGetValue(ByVal name As String) As Integer
         Dim i As Integer
         For i = 0 To Items.Count - 1
-            If ToUpperAFT(CType(Items(i), AFTListItem).Name).Trim = ToUpperAFT(name).Trim Then
-                Return CType(Items(i), AFTListItem).Value
+            If ToUpperAFT(CType(Items(i), RENVEVIAListItem).Name).Trim = ToUpperAFT(name).Trim Then
+                Return CType(Items(i), RENVEVIAListItem).Value
             End If
         Next
         ' -1 stands both for a missing name and for an item whose value is -1.
@@ -231,7 +231,7 @@ Friend Class AFTComboBox
     Friend Sub AFTListSetSelectedItem(ByVal name As String)
         Dim i As Integer
         For i = 0 To Items.Count - 1
-            If ToUpperAFT(name).Trim = ToUpperAFT(CType(Items(i), AFTListItem).Name).Trim Then
+            If ToUpperAFT(name).Trim = ToUpperAFT(CType(Items(i), RENVEVIAListItem).Name).Trim Then
                 Me.SelectedItem = Items(i)
                 Return
             End If
@@ -241,7 +241,7 @@ Friend Class AFTComboBox
     Friend Sub AFTListSetSelectedItem(ByVal value As Integer)
         Dim i As Integer
         For i = 0 To Items.Count - 1
-            If value = CType(Items(i), AFTListItem).Value Then
+            If value = CType(Items(i), RENVEVIAListItem).Value Then
                 Me.SelectedItem = Items(i)
                 Return
             End If
@@ -252,11 +252,11 @@ Friend Class AFTComboBox
     'Call this method instead of Me.SeletedItem.Name.
     Public Function AFTListSelectedNameText() As String
         Try
-            ' The Catch also returns an empty string when the selected item is not an AFTListItem.
+            ' The Catch also returns an empty string when the selected item is not an RENVEVIAListItem.
             If Me.SelectedIndex < 0 Then
                 Return ""
             End If
-            Return CType(Me.SelectedItem, AFTListItem).Name.Trim
+            Return CType(Me.SelectedItem, RENVEVIAListItem).Name.Trim
         Catch ex As Exception
             Return ""
         End Try
@@ -266,7 +266,7 @@ Friend Class AFTComboBox
             If Me.SelectedIndex < 0 Then
                 Return -1
             End If
-            Return CType(Me.SelectedItem, AFTListItem).Value
+            Return CType(Me.SelectedItem, RENVEVIAListItem).Value
         Catch ex As Exception
             Return -1
         End Try
@@ -281,14 +281,14 @@ Friend Class AFTListBox
 
     Private mAFTDefaultValue As Integer
     Private mAFTDefaultNAme As String
-    Private mAFTList As BindingList(Of AFTListItem) = New BindingList(Of AFTListItem)
+    Private mAFTList As BindingList(Of RENVEVIAListItem) = New BindingList(Of RENVEVIAListItem)
     Private BindStarted As Boolean = False
     Friend Sub BindEnd() Implements AFTListControl.BindEnd
         Me.DataSource = mAFTList
     End Sub
     Friend Sub BindStart() Implements AFTListControl.BindStart
         Me.DataSource = Nothing
-        mAFTList = New BindingList(Of AFTListItem)
+        mAFTList = New BindingList(Of RENVEVIAListItem)
         mAFTList.AllowNew = True
         mAFTList.AllowRemove = True
         mAFTList.RaiseListChangedEvents = True
@@ -305,13 +305,13 @@ Friend Class AFTListBox
 
         Me.BindStart()
         For i = 0 To enumValues.Length - 1
-            Me.AFTList.Add(New AFTListItem(enumValues(i), CInt(enumCodes.GetValue(i))))
+            Me.AFTList.Add(New RENVEVIAListItem(enumValues(i), CInt(enumCodes.GetValue(i))))
         Next i
         Me.BindEnd()
     End Sub
 
     <System.ComponentModel.Browsable(False)>
-    Friend ReadOnly Property AFTList() As BindingList(Of AFTListItem)
+    Friend ReadOnly Property AFTList() As BindingList(Of RENVEVIAListItem)
         Get
             If BindStarted = False Then Stop
             Return mAFTList
@@ -320,7 +320,7 @@ Friend Class AFTListBox
 
     'check list if this item exists
     Public Function AFTListcontains(Name As String, value As Integer) As Boolean
-        For Each i As AFTListItem In AFTList
+        For Each i As RENVEVIAListItem In AFTList
             If i.Name = Name And i.Value = value Then Return True
         Next
         Return False
@@ -329,7 +329,7 @@ Friend Class AFTListBox
     ''' Matches only items added without a value, that is, with value -1.
     ''' </summary>
     Public Function AFTListcontains(Name As String) As Boolean
-        For Each i As AFTListItem In AFTList
+        For Each i As RENVEVIAListItem In AFTList
             If i.Name = Name And i.Value = -1 Then Return True
         Next
         Return False
@@ -337,20 +337,20 @@ Friend Class AFTListBox
 
     'Call this method instead of Me.Items.Add().
     Friend Sub AFTListAdd(ByVal Name As String, ByVal value As Integer)
-        AFTList.Add(New AFTListItem(Name, value))
+        AFTList.Add(New RENVEVIAListItem(Name, value))
     End Sub
     Friend Sub AFTListAdd(ByVal Name As String)
         If AFTList IsNot Nothing Then
-            AFTList.Add(New AFTListItem(Name, -1))
+            AFTList.Add(New RENVEVIAListItem(Name, -1))
         End If
     End Sub
     Friend Sub AFTListInsert(ByVal LineNum As Integer, ByVal Name As String, ByVal value As Integer)
-        AFTList.Insert(LineNum, New AFTListItem(Name, value))
+        AFTList.Insert(LineNum, New RENVEVIAListItem(Name, value))
         ' ResetBindings makes the list box reread every item after the insert.
         AFTList.ResetBindings()
     End Sub
     Friend Sub AFTListInsert(ByVal LineNum As Integer, ByVal Name As String)
-        AFTList.Insert(LineNum, New AFTListItem(Name, -1))
+        AFTList.Insert(LineNum, New RENVEVIAListItem(Name, -1))
         AFTList.ResetBindings()
     End Sub
 
@@ -358,7 +358,7 @@ Friend Class AFTListBox
     Public Function AFTListGetIndex(ByVal value As Integer) As Integer
         Dim i As Integer
         For i = 0 To Items.Count - 1
-            If CType(Items(i), AFTListItem).Value = value Then
+            If CType(Items(i), RENVEVIAListItem).Value = value Then
                 Return i
             End If
         Next
@@ -367,7 +367,7 @@ Friend Class AFTListBox
     Public Function AFTListGetIndex(ByVal name As String) As Integer
         Dim i As Integer
         For i = 0 To Items.Count - 1
-            If CType(Items(i), AFTListItem).Name = name Then
+            If CType(Items(i), RENVEVIAListItem).Name = name Then
                 Return i
             End If
         Next
@@ -376,8 +376,8 @@ Friend Class AFTListBox
     Public Function AFTListGetValue(ByVal name As String) As Integer
         Dim i As Integer
         For i = 0 To Items.Count - 1
-            If ToUpperAFT(CType(Items(i), AFTListItem).Name).Trim = ToUpperAFT(name).Trim Then
-                Return CType(Items(i), AFTListItem).Value
+            If ToUpperAFT(CType(Items(i), RENVEVIAListItem).Name).Trim = ToUpperAFT(name).Trim Then
+                Return CType(Items(i), RENVEVIAListItem).Value
             End If
         Next
         Return -1
@@ -388,7 +388,7 @@ Friend Class AFTListBox
     Public Function AFTListGetValueByIndex(ByVal Index As Integer) As Integer
         Try
             If Index >= 0 And Index <= Items.Count - 1 Then
-                Return CType(Items(Index), AFTListItem).Value
+                Return CType(Items(Index), RENVEVIAListItem).Value
             End If
         Catch ex As Exception
         End Try
@@ -401,7 +401,7 @@ Friend Class AFTListBox
     Public Function AFTListChangeNameText(ByRef ItemIndex As Integer, ByRef NewNameString As String) As Boolean
         Try
             If ItemIndex >= 0 And ItemIndex <= Items.Count - 1 Then
-                CType(Items(ItemIndex), AFTListItem).Name = NewNameString
+                CType(Items(ItemIndex), RENVEVIAListItem).Name = NewNameString
                 AFTList.ResetItem(ItemIndex)
                 Return True
             Else
@@ -420,7 +420,7 @@ Friend Class AFTListBox
     Friend Sub AFTListSetSelectedItem(ByVal name As String)
         Dim i As Integer
         For i = 0 To Items.Count - 1
-            If ToUpperAFT(name).Trim = ToUpperAFT(CType(Items(i), AFTListItem).Name).Trim Then
+            If ToUpperAFT(name).Trim = ToUpperAFT(CType(Items(i), RENVEVIAListItem).Name).Trim Then
                 Me.SelectedItem = Items(i)
                 Exit Sub
             Else
@@ -432,7 +432,7 @@ Friend Class AFTListBox
         Dim i As Integer
 
         For i = 0 To Items.Count - 1
-            If value = CType(Items(i), AFTListItem).Value Then
+            If value = CType(Items(i), RENVEVIAListItem).Value Then
                 Me.SelectedItem = Items(i)
                 Exit Sub
             Else
@@ -447,7 +447,7 @@ Friend Class AFTListBox
         Dim i As Integer
 
         For i = 0 To SelectedItems.Count - 1
-            If CType(SelectedItems(i), AFTListItem).Value = Item1 Then
+            If CType(SelectedItems(i), RENVEVIAListItem).Value = Item1 Then
                 Return True
             End If
         Next
@@ -458,7 +458,7 @@ Friend Class AFTListBox
         Dim selected As Boolean = False
 
         For i = 0 To SelectedItems.Count - 1
-            If CType(SelectedItems(i), AFTListItem).Name = NewText Then
+            If CType(SelectedItems(i), RENVEVIAListItem).Name = NewText Then
                 selected = True
                 Exit For
             End If
@@ -471,14 +471,14 @@ Friend Class AFTListBox
     Public Function AFTListSelectedNameText() As String
         Try
             ' With no selection, reading Name fails and the Catch returns an empty string.
-            Return CType(Me.SelectedItem, AFTListItem).Name.Trim
+            Return CType(Me.SelectedItem, RENVEVIAListItem).Name.Trim
         Catch ex As Exception
             Return ""
         End Try
     End Function
     Public Function AFTListSelectedValue() As Integer
         Try
-            Return CType(Me.SelectedItem, AFTListItem).Value
+            Return CType(Me.SelectedItem, RENVEVIAListItem).Value
         Catch ex As Exception
             ' Returns 0 here where AFTComboBox returns -1, so 0 can also mean no selection.
             Return 0
@@ -490,11 +490,11 @@ Friend Class AFTListBox
         If Me.SelectedIndices.Count > 0 Then
             ' The selected items are copied first because each removal changes SelectedItems,
             ' which cannot be enumerated while it changes.
-            Dim SelectedList As New List(Of AFTListItem)
-            For Each selected As AFTListItem In Me.SelectedItems
+            Dim SelectedList As New List(Of RENVEVIAListItem)
+            For Each selected As RENVEVIAListItem In Me.SelectedItems
                 SelectedList.Add(selected)
             Next
-            For Each selected As AFTListItem In SelectedList
+            For Each selected As RENVEVIAListItem In SelectedList
                 Me.AFTList.Remove(selected)
             Next
         End If

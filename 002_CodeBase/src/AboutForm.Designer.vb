@@ -29,9 +29,9 @@ Partial Class AboutForm
         Me.BTN_SystemInfo = New System.Windows.Forms.Button()
         Me.PIC_AppIcon = New System.Windows.Forms.PictureBox()
         Me.LBL_LicenseHeader = New System.Windows.Forms.Label()
-        Me.PNL_License = New CodeBase.AFTPanel()
+        Me.PNL_License = New CodeBase.RENVEVIAPanel()
         Me.LBL_LicenseInfo = New System.Windows.Forms.Label()
-        Me.PNL_Warning = New CodeBase.AFTPanel()
+        Me.PNL_Warning = New CodeBase.RENVEVIAPanel()
         Me.BTN_eLicense = New System.Windows.Forms.Button()
         CType(Me.PIC_AppIcon, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.PNL_License.SuspendLayout()
@@ -183,9 +183,9 @@ Partial Class AboutForm
     Friend WithEvents LBL_Warning As System.Windows.Forms.Label
     Friend WithEvents BTN_OK As System.Windows.Forms.Button
     Friend WithEvents BTN_SystemInfo As System.Windows.Forms.Button
-    Friend WithEvents PNL_License As CodeBase.AFTPanel
+    Friend WithEvents PNL_License As CodeBase.RENVEVIAPanel
     Friend WithEvents LBL_LicenseInfo As System.Windows.Forms.Label
     Friend WithEvents LBL_LicenseHeader As System.Windows.Forms.Label
-    Friend WithEvents PNL_Warning As CodeBase.AFTPanel
+    Friend WithEvents PNL_Warning As CodeBase.RENVEVIAPanel
     Friend WithEvents BTN_eLicense As System.Windows.Forms.Button
 End Class

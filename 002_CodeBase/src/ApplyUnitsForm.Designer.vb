@@ -28,7 +28,7 @@ Partial Class ApplyUnitsForm
         Me.BTN_SelectNone = New System.Windows.Forms.Button
         Me.BTN_SelectInvert = New System.Windows.Forms.Button
         Me.LBL_Header = New System.Windows.Forms.Label
-        Me.LST_Units = New CodeBase.AFTCheckedListBox
+        Me.LST_Units = New CodeBase.RENVEVIACheckedListBox
         Me.SuspendLayout()
         '
         'BTN_OK
@@ -132,5 +132,5 @@ Partial Class ApplyUnitsForm
     Friend WithEvents BTN_SelectNone As System.Windows.Forms.Button
     Friend WithEvents BTN_SelectInvert As System.Windows.Forms.Button
     Friend WithEvents LBL_Header As System.Windows.Forms.Label
-    Friend WithEvents LST_Units As CodeBase.AFTCheckedListBox
+    Friend WithEvents LST_Units As CodeBase.RENVEVIACheckedListBox
 End Class

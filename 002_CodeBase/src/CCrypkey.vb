@@ -270,9 +270,9 @@ End Function
 			CKNReadNum = FreeFile()
 			FileOpen(CKNReadNum, PathObj(6).CurrentPath & "\RENVEVIA_CK.ckn", OpenMode.Input, OpenAccess.Default, OpenShare.Shared)
 			Do Until EOF(CKNReadNum)
-				' The search string is matched against each line after ToUpperRENVEVIA. The first
+				' The search string is matched against each line after ToUpperAFT. The first
 				' hit ends the search.
-				If InStr(ToUpperRENVEVIA(LineInput(CKNReadNum)), str) Then
+				If InStr(ToUpperAFT(LineInput(CKNReadNum)), str) Then
 					FindInCKNFile = True
 					Exit Do
 				End If
@@ -316,13 +316,13 @@ End Function
 		LogMessage("VERSION..." & RIVersion)
 
 		'TEST1 - THE APP IS CHECKING INTO SEE IF ANY OTHER COPIES ARE RUNNING - APPLIES ONLY TO PROD. NUMBERS 1, 6, 9, 11 OR 16
-		If CheckType = 0 And ToUpperRENVEVIA(Left(LicenseType, 3)) = "STA" Then
+		If CheckType = 0 And ToUpperAFT(Left(LicenseType, 3)) = "STA" Then
 			Select Case iModuleNumber
 				Case renveviaHASPProdNumEnum.renvevia3DMESH, renveviaHASPProdNumEnum.renveviaFANSYS, renveviaHASPProdNumEnum.renveviaPumpSYS, renveviaHASPProdNumEnum.renveviaPIPESYS, renveviaHASPProdNumEnum.renveviaFLOWSYS
 					If CodeBase.Common.IsPrevAppRunning Then
-						MsgBox("Another instance of " & RENVEVIAAppName & " is running. Only one can be run with a Standalone Crypkey License.", MsgBoxStyle.Exclamation, RENVEVIAAppName)
-						LogMessage("Another instance of " & RENVEVIAAppName & " is running. Only one can be run with a Standalone Crypkey License.")
-						ErrorCode = "Another instance of " & RENVEVIAAppName & " is running. Only one can be run with a Standalone Crypkey License."
+						MsgBox("Another instance of " & AFTAppName & " is running. Only one can be run with a Standalone Crypkey License.", MsgBoxStyle.Exclamation, AFTAppName)
+						LogMessage("Another instance of " & AFTAppName & " is running. Only one can be run with a Standalone Crypkey License.")
+						ErrorCode = "Another instance of " & AFTAppName & " is running. Only one can be run with a Standalone Crypkey License."
 						Exit Function
 					End If
 			End Select

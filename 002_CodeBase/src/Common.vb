@@ -1439,32 +1439,32 @@ ErrHandler:
         AddParen = TempString
     End Function
 
-    Friend Sub ListSelect(Setting As Integer, List1 As AFTCheckedListBox, Optional ItemDataIsObjIndex As Boolean = True)
+    Friend Sub ListSelect(Setting As Integer, List1 As RENVEVIACheckedListBox, Optional ItemDataIsObjIndex As Boolean = True)
         Dim rtn As Integer
         With List1
             ' The list is hidden while items change so that it repaints once, not once per item.
             .Visible = False
             Select Case Setting
                 Case ListBoxSelect.All
-                    For rtn = 0 To .AFTList.Count - 1
-                        .AFTListSetCheckedItem(.AFTList.Item(rtn).Value, True)
+                    For rtn = 0 To .RENVEVIAList.Count - 1
+                        .RENVEVIAListSetCheckedItem(.RENVEVIAList.Item(rtn).Value, True)
                     Next rtn
                 Case ListBoxSelect.None
-                    For rtn = 0 To .AFTList.Count - 1
-                        .AFTListSetCheckedItem(.AFTList.Item(rtn).Value, False)
+                    For rtn = 0 To .RENVEVIAList.Count - 1
+                        .RENVEVIAListSetCheckedItem(.RENVEVIAList.Item(rtn).Value, False)
                     Next rtn
                 Case ListBoxSelect.Invert
                     ' The checked values are copied first because checking items changes
                     ' CheckedIndices while the loop runs.
                     Dim selItems(.CheckedIndices.Count) As Integer
                     For rtn = 0 To .CheckedIndices.Count - 1
-                        selItems(rtn) = .AFTList(.CheckedIndices(rtn)).Value
+                        selItems(rtn) = .RENVEVIAList(.CheckedIndices(rtn)).Value
                     Next rtn
-                    For rtn = 0 To .AFTList.Count - 1
-                        If selItems.Contains(.AFTList.Item(rtn).Value) Then
-                            .AFTListSetCheckedItem(.AFTList.Item(rtn).Value, False)
+                    For rtn = 0 To .RENVEVIAList.Count - 1
+                        If selItems.Contains(.RENVEVIAList.Item(rtn).Value) Then
+                            .RENVEVIAListSetCheckedItem(.RENVEVIAList.Item(rtn).Value, False)
                         Else
-                            .AFTListSetCheckedItem(.AFTList.Item(rtn).Value, True)
+                            .RENVEVIAListSetCheckedItem(.RENVEVIAList.Item(rtn).Value, True)
                         End If
                     Next rtn
                 Case ListBoxSelect.Highlighted
@@ -1971,7 +1971,7 @@ ErrHandler:
                      TypeOf ctrl Is System.Windows.Forms.Button,
                      TypeOf ctrl Is System.Windows.Forms.TextBox,
                      TypeOf ctrl Is AFTListBox,
-                     TypeOf ctrl Is AFTCheckedListBox,
+                     TypeOf ctrl Is RENVEVIACheckedListBox,
                      TypeOf ctrl Is AFTComboBox,
                      TypeOf ctrl Is System.Windows.Forms.ListBox,
                      TypeOf ctrl Is System.Windows.Forms.CheckedListBox,

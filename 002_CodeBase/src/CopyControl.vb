@@ -140,7 +140,7 @@ Module CopyControl
         Dim eLProType As String = "" ' Used only if only checking for eLicense and not other protection means for Tornevia
 
         Dim DiagRes As cccheckEnum
-        Dim TokenID As Integer, KeyType As aftHASPKeyType, AdditinalUsers As Integer
+        Dim TokenID As Integer, KeyType As renveviaHASPKeyType, AdditinalUsers As Integer
         Dim TokenProdNumInit As Integer
         Dim KeyRes As Boolean
         Dim KeyMessage As String = "" ' Used only if only checking for crypkey and not other protection means for Tornevia
@@ -196,7 +196,7 @@ Module CopyControl
             If TorneviaProtectionCheckType = protectmodeEnum.protectmodeNoProtection OrElse TorneviaProtectionCheckType = protectmodeEnum.protectmodeUSBKey Then
                 If TorneviaProtectionMode = protectmodeEnum.protectmodeUSBKey OrElse TorneviaProtectionMode = protectmodeEnum.protectmodeNoProtection Then
                     If protype = protectmodeEnum.protectmodeNoProtection Then
-                        LogIntoUSBKey(CheckType, aftHASPProdNumEnum.aftHASPProdNumTorneviaData, token, DiagRes, TokenID, KeyType, AdditinalUsers, TokenProdNumInit, QuietMode)
+                        LogIntoUSBKey(CheckType, renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData, token, DiagRes, TokenID, KeyType, AdditinalUsers, TokenProdNumInit, QuietMode)
                         If DiagRes = cccheckEnum.cccheckTokenFound Then           ' If using a USB key and not already marked as licensed
                             protype = protectmodeEnum.protectmodeUSBKey
                         End If
@@ -208,7 +208,7 @@ Module CopyControl
             If TorneviaProtectionCheckType = protectmodeEnum.protectmodeNoProtection OrElse TorneviaProtectionCheckType = protectmodeEnum.protectmodeCrypKey Then
                 If TorneviaProtectionMode = protectmodeEnum.protectmodeCrypKey OrElse TorneviaProtectionMode = protectmodeEnum.protectmodeNoProtection Then
                     If protype = protectmodeEnum.protectmodeNoProtection Then
-                        KeyRes = CheckCrypKey(CheckType, aftHASPProdNumEnum.aftHASPProdNumTorneviaData, KeyMessage, uProType, AdditinalUsers, TokenProdNumInit, "")
+                        KeyRes = CheckCrypKey(CheckType, renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData, KeyMessage, uProType, AdditinalUsers, TokenProdNumInit, "")
                         If KeyRes = True Then           ' If using a key and not already marked as licensed
                             protype = protectmodeEnum.protectmodeCrypKey
                         Else
@@ -222,7 +222,7 @@ Module CopyControl
             If TorneviaProtectionCheckType = protectmodeEnum.protectmodeNoProtection OrElse TorneviaProtectionCheckType = protectmodeEnum.protectmodeELicense Then
                 If TorneviaProtectionMode = protectmodeEnum.protectmodeELicense OrElse TorneviaProtectionMode = protectmodeEnum.protectmodeNoProtection Then
                     If protype = protectmodeEnum.protectmodeNoProtection Then
-                        eLRes = elMod.CheckELicense(CheckType, aftHASPProdNumEnum.aftHASPProdNumTorneviaData, eLMessage, eLProType)
+                        eLRes = elMod.CheckELicense(CheckType, renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData, eLMessage, eLProType)
                         If eLRes = True Then           ' If using a key and not already marked as licensed
                             protype = protectmodeEnum.protectmodeELicense
                         Else
@@ -316,7 +316,7 @@ Module CopyControl
         Dim eLProType As String = "" ' Used only if only checking for eLicense and not other protection means
 
         Dim DiagRes As cccheckEnum
-        Dim TokenProdNum As Integer, KeyType As aftHASPKeyType, AdditinalUsers As Integer
+        Dim TokenProdNum As Integer, KeyType As renveviaHASPKeyType, AdditinalUsers As Integer
         Dim TokenProdNumInit As Integer
         Dim KeyRes As Boolean
         Dim KeyMessage As String = "" ' Used only if only checking for crypkey and not other protection means
@@ -327,7 +327,7 @@ Module CopyControl
         Dim out As Integer
         Dim Msg As Object
         Dim MyProtectionMode As protectmodeEnum
-        Dim MyKeyType As aftHASPKeyType
+        Dim MyKeyType As renveviaHASPKeyType
         Dim LastType As Integer
 
         ' In EXE mode, errors in the checks below are skipped instead of raised, so a failing step
@@ -414,7 +414,7 @@ CheckAgain:
                                 PrintLine(out, "  File OK: Interop.AKSHASP.dll " & CStr(IO.File.GetCreationTime(BuildFilePath("Interop.AKSHASP.dll", 1, 0))))
                                 FileClose(out)
                             End If
-                            LogIntoUSBKey(CheckType, aftHASPProdNumEnum.aftHASPProdNumTorneviaData, token, DiagRes, TokenProdNum, KeyType, AdditinalUsers, TokenProdNumInit, GetUSBKeyInfo)
+                            LogIntoUSBKey(CheckType, renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData, token, DiagRes, TokenProdNum, KeyType, AdditinalUsers, TokenProdNumInit, GetUSBKeyInfo)
                         End If
 
                         ' If the interop DLL is missing, LogIntoUSBKey is not called and DiagRes
@@ -477,7 +477,7 @@ SkipCrypKeyCheck:
 
             If ProtectionCheckType = protectmodeEnum.protectmodeNoProtection OrElse ProtectionCheckType = protectmodeEnum.protectmodeELicense Then
                 If ProtectionMode = protectmodeEnum.protectmodeELicense OrElse ProtectionMode = protectmodeEnum.protectmodeNoProtection Then
-                    eLRes = elMod.CheckELicense(CheckType, aftHASPProdNumEnum.aftHASPProdNumTorneviaData, eLMessage, eLProType)
+                    eLRes = elMod.CheckELicense(CheckType, renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData, eLMessage, eLProType)
                     If eLRes = True Then           ' If using a key and not already marked as licensed
                         ProtectionMode = protectmodeEnum.protectmodeELicense
                     Else
@@ -632,7 +632,7 @@ SkipCrypKeyCheck:
                         End With
                     End If
                     Application.DoEvents()
-                    ShowUSBKeyDiag(aftHASPProdNumEnum.aftHASPProdNumTorneviaData, KeyType)
+                    ShowUSBKeyDiag(renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData, KeyType)
                 Case 1
                     Msg = "Do you want to search for a valid CrypKey License?"
                     If MsgBox(Msg, MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then

@@ -432,7 +432,7 @@ Friend Class CreateMixtureForm
 
         If FluidAlreadyInMixture(tmpMixtureName) Then 'Do not add fluid if it exists in the mixture.
             Beep()
-            MsgBox("This fluid has already been added to the project.", MsgBoxStyle.Exclamation, RENVEVIAAppName)
+            MsgBox("This fluid has already been added to the project.", MsgBoxStyle.Exclamation, AFTAppName)
             Exit Sub
         End If
 
@@ -458,7 +458,7 @@ Friend Class CreateMixtureForm
                     Beep()
                     MsgBox("The maximum number of mixtures fluids has " & _
                            "been reached. Cannot add any more fluids.", _
-                           MsgBoxStyle.Information, RENVEVIAAppName)
+                           MsgBoxStyle.Information, AFTAppName)
                     .CurrentCell = .Item(InitialColumn, InitialRow)
                     Exit Sub
                 End If
@@ -521,7 +521,7 @@ Friend Class CreateMixtureForm
         If RtnFromDlg <> System.Windows.Forms.DialogResult.OK Then
             Beep()
             SFDExportFilePath = "An error occurred while saving to file."
-            MsgBox(SFDExportFilePath, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+            MsgBox(SFDExportFilePath, MsgBoxStyle.Exclamation, AFTAppName)
             Exit Sub
         End If
 
@@ -613,7 +613,7 @@ Friend Class CreateMixtureForm
         If RtnFromDlg <> System.Windows.Forms.DialogResult.OK Then
             Beep()
             OFDImportFilePath = "An error occurred while opening the file."
-            MsgBox(OFDImportFilePath, MsgBoxStyle.Exclamation, RENVEVIAAppName)
+            MsgBox(OFDImportFilePath, MsgBoxStyle.Exclamation, AFTAppName)
             Exit Sub
         End If
 
@@ -803,7 +803,7 @@ Friend Class CreateMixtureForm
                 If TempMixFluid.CPNumFluidsInMixture <= 1 Then
                     Cursor.Current = Cursors.Default
                     MsgBox("Mixture must have at least two components.", _
-                        MsgBoxStyle.Information, RENVEVIAAppName)
+                        MsgBoxStyle.Information, AFTAppName)
                     Exit Sub
                 End If
 
@@ -811,7 +811,7 @@ Friend Class CreateMixtureForm
                     Cursor.Current = Cursors.Default
                     MsgBox("Tornevia can only handle mixtures with up to 10 components." & _
                         " You need to eliminate some of the components in this mixture.", _
-                        MsgBoxStyle.Information, RENVEVIAAppName)
+                        MsgBoxStyle.Information, AFTAppName)
                     Exit Sub
                 End If
 
@@ -1044,7 +1044,7 @@ Friend Class CreateMixtureForm
             End With
         Else
             MsgBox("Could not find any matches for " & Chr(34) & NameSearch & Chr(34) & ".", _
-                 MsgBoxStyle.Information, RENVEVIAAppName)
+                 MsgBoxStyle.Information, AFTAppName)
         End If
 
     End Sub

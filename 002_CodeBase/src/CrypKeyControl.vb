@@ -9,7 +9,7 @@ Module CrypKeyControl
 
 #Region " CheckCrypkey "
 
-    Friend Function CheckCrypKey(ByVal CheckType As Integer, ByVal FeatureNum As aftHASPProdNumEnum, _
+    Friend Function CheckCrypKey(ByVal CheckType As Integer, ByVal FeatureNum As renveviaHASPProdNumEnum, _
         ByRef ReturnMessage As String, ByRef ErrorCode As String, ByVal NumNetUsers As Integer, _
         ByVal ProdSerialNum As Long, Optional ByVal newKey As String = "") As Boolean
         

@@ -41,15 +41,15 @@ Partial Module Fluid
             ' Tell the user what's wrong and exit
             If (TorneviaVersion = "0") Or (Len(TorneviaVersion) = 0) Then
                 payloadInfo = "Cannot find the Tornevia data files. " & _
-                   "Please check the path listed for 'TorneviaDataPath' in the 'control.renvevia' file and restart " & RENVEVIAAppName & "."
+                   "Please check the path listed for 'TorneviaDataPath' in the 'control.renvevia' file and restart " & AFTAppName & "."
             Else
-                payloadInfo = RENVEVIAAppName & " cannot work with the version of Tornevia database currently installed."
+                payloadInfo = AFTAppName & " cannot work with the version of Tornevia database currently installed."
                 payloadInfo = payloadInfo & Chr(13) + Chr(10) _
                    & Chr(13) + Chr(10) & "Required version: " + TorneviaVersionRequired
                 payloadInfo = payloadInfo & Chr(13) + Chr(10) & "Installed version: " + TorneviaVersion
                 If CSingle(TorneviaVersion, False, False) > CSingle(TorneviaVersionRequired, False, False) Then
                     payloadInfo = payloadInfo + Chr(13) + Chr(10) & Chr(13) + Chr(10) _
-                    & "Please install an updated version of " & RENVEVIAAppName & "."
+                    & "Please install an updated version of " & AFTAppName & "."
                 Else
                     payloadInfo = payloadInfo + Chr(13) + Chr(10) & Chr(13) + Chr(10) & _
                         "Please install an updated version of Tornevia Property Database which can be downloaded from RENVEVIA's website."
@@ -58,7 +58,7 @@ Partial Module Fluid
             If (GeneralDebugFlag = gendebugEnum.gendebugCPLoad) Then
                 WriteDebugLineToFile("Version check failed", 0, "", 1, 0)
             End If
-            MsgBox(payloadInfo, MsgBoxStyle.Critical, RENVEVIAAppName)
+            MsgBox(payloadInfo, MsgBoxStyle.Critical, AFTAppName)
             System.Environment.Exit(0)
 
         End If

@@ -667,7 +667,7 @@ Module GlobalMod
     'Variables used to store default directory information
     Friend AppRD As String      'the root directory for the application
     Friend SemRD As String
-    Friend AppKeyType As USBKeyMod.aftHASPKeyType
+    Friend AppKeyType As USBKeyMod.renveviaHASPKeyType
     Friend AppProtectionID As String
     Friend CheckTokenOnlyAtStart As Boolean 'weather or not we should only check the token when the program starts running
 

@@ -50,8 +50,8 @@ Partial Class GraphCustomizationForm
 		Me.TB_SecondaryYAxis_MarkerSize = New CodeBase.RENVEVIATrackBar()
 		Me.TB_PrimaryYAxis_MarkerSize = New CodeBase.RENVEVIATrackBar()
 		Me.LBL_MarkerStyle = New System.Windows.Forms.Label()
-		Me.CMB_SecondaryYAxis_MarkerStyle = New CodeBase.RENVEVIAComboBox()
-		Me.CMB_PrimaryYAxis_MarkerStyle = New CodeBase.RENVEVIAComboBox()
+		Me.CMB_SecondaryYAxis_MarkerStyle = New CodeBase.AFTComboBox()
+		Me.CMB_PrimaryYAxis_MarkerStyle = New CodeBase.AFTComboBox()
 		Me.BTN_SecondaryYAxis_Color = New System.Windows.Forms.Button()
 		Me.BTN_PrimaryYAxis_Color = New System.Windows.Forms.Button()
 		Me.LBL_SecondaryYAxis_Bounds = New System.Windows.Forms.Label()
@@ -801,8 +801,8 @@ Partial Class GraphCustomizationForm
 	Friend WithEvents TXT_SecondaryYAxis_Maximum As System.Windows.Forms.TextBox
 	Friend WithEvents BTN_SecondaryYAxis_Color As System.Windows.Forms.Button
 	Friend WithEvents BTN_PrimaryYAxis_Color As System.Windows.Forms.Button
-	Friend WithEvents CMB_SecondaryYAxis_MarkerStyle As CodeBase.RENVEVIAComboBox
-	Friend WithEvents CMB_PrimaryYAxis_MarkerStyle As CodeBase.RENVEVIAComboBox
+	Friend WithEvents CMB_SecondaryYAxis_MarkerStyle As CodeBase.AFTComboBox
+	Friend WithEvents CMB_PrimaryYAxis_MarkerStyle As CodeBase.AFTComboBox
 	Friend WithEvents LBL_MarkerStyle As System.Windows.Forms.Label
 	Friend WithEvents LBL_SecondaryYAxis_MarkerSize As System.Windows.Forms.Label
 	Friend WithEvents LBL_PrimaryYAxis_MarkerSize As System.Windows.Forms.Label

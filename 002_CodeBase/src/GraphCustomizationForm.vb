@@ -113,7 +113,7 @@ Friend Class GraphCustomizationForm
         TXT_PrimaryYAxis_Major.Text = DefaultPrimaryYAxis.Interval
 
         LoadMarkerStyleComboBox(CMB_PrimaryYAxis_MarkerStyle)
-        CMB_PrimaryYAxis_MarkerStyle.RENVEVIAListSetSelectedItem(DefaultPrimarySeries.MarkerStyle)
+        CMB_PrimaryYAxis_MarkerStyle.AFTListSetSelectedItem(DefaultPrimarySeries.MarkerStyle)
         TB_PrimaryYAxis_MarkerSize.Value = DefaultPrimarySeries.MarkerSize
         LBL_PrimaryYAxis_MarkerSize.Text = TB_PrimaryYAxis_MarkerSize.Value.ToString()
 
@@ -160,7 +160,7 @@ Friend Class GraphCustomizationForm
                 DefaultSecondarySeries.MarkerStyle = SecondarySeries.MarkerStyle
 
                 LoadMarkerStyleComboBox(CMB_SecondaryYAxis_MarkerStyle)
-                CMB_SecondaryYAxis_MarkerStyle.RENVEVIAListSetSelectedItem(DefaultSecondarySeries.MarkerStyle)
+                CMB_SecondaryYAxis_MarkerStyle.AFTListSetSelectedItem(DefaultSecondarySeries.MarkerStyle)
                 TB_SecondaryYAxis_MarkerSize.Value = DefaultSecondarySeries.MarkerSize
                 LBL_SecondaryYAxis_MarkerSize.Text = TB_SecondaryYAxis_MarkerSize.Value.ToString()
             End If
@@ -233,18 +233,18 @@ Friend Class GraphCustomizationForm
     ''' Pairs each display name with its MarkerStyle value. The first entry, None, stays selected
     ''' until the caller selects the series' own style.
     ''' </summary>
-    Private Sub LoadMarkerStyleComboBox(ByVal comboBox As RENVEVIAComboBox)
+    Private Sub LoadMarkerStyleComboBox(ByVal comboBox As AFTComboBox)
         comboBox.BindStart()
-        comboBox.RENVEVIAListAdd("None", DataVisualization.Charting.MarkerStyle.None)
-        comboBox.RENVEVIAListAdd("Circle", DataVisualization.Charting.MarkerStyle.Circle)
-        comboBox.RENVEVIAListAdd("Cross", DataVisualization.Charting.MarkerStyle.Cross)
-        comboBox.RENVEVIAListAdd("Diamond", DataVisualization.Charting.MarkerStyle.Diamond)
-        comboBox.RENVEVIAListAdd("Square", DataVisualization.Charting.MarkerStyle.Square)
-        comboBox.RENVEVIAListAdd("Star (4-pointed)", DataVisualization.Charting.MarkerStyle.Star4)
-        comboBox.RENVEVIAListAdd("Star (5-pointed)", DataVisualization.Charting.MarkerStyle.Star5)
-        comboBox.RENVEVIAListAdd("Star (6-pointed)", DataVisualization.Charting.MarkerStyle.Star6)
-        comboBox.RENVEVIAListAdd("Star (10-pointed)", DataVisualization.Charting.MarkerStyle.Star10)
-        comboBox.RENVEVIAListAdd("Triangle", DataVisualization.Charting.MarkerStyle.Triangle)
+        comboBox.AFTListAdd("None", DataVisualization.Charting.MarkerStyle.None)
+        comboBox.AFTListAdd("Circle", DataVisualization.Charting.MarkerStyle.Circle)
+        comboBox.AFTListAdd("Cross", DataVisualization.Charting.MarkerStyle.Cross)
+        comboBox.AFTListAdd("Diamond", DataVisualization.Charting.MarkerStyle.Diamond)
+        comboBox.AFTListAdd("Square", DataVisualization.Charting.MarkerStyle.Square)
+        comboBox.AFTListAdd("Star (4-pointed)", DataVisualization.Charting.MarkerStyle.Star4)
+        comboBox.AFTListAdd("Star (5-pointed)", DataVisualization.Charting.MarkerStyle.Star5)
+        comboBox.AFTListAdd("Star (6-pointed)", DataVisualization.Charting.MarkerStyle.Star6)
+        comboBox.AFTListAdd("Star (10-pointed)", DataVisualization.Charting.MarkerStyle.Star10)
+        comboBox.AFTListAdd("Triangle", DataVisualization.Charting.MarkerStyle.Triangle)
         comboBox.BindEnd()
         comboBox.SelectedIndex = 0
 
@@ -418,7 +418,7 @@ Friend Class GraphCustomizationForm
     ''' reparse the restored values. For that reason the bounds boxes are disabled explicitly.
     ''' </summary>
     Private Sub BTN_ResetToDefaults_Click(sender As Object, e As EventArgs) Handles BTN_ResetToDefaults.Click
-        Dim answer As MsgBoxResult = MsgBox("Are you sure you want to reset to the default settings?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, RENVEVIAAppName)
+        Dim answer As MsgBoxResult = MsgBox("Are you sure you want to reset to the default settings?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, AFTAppName)
         ' A YesNo box returns only Yes or No.
         If answer = MsgBoxResult.No Then Exit Sub
 
@@ -475,7 +475,7 @@ Friend Class GraphCustomizationForm
         TXT_PrimaryYAxis_Major.Text = DefaultPrimaryYAxis.Interval
         ' Selecting from code does not raise SelectionChangeCommitted, so the series style is set
         ' directly above.
-        CMB_PrimaryYAxis_MarkerStyle.RENVEVIAListSetSelectedItem(DefaultPrimarySeries.MarkerStyle)
+        CMB_PrimaryYAxis_MarkerStyle.AFTListSetSelectedItem(DefaultPrimarySeries.MarkerStyle)
         TB_PrimaryYAxis_MarkerSize.Value = DefaultPrimarySeries.MarkerSize
         LBL_PrimaryYAxis_MarkerSize.Text = TB_PrimaryYAxis_MarkerSize.Value.ToString()
         CHK_PrimaryYAxis_AutoScale.Checked = True
@@ -503,7 +503,7 @@ Friend Class GraphCustomizationForm
                 SecondarySeries.MarkerSize = DefaultSecondarySeries.MarkerSize
                 SecondarySeries.MarkerStyle = DefaultSecondarySeries.MarkerStyle
 
-                CMB_SecondaryYAxis_MarkerStyle.RENVEVIAListSetSelectedItem(DefaultSecondarySeries.MarkerStyle)
+                CMB_SecondaryYAxis_MarkerStyle.AFTListSetSelectedItem(DefaultSecondarySeries.MarkerStyle)
                 TB_SecondaryYAxis_MarkerSize.Value = DefaultSecondarySeries.MarkerSize
                 LBL_SecondaryYAxis_MarkerSize.Text = TB_SecondaryYAxis_MarkerSize.Value.ToString()
             End If
@@ -769,7 +769,7 @@ Friend Class GraphCustomizationForm
                     SecondaryYAxis.TitleFont = New Drawing.Font(fontDialog.Font.Name, SecondaryYAxis.TitleFont.Size, fontDialog.Font.Style)
                 End If
             Case Else
-                MsgBox("An error occurred while setting your font.", MsgBoxStyle.Exclamation, RENVEVIAAppName)
+                MsgBox("An error occurred while setting your font.", MsgBoxStyle.Exclamation, AFTAppName)
         End Select
     End Sub
 
@@ -837,7 +837,7 @@ Friend Class GraphCustomizationForm
                     SecondaryYAxis.TitleFont = New Drawing.Font(fontDialog.Font.Name, SecondaryYAxis.TitleFont.Size, fontDialog.Font.Style)
                 End If
             Case Else
-                MsgBox("An error occurred while setting your font.", MsgBoxStyle.Exclamation, RENVEVIAAppName)
+                MsgBox("An error occurred while setting your font.", MsgBoxStyle.Exclamation, AFTAppName)
                 Exit Sub
         End Select
     End Sub
@@ -934,12 +934,12 @@ Friend Class GraphCustomizationForm
     ''' </summary>
     Private Sub CMB_PrimaryYAxis_MarkerStyle_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles CMB_PrimaryYAxis_MarkerStyle.SelectionChangeCommitted
         If Loading Then Exit Sub
-        PrimarySeries.MarkerStyle = CType(CMB_PrimaryYAxis_MarkerStyle.RENVEVIAListSelectedValue, DataVisualization.Charting.MarkerStyle)
+        PrimarySeries.MarkerStyle = CType(CMB_PrimaryYAxis_MarkerStyle.AFTListSelectedValue, DataVisualization.Charting.MarkerStyle)
     End Sub
 
     Private Sub CMB_SecondaryYAxis_MarkerStyle_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles CMB_SecondaryYAxis_MarkerStyle.SelectionChangeCommitted
         If Loading Then Exit Sub
-        SecondarySeries.MarkerStyle = CType(CMB_SecondaryYAxis_MarkerStyle.RENVEVIAListSelectedValue, DataVisualization.Charting.MarkerStyle)
+        SecondarySeries.MarkerStyle = CType(CMB_SecondaryYAxis_MarkerStyle.AFTListSelectedValue, DataVisualization.Charting.MarkerStyle)
     End Sub
 
     ''' <summary>

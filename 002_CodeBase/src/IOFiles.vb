@@ -2416,7 +2416,7 @@ BuildFileOpenErr:
     ''' Reads App Key Type from [PROTECTION TYPE] through the Windows profile API, which returns the
     ''' "-1" default when the key is missing. Any value of -1 or below comes back as -1.
     ''' </summary>
-    Friend Function Get_INI_LastKeyType() As aftHASPKeyType
+    Friend Function Get_INI_LastKeyType() As renveviaHASPKeyType
 
         Dim value As Integer
         Dim valueString As New System.Text.StringBuilder(128)
@@ -2431,10 +2431,10 @@ BuildFileOpenErr:
 
         'Return correct value...
         If value > -1 Then
-            Return CType(value, aftHASPKeyType)
+            Return CType(value, renveviaHASPKeyType)
         Else
             'Default value...
-            Return CType(-1, aftHASPKeyType)
+            Return CType(-1, renveviaHASPKeyType)
         End If
 
 

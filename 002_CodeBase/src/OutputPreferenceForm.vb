@@ -209,7 +209,7 @@ Friend Class OutputPreferenceForm
 	''' acts as scratch space: LoadParamComboBox fills it and its selected unit is taken.
 	''' </summary>
 	Private Sub BTN_Add_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTN_Add.Click
-		Dim PickIndices() As AFTListItem
+		Dim PickIndices() As RENVEVIAListItem
 		Dim i As Integer
 		Dim tempParam As COutputParam
 
@@ -220,7 +220,7 @@ Friend Class OutputPreferenceForm
 
 		ReDim PickIndices(LST_UnusedParameters.SelectedIndices.Count - 1)
 		For i = 0 To LST_UnusedParameters.SelectedItems.Count - 1
-			PickIndices(i) = CType(LST_UnusedParameters.SelectedItems(i), AFTListItem)
+			PickIndices(i) = CType(LST_UnusedParameters.SelectedItems(i), RENVEVIAListItem)
 		Next i
 
 		For i = 0 To LST_UnusedParameters.SelectedIndices.Count - 1
@@ -397,7 +397,7 @@ Friend Class OutputPreferenceForm
 
 
 	Private Sub BTN_Remove_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTN_Remove.Click
-		Dim PickIndices() As AFTListItem
+		Dim PickIndices() As RENVEVIAListItem
 		Dim i As Integer
 
 		If LST_ShowParameters.SelectedIndex < 0 Then
@@ -466,7 +466,7 @@ Friend Class OutputPreferenceForm
 				OldUnitType = FamilyVals(i)
 				' Only families with FamilyStatus 1 are offered.
 				If UnitFamily(OldUnitType).FamilyStatus = 1 Then _
-				  .AFTListAdd(GetUnitFamilyName(OldUnitType) & AddParen(ParameterData.PreferredUnits(OldUnitType), True), OldUnitType)
+				  .RENVEVIAListAdd(GetUnitFamilyName(OldUnitType) & AddParen(ParameterData.PreferredUnits(OldUnitType), True), OldUnitType)
 			Next i
 			.BindEnd()
 			.SelectedItems.Clear()
@@ -480,7 +480,7 @@ Friend Class OutputPreferenceForm
 
 				If PropOutputParams(arrayPos).UsesUnits = True Then
 					For j As Integer = 0 To LST_UnitsForm.LST_Units.CheckedIndices.Count - 1
-						If (LST_UnitsForm.LST_Units.AFTList(LST_UnitsForm.LST_Units.CheckedIndices(j)).Value = PropOutputParams(arrayPos).UnitType) Then
+						If (LST_UnitsForm.LST_Units.RENVEVIAList(LST_UnitsForm.LST_Units.CheckedIndices(j)).Value = PropOutputParams(arrayPos).UnitType) Then
 							' With EMPTY_VALUE, the unit taken is whatever LoadParamComboBox
 							' selects in the hidden combo.
 							LoadParamComboBox(CMB_TempUnits, PropOutputParams(arrayPos).ID, EMPTY_VALUE)
@@ -808,7 +808,7 @@ Friend Class OutputPreferenceForm
 			Dim Count As Integer = .SelectedIndices.Count - 1
 			Dim cur(Count) As Integer
 			Dim nxt(Count) As Integer
-			Dim tempList(Count) As AFTListItem
+			Dim tempList(Count) As RENVEVIAListItem
 			For i As Integer = 0 To Count
 				cur(i) = .SelectedIndices(i)
 				nxt(i) = cur(i) - 1
@@ -832,7 +832,7 @@ Friend Class OutputPreferenceForm
 			Dim Count As Integer = .SelectedIndices.Count - 1
 			Dim cur(Count) As Integer
 			Dim nxt(Count) As Integer
-			Dim tempList(Count) As AFTListItem
+			Dim tempList(Count) As RENVEVIAListItem
 			For i As Integer = 0 To Count
 				cur(i) = .SelectedIndices(i)
 				nxt(i) = cur(i) + 1

@@ -240,7 +240,7 @@ ErrExit:
         Cursor.Current = Cursors.Default
 
         Beep()
-        MsgBox("An error occurred while saving to file.", MsgBoxStyle.Exclamation, RENVEVIAAppName)
+        MsgBox("An error occurred while saving to file.", MsgBoxStyle.Exclamation, AFTAppName)
 
     End Sub
 
@@ -284,7 +284,7 @@ ErrExit:
                     ShowFont()
                 Case Else
                     Dim ErrMsg As String = "An error occurred while retrieving your font."
-                    MsgBox(ErrMsg, MsgBoxStyle.Critical, RENVEVIAAppName)
+                    MsgBox(ErrMsg, MsgBoxStyle.Critical, AFTAppName)
             End Select
         End With
 

@@ -24,7 +24,7 @@ Partial Class PrintPreviewForm
     Private Sub InitializeComponent ()
 Me.BTN_Close = New System.Windows.Forms.Button
 Me.PVW_PrintPreview = New System.Windows.Forms.PrintPreviewControl
-Me.PNL_PrintPreview = New CodeBase.AFTPanel
+Me.PNL_PrintPreview = New CodeBase.RENVEVIAPanel
 Me.BTN_Print = New System.Windows.Forms.Button
 Me.CMB_Zoom = New CodeBase.AFTComboBox
 Me.LBL_Zoom = New System.Windows.Forms.Label
@@ -170,7 +170,7 @@ Me.PerformLayout
 End Sub
     Friend WithEvents BTN_Close As System.Windows.Forms.Button
     Friend WithEvents PVW_PrintPreview As System.Windows.Forms.PrintPreviewControl
-    Friend WithEvents PNL_PrintPreview As CodeBase.AFTPanel
+    Friend WithEvents PNL_PrintPreview As CodeBase.RENVEVIAPanel
     Friend WithEvents BTN_Print As System.Windows.Forms.Button
     Friend WithEvents CMB_Zoom As CodeBase.AFTComboBox
     Friend WithEvents LBL_Zoom As System.Windows.Forms.Label

@@ -10,20 +10,20 @@ Imports System.ComponentModel
 ''' <remarks></remarks>
 Friend Class RENVEVIACheckedListBox
     Inherits CheckedListBox
-    Implements RENVEVIAListControl
+    Implements AFTListControl
 
 #Region "Properties and Member Variables for RENVEVIA List Functionality"
     Private mRENVEVIADefaultValue As Integer
     Private mRENVEVIADefaultNAme As String
     Private mRENVEVIAList As New BindingList(Of RENVEVIAListItem)
     Private BindStarted As Boolean = False
-    Friend Sub BindEnd() Implements RENVEVIAListControl.BindEnd
+    Friend Sub BindEnd() Implements AFTListControl.BindEnd
         ' Call this after the items are added. Until then the control shows nothing, because
         ' BindStart cleared DataSource.
         DataSource = mRENVEVIAList
     End Sub
 
-    Friend Sub BindStart() Implements RENVEVIAListControl.BindStart
+    Friend Sub BindStart() Implements AFTListControl.BindStart
         ' The data source is detached first so the control lets go of the old list before it is
         ' replaced. Nothing is bound again until BindEnd.
         DataSource = Nothing
@@ -136,10 +136,10 @@ Friend Class RENVEVIACheckedListBox
     ''' <remarks></remarks>
     Function RENVEVIAListGetValue(ByVal name As String) As Integer
         For i As Integer = 0 To Items.Count - 1
-            ' Both names pass through ToUpperRENVEVIA and are trimmed, so surrounding spaces never
+            ' Both names pass through ToUpperAFT and are trimmed, so surrounding spaces never
             ' block a match. A miss returns -1, which cannot be told apart from an item whose
             ' Value is -1.
-            If ToUpperRENVEVIA(CType(Items(i), RENVEVIAListItem).Name).Trim = (ToUpperRENVEVIA(name).Trim) Then
+            If ToUpperAFT(CType(Items(i), RENVEVIAListItem).Name).Trim = (ToUpperAFT(name).Trim) Then
                 Return CType(Items(i), RENVEVIAListItem).Value
             End If
         Next
@@ -155,7 +155,7 @@ Friend Class RENVEVIACheckedListBox
         ' overrides it. So with no match the first item ends up selected, while an empty list
         ' leaves the selection unchanged.
         For i As Integer = 0 To Items.Count - 1
-            If ToUpperRENVEVIA(name).Trim = ToUpperRENVEVIA(CType(Items(i), RENVEVIAListItem).Name).Trim Then
+            If ToUpperAFT(name).Trim = ToUpperAFT(CType(Items(i), RENVEVIAListItem).Name).Trim Then
                 SelectedItem = Items(i)
                 Exit For
             Else
@@ -190,7 +190,7 @@ Friend Class RENVEVIACheckedListBox
         ' Only the first matching item changes. A name that is not found leaves every check state
         ' as it was.
         For i As Integer = 0 To Items.Count - 1
-            If ToUpperRENVEVIA(name).Trim = ToUpperRENVEVIA(CType(Items(i), RENVEVIAListItem).Name).Trim Then
+            If ToUpperAFT(name).Trim = ToUpperAFT(CType(Items(i), RENVEVIAListItem).Name).Trim Then
                 SetItemChecked(i, checked)
                 Exit For
             End If

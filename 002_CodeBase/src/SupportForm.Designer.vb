@@ -27,8 +27,8 @@ Partial Class SupportForm
         Me.LBL_International = New System.Windows.Forms.Label()
         Me.LBL_AFT = New System.Windows.Forms.Label()
         Me.LBL_Distributor = New System.Windows.Forms.Label()
-        Me.PNL_AFT = New CodeBase.AFTPanel()
-        Me.PNL_Distributor = New CodeBase.AFTPanel()
+        Me.PNL_AFT = New CodeBase.RENVEVIAPanel()
+        Me.PNL_Distributor = New CodeBase.RENVEVIAPanel()
         Me.PNL_AFT.SuspendLayout()
         Me.PNL_Distributor.SuspendLayout()
         Me.SuspendLayout()
@@ -133,6 +133,6 @@ Partial Class SupportForm
     Friend WithEvents LBL_International As Label
     Friend WithEvents LBL_AFT As Label
     Friend WithEvents LBL_Distributor As Label
-    Friend WithEvents PNL_AFT As AFTPanel
-    Friend WithEvents PNL_Distributor As AFTPanel
+    Friend WithEvents PNL_AFT As RENVEVIAPanel
+    Friend WithEvents PNL_Distributor As RENVEVIAPanel
 End Class

@@ -504,7 +504,7 @@ Partial Friend Module USBKeyMod
         End With
 
         ' This only shows the message. It does not end the process itself.
-        MsgBox(RENVEVIAAppName & " will now shut down.", MsgBoxStyle.Critical, RENVEVIAAppName)
+        MsgBox(AFTAppName & " will now shut down.", MsgBoxStyle.Critical, AFTAppName)
 
 
     End Sub

@@ -52,7 +52,7 @@ Partial Class UnitPreferenceForm
         Me.BTN_AppDefaults = New System.Windows.Forms.Button
         Me.BTN_Help = New System.Windows.Forms.Button
         Me.LST_UnitFamily = New AFTListBox
-        Me.LST_UnitsUsed = New AFTCheckedListBox
+        Me.LST_UnitsUsed = New RENVEVIACheckedListBox
         Me.TAB_UnitPrefs.SuspendLayout()
         Me.TAB_UnitPrefs_Page0.SuspendLayout()
         Me.GBX_UnitDescription.SuspendLayout()
@@ -463,6 +463,6 @@ Partial Class UnitPreferenceForm
     Friend WithEvents LBL_AtmosphericPressure As System.Windows.Forms.Label
     Friend WithEvents TXT_AtmosphericPressure As System.Windows.Forms.TextBox
     Friend WithEvents CMB_AtmosphericPressureUnits As System.Windows.Forms.ComboBox
-    Friend WithEvents LST_UnitsUsed As AFTCheckedListBox
+    Friend WithEvents LST_UnitsUsed As RENVEVIACheckedListBox
     Friend WithEvents LST_UnitFamily As AFTListBox
 End Class

@@ -31,7 +31,7 @@ Public Class UnitPreferenceForm
             If (unitType >= 0) Then
                 With LST_UnitsUsed
                     If (.SelectedIndex >= 0) Then
-                        unitTypeIndex = .AFTListSelectedValue
+                        unitTypeIndex = .RENVEVIAListSelectedValue
                     Else
                         clear = True
                     End If
@@ -360,7 +360,7 @@ Public Class UnitPreferenceForm
     Private Sub BTN_SetAsPreferred_Click(sender As System.Object, e As System.EventArgs) Handles BTN_SetAsPreferred.Click
         Dim selectedTypeIndex As Integer
         Dim fText As String
-        Dim tmpPreferredUnitsList() As AFTListItem
+        Dim tmpPreferredUnitsList() As RENVEVIAListItem
 
         If EXE_Mode Then On Error Resume Next
 
@@ -376,10 +376,10 @@ Public Class UnitPreferenceForm
         selectedTypeIndex = LST_UnitFamily.AFTListSelectedValue
 
         fText = GetUnitFamilyName(selectedTypeIndex)
-        fText &= vbTab & LST_UnitsUsed.AFTListSelectedNameText
+        fText &= vbTab & LST_UnitsUsed.RENVEVIAListSelectedNameText
 
         ' The name becomes "Family<Tab>Unit", the form that StripPreferredUnits parses.
-        CType(LST_UnitFamily.SelectedItem, AFTListItem).Name = fText
+        CType(LST_UnitFamily.SelectedItem, RENVEVIAListItem).Name = fText
 
         Dim i As Integer
         ' Items are copied out before BindStart so the rebuild works from a snapshot. The
@@ -531,10 +531,10 @@ Public Class UnitPreferenceForm
             ' Checks made while filling happen with Loading set or the list hidden, so only user
             ' clicks reach Enable/DisableUnits.
             If (.SelectedIndex >= 0) And (.Visible) Then
-                Dim unitType As Integer = .AFTListSelectedValue
+                Dim unitType As Integer = .RENVEVIAListSelectedValue
                 ' ItemCheck fires before the new check state is applied. So an item that is still
                 ' checked here is being unchecked, and its unit gets disabled.
-                If .AFTListItemDataIsChecked(unitType) Then
+                If .RENVEVIAListItemDataIsChecked(unitType) Then
                     DisableUnits(unitFamilyType, unitType)
                 Else
                     EnableUnits(unitFamilyType, unitType)
@@ -616,7 +616,7 @@ Public Class UnitPreferenceForm
         tmpIndex = LST_UnitFamily.AFTListGetIndex(unitType)
         tmpStr = ""
         If tmpIndex >= 0 Then
-            tmpStr = CType(LST_UnitFamily.Items(tmpIndex), AFTListItem).Name
+            tmpStr = CType(LST_UnitFamily.Items(tmpIndex), RENVEVIAListItem).Name
         Else
             Return ""
         End If

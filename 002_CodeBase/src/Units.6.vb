@@ -292,7 +292,7 @@ Partial Module Units
     '
     'NOTE: Assumes consistency is checked for units passed.
     '
-    Friend Sub DeselectAllUnits(ByVal List As CodeBase.AFTCheckedListBox, ByVal FamilyType As Integer)
+    Friend Sub DeselectAllUnits(ByVal List As CodeBase.RENVEVIACheckedListBox, ByVal FamilyType As Integer)
         Dim LastEntry As Integer
         Dim Counter As Integer
         With UnitFamily(FamilyType)
@@ -302,7 +302,7 @@ Partial Module Units
             ' DisableUnits changes only normal units, so deleted units stay deleted. Each list
             ' item is still unchecked.
             DisableUnits(FamilyType, Counter)
-            List.AFTListSetCheckedItem(Counter, False)
+            List.RENVEVIAListSetCheckedItem(Counter, False)
         Next
     End Sub
 
@@ -332,11 +332,11 @@ Partial Module Units
     '
     'NOTE: Assumes consistency is checked for units passed.
     '
-    Friend Sub FillAndSelectUnits(ByVal LocalControl As AFTCheckedListBox, ByVal FamilyType As Integer)
+    Friend Sub FillAndSelectUnits(ByVal LocalControl As RENVEVIACheckedListBox, ByVal FamilyType As Integer)
         ' In EXE_Mode any runtime error in this routine is skipped silently. Otherwise it is
         ' raised to the caller.
         If EXE_Mode Then On Error Resume Next
-        Dim TempControl As AFTCheckedListBox
+        Dim TempControl As RENVEVIACheckedListBox
         Dim Counter As Integer 'general purpose counters
         Dim LastEntry As Integer
     
@@ -355,7 +355,7 @@ Partial Module Units
                 ' Deleted units are left out, but each added item carries its UnitFamily index.
                 ' List position and unit index can therefore differ.
                 If UnitFamily(FamilyType).UnitType(Counter).Status <> DELETED_UNIT_STATUS Then
-                    .AFTListAdd(UnitFamily(FamilyType).UnitType(Counter).name, Counter)
+                    .RENVEVIAListAdd(UnitFamily(FamilyType).UnitType(Counter).name, Counter)
 
                     'Found a selected unit, store the index for later use
                     If UnitFamily(FamilyType).UnitType(Counter).Status = NORMAL_UNIT_STATUS Then
@@ -377,7 +377,7 @@ Partial Module Units
             If Selected.Count > 1 Then
                 ' Starts at 1 to skip the placeholder. A count of 1 means no unit is selected.
                 For Counter = 1 To Selected.Count - 1
-                    .AFTListSetCheckedItem(Selected(Counter), True)
+                    .RENVEVIAListSetCheckedItem(Selected(Counter), True)
                 Next Counter
             End If
 

@@ -561,14 +561,14 @@ Partial Module Units
     ''' Enables every unit in the family and ticks its entry. The list's item positions must match
     ''' the 1-based unit indexes.
     ''' </summary>
-    Friend Sub SelectAllUnits(List As AFTCheckedListBox, FamilyType As Integer)
+    Friend Sub SelectAllUnits(List As RENVEVIACheckedListBox, FamilyType As Integer)
 
         Dim i As Integer
 
         With UnitFamily(FamilyType)
             For i = 1 To .NumUnits
                 EnableUnits(FamilyType, i)
-                List.AFTListSetCheckedItem(i, True)
+                List.RENVEVIAListSetCheckedItem(i, True)
             Next
         End With
 
@@ -577,7 +577,7 @@ Partial Module Units
     ''' Only enables units of System 1 or 0. Units already enabled from other systems stay enabled,
     ''' and no list items are ticked here.
     ''' </summary>
-    Friend Sub SelectEnglishUnits(List As AFTCheckedListBox, FamilyType As Integer)
+    Friend Sub SelectEnglishUnits(List As RENVEVIACheckedListBox, FamilyType As Integer)
         Dim i As Integer
 
         With UnitFamily(FamilyType)
@@ -593,7 +593,7 @@ Partial Module Units
     ''' Only enables units of System 2 or 0. Units already enabled from other systems stay enabled,
     ''' and no list items are ticked here.
     ''' </summary>
-    Friend Sub SelectMetricUnits(List As AFTCheckedListBox, FamilyType As Integer)
+    Friend Sub SelectMetricUnits(List As RENVEVIACheckedListBox, FamilyType As Integer)
         Dim i As Integer
 
         With UnitFamily(FamilyType)

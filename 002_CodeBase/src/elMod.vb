@@ -406,7 +406,7 @@ Module elMod
     ''' 3 - Check eLicense at Analyze and during checkkeys</param>
     ''' <returns>True or False</returns>
     Friend Function CheckELicense(CheckType As Integer,
-                              FeatureNum As USBKeyMod.aftHASPProdNumEnum,
+                              FeatureNum As USBKeyMod.renveviaHASPProdNumEnum,
                               ByRef ReturnMessage As String,
                               ByRef ErrorCode As String) As Boolean
 
@@ -563,12 +563,12 @@ Module elMod
                                 ' and fails; a network license allows it.
                                 If CheckType < 2 Then
                                     ReturnMessage &= AppendMessage("  Checking Standalone Multiple Instance")
-                                    If FeatureNum = USBKeyMod.aftHASPProdNumEnum.aftHASPProdNumArrow Or
-                               FeatureNum = USBKeyMod.aftHASPProdNumEnum.aftHASPProdNumFathom Or
-                               FeatureNum = USBKeyMod.aftHASPProdNumEnum.aftHASPProdNumImpulse Or
-                               FeatureNum = USBKeyMod.aftHASPProdNumEnum.aftHASPProdNumXStream Or
-                               FeatureNum = USBKeyMod.aftHASPProdNumEnum.aftHASPProdNumMercury Or
-                               FeatureNum = USBKeyMod.aftHASPProdNumEnum.aftHASPProdNumTitan Then
+                                    If FeatureNum = USBKeyMod.renveviaHASPProdNumEnum.renveviaHASPProdNumArrow Or
+                               FeatureNum = USBKeyMod.renveviaHASPProdNumEnum.renveviaHASPProdNumFathom Or
+                               FeatureNum = USBKeyMod.renveviaHASPProdNumEnum.renveviaHASPProdNumImpulse Or
+                               FeatureNum = USBKeyMod.renveviaHASPProdNumEnum.renveviaHASPProdNumXStream Or
+                               FeatureNum = USBKeyMod.renveviaHASPProdNumEnum.renveviaHASPProdNumMercury Or
+                               FeatureNum = USBKeyMod.renveviaHASPProdNumEnum.renveviaHASPProdNumTitan Then
 
                                         If Common.IsPrevAppRunningCount > 1 Then
                                             If elLicenseStandalone Then
@@ -744,7 +744,7 @@ Module elMod
     '=============================================================================================================================
     '=============================================================================================================================
     '=============================================================================================================================
-    Public Sub TimeWarning(FeatureNum As USBKeyMod.aftHASPProdNumEnum,
+    Public Sub TimeWarning(FeatureNum As USBKeyMod.renveviaHASPProdNumEnum,
                            ExpirationDays As Integer)
 
         ' ExpirationDays is a whole number, so rounding leaves it unchanged. Zero and negative

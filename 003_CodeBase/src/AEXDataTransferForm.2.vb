@@ -241,7 +241,7 @@ Partial Friend Class AEXDataTransferForm
 			MaxSuctionPressure = 0.0#
 			SpecifiedMaxSuctionScenario = False
 			For EmbeddedScenario = 1 To .NumberOfSelectedScenarios
-				PumpNumber = CMB_SelectPump.RENVEVIAListSelectedValue()
+				PumpNumber = CMB_SelectPump.AFTListSelectedValue()
 				MaxPump = GetSpecificDataFromTransFile(.SelectedScenario(EmbeddedScenario), TransObjTypeEnum.TransObjTypeJct, JctObj(PumpNumber).Number, 1, 0.0#, 0, PumpNumber)
 				' A value below the special output flag marks a scenario whose output could not be
 				' read; it is listed by path and left out of the maximum search.

@@ -130,7 +130,7 @@ Partial Friend Class AEXDataTransferForm
                     temp = DBNull.Value
                     LastValue = True
                 Else
-                    temp = CommonStrings.ToUpperAFT(xmlElement.NodeType)
+                    temp = GlobalMod.ToUpperAFT(xmlElement.NodeType)
                 End If
                 If temp = "RATED" Then
                     xmlElement = xmlDoc.GetElementsByTagName("uo:materialStream/mtrl:materialProperty/mtrl:property/mtrl:t").Item(RatedConditionIndex)
@@ -283,7 +283,7 @@ Partial Friend Class AEXDataTransferForm
                     LBL_RatedCapacityData.Text = "Unspecified"
                     LBL_RatedCapacityData.ForeColor = DataColor
                 Else
-                    temp = CommonStrings.ToUpperAFT(xmlElement.NodeType)
+                    temp = GlobalMod.ToUpperAFT(xmlElement.NodeType)
 
                 End If
                 If temp = "RATED" Then
@@ -342,7 +342,7 @@ Partial Friend Class AEXDataTransferForm
                 Comma1 = -1
                 Comma2 = -1
                 i = 0
-                text_len = CommonStrings.ToSTR(RatedCurveDataString.Length)
+                text_len = GlobalMod.ToSTR(RatedCurveDataString.Length)
                 ' Coefficients are separated by the space character only. Tabs or line breaks stay
                 ' inside a token and reach CDbl with it.
                 While (i <= text_len)
@@ -414,7 +414,7 @@ Partial Friend Class AEXDataTransferForm
                 Comma1 = -1
                 Comma2 = -1
                 i = 0
-                text_len = CommonStrings.ToSTR(RatedCurveDataString.Length)
+                text_len = GlobalMod.ToSTR(RatedCurveDataString.Length)
                 While (i <= text_len)
                     b = RatedCurveDataString.Substring(i, 1)
                     If b <> " " Then
@@ -477,7 +477,7 @@ Partial Friend Class AEXDataTransferForm
                 Comma1 = -1
                 Comma2 = -1
                 i = 0
-                text_len = CommonStrings.ToSTR(RatedCurveDataString.Length)
+                text_len = GlobalMod.ToSTR(RatedCurveDataString.Length)
                 While (i <= text_len)
                     b = RatedCurveDataString.Substring(i, 1)
                     If b <> " " Then

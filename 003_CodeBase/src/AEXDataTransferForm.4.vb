@@ -40,7 +40,7 @@ Partial Friend Class AEXDataTransferForm
 				' A positive ShowStatus means the unit was added to the configuration, and a
 				' negative one means it is unknown (see the messages below). The second argument
 				' picks the unit category and the matching foundUnit slot.
-				CheckAndSetUnits(CommonStrings.ToSTR(DensityUnits), 8, foundUnit(8), ShowStatus)
+				CheckAndSetUnits(GlobalMod.ToSTR(DensityUnits), 8, foundUnit(8), ShowStatus)
 				If ShowStatus > 0 Then
 					strUnitName = strUnitName & vbCrLf & "Density Units: " & DensityUnits
 				ElseIf ShowStatus < 0 Then
@@ -48,7 +48,7 @@ Partial Friend Class AEXDataTransferForm
 					strUnitName = strUnitName & vbCrLf & "Density Units"
 				End If
 
-				CheckAndSetUnits(CommonStrings.ToSTR(ViscosityUnits), 19, foundUnit(19), ShowStatus)
+				CheckAndSetUnits(GlobalMod.ToSTR(ViscosityUnits), 19, foundUnit(19), ShowStatus)
 				If ShowStatus > 0 Then
 					strUnitName = strUnitName & vbCrLf & "Viscosity Units: " & ViscosityUnits
 				ElseIf ShowStatus < 0 Then
@@ -56,7 +56,7 @@ Partial Friend Class AEXDataTransferForm
 					strUnitName = strUnitName & vbCrLf & "Viscosity Units"
 				End If
 
-				CheckAndSetUnits(CommonStrings.ToSTR(VaporPressureUnits), 6, foundUnit(6), ShowStatus)
+				CheckAndSetUnits(GlobalMod.ToSTR(VaporPressureUnits), 6, foundUnit(6), ShowStatus)
 				If ShowStatus > 0 Then
 					strUnitName = strUnitName & vbCrLf & "Vapor Pressure Units: " & VaporPressureUnits
 				ElseIf ShowStatus < 0 Then
@@ -64,7 +64,7 @@ Partial Friend Class AEXDataTransferForm
 					strUnitName = strUnitName & vbCrLf & "Vapor Pressure Units"
 				End If
 
-				CheckAndSetUnits(CommonStrings.ToSTR(RatedCapacityUnits), 4, foundUnit(4), ShowStatus)
+				CheckAndSetUnits(GlobalMod.ToSTR(RatedCapacityUnits), 4, foundUnit(4), ShowStatus)
 				If ShowStatus > 0 Then
 					strUnitName = strUnitName & vbCrLf & "Rated Volumetric Flowrate Units: " & RatedCapacityUnits
 				ElseIf ShowStatus < 0 Then
@@ -75,7 +75,7 @@ Partial Friend Class AEXDataTransferForm
 				' Rated capacity and curve flow are both volumetric flow rates, so both use
 				' category 4. This call writes foundUnit(4) again, over the value from the rated
 				' capacity check.
-				CheckAndSetUnits(CommonStrings.ToSTR(RatedHeadCurveFlowUnits), 4, foundUnit(4), ShowStatus)
+				CheckAndSetUnits(GlobalMod.ToSTR(RatedHeadCurveFlowUnits), 4, foundUnit(4), ShowStatus)
 				If ShowStatus > 0 Then
 					strUnitName = strUnitName & vbCrLf & "Volumetric Flowrate Units for Pump Curves: " & RatedHeadCurveFlowUnits
 				ElseIf ShowStatus < 0 Then
@@ -83,7 +83,7 @@ Partial Friend Class AEXDataTransferForm
 					strUnitName = strUnitName & vbCrLf & "Volumetric Flowrate Units for Pump Curves"
 				End If
 
-				CheckAndSetUnits(CommonStrings.ToSTR(RatedHeadCurveHeadUnits), 0, foundUnit(0), ShowStatus)
+				CheckAndSetUnits(GlobalMod.ToSTR(RatedHeadCurveHeadUnits), 0, foundUnit(0), ShowStatus)
 				If ShowStatus > 0 Then
 					strUnitName = strUnitName & vbCrLf & "Head Units for Pump Head/NPSH Curves: " & RatedHeadCurveHeadUnits
 				ElseIf ShowStatus < 0 Then
@@ -91,7 +91,7 @@ Partial Friend Class AEXDataTransferForm
 					strUnitName = strUnitName & vbCrLf & "Head Units for Pump Head/NPSH Curves"
 				End If
 
-				CheckAndSetUnits(CommonStrings.ToSTR(RatedEffCurveEffUnits), 22, foundUnit(22), ShowStatus)
+				CheckAndSetUnits(GlobalMod.ToSTR(RatedEffCurveEffUnits), 22, foundUnit(22), ShowStatus)
 				If ShowStatus > 0 Then
 					strUnitName = strUnitName & vbCrLf & "Efficiency Units for Pump Curves: " & RatedEffCurveEffUnits
 				ElseIf ShowStatus < 0 Then
@@ -129,21 +129,21 @@ Partial Friend Class AEXDataTransferForm
 				' The label reads "Unspecified" when the file gave no value. In that case the old
 				' density value stays, and its unit is set to "None".
 				If LBL_SpecificGravityData.Text <> "Unspecified" Then
-					COMPDATA.SystemData.Density = CommonNumbers.CSingle(CStr(SpecificGravity), False, False)
+					COMPDATA.SystemData.Density = Common.CSingle(CStr(SpecificGravity), False, False)
 					COMPDATA.SystemData.DensityUnits = DensityUnits
 				Else
 					COMPDATA.SystemData.DensityUnits = "None"
 				End If
 
 				If LBL_ViscosityData.Text <> "Unspecified" Then
-					COMPDATA.SystemData.Viscosity = CommonNumbers.CSingle(CStr(Viscosity), False, False)
+					COMPDATA.SystemData.Viscosity = Common.CSingle(CStr(Viscosity), False, False)
 					COMPDATA.SystemData.ViscosityUnits = ViscosityUnits
 				Else
 					COMPDATA.SystemData.ViscosityUnits = "None"
 				End If
 
 				If LBL_VaporPressureData.Text <> "Unspecified" Then
-					COMPDATA.SystemData.VaporPressure = CommonNumbers.CSingle(CStr(VaporPressure), False, False)
+					COMPDATA.SystemData.VaporPressure = Common.CSingle(CStr(VaporPressure), False, False)
 					COMPDATA.SystemData.VaporPressureUnits = VaporPressureUnits
 				Else
 					COMPDATA.SystemData.VaporPressureUnits = "None"
@@ -241,7 +241,7 @@ Partial Friend Class AEXDataTransferForm
 								unitName = System.DBNull.Value
 								errorCheck = True
 							Else
-								unitName = CommonStrings.ToUpperAFT(CStr(xmlElement.NodeType))
+								unitName = GlobalMod.ToUpperAFT(CStr(xmlElement.NodeType))
 							End If
 							If unitName = "RATED" Then
 								xmlElement2 = xmlElement.ParentNode
@@ -341,7 +341,7 @@ Partial Friend Class AEXDataTransferForm
 								unitName = System.DBNull.Value
 								errorCheck = True
 							Else
-								unitName = CommonStrings.ToUpperAFT(CStr(xmlElement.NodeType))
+								unitName = GlobalMod.ToUpperAFT(CStr(xmlElement.NodeType))
 							End If
 							If unitName = "RATED" Then
 								xmlElement2 = xmlElement.ParentNode
@@ -429,7 +429,7 @@ Partial Friend Class AEXDataTransferForm
 								unitName = System.DBNull.Value
 								errorCheck = True
 							Else
-								unitName = CommonStrings.ToUpperAFT(CStr(xmlElement.NodeType))
+								unitName = GlobalMod.ToUpperAFT(CStr(xmlElement.NodeType))
 							End If
 							If unitName = "RATED" Then
 								xmlElement2 = xmlElement.ParentNode
@@ -593,7 +593,7 @@ Partial Friend Class AEXDataTransferForm
 								unitName = System.DBNull.Value
 								errorCheck = True
 							Else
-								unitName = CommonStrings.ToUpperAFT(CStr(xmlElement.NodeType))
+								unitName = GlobalMod.ToUpperAFT(CStr(xmlElement.NodeType))
 							End If
 							If unitName = "MAXIMUM" Then
 								xmlElement2 = xmlElement.ParentNode

@@ -58,7 +58,7 @@ Partial Friend Class AEXDataTransferForm
         ReDim RatedData(NumOutputVars)
         ReDim outputVar(NumOutputVars)
         ReDim PumpPerfUnits(NumOutputVars)
-        SelectedPumpJct(1) = CMB_SelectPump.RENVEVIAListSelectedValue()
+        SelectedPumpJct(1) = CMB_SelectPump.AFTListSelectedValue()
         ' PumpOperate is sized to the selected junction number so that the junction read below can
         ' index it by that number.
         ReDim PumpOperate(SelectedPumpJct(1)) 'dim matrix large enough to hold calculations for all pumps, then extract those listed in seledctedpumpjct
@@ -129,9 +129,9 @@ Partial Friend Class AEXDataTransferForm
     Private Sub AEXDataTransferForm_Load(eventSender As Object, eventArgs As EventArgs) Handles MyBase.Load
         Dim SystemData_found As Boolean
 
-        CommonControls.SetFonts(Me)
+        Common.SetFonts(Me)
         CommonControls.SetFormStyles(Me, 0)
-        CommonControls.CenterForm(Me)
+        Common.CenterForm(Me)
 
         LBL_PumpDatasheetFilename.Text = "A Pump datasheet must be loaded in order to transfer datasheet information."
         LBL_PumpDatasheetFilename.ForeColor = Color.Red

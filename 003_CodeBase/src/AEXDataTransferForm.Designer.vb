@@ -5,7 +5,7 @@ Partial Friend Class AEXDataTransferForm
     Public WithEvents TAB_Export As RENVEVIATabPage
     Public WithEvents TAB_AEXPumpData As RENVEVIATab
     Public WithEvents BTN_ImportPumpData As System.Windows.Forms.Button
-    Public WithEvents CMB_SelectPump As RENVEVIAComboBox
+    Public WithEvents CMB_SelectPump As AFTComboBox
     Public WithEvents BTN_Cancel As System.Windows.Forms.Button
     Public WithEvents LBL_PumpDatasheetFile As System.Windows.Forms.Label
     Public WithEvents LBL_PumpDatasheetFilename As System.Windows.Forms.Label

@@ -19,7 +19,7 @@ Partial Class ApplySuggestedPumpDataForm
     Public WithEvents CHK_Model As System.Windows.Forms.CheckBox
     Public WithEvents BTN_SelectAll_PumpsForDB As System.Windows.Forms.Button
     Public WithEvents BTN_None_PumpsForDB As System.Windows.Forms.Button
-    Public WithEvents LST_SuggestedPumpsForDatabase As AFTCheckedListBox
+    Public WithEvents LST_SuggestedPumpsForDatabase As RENVEVIACheckedListBox
     Public WithEvents CMB_Database As AFTComboBox
     Public WithEvents LBL_SuggestForDB As System.Windows.Forms.Label
     Public WithEvents LBL_SelectDatabase As System.Windows.Forms.Label
@@ -27,7 +27,7 @@ Partial Class ApplySuggestedPumpDataForm
     Public WithEvents BTN_SelectAll_PumpsInModel As System.Windows.Forms.Button
     Public WithEvents BTN_None_PumpsInModel As System.Windows.Forms.Button
     Public WithEvents LST_SuggestedPumps As AFTListBox
-    Public WithEvents LST_PumpsInModel As AFTCheckedListBox
+    Public WithEvents LST_PumpsInModel As RENVEVIACheckedListBox
     Public WithEvents LBL_ChangePump As System.Windows.Forms.Label
     Public WithEvents LBL_JctsInModel As System.Windows.Forms.Label
     Public WithEvents LBL_SuggestedPumps As System.Windows.Forms.Label
@@ -46,7 +46,7 @@ Partial Class ApplySuggestedPumpDataForm
         Me.FRM_Database = New System.Windows.Forms.GroupBox
         Me.BTN_SelectAll_PumpsForDB = New System.Windows.Forms.Button
         Me.BTN_None_PumpsForDB = New System.Windows.Forms.Button
-        Me.LST_SuggestedPumpsForDatabase = New AFTCheckedListBox
+        Me.LST_SuggestedPumpsForDatabase = New RENVEVIACheckedListBox
         Me.CMB_Database = New AFTComboBox
         Me.LBL_SuggestForDB = New System.Windows.Forms.Label
         Me.LBL_SelectDatabase = New System.Windows.Forms.Label
@@ -54,7 +54,7 @@ Partial Class ApplySuggestedPumpDataForm
         Me.BTN_SelectAll_PumpsInModel = New System.Windows.Forms.Button
         Me.BTN_None_PumpsInModel = New System.Windows.Forms.Button
         Me.LST_SuggestedPumps = New AFTListBox
-        Me.LST_PumpsInModel = New AFTCheckedListBox
+        Me.LST_PumpsInModel = New RENVEVIACheckedListBox
         Me.LBL_ChangePump = New System.Windows.Forms.Label
         Me.LBL_JctsInModel = New System.Windows.Forms.Label
         Me.LBL_SuggestedPumps = New System.Windows.Forms.Label

@@ -53,13 +53,13 @@ Friend Class ApplySuggestedPumpDataForm
             With LST_PumpsInModel
                 ' The array is one-based, with slot 0 unused. Sizing it to the list count leaves
                 ' room for every item to be checked.
-                ReDim PumpJctNums(0 To .AFTList.Count)
-                For i = 0 To .AFTList.Count - 1
+                ReDim PumpJctNums(0 To .RENVEVIAList.Count)
+                For i = 0 To .RENVEVIAList.Count - 1
                     If .GetItemChecked(i) Then
                         JctCount = JctCount + 1
                         ' This stores the junction number held in the item's value, not the list
                         ' position.
-                        PumpJctNums(JctCount) = LST_PumpsInModel.AFTList.Item(i).Value
+                        PumpJctNums(JctCount) = LST_PumpsInModel.RENVEVIAList.Item(i).Value
                     End If
                 Next
             End With 'LST_PumpsInModel
@@ -109,19 +109,19 @@ Friend Class ApplySuggestedPumpDataForm
             End With
 
             With LST_SuggestedPumpsForDatabase
-                For i = 0 To .AFTList.Count - 1
+                For i = 0 To .RENVEVIAList.Count - 1
                     If .GetItemChecked(i) = True Then
-                        JLUnused = GetCustomCompIndex(CStr(LST_SuggestedPumpsForDatabase.AFTList.Item(i).Value))
+                        JLUnused = GetCustomCompIndex(CStr(LST_SuggestedPumpsForDatabase.RENVEVIAList.Item(i).Value))
                         ' A pump already present is reported and skipped, so it is not counted in
                         ' AddedToDBCount.
                         If JLUnused > 0 Then
-                            MsgString = "The pump (" & LST_SuggestedPumpsForDatabase.AFTList.Item(i).Name & ") is already in the database."
+                            MsgString = "The pump (" & LST_SuggestedPumpsForDatabase.RENVEVIAList.Item(i).Name & ") is already in the database."
                             Call ShowMessage(MsgString, MessageBoxButtons.OK, MessageBoxIcon.Information, Me, -1, MessageBoxDefaultButton.Button1, Nothing)
                         Else
                             'Add to the database
-                            PumpName = LST_SuggestedPumpsForDatabase.AFTList.Item(i).Name
+                            PumpName = LST_SuggestedPumpsForDatabase.RENVEVIAList.Item(i).Name
                             'Xfer pump data from suggest form to pump object
-                            XferCustomFromSuggestForm(LST_SuggestedPumpsForDatabase.AFTList.Item(i).Value) 'should add specific jct object
+                            XferCustomFromSuggestForm(LST_SuggestedPumpsForDatabase.RENVEVIAList.Item(i).Value) 'should add specific jct object
 
                             ' The pump data has just been staged in junction object 0 by
                             ' XferCustomFromSuggestForm, so this call must stay right after that
@@ -276,29 +276,29 @@ Friend Class ApplySuggestedPumpDataForm
 
     Private Sub CHK_Database_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CHK_Database.CheckStateChanged
         If CHK_Database.CheckState = CheckState.Checked Then
-            Call CommonControls.EnableControlsInContainer(Me, FRM_Database, True, False, True)
+            Call Common.EnableControlsInContainer(Me, FRM_Database, True, False, True)
             BTN_Apply.Enabled = True
         Else
-            Call CommonControls.EnableControlsInContainer(Me, FRM_Database, False, False, True)
+            Call Common.EnableControlsInContainer(Me, FRM_Database, False, False, True)
         End If
     End Sub
 
     Private Sub CHK_Model_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CHK_Model.CheckStateChanged
         If CHK_Model.CheckState = CheckState.Checked Then
-            Call CommonControls.EnableControlsInContainer(Me, FRM_Model, True, False, True)
+            Call Common.EnableControlsInContainer(Me, FRM_Model, True, False, True)
             BTN_Apply.Enabled = True
             ' Turning the model option on preselects the first suggested pump.
             If LST_SuggestedPumps.AFTList.Count >= 1 Then
                 LST_SuggestedPumps.SelectedIndex = 0
             End If
         Else
-            Call CommonControls.EnableControlsInContainer(Me, FRM_Model, False, False, True)
+            Call Common.EnableControlsInContainer(Me, FRM_Model, False, False, True)
         End If
     End Sub
 
     Private Sub ApplySuggestedPumpDataForm_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
-        Call CommonControls.SetFonts(Me)
+        Call Common.SetFonts(Me)
 
     End Sub
 
@@ -334,7 +334,7 @@ Friend Class ApplySuggestedPumpDataForm
             ' displayed name.
             For i = 1 To .NumValidDBPumps
                 Call LST_SuggestedPumps.AFTListAdd(.GRD_Pumps.TextMatrix(i, 1), i)
-                Call LST_SuggestedPumpsForDatabase.AFTListAdd(.GRD_Pumps.TextMatrix(i, 1), i)
+                Call LST_SuggestedPumpsForDatabase.RENVEVIAListAdd(.GRD_Pumps.TextMatrix(i, 1), i)
             Next i
 
             Call LST_SuggestedPumps.BindEnd()

@@ -368,35 +368,35 @@ ChsErr:
         'assign the key variables to determine how to make these building blocks
         SepType = GlobalMod.sepTypeEnum.SepTypeComma 'ALWAYS COMMA WHEN BUILDING THIS INFO ALWAYS
         ' The parser hard-codes a comma, so the separator must stay a comma.
-        SetupString = CommonStrings.GetSepTypeCharacter(SepType)
+        SetupString = Common.GetSepTypeCharacter(SepType)
 
         'Handle this error in the calling object
         If EXE_Mode Then On Error GoTo ChsErr
 
         'Copy the immediate Variables into the function
-        ReturnString = CommonStrings.RemoveFluidComma(FluidName, "", True) & "," & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(FluidType)) & "," & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(MaxTemp)) & "," & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(MinTemp)) & _
-                       "," & TemperatureUnits & SetupString & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(CPMixtureNumber))
+        ReturnString = Common.RemoveFluidComma(FluidName, "", True) & "," & Common.CDecimalWrite(GlobalMod.ToSTR(FluidType)) & "," & Common.CDecimalWrite(GlobalMod.ToSTR(MaxTemp)) & "," & Common.CDecimalWrite(GlobalMod.ToSTR(MinTemp)) & _
+                       "," & TemperatureUnits & SetupString & Common.CDecimalWrite(GlobalMod.ToSTR(CPMixtureNumber))
         ' A plain fluid is written as a one-member mixture with count 1 and fraction 1. The parser
         ' recognises count 1 with CPMixtureNumber 0 and folds it back to 0 fluids.
         If CPNumFluidsInMixture = 0 Then
-            ReturnString = ReturnString & SetupString & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(1))
-            ReturnString = ReturnString & SetupString & CommonStrings.RemoveFluidComma(FluidName, "", True) & SetupString & CommonStrings.RemoveFluidComma(FluidNameAlias, "", True) & SetupString & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(CPFluid_IR)) & _
-                           SetupString & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(1))
+            ReturnString = ReturnString & SetupString & Common.CDecimalWrite(GlobalMod.ToSTR(1))
+            ReturnString = ReturnString & SetupString & Common.RemoveFluidComma(FluidName, "", True) & SetupString & Common.RemoveFluidComma(FluidNameAlias, "", True) & SetupString & Common.CDecimalWrite(GlobalMod.ToSTR(CPFluid_IR)) & _
+                           SetupString & Common.CDecimalWrite(GlobalMod.ToSTR(1))
         Else
-            ReturnString = ReturnString & SetupString & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(CPNumFluidsInMixture))
+            ReturnString = ReturnString & SetupString & Common.CDecimalWrite(GlobalMod.ToSTR(CPNumFluidsInMixture))
             For FP1 = 1 To CPNumFluidsInMixture
                 With mvarCPMixture(FP1)
                     ' Names pass through RemoveFluidComma here and AddFluidComma on reading. The
                     ' two calls must stay paired.
-                    ReturnString = ReturnString & SetupString & CommonStrings.RemoveFluidComma(.Fluidname, "", True) & SetupString & CommonStrings.RemoveFluidComma(.FluidNameAlias, "", True) & SetupString & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(.FluidIR)) & _
-                                   SetupString & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(.MixtureFraction))
+                    ReturnString = ReturnString & SetupString & Common.RemoveFluidComma(.Fluidname, "", True) & SetupString & Common.RemoveFluidComma(.FluidNameAlias, "", True) & SetupString & Common.CDecimalWrite(GlobalMod.ToSTR(.FluidIR)) & _
+                                   SetupString & Common.CDecimalWrite(GlobalMod.ToSTR(.MixtureFraction))
                 End With
             Next
         End If
         ' The parser reads the field written here as CPDataVersion into varSolids, and solids are
         ' parsed only when it is 1 or more. A version below 1 makes ParseCPFluidString skip any
         ' solid block that follows.
-        ReturnString = ReturnString & "," & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(CPDataVersion))
+        ReturnString = ReturnString & "," & Common.CDecimalWrite(GlobalMod.ToSTR(CPDataVersion))
         If ExcludeSolidData = False Then
             ReturnString = ReturnString & BuildSolidInfoString()
         End If
@@ -436,7 +436,7 @@ ChsErr:
         'Read in the string data without the enclosing double quotes
         'Read in the CPFluidName embedded comma's are still there
         Call GetStringData(DataString, IPos, SepType, FluidName, iLengthString, True)
-        FluidName = CommonStrings.AddFluidComma(FluidName, True)
+        FluidName = Common.AddFluidComma(FluidName, True)
         Call GetIntegerData(DataString, IPos, SepType, FluidType, iLengthString)
         Call GetSingleData(DataString, IPos, SepType, MaxTemp, iLengthString)
         Call GetSingleData(DataString, IPos, SepType, MinTemp, iLengthString)
@@ -451,7 +451,7 @@ ChsErr:
             ' fraction of 1.
             Call GetStringData(DataString, IPos, SepType, DumString, iLengthString, True)
             Call GetStringData(DataString, IPos, SepType, FluidNameAlias, iLengthString, True)
-            FluidNameAlias = CommonStrings.AddFluidComma(FluidNameAlias, True)
+            FluidNameAlias = Common.AddFluidComma(FluidNameAlias, True)
             Call GetIntegerData(DataString, IPos, SepType, CPFluid_IR, iLengthString)
             Call GetIntegerData(DataString, IPos, SepType, dum, iLengthString)
 
@@ -463,9 +463,9 @@ ChsErr:
                 mvarCPMixture(MasterLoop) = New CCPMixture
                 With mvarCPMixture(MasterLoop)
                     Call GetStringData(DataString, IPos, SepType, .Fluidname, iLengthString, True)
-                    .Fluidname = CommonStrings.AddFluidComma(.Fluidname, True)
+                    .Fluidname = Common.AddFluidComma(.Fluidname, True)
                     Call GetStringData(DataString, IPos, SepType, .FluidNameAlias, iLengthString, True)
-                    .FluidNameAlias = CommonStrings.AddFluidComma(.FluidNameAlias, True)
+                    .FluidNameAlias = Common.AddFluidComma(.FluidNameAlias, True)
                     Call GetIntegerData(DataString, IPos, SepType, .FluidIR, iLengthString)
                     Call GetSingleData(DataString, IPos, SepType, .MixtureFraction, iLengthString)
                 End With
@@ -513,30 +513,30 @@ ChsErr:
         Dim SepType As GlobalMod.sepTypeEnum
         'assign the key variables to determine how to make these building blocks
         SepType = GlobalMod.sepTypeEnum.SepTypeComma 'ALWAYS COMMA WHEN BUILDING THIS INFO ALWAYS
-        SetupString = CommonStrings.GetSepTypeCharacter(SepType)
+        SetupString = Common.GetSepTypeCharacter(SepType)
 
         'Handle this error in the calling object
         If EXE_Mode Then On Error GoTo ChsErr
 
         'Read the header information
-        ReturnString = CommonStrings.RemoveFluidComma(FluidName, "", True) & "," & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(FluidType)) & "," & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(MaxTemp)) & "," & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(MinTemp)) & _
-                       "," & TemperatureUnits & SetupString & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(CPMixtureNumber))
+        ReturnString = Common.RemoveFluidComma(FluidName, "", True) & "," & Common.CDecimalWrite(GlobalMod.ToSTR(FluidType)) & "," & Common.CDecimalWrite(GlobalMod.ToSTR(MaxTemp)) & "," & Common.CDecimalWrite(GlobalMod.ToSTR(MinTemp)) & _
+                       "," & TemperatureUnits & SetupString & Common.CDecimalWrite(GlobalMod.ToSTR(CPMixtureNumber))
         If CPNumFluidsInMixture = 0 Then
-            ReturnString = ReturnString & SetupString & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(1))
-            ReturnString = ReturnString & SetupString & CommonStrings.RemoveFluidComma(FluidName, "", True) & SetupString & CommonStrings.RemoveFluidComma(FluidNameAlias, "", True) & SetupString & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(CPFluid_IR)) & _
-                           SetupString & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(1))
+            ReturnString = ReturnString & SetupString & Common.CDecimalWrite(GlobalMod.ToSTR(1))
+            ReturnString = ReturnString & SetupString & Common.RemoveFluidComma(FluidName, "", True) & SetupString & Common.RemoveFluidComma(FluidNameAlias, "", True) & SetupString & Common.CDecimalWrite(GlobalMod.ToSTR(CPFluid_IR)) & _
+                           SetupString & Common.CDecimalWrite(GlobalMod.ToSTR(1))
         Else
-            ReturnString = ReturnString & SetupString & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(CPNumFluidsInMixture))
+            ReturnString = ReturnString & SetupString & Common.CDecimalWrite(GlobalMod.ToSTR(CPNumFluidsInMixture))
             For FP1 = 1 To CPNumFluidsInMixture
                 With mvarCPMixture(FP1)
-                    ReturnString = ReturnString & SetupString & CommonStrings.RemoveFluidComma(.Fluidname, "", True) & SetupString & CommonStrings.RemoveFluidComma(.FluidNameAlias, "", True) & SetupString & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(.FluidIR)) & _
-                                   SetupString & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(.MixtureFraction))
+                    ReturnString = ReturnString & SetupString & Common.RemoveFluidComma(.Fluidname, "", True) & SetupString & Common.RemoveFluidComma(.FluidNameAlias, "", True) & SetupString & Common.CDecimalWrite(GlobalMod.ToSTR(.FluidIR)) & _
+                                   SetupString & Common.CDecimalWrite(GlobalMod.ToSTR(.MixtureFraction))
                 End With
             Next
         End If
         ' As in the CP record, ParseRPFluidString reads RPDataVersion as varSolids. A value below
         ' 1 stops the solid block from being read back.
-        ReturnString = ReturnString & "," & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(RPDataVersion))
+        ReturnString = ReturnString & "," & Common.CDecimalWrite(GlobalMod.ToSTR(RPDataVersion))
         If ExcludeSolidData = False Then
             ReturnString = ReturnString & BuildSolidInfoString()
         End If
@@ -571,7 +571,7 @@ ChsErr:
         IPos = 1
         'Read in the CPFluidName embedded comma's are still there
         Call GetStringData(DataString, IPos, SepType, FluidName, iLengthString, True)
-        FluidName = CommonStrings.AddFluidComma(FluidName, True)
+        FluidName = Common.AddFluidComma(FluidName, True)
         Call GetIntegerData(DataString, IPos, SepType, FluidType, iLengthString)
         Call GetSingleData(DataString, IPos, SepType, MaxTemp, iLengthString)
         Call GetSingleData(DataString, IPos, SepType, MinTemp, iLengthString)
@@ -584,7 +584,7 @@ ChsErr:
             mvarCPNumFluidsInMixture = 0
             Call GetStringData(DataString, IPos, SepType, DumString, iLengthString, True)
             Call GetStringData(DataString, IPos, SepType, FluidNameAlias, iLengthString, True)
-            FluidNameAlias = CommonStrings.AddFluidComma(FluidNameAlias, True)
+            FluidNameAlias = Common.AddFluidComma(FluidNameAlias, True)
             Call GetLongData(DataString, IPos, SepType, CPFluid_IR, iLengthString)
             Call GetIntegerData(DataString, IPos, SepType, dum, iLengthString)
         Else
@@ -594,9 +594,9 @@ ChsErr:
                 mvarCPMixture(MasterLoop) = New CCPMixture
                 With mvarCPMixture(MasterLoop)
                     Call GetStringData(DataString, IPos, SepType, .Fluidname, iLengthString, True)
-                    .Fluidname = CommonStrings.AddFluidComma(.Fluidname, True)
+                    .Fluidname = Common.AddFluidComma(.Fluidname, True)
                     Call GetStringData(DataString, IPos, SepType, .FluidNameAlias, iLengthString, True)
-                    .FluidNameAlias = CommonStrings.AddFluidComma(.FluidNameAlias, True)
+                    .FluidNameAlias = Common.AddFluidComma(.FluidNameAlias, True)
                     Call GetLongData(DataString, IPos, SepType, .FluidIR, iLengthString)
                     Call GetSingleData(DataString, IPos, SepType, .MixtureFraction, iLengthString)
                 End With
@@ -651,7 +651,7 @@ ChsErr:
             Case 0 'New Fluid Type - no object to poluate it, it is used to create custom solids
                 ' Types 0 and 4 write name and alias without RemoveFluidComma.
                 ReturnString = FluidName
-                ReturnString = ReturnString & "," & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(FluidType))
+                ReturnString = ReturnString & "," & Common.CDecimalWrite(GlobalMod.ToSTR(FluidType))
                 ReturnString = ReturnString & "," & FluidNameAlias
             Case 1
                 ReturnString = BuildStandardFluidString(ExcludeSolidData)
@@ -659,9 +659,9 @@ ChsErr:
                 ReturnString = BuildCPFluidString(ExcludeSolidData) 'function in this file
             Case 4  ' steam calc 2
                 ReturnString = FluidName
-                ReturnString = ReturnString & "," & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(FluidType))
+                ReturnString = ReturnString & "," & Common.CDecimalWrite(GlobalMod.ToSTR(FluidType))
                 ReturnString = ReturnString & "," & FluidNameAlias
-                ReturnString = ReturnString & "," & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(StmCalcDataVersion))
+                ReturnString = ReturnString & "," & Common.CDecimalWrite(GlobalMod.ToSTR(StmCalcDataVersion))
                 If ExcludeSolidData = False Then ReturnString = ReturnString & BuildSolidInfoString()
             Case 5
                 ' Type 5 ignores ExcludeSolidData.
@@ -672,13 +672,13 @@ ChsErr:
         'Handle the NSL data
         'The first just indicates whether fluid has NSL data or not. If yes then we read the information
         If ExcludeNSLData = False Then
-            ReturnString = ReturnString & "," & CommonNumbers.CDecimalWrite(CommonStrings.ToSTR(NSLScaleDataUsed))
+            ReturnString = ReturnString & "," & Common.CDecimalWrite(GlobalMod.ToSTR(NSLScaleDataUsed))
             ' Any nonzero NSLScaleDataUsed counts as used. NSLScaleData must then exist.
             If NSLScaleDataUsed Then
                 ReturnString = ReturnString & "," & NSLScaleMaterial
                 ReturnString = ReturnString & "," & NSLScaleSize
                 ReturnString = ReturnString & "," & NSLScaleMaterialType
-                ReturnString = ReturnString & "," & CommonNumbers.CDecimalWrite(mvarNSLScaleID)
+                ReturnString = ReturnString & "," & Common.CDecimalWrite(mvarNSLScaleID)
                 ReturnString = ReturnString & "," & mvarNSLScaleIDUnits
                 ReturnString = ReturnString & "," & NSLScaleData.BuildDataSetData(True)
             End If

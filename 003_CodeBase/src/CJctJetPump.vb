@@ -483,12 +483,12 @@ End Sub
 Friend Function JctTypeMDParamIsSelected(ByVal iMDParam As Integer) As Boolean
     JctTypeMDParamIsSelected = MDParamIndex(iMDParam) > 0
 End Function
-Friend Sub SelectJctTypeMDParamsInListBox(ByVal LocalList As Prisarix.WinControls.AFTCheckedListBox)
+Friend Sub SelectJctTypeMDParamsInListBox(ByVal LocalList As RENVEVIACheckedListBox)
     Dim i As Integer
 
     With LocalList
-        For i = 0 To .AFTList.Count - 1
-            .SetItemChecked(i, JctTypeMDParamIsSelected(LocalList.AFTList.Item(i).Value))
+        For i = 0 To .RENVEVIAList.Count - 1
+            .SetItemChecked(i, JctTypeMDParamIsSelected(LocalList.RENVEVIAList.Item(i).Value))
         Next
     End With
 
@@ -497,7 +497,7 @@ End Sub
 ''' Only adds checks for items in the list; items that are already checked stay checked.
 ''' SelectJctTypeMDParamsInListBox, by contrast, sets every item either way.
 ''' </summary>
-Public Sub FillJctTypeMDSelection(ByRef LocalList As Prisarix.WinControls.AFTCheckedListBox, ByRef InsertLineNum As Integer)
+Public Sub FillJctTypeMDSelection(ByRef LocalList As RENVEVIACheckedListBox, ByRef InsertLineNum As Integer)
     Dim i As Integer, ParamIndex As Integer
     If EXE_Mode Then On Error Resume Next
 
@@ -506,9 +506,9 @@ Public Sub FillJctTypeMDSelection(ByRef LocalList As Prisarix.WinControls.AFTChe
     End With
 
     With LocalList
-    For i = 0 To .AFTList.Count - 1
+    For i = 0 To .RENVEVIAList.Count - 1
         'Select all those that are in the model descriptor
-        ParamIndex = MDParamIndex(.AFTList.Item(i).Value)  'Zero if not in list
+        ParamIndex = MDParamIndex(.RENVEVIAList.Item(i).Value)  'Zero if not in list
         If ParamIndex > 0 Then .SetItemChecked(i, True)
     Next i
     End With

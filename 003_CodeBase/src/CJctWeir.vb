@@ -2207,11 +2207,11 @@ Friend Class CJctWeir
 		JctTypeMDParamIsSelected = MDParamIndex(iMDParam) > 0
 	End Function
 
-	Friend Sub SelectJctTypeMDParamsInListBox(ByVal LocalList As AFTCheckedListBox)
+	Friend Sub SelectJctTypeMDParamsInListBox(ByVal LocalList As RENVEVIACheckedListBox)
 		Dim i As Integer
 		With LocalList
-			For i = 0 To .AFTList.Count - 1
-				.SetItemChecked(i, JctTypeMDParamIsSelected(LocalList.AFTList(i).Value))
+			For i = 0 To .RENVEVIAList.Count - 1
+				.SetItemChecked(i, JctTypeMDParamIsSelected(LocalList.RENVEVIAList(i).Value))
 			Next
 		End With
 	End Sub

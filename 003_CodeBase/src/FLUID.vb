@@ -115,7 +115,7 @@ Partial Friend Module FLUID
             Return True
         Else
 
-            ShowMessage("Unable to import the selected Tornevia mixture file. One or more of the Tornevia mixture components are unavailable in " + RENVEVIAAppName + ".", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Nothing, -1, MessageBoxDefaultButton.Button1, Nothing)
+            ShowMessage("Unable to import the selected Tornevia mixture file. One or more of the Tornevia mixture components are unavailable in " + AFTAppName + ".", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Nothing, -1, MessageBoxDefaultButton.Button1, Nothing)
             Return False
         End If
     End Function
@@ -275,16 +275,16 @@ Partial Friend Module FLUID
             ' GetCPVersionFromFile returns "0" when the file cannot be read, so "0" is
             ' reported as missing data files rather than a wrong version.
             If CPVerFromFile = "0" Or String.IsNullOrEmpty(CPVerFromFile) Then
-                errorMessage = "Cannot find the Tornevia data files. Please check the path listed for 'TorneviaDataPath' in the 'control.renvevia' file and restart " + RENVEVIAAppName + "."
+                errorMessage = "Cannot find the Tornevia data files. Please check the path listed for 'TorneviaDataPath' in the 'control.renvevia' file and restart " + AFTAppName + "."
             Else
-                errorMessage = RENVEVIAAppName + " cannot work with the version of Tornevia database currently installed."
+                errorMessage = AFTAppName + " cannot work with the version of Tornevia database currently installed."
                 errorMessage = errorMessage + vbCrLf + vbCrLf + "Required version: " + TorneviaVersionRequired
                 errorMessage = errorMessage + vbCrLf + "Installed version: " + CPVerFromFile
                 ' The whole strings are compared as numbers to choose the advice. An installed
                 ' "4.0" against a required "3.2" asks for a newer application, while an older
                 ' database asks for a newer database.
                 If CSingle(CPVerFromFile, False, False) > CSingle(TorneviaVersionRequired, False, False) Then
-                    errorMessage = errorMessage + vbCrLf + vbCrLf + "Please install an updated version of " + RENVEVIAAppName + "."
+                    errorMessage = errorMessage + vbCrLf + vbCrLf + "Please install an updated version of " + AFTAppName + "."
                 Else
                     errorMessage = errorMessage + vbCrLf + vbCrLf + "Please install an updated version of Tornevia Property Database which can be downloaded from RENVEVIA's website."
                 End If
@@ -1293,7 +1293,7 @@ Partial Friend Module FLUID
             Exit Sub
         End If
 
-        Dim CompToFind As String = ToUpperRENVEVIA(NF.TXT_Name.Text)
+        Dim CompToFind As String = ToUpperAFT(NF.TXT_Name.Text)
         NF.Close()
 
         Dim NumFoundFields As Integer = 0
@@ -1302,15 +1302,15 @@ Partial Friend Module FLUID
         With ListView1
 
             For ItemIndex As Int16 = 0 To (.Items.Count - 1)
-                ' Matching ignores case through ToUpperRENVEVIA. Sub-items are searched only
+                ' Matching ignores case through ToUpperAFT. Sub-items are searched only
                 ' when the item text does not match, and each matching sub-item adds its own
                 ' result line. One fluid can therefore appear more than once.
-                If ToUpperRENVEVIA(.Items(ItemIndex).Text).IndexOf(CompToFind) >= 0 Then
+                If ToUpperAFT(.Items(ItemIndex).Text).IndexOf(CompToFind) >= 0 Then
                     NumFoundFields = NumFoundFields + 1
                     SRF.RENVEVIAListAdd(.Items(ItemIndex).Text, SysPropGetIR(.Items(ItemIndex).Tag))
                 Else
                     For ItemSubIndex = 1 To .Columns.Count - 1
-                        If ToUpperRENVEVIA(.Items(ItemIndex).SubItems(ItemSubIndex).Text).IndexOf(ToUpperRENVEVIA(CompToFind)) >= 0 Then
+                        If ToUpperAFT(.Items(ItemIndex).SubItems(ItemSubIndex).Text).IndexOf(ToUpperAFT(CompToFind)) >= 0 Then
                             NumFoundFields = NumFoundFields + 1
                             SRF.RENVEVIAListAdd(.Items(ItemIndex).SubItems(ItemSubIndex).Text & " (" & .Items(ItemIndex).Text & ")", SysPropGetIR(.Items(ItemIndex).Tag))
                         End If

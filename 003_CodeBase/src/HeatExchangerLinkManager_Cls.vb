@@ -387,7 +387,7 @@ Public Class HeatExchangerLinkManager_Cls
                                 ' Mass flow in lbm/s and viscosity in lbm/ft-s keep the reference
                                 ' Reynolds number dimensionless when combined with a diameter in
                                 ' feet.
-                                FathomRefHTMassFlow(i) = CDbl(CurrentUnits) * Units_Mod.Convert_To_lbm_s(PreviousLocalInputUnits)
+                                FathomRefHTMassFlow(i) = CDbl(CurrentUnits) * Units.Convert_To_lbm_s(PreviousLocalInputUnits)
                             Catch ex As Exception
                                 Throw New Exception()
                             End Try
@@ -396,7 +396,7 @@ Public Class HeatExchangerLinkManager_Cls
                                 CurrentUnits = System.Xml.Linq.XElement.Parse(CurrentValue).Element("Get").Element("Parameter").Element("value").Value
                                 If CurrentUnits = "ERR" Then Throw New Exception
                                 PreviousLocalInputUnits = System.Xml.Linq.XElement.Parse(CurrentValue).Element("Get").Element("Parameter").Element("units").Value
-                                FathomRefDyn_Visc(i) = CDbl(CurrentUnits) * Units_Mod.Convert_To_lbm_p_sec_ft(PreviousLocalInputUnits)
+                                FathomRefDyn_Visc(i) = CDbl(CurrentUnits) * Units.Convert_To_lbm_p_sec_ft(PreviousLocalInputUnits)
                             Catch ex As Exception
                                 Throw New Exception()
                             End Try
@@ -428,7 +428,7 @@ Public Class HeatExchangerLinkManager_Cls
                             CurrentUnits = System.Xml.Linq.XElement.Parse(CurrentValue).Element("Get").Element("Parameter").Element("value").Value
                             If CurrentUnits = "ERR" Then Throw New Exception
                             PreviousLocalInputUnits = System.Xml.Linq.XElement.Parse(CurrentValue).Element("Get").Element("Parameter").Element("units").Value
-                            ArrowRefHTMassFlow(i) = CDbl(CurrentUnits) * Units_Mod.Convert_To_lbm_s(PreviousLocalInputUnits)
+                            ArrowRefHTMassFlow(i) = CDbl(CurrentUnits) * Units.Convert_To_lbm_s(PreviousLocalInputUnits)
                         Catch ex As Exception
                             Throw New Exception()
                         End Try
@@ -437,7 +437,7 @@ Public Class HeatExchangerLinkManager_Cls
                             CurrentUnits = System.Xml.Linq.XElement.Parse(CurrentValue).Element("Get").Element("Parameter").Element("value").Value
                             If CurrentUnits = "ERR" Then Throw New Exception
                             PreviousLocalInputUnits = System.Xml.Linq.XElement.Parse(CurrentValue).Element("Get").Element("Parameter").Element("units").Value
-                            ArrowRefDyn_Visc(i) = CDbl(CurrentUnits) * Units_Mod.Convert_To_lbm_p_sec_ft(PreviousLocalInputUnits)
+                            ArrowRefDyn_Visc(i) = CDbl(CurrentUnits) * Units.Convert_To_lbm_p_sec_ft(PreviousLocalInputUnits)
                         Catch ex As Exception
                             Throw New Exception()
                         End Try
@@ -750,12 +750,12 @@ Public Class HeatExchangerLinkManager_Cls
                         ' is converted into Fathom's units and sent to Fathom. The returned values
                         ' were requested in lbm/sec, deg. R, Btu/lbm-R and Btu/hr-ft2-R, so each
                         ' conversion starts from those fixed units.
-                        LastConvergedValue_F_SecMassFlow(i) = LastConvergedValue_F_SecMassFlow(i) * Units_Mod.Convert_from_lbm_s(PreviousFluidInputUnits_A_SecMassFlow(i))
+                        LastConvergedValue_F_SecMassFlow(i) = LastConvergedValue_F_SecMassFlow(i) * Units.Convert_from_lbm_s(PreviousFluidInputUnits_A_SecMassFlow(i))
                         LastConvergedValue_F_SecTemperatureIn(i) = ConvertTemperature(CSng(LastConvergedValue_F_SecTemperatureIn(i)), "deg. R", PreviousTemperatureInputUnits_A_SecTemperatureIn(i))
-                        LastConvergedValue_F_SecSpecificHeat(i) = LastConvergedValue_F_SecSpecificHeat(i) * Units_Mod.Convert_From_Btu_p_lbm_R(PreviousTemperatureInputUnits_A_SecSpecificHeat(i))
+                        LastConvergedValue_F_SecSpecificHeat(i) = LastConvergedValue_F_SecSpecificHeat(i) * Units.Convert_From_Btu_p_lbm_R(PreviousTemperatureInputUnits_A_SecSpecificHeat(i))
                         If Not FathomConstantHeatRate(i) Then
                             If FathomOverallUCalcMode(i) = HeatExchanger.OverallUMode.Estimated Then
-                                LastConvergedValue_F_SecConvectionCoef(i) = LastConvergedValue_F_SecConvectionCoef(i) * Units_Mod.Convert_From_Btu_p_hr_ft2_R(PreviousConvectionInputUnits_A_SecConvectionCoef(i))
+                                LastConvergedValue_F_SecConvectionCoef(i) = LastConvergedValue_F_SecConvectionCoef(i) * Units.Convert_From_Btu_p_hr_ft2_R(PreviousConvectionInputUnits_A_SecConvectionCoef(i))
                             End If
                         End If
                         If FathomConstantHeatRate(i) Then
@@ -764,15 +764,15 @@ Public Class HeatExchangerLinkManager_Cls
                             ' expressed in the heat rate units Fathom had. Arrow's secondary
                             ' values are not converted for these links, since Fathom is not given
                             ' them.
-                            CurrentValue_F_HeatRate_BtuPerSec(i) = LastConvergedValue_A_HeatRate_BtuPerSec(i) * -1.0# * Units_Mod.Convert_From_Btu_p_s(PreviousHeatRateInputUnits(i))
+                            CurrentValue_F_HeatRate_BtuPerSec(i) = LastConvergedValue_A_HeatRate_BtuPerSec(i) * -1.0# * Units.Convert_From_Btu_p_s(PreviousHeatRateInputUnits(i))
                         Else
-                            LastConvergedValue_A_SecMassFlow(i) = LastConvergedValue_A_SecMassFlow(i) * Units_Mod.Convert_from_lbm_s(PreviousFluidInputUnits_F_SecMassFlow(i))
+                            LastConvergedValue_A_SecMassFlow(i) = LastConvergedValue_A_SecMassFlow(i) * Units.Convert_from_lbm_s(PreviousFluidInputUnits_F_SecMassFlow(i))
                             ' Temperature scales have offsets and cannot be converted by a factor,
                             ' so temperatures go through ConvertTemperature from deg. R instead.
                             LastConvergedValue_A_SecTemperatureIn(i) = ConvertTemperature(CSng(LastConvergedValue_A_SecTemperatureIn(i)), "deg. R", PreviousTemperatureInputUnits_F_SecTemperatureIn(i))
-                            LastConvergedValue_A_SecSpecificHeat(i) = LastConvergedValue_A_SecSpecificHeat(i) * Units_Mod.Convert_From_Btu_p_lbm_R(PreviousTemperatureInputUnits_F_SecSpecificHeat(i))
+                            LastConvergedValue_A_SecSpecificHeat(i) = LastConvergedValue_A_SecSpecificHeat(i) * Units.Convert_From_Btu_p_lbm_R(PreviousTemperatureInputUnits_F_SecSpecificHeat(i))
                             If ArrowOverallUCalcMode(i) = HeatExchanger.OverallUMode.Estimated Then
-                                LastConvergedValue_A_SecConvectionCoef(i) = LastConvergedValue_A_SecConvectionCoef(i) * Units_Mod.Convert_From_Btu_p_hr_ft2_R(PreviousConvectionInputUnits_F_SecConvectionCoef(i))
+                                LastConvergedValue_A_SecConvectionCoef(i) = LastConvergedValue_A_SecConvectionCoef(i) * Units.Convert_From_Btu_p_hr_ft2_R(PreviousConvectionInputUnits_F_SecConvectionCoef(i))
                             End If
                         End If
                         'Set Fathom values

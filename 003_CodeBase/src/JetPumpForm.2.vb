@@ -11,7 +11,7 @@ Partial Friend Class JetPumpForm
 	Public WithEvents BTN_DAAll As System.Windows.Forms.Button
 	Public WithEvents BTN_DANone As System.Windows.Forms.Button
 	Public WithEvents BTN_DAManager As System.Windows.Forms.Button
-	Public WithEvents LST_DesignAlerts As AFTCheckedListBox
+	Public WithEvents LST_DesignAlerts As RENVEVIACheckedListBox
 	
 #Region "JUNCTION.iCommonJunctionForm Properties/Procedures "
 	Public Sub cSetupFormBeforeLoad() Implements JUNCTION.iCommonJunctionForm.cSetupFormBeforeLoad
@@ -141,7 +141,7 @@ Partial Friend Class JetPumpForm
 		End Get
 	End Property
 	
-	Public ReadOnly Property cTab_Specs() As AFTTabPage Implements JUNCTION.iCommonJunctionForm.cTab_Specs
+	Public ReadOnly Property cTab_Specs() As RENVEVIATabPage Implements JUNCTION.iCommonJunctionForm.cTab_Specs
 		Get
 			' Returns the Notes tab. This form has no specifications tab, so callers get a real
 			' page that exists on the form.
@@ -310,7 +310,7 @@ errHandler:
 		Else
 			TAB_Sizing.TabVisible = False
 		End If
-		intTABs = CommonControls.SetTabStopsInAFTListBox(LST_CostsInfo, New Integer() {50})
+		intTABs = Common.SetTabStopsInAFTListBox(LST_CostsInfo, New Integer() {50})
 		With TAB_Specs
 			.SelectedIndex = 0
 		End With

@@ -41,7 +41,7 @@ Partial Friend Class JetPumpForm
 
         ' The label holds the pipe's tag number, which is converted to an index before jumping.
         ' With False as the second argument, CInteger is asked not to raise an error on bad text.
-        JumpToPipeIndex = WORKMOD.PipeIndexFromTag(CommonNumbers.CInteger(tagValue, False))
+        JumpToPipeIndex = WORKMOD.PipeIndexFromTag(Common.CInteger(tagValue, False))
 
         ' Calling the button handler directly makes a label double-click take the same path as
         ' pressing Jump.
@@ -55,7 +55,7 @@ Partial Friend Class JetPumpForm
 
         If (tagValue = "None") Then Exit Sub
 
-        JumpToPipeIndex = WORKMOD.PipeIndexFromTag(CommonNumbers.CInteger(tagValue, False))
+        JumpToPipeIndex = WORKMOD.PipeIndexFromTag(Common.CInteger(tagValue, False))
         BTN_Jump_Click(Me.BTN_Jump, New System.EventArgs())
     End Sub
 
@@ -292,7 +292,7 @@ Partial Friend Class JetPumpForm
     End Sub
 
     Private Sub JetPumpForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        CommonControls.SetFonts(Me)
+        Common.SetFonts(Me)
 
         GlobalMod.SuppressClearOutput = True
 
@@ -315,7 +315,7 @@ Partial Friend Class JetPumpForm
         ' A negative index arrives while the list is being loaded and is ignored.
         If e.Index < 0 Then Exit Sub 'called during loadlistbox
 
-        DA = CType(LST_DesignAlerts.Items(e.Index), AFTListItem).Value
+        DA = CType(LST_DesignAlerts.Items(e.Index), RENVEVIAListItem).Value
         ' NewValue is a CheckState, so anything other than Unchecked (0) counts as checked,
         ' Indeterminate included.
         SetToChecked = (e.NewValue <> 0)
@@ -374,7 +374,7 @@ Partial Friend Class JetPumpForm
         If (CurrentJctIndex > 0) Then
             ' Design alert values are 1-based, running from 1 to NumDesignAlerts.
             For i = 1 To JctObj(CurrentJctIndex).NumDesignAlerts
-                DAIndex = CommonControls.Find_ListBox_ItemData_ListIndex(LST_DesignAlerts, JctObj(CurrentJctIndex).DesignAlertVals(i))
+                DAIndex = Common.Find_ListBox_ItemData_ListIndex(LST_DesignAlerts, JctObj(CurrentJctIndex).DesignAlertVals(i))
                 ' SetItemChecked raises ItemCheck, so each re-check here also passes through
                 ' UpdateDesignAlertUsage with SetToChecked True. Stored values that are no longer
                 ' in the refilled list are skipped.

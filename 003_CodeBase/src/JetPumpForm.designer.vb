@@ -6,12 +6,12 @@ Partial Class JetPumpForm
     Public WithEvents OPT_SupplyFlowType_Volumetric As System.Windows.Forms.RadioButton
     Public WithEvents OPT_SupplyFlowType_Mass As System.Windows.Forms.RadioButton
     Public WithEvents TXT_SupplyFlow As System.Windows.Forms.TextBox
-    Public WithEvents CMB_SupplyFlowUnits As RENVEVIAComboBox
+    Public WithEvents CMB_SupplyFlowUnits As AFTComboBox
     Public WithEvents FRM_SupplyFLow As System.Windows.Forms.GroupBox
     Public WithEvents OPT_SupplyPressureType_Head As System.Windows.Forms.RadioButton
     Public WithEvents OPT_SupplyPressureType_Pressure As System.Windows.Forms.RadioButton
     Public WithEvents TXT_SupplyPressure As System.Windows.Forms.TextBox
-    Public WithEvents CMB_SupplyPressureUnits As RENVEVIAComboBox
+    Public WithEvents CMB_SupplyPressureUnits As AFTComboBox
     Public WithEvents FRM_SupplyPressure As System.Windows.Forms.GroupBox
     Public WithEvents TXT_PZeroFlow As System.Windows.Forms.TextBox
     Public WithEvents IMG_JetPump As System.Windows.Forms.PictureBox
@@ -29,10 +29,10 @@ Partial Class JetPumpForm
     Public WithEvents CHK_DisplayNumber As System.Windows.Forms.CheckBox
     Public WithEvents FRM_Display As System.Windows.Forms.GroupBox
     Public WithEvents TXT_InitialPressure As System.Windows.Forms.TextBox
-    Public WithEvents CMB_InitialPressureUnits As RENVEVIAComboBox
+    Public WithEvents CMB_InitialPressureUnits As AFTComboBox
     Public WithEvents OPT_InitialPressure_Pressure As System.Windows.Forms.RadioButton
     Public WithEvents OPT_InitialPressure_Head As System.Windows.Forms.RadioButton
-    Public WithEvents CMB_InitialTemperatureUnits As RENVEVIAComboBox
+    Public WithEvents CMB_InitialTemperatureUnits As AFTComboBox
     Public WithEvents TXT_InitialTemperature As System.Windows.Forms.TextBox
     Public WithEvents LBL_InitialTemperature As System.Windows.Forms.Label
     Public WithEvents FRM_InitialPressure As System.Windows.Forms.GroupBox
@@ -40,14 +40,14 @@ Partial Class JetPumpForm
     Public WithEvents Label12 As System.Windows.Forms.Label
     Public WithEvents FRM_Design As System.Windows.Forms.GroupBox
     Public WithEvents CHK_DefaultIconSize As System.Windows.Forms.CheckBox
-    Public WithEvents CMB_IconSize As RENVEVIAComboBox
+    Public WithEvents CMB_IconSize As AFTComboBox
     Public WithEvents BTN_ChangeIcon As System.Windows.Forms.Button
     Public WithEvents LBL_IconSize As System.Windows.Forms.Label
     Public WithEvents IMG_Icon As System.Windows.Forms.PictureBox
     Public WithEvents FRM_Icon As System.Windows.Forms.GroupBox
     Public WithEvents _FRM_TabFolder_1 As System.Windows.Forms.Panel
     Public WithEvents TAB_Optional As RENVEVIATabPage
-    Public WithEvents LST_CostsInfo As RENVEVIAListBox
+    Public WithEvents LST_CostsInfo As AFTListBox
     Public WithEvents BTN_SetJctCost As System.Windows.Forms.Button
     Public WithEvents OPT_IncludeCost_All As System.Windows.Forms.RadioButton
     Public WithEvents OPT_IncludeCost_CostReportOnly As System.Windows.Forms.RadioButton
@@ -60,7 +60,7 @@ Partial Class JetPumpForm
     Public WithEvents TXT_Notes As System.Windows.Forms.TextBox
     Public WithEvents _FRM_TabFolder_3 As System.Windows.Forms.Panel
     Public WithEvents TAB_Notes As RENVEVIATabPage
-    Public WithEvents LST_Undefined As RENVEVIAListBox
+    Public WithEvents LST_Undefined As AFTListBox
     Public WithEvents LBL_Undefined As System.Windows.Forms.Label
     Public WithEvents _FRM_TabFolder_4 As System.Windows.Forms.Panel
     Public WithEvents TAB_Status As RENVEVIATabPage

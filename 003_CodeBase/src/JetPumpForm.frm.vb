@@ -422,7 +422,7 @@ Private Sub New_JctLoad()
 	' If current junction is a parent, set up copy data for parent scenario.
 	ParentIndex = ScenarioMgr.FindParentArrayIndex(1, JctObj(CurrentJctIndex).Number)
 	If ParentIndex > 0 Then
-		CMB_SameAs.RENVEVIAListInsert(0, "Parent Junction Data", ParentIndex)
+		CMB_SameAs.AFTListInsert(0, "Parent Junction Data", ParentIndex)
 		' The parent entry is only offered, not selected, so loading never copies parent data by
 		' itself.
 		CMB_SameAs.SelectedIndex = -1
@@ -477,7 +477,7 @@ End Sub
 	Private Sub LST_Undefined_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles LST_Undefined.SelectedIndexChanged
 
 		With LST_Undefined
-			If .RENVEVIAList.Count > 0 Then
+			If .AFTList.Count > 0 Then
 				' Any selection is cleared at once, so this list only displays entries.
 				.SelectedIndex = -1
 			End If

@@ -25,7 +25,7 @@ Partial Class NFPAGroupSelectForm
         Me.Label1 = New System.Windows.Forms.Label()
         Me.BTN_Ok = New System.Windows.Forms.Button()
         Me.BTN_Cancel = New System.Windows.Forms.Button()
-        Me.AFTLST_NFPAGroupSelect = New CodeBase.RENVEVIAListBox()
+        Me.AFTLST_NFPAGroupSelect = New CodeBase.AFTListBox()
         Me.SuspendLayout()
         '
         'Label1
@@ -92,5 +92,5 @@ Partial Class NFPAGroupSelectForm
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents BTN_Ok As System.Windows.Forms.Button
     Friend WithEvents BTN_Cancel As System.Windows.Forms.Button
-    Friend WithEvents AFTLST_NFPAGroupSelect As RENVEVIAListBox
+    Friend WithEvents AFTLST_NFPAGroupSelect As AFTListBox
 End Class

@@ -15,12 +15,12 @@ Partial Friend Class NFPAGroupSelectForm
 
     Private Sub NFPAGroupSelectForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
-        CommonControls.SetFonts(Me)
+        Common.SetFonts(Me)
         CommonControls.SetFormStyles(Me, CFonts.FontSizeEnum.FontSizeNormal)
         COMPDATA.WkspGroups.FillGroupNameList(AFTLST_NFPAGroupSelect, 0, CGroup.grouptypeEnum.grouptypeGeneral)
 
-        If Not CommonStrings.EmptyString(COMPDATA.OutputData.NFPAGroupName) Then
-            AFTLST_NFPAGroupSelect.RENVEVIAListSetSelectedItem(COMPDATA.OutputData.NFPAGroupName, False)
+        If Not Common.EmptyString(COMPDATA.OutputData.NFPAGroupName) Then
+            AFTLST_NFPAGroupSelect.AFTListSetSelectedItem(COMPDATA.OutputData.NFPAGroupName, False)
         End If
         ' Comes after the preselection above, which can raise SelectedIndexChanged and enable OK,
         ' so the user must pick a group again before confirming.

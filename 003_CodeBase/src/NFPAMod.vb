@@ -57,7 +57,7 @@ Module NFPAMod
     Friend Function OutputNFPAData() As Boolean
         ' GetGroupNameIndex returns 0 when the name does not resolve. The message depends on
         ' whether any group exists to pick from.
-        If CommonStrings.EmptyString(COMPDATA.OutputData.NFPAGroupName) = True OrElse COMPDATA.WkspGroups.GetGroupNameIndex(COMPDATA.OutputData.NFPAGroupName, CGroup.grouptypeEnum.grouptypeGeneral) = 0 Then
+        If Common.EmptyString(COMPDATA.OutputData.NFPAGroupName) = True OrElse COMPDATA.WkspGroups.GetGroupNameIndex(COMPDATA.OutputData.NFPAGroupName, CGroup.grouptypeEnum.grouptypeGeneral) = 0 Then
             Select Case COMPDATA.WkspGroups.NumGroups
                 Case 0
                     COMMON.ShowMessage("One or more groups need to be created for NFPA Analysis. Please create and select a group and then run the model again.", MessageBoxButtons.OK, MessageBoxIcon.Error, Nothing, -1, MessageBoxDefaultButton.Button1, Nothing)
@@ -416,20 +416,20 @@ Module NFPAMod
             PipeLength = GetPipeLength(PipeNumber)
             '20180224 Begin - Fathom-159: Added FormatReturnValue function to properly format displayed values. Fathom 10.0.1109.17235
             '####################################################################
-            Dim LineEquivLength As Single = CommonNumbers.CSingle(GetFittingsEquivLength(PipeNumber), False, False) + CommonNumbers.CSingle(UpstreamJunctionEquivLen, False, False)
+            Dim LineEquivLength As Single = Common.CSingle(GetFittingsEquivLength(PipeNumber), False, False) + Common.CSingle(UpstreamJunctionEquivLen, False, False)
             FittingsEquivLength = FormatReturnValue(CStr(LineEquivLength))
             '########################################################################
             '20180224 End - Fathom-159
             DownstreamPressure = GetDownstreamPressure(PipeNumber)
             '20180224 Begin - Fathom-159: Added FormatReturnValue function to properly format displayed values. Fathom 10.0.1109.17235
             '####################################################################
-            Dim LineElevation As Single = CommonNumbers.CSingle(GetPressureElevation(PipeNumber), False, False) + CommonNumbers.CSingle(JunctionElevation, False, False)
+            Dim LineElevation As Single = Common.CSingle(GetPressureElevation(PipeNumber), False, False) + Common.CSingle(JunctionElevation, False, False)
             JunctionElevation = FormatReturnValue(CStr(LineElevation))
             '####################################################################
             '20180224 End - Fathom-159
             '20180224 Begin - Fathom-159: Added FormatReturnValue function to properly format displayed values. Fathom 10.0.1109.17235
             '####################################################################
-            Dim LineLossThroughLengthOfPipe As Single = CommonNumbers.CSingle(GetPressureLossByLength(PipeNumber), False, False) + CommonNumbers.CSingle(DownstreamJunctionEquivLen, False, False)
+            Dim LineLossThroughLengthOfPipe As Single = Common.CSingle(GetPressureLossByLength(PipeNumber), False, False) + Common.CSingle(DownstreamJunctionEquivLen, False, False)
             ' The friction loss per length is added to the junction's loss by length.
             ' GetUpstreamJunctionProperties always sets the latter to "0".
             PressureLossThroughLengthOfPipe = FormatReturnValue(CStr(LineLossThroughLengthOfPipe))
@@ -437,7 +437,7 @@ Module NFPAMod
             '20180224 End - Fathom-159
             '20180224 Begin - Fathom-159:Added the Junction Exit Loss Factor to be consistent with what is reported in component and system data. Fathom 10.0.1109.17235
             '####################################################################
-            Dim LineLossThroughPipe As Single = CommonNumbers.CSingle(GetPressureLossThroughPipe(PipeNumber), False, False) + CommonNumbers.CSingle(BVPressureLoss, False, False)
+            Dim LineLossThroughPipe As Single = Common.CSingle(GetPressureLossThroughPipe(PipeNumber), False, False) + Common.CSingle(BVPressureLoss, False, False)
             PressureLossThroughPipe = FormatReturnValue(CStr(LineLossThroughPipe))
             '####################################################################
             '20180224 End - Fathom-159
@@ -815,7 +815,7 @@ Module NFPAMod
         ' below 1, then multiplies back. Two or more digits give one decimal place, one digit
         ' gives two, and none gives three. For example, 123.456 gives "123.5", 5.678 gives "5.68",
         ' 0.04567 gives "0.046" and -12.34 gives "-12.3".
-        While Math.Abs(CommonNumbers.CSingle(ReturnValue, False, False)) >= 1
+        While Math.Abs(Common.CSingle(ReturnValue, False, False)) >= 1
             ReturnValue = CDbl(ReturnValue) / 10
             DecimalPlacesWanted += 1
         End While
@@ -980,10 +980,10 @@ Module NFPAMod
             Select Case JunctionType
                 Case JunctionTypeEnum.ELBOW
                     NumberOfElbowsUpstream = NumberOfElbowsUpstream + 1
-                    ElbowEquivUpstream = ElbowEquivUpstream + CommonNumbers.CSingle(UpstreamJunctionEquivilentLength, False, False)
+                    ElbowEquivUpstream = ElbowEquivUpstream + Common.CSingle(UpstreamJunctionEquivilentLength, False, False)
                 Case JunctionTypeEnum.TEE_AND_WYE
                     NumberOfTeesUpstream = NumberOfTeesUpstream + 1
-                    TeeEquivUpstream = TeeEquivUpstream + CommonNumbers.CSingle(UpstreamJunctionEquivilentLength, False, False)
+                    TeeEquivUpstream = TeeEquivUpstream + Common.CSingle(UpstreamJunctionEquivilentLength, False, False)
                 Case JunctionTypeEnum.VALVE
                     JunctionType = "V"
                     FittingsAndDevicesField = JunctionType & "=" & FormatReturnValue(UpstreamJunctionEquivilentLength)
@@ -1099,7 +1099,7 @@ Module NFPAMod
         ' becomes 567.8, then 568, then "5.68". Math.Round rounds midpoints to even, so 0.125
         ' gives 12.5, then 12, then "0.12".
         ReturnValue = CStr(CDbl(ReturnValue) * Math.Pow(10, CDbl(DecimalPlacesWanted)))
-        ReturnValue = CStr(Math.Round(CommonNumbers.CSingle(ReturnValue, False, False)))
+        ReturnValue = CStr(Math.Round(Common.CSingle(ReturnValue, False, False)))
         ReturnValue = CStr(CDbl(ReturnValue) / Math.Pow(10, CDbl(DecimalPlacesWanted)))
         ' A whole result such as "10" has no decimal symbol, so one is appended. Zeros are then
         ' padded up to n places, so "10" becomes "10.00" for n = 2. A negative pad count adds

@@ -60,7 +60,7 @@ Partial Friend Class NSLScalingForm
         End If
 
         'check for valid inner diameter
-        If CommonNumbers.CSingle(TXT_InnerDiameter.Text, False, False) <= 0! Then
+        If Common.CSingle(TXT_InnerDiameter.Text, False, False) <= 0! Then
             ' Zero, negative or unparsable diameters are rejected here.
             message = "Data not entered for Test Pipe Diameter. Cannot accept test data."
             ShowMessage(message, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Me, -1, MessageBoxDefaultButton.Button1, Nothing)
@@ -172,7 +172,7 @@ Partial Friend Class NSLScalingForm
 
                     Dim NewUnits As String = .Text 'new value
                     Dim PriorUnits As String = CStr(.Tag) 'prior value
-                    Dim PriorNumber As Single = CommonNumbers.CSingle(TXT_InnerDiameter.Text, False, False)
+                    Dim PriorNumber As Single = Common.CSingle(TXT_InnerDiameter.Text, False, False)
 
                     If Not String.IsNullOrEmpty(PriorUnits) And Not String.IsNullOrEmpty(NewUnits) Then 'there is valid data
                         ' Converts through feet, so both factors must come from the same UNITS

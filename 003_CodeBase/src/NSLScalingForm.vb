@@ -15,12 +15,12 @@ Partial Friend Class NSLScalingForm
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents CMB_SlurryPressureParameter As RENVEVIAComboBox
-    Friend WithEvents CMB_SlurryFlowParameter As RENVEVIAComboBox
-    Friend WithEvents CMB_GraphIDUnits As RENVEVIAComboBox
-    Friend WithEvents CMB_GraphPipeType As RENVEVIAComboBox
-    Friend WithEvents CMB_GraphPipeSize As RENVEVIAComboBox
-    Friend WithEvents CMB_GraphPipeMaterial As RENVEVIAComboBox
+    Friend WithEvents CMB_SlurryPressureParameter As AFTComboBox
+    Friend WithEvents CMB_SlurryFlowParameter As AFTComboBox
+    Friend WithEvents CMB_GraphIDUnits As AFTComboBox
+    Friend WithEvents CMB_GraphPipeType As AFTComboBox
+    Friend WithEvents CMB_GraphPipeSize As AFTComboBox
+    Friend WithEvents CMB_GraphPipeMaterial As AFTComboBox
     Friend WithEvents FRM_SecondMaterial As System.Windows.Forms.Panel
     Friend WithEvents mEditGrid As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents mPaste As System.Windows.Forms.ToolStripMenuItem

@@ -25,7 +25,7 @@ Partial Class OptionsInterfaceNFPA
         Me.CHK_NFPAEnable = New System.Windows.Forms.CheckBox
         Me.FRM_EnableNFPA = New System.Windows.Forms.GroupBox
         Me.FRM_InitialValues = New System.Windows.Forms.GroupBox
-        Me.CMB_AmbientPressureUnits = New CodeBase.RENVEVIAComboBox
+        Me.CMB_AmbientPressureUnits = New CodeBase.AFTComboBox
         Me.TXT_AmbientPressure = New System.Windows.Forms.TextBox
         Me.LBL_AbmientPressure = New System.Windows.Forms.Label
         Me.TXT_HWValue = New System.Windows.Forms.TextBox
@@ -208,6 +208,6 @@ Partial Class OptionsInterfaceNFPA
     Friend WithEvents OPT_QuickEasy As System.Windows.Forms.RadioButton
     Public WithEvents TXT_AmbientPressure As System.Windows.Forms.TextBox
     Public WithEvents LBL_AbmientPressure As System.Windows.Forms.Label
-    Public WithEvents CMB_AmbientPressureUnits As CodeBase.RENVEVIAComboBox
+    Public WithEvents CMB_AmbientPressureUnits As CodeBase.AFTComboBox
 
 End Class

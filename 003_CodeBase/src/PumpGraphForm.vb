@@ -197,7 +197,7 @@ Friend Class PumpGraphForm
 
     With GRA_Curve
 
-      .AxisY.Title.Text = PressureParameterText(LocalPump.PressureType, -1, 0, False) & " " & CommonStrings.AddParen(FormJctObj.JPump.PressureUnits, False)
+      .AxisY.Title.Text = PressureParameterText(LocalPump.PressureType, -1, 0, False) & " " & Common.AddParen(FormJctObj.JPump.PressureUnits, False)
 
       If LocalConfig.NPSHDataExists = True Then
         .Legend.Visibility = DevExpress.Utils.DefaultBoolean.True
@@ -208,7 +208,7 @@ Friend Class PumpGraphForm
       'Then set visibility
       If LocalConfig.EfficiencyDataExists = True Then
         .AxisY2.Title.Text = EfficiencyParameterText(LocalPump.PowerType, 0)
-        .AxisY2.Title.Text = .AxisY2.Title.Text & " " & CommonStrings.AddParen(LocalPump.PowerUnits, False)
+        .AxisY2.Title.Text = .AxisY2.Title.Text & " " & Common.AddParen(LocalPump.PowerUnits, False)
         .Series(.Series.Count - 1).Name = EfficiencyParameterText(LocalPump.PowerType, 1)
       End If
 

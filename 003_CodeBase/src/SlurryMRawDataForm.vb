@@ -395,19 +395,19 @@ locExitRoutine:
                         LogYColumnIndex = LogYColumnIndex + 1
                         ' The fit arrays are filled from index 1, and index 0 stays unused. With
                         ' Rows - 2 data rows, their upper bound of Rows - 2 holds every row.
-                        X(LogYColumnIndex) = CommonNumbers.CSingle(.TextMatrix(Row, SlurryMColumns.colVelocity), False, False)
-                        Y(LogYColumnIndex) = CommonNumbers.CSingle(.TextMatrix(Row, SlurryMColumns.colHeadTerm), False, False)
+                        X(LogYColumnIndex) = Common.CSingle(.TextMatrix(Row, SlurryMColumns.colVelocity), False, False)
+                        Y(LogYColumnIndex) = Common.CSingle(.TextMatrix(Row, SlurryMColumns.colHeadTerm), False, False)
                         AvgVelocity(LogYColumnIndex) = CommonNumbers.log10(X(LogYColumnIndex))
                         RawAvgVelocity(LogYColumnIndex) = CommonNumbers.log10(Y(LogYColumnIndex))
-                        ADataSer.Points.Add(New DevExpress.XtraCharts.SeriesPoint(CommonNumbers.CSingle(.TextMatrix(Row, SlurryMColumns.colVelocity), False, False), New Double() {CommonNumbers.CSingle(.TextMatrix(Row, SlurryMColumns.colHeadTerm), False, False)}))
+                        ADataSer.Points.Add(New DevExpress.XtraCharts.SeriesPoint(Common.CSingle(.TextMatrix(Row, SlurryMColumns.colVelocity), False, False), New Double() {Common.CSingle(.TextMatrix(Row, SlurryMColumns.colHeadTerm), False, False)}))
                     Else
                         LogXColumnIndex = LogXColumnIndex + 1
-                        OKDataSer.Points.Add(New DevExpress.XtraCharts.SeriesPoint(CommonNumbers.CSingle(.TextMatrix(Row, SlurryMColumns.colVelocity), False, False), New Double() {CommonNumbers.CSingle(.TextMatrix(Row, SlurryMColumns.colHeadTerm), False, False)}))
+                        OKDataSer.Points.Add(New DevExpress.XtraCharts.SeriesPoint(Common.CSingle(.TextMatrix(Row, SlurryMColumns.colVelocity), False, False), New Double() {Common.CSingle(.TextMatrix(Row, SlurryMColumns.colHeadTerm), False, False)}))
                     End If
                     ' MinX and MaxX cover every row that has both values, ticked or not, so the
                     ' red line spans unticked points as well.
-                    MaxX = CommonNumbers.Maximum(MaxX, CommonNumbers.CSingle(.TextMatrix(Row, SlurryMColumns.colVelocity), False, False))
-                    MinX = CommonNumbers.Minimum(MinX, CommonNumbers.CSingle(.TextMatrix(Row, SlurryMColumns.colVelocity), False, False))
+                    MaxX = Common.Maximum(MaxX, Common.CSingle(.TextMatrix(Row, SlurryMColumns.colVelocity), False, False))
+                    MinX = Common.Minimum(MinX, Common.CSingle(.TextMatrix(Row, SlurryMColumns.colVelocity), False, False))
                 End If
             Next Row
         End With
@@ -468,10 +468,10 @@ locExitRoutine:
                 GRA_Curve.AxisY.Title.Text = "(im - if)/(Sm - Sf)"
             End If
             GRA_Curve.AxisY.Title.Visibility = DevExpress.Utils.DefaultBoolean.True
-            If CommonStrings.UnitsExist(GRD_Data.TextMatrix(1, 2)) Then
-                GRA_Curve.AxisX.Title.Text = "Velocity " & CommonStrings.AddParen((GRD_Data.TextMatrix(1, 2)), False)
+            If Common.UnitsExist(GRD_Data.TextMatrix(1, 2)) Then
+                GRA_Curve.AxisX.Title.Text = "Velocity " & Common.AddParen((GRD_Data.TextMatrix(1, 2)), False)
             Else
-                GRA_Curve.AxisX.Title.Text = "Velocity " & CommonStrings.AddParen(COMPDATA.ParameterData.PreferredUnits(3), False)
+                GRA_Curve.AxisX.Title.Text = "Velocity " & Common.AddParen(COMPDATA.ParameterData.PreferredUnits(3), False)
             End If
             GRA_Curve.AxisX.Title.Visibility = DevExpress.Utils.DefaultBoolean.True
         End If
@@ -498,7 +498,7 @@ locExitRoutine:
 
     Private Sub SlurryMRawDataForm_Load(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         If EXE_Mode Then On Error Resume Next
-        Call CommonControls.SetFonts(Me)
+        Call Common.SetFonts(Me)
         GraphHasBeenCustomizedHere = False
         Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
         Cursor.Current = System.Windows.Forms.Cursors.Default
@@ -537,7 +537,7 @@ locExitRoutine:
             GRD_Data.Cell(CellPropertySettings.flexcpText, SlurryMRows.rowFixed, SlurryMColumns.colApplied, SlurryMRows.rowFixed, SlurryMColumns.colApplied) = "Use"
             GRD_Data.Cell(CellPropertySettings.flexcpText, SlurryMRows.rowParameterUnits, SlurryMColumns.colApplied, SlurryMRows.rowParameterUnits, SlurryMColumns.colApplied) = "--"
             GRD_Data.Cell(CellPropertySettings.flexcpText, SlurryMRows.rowFixed, SlurryMColumns.colVelocity, SlurryMRows.rowFixed, SlurryMColumns.colVelocity) = JUNCTION.FlowParameterText(2, 2)
-            If CommonStrings.UnitsExist(RawDataObj.XUnits) Then
+            If Common.UnitsExist(RawDataObj.XUnits) Then
                 GRD_Data.Cell(CellPropertySettings.flexcpText, SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity, SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity) = RawDataObj.XUnits
             Else
                 GRD_Data.Cell(CellPropertySettings.flexcpText, SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity, SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity) = COMPDATA.ParameterData.PreferredUnits(3)
@@ -563,7 +563,7 @@ locExitRoutine:
             ' Every data row starts ticked. The loop below then unticks stored points whose Y
             ' value is negative.
             For Row As Integer = 2 To .Rows - 1
-                .TextMatrix(Row, SlurryMColumns.colFixed) = CommonStrings.ToSTR(Row - 1)
+                .TextMatrix(Row, SlurryMColumns.colFixed) = GlobalMod.ToSTR(Row - 1)
                 .Cell(CellPropertySettings.flexcpPictureAlignment, Row, SlurryMColumns.colApplied, Row, SlurryMColumns.colApplied) = PictureAlignmentSettings.flexPicAlignCenterCenter
 
                 .Cell(CellPropertySettings.flexcpChecked, Row, SlurryMColumns.colApplied, Row, SlurryMColumns.colApplied) = CellCheckedSettings.flexChecked
@@ -587,11 +587,11 @@ locExitRoutine:
                 Else
                     .Cell(CellPropertySettings.flexcpChecked, DataIndex + 1, SlurryMColumns.colApplied, DataIndex + 1, SlurryMColumns.colApplied) = CellCheckedSettings.flexUnchecked
                 End If
-                .TextMatrix(DataIndex + 1, SlurryMColumns.colVelocity) = CommonStrings.ToSTR(RawDataObj.XValue(DataIndex))
+                .TextMatrix(DataIndex + 1, SlurryMColumns.colVelocity) = GlobalMod.ToSTR(RawDataObj.XValue(DataIndex))
                 ' Magnitudes at or below the threshold returned by GetSpecialOutputFlags are shown
                 ' as a blank cell. A blank cell is then skipped by the fit.
                 If Math.Abs(RawDataObj.YValue(DataIndex, 1)) > COMMON.GetSpecialOutputFlags(0, True) Then
-                    .TextMatrix(DataIndex + 1, SlurryMColumns.colHeadTerm) = CommonStrings.ToSTR(Math.Abs(RawDataObj.YValue(DataIndex, 1)))
+                    .TextMatrix(DataIndex + 1, SlurryMColumns.colHeadTerm) = GlobalMod.ToSTR(Math.Abs(RawDataObj.YValue(DataIndex, 1)))
                 Else
                     .TextMatrix(DataIndex + 1, SlurryMColumns.colHeadTerm) = ""
                 End If
@@ -603,10 +603,10 @@ locExitRoutine:
             Else
                 .AxisY.Title.Text = "(im - if)/(Sm - Sf)"
             End If
-            If CommonStrings.UnitsExist(GRD_Data.TextMatrix(1, 2)) Then
-                .AxisX.Title.Text = "Velocity " & CommonStrings.AddParen((GRD_Data.TextMatrix(1, 2)), False)
+            If Common.UnitsExist(GRD_Data.TextMatrix(1, 2)) Then
+                .AxisX.Title.Text = "Velocity " & Common.AddParen((GRD_Data.TextMatrix(1, 2)), False)
             Else
-                .AxisX.Title.Text = "Velocity " & CommonStrings.AddParen(COMPDATA.ParameterData.PreferredUnits(3), False)
+                .AxisX.Title.Text = "Velocity " & Common.AddParen(COMPDATA.ParameterData.PreferredUnits(3), False)
             End If
         End With
         Call SizeGrid()
@@ -637,8 +637,8 @@ locExitRoutine:
                 If .TextMatrix(Row, 1) <> "" Then
                     If .TextMatrix(Row, ncol) <> "" Then
                         NumberOfDataPoints = NumberOfDataPoints + 1
-                        Y(NumberOfDataPoints) = CommonNumbers.CSingle(.TextMatrix(Row, ncol), False, False)
-                        X(NumberOfDataPoints) = CommonNumbers.CSingle(.TextMatrix(Row, 1), False, False)
+                        Y(NumberOfDataPoints) = Common.CSingle(.TextMatrix(Row, ncol), False, False)
+                        X(NumberOfDataPoints) = Common.CSingle(.TextMatrix(Row, 1), False, False)
                     End If
                 End If
             Next Row

@@ -44,7 +44,7 @@ Partial Class StartupControl
     Friend WithEvents OPT_DrawModeIsometric As System.Windows.Forms.RadioButton
     Friend WithEvents OPT_DrawMode2D As System.Windows.Forms.RadioButton
     Public WithEvents FRM_InitialValues As System.Windows.Forms.GroupBox
-    Public WithEvents CMB_AmbientPressureUnits As CodeBase.RENVEVIAComboBox
+    Public WithEvents CMB_AmbientPressureUnits As CodeBase.AFTComboBox
     Public WithEvents TXT_AmbientPressure As System.Windows.Forms.TextBox
     Public WithEvents LBL_AbmientPressure As System.Windows.Forms.Label
     Public WithEvents TXT_HWValue As System.Windows.Forms.TextBox

@@ -285,7 +285,7 @@ Partial Friend Class StartupControl
         ' Set for the whole of Load and cleared at its end, so it marks the time while controls
         ' are being filled.
         LoadFlag = True
-        Call CommonControls.SetFonts(Me)
+        Call Common.SetFonts(Me)
         LBL_StudentVersion.Visible = False
 
         ' The PFA box is hidden, but BTN_BuildModel_Click still copies its Checked state into

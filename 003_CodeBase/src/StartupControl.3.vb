@@ -12,7 +12,7 @@ Partial Class StartupControl
         With LanguageObj
             ' Only the displayed banner caption is upper-cased. The lookup key keeps its mixed
             ' case, so it must match the translation table exactly as written.
-            PNL_OpenModelBanner.Caption = CommonStrings.ToUpperAFT(.GetLangString(LangGroupEnum.langgroupSTARTUP_CONTROL, "Open A Model"))
+            PNL_OpenModelBanner.Caption = GlobalMod.ToUpperAFT(.GetLangString(LangGroupEnum.langgroupSTARTUP_CONTROL, "Open A Model"))
             ' The two leading spaces indent section headers and are added outside the translated
             ' text. The same pattern repeats for every header label below.
             LBL_MyFilesHeader.Text = "  " & LanguageObj.GetLangString(LangGroupEnum.langgroupSTARTUP_CONTROL, "My Files")
@@ -21,7 +21,7 @@ Partial Class StartupControl
             BTN_BrowseToFile.Text = .GetLangString(LangGroupEnum.langgroupSTARTUP_CONTROL, "Browse to a File") & "..."
             BTN_ShowExamples.Text = .GetLangString(LangGroupEnum.langgroupSTARTUP_CONTROL, "Browse to Examples") & "..."
 
-            PNL_FastTrackBanner.Caption = CommonStrings.ToUpperAFT(.GetLangString(LangGroupEnum.langgroupSTARTUP_CONTROL, "Start a New Model"))
+            PNL_FastTrackBanner.Caption = GlobalMod.ToUpperAFT(.GetLangString(LangGroupEnum.langgroupSTARTUP_CONTROL, "Start a New Model"))
             LBL_ModulesHeader.Text = "  " & .GetLangString(LangGroupEnum.langgroupSTARTUP_CONTROL, "Activate Modules (license needed)")
             CHK_XTS.Text = .GetLangString(LangGroupEnum.langgroupSTARTUP_CONTROL, "XTS (Time Simulation)")
             CHK_GSC.Text = .GetLangString(LangGroupEnum.langgroupSTARTUP_CONTROL, "GSC (Goal Seek & Control)")
@@ -66,7 +66,7 @@ Partial Class StartupControl
             BTN_BuildModel.Text = .GetLangString(LangGroupEnum.langgroupSTARTUP_CONTROL, "Start Building Model")
 
             ' Extra workspace tabs
-            PNL_GettingStartedBanner.Caption = CommonStrings.ToUpperAFT(.GetLangString(LangGroupEnum.langgroupSTARTUP_CONTROL, "Resources"))
+            PNL_GettingStartedBanner.Caption = GlobalMod.ToUpperAFT(.GetLangString(LangGroupEnum.langgroupSTARTUP_CONTROL, "Resources"))
             LBL_UserSetupHeader.Text = "  " & .GetLangString(LangGroupEnum.langgroupSTARTUP_CONTROL, "User Setup")
             LLBL_LatestRelease.Text = .GetLangString(LangGroupEnum.langgroupSTARTUP_CONTROL, "Check for Latest Release")
             ' The trailing colon is appended after the lookup, as it is for the other field
@@ -85,7 +85,7 @@ Partial Class StartupControl
 
 
             'The modeling preferences tabs
-            PNL_ModelingPrefPanelBanner.Caption = CommonStrings.ToUpperAFT(.GetLangString(LangGroupEnum.langgroupSTARTUP_CONTROL, "Modeling Preferences"))
+            PNL_ModelingPrefPanelBanner.Caption = GlobalMod.ToUpperAFT(.GetLangString(LangGroupEnum.langgroupSTARTUP_CONTROL, "Modeling Preferences"))
             FRM_UnitSystem.Text = .GetLangString(LangGroupEnum.langgroupSTARTUP_CONTROL, "Unit System")
             OPT_UnitSystem_US.Text = .GetLangString(LangGroupEnum.langgroupSTARTUP_CONTROL, "US Only")
             OPT_UnitSystem_Metric.Text = .GetLangString(LangGroupEnum.langgroupSTARTUP_CONTROL, "Metric Only")

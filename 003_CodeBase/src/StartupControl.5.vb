@@ -354,14 +354,14 @@ Partial Friend Class StartupControl
             ' Blank, non-numeric or non-positive entries are ignored without a message, and the
             ' previous value is kept.
             If TXT_HWValue.Text.Trim().Length > 0 AndAlso IsNumeric(TXT_HWValue.Text.Trim) Then
-                NewValue = CommonNumbers.CSingle(TXT_HWValue.Text.Trim)
+                NewValue = Common.CSingle(TXT_HWValue.Text.Trim)
                 If NewValue > 0 Then
                     GeneralPref.NFPAHWValue = NewValue
                 End If
             End If
 
             If TXT_AmbientPressure.Text.Trim.Length > 0 AndAlso IsNumeric(TXT_AmbientPressure.Text.Trim) Then
-                vb = CommonNumbers.CSingle(TXT_AmbientPressure.Text.Trim)
+                vb = Common.CSingle(TXT_AmbientPressure.Text.Trim)
                 ' The psia conversion is used only to reject non-positive pressures. The stored
                 ' value is the number as typed, together with the units chosen in the combo box.
                 NewValue = ConvertPressure(vb, CMB_AmbientPressureUnits.Text, "psia")

@@ -149,16 +149,16 @@ Partial Friend Class StartupControl
                 End Select
 
 
-                valString = CommonFiles.BuildFilePath(TmpFilePath, 1, 0)
+                valString = Common.BuildFilePath(TmpFilePath, 1, 0)
 
-                If CommonFiles.FileExists(valString) Then
+                If Common.FileExists(valString) Then
                     .AFTListAdd(language, X)
                 End If
             Next X
             ' Check if there is a user-defined file to load
             If Not String.IsNullOrEmpty(LanguageObj.UserFileName) Then
-                valString = CommonFiles.BuildFilePath(LanguageObj.UserFileName, 1, 0)
-                If CommonFiles.FileExists(valString) Then
+                valString = Common.BuildFilePath(LanguageObj.UserFileName, 1, 0)
+                If Common.FileExists(valString) Then
                     language = LanguageObj.GetUserLanguage()
                     ' The user language is listed only when the file named by UserFileName is
                     ' present.
@@ -199,7 +199,7 @@ Partial Friend Class StartupControl
             .BindEnd()
             ' Index 0 ("(None)") stays selected when no default material is stored.
             LST_DefaultMaterial.SelectedIndex = 0
-            If Not CommonStrings.EmptyString(COMPDATA.ParameterData.DefaultMaterial) Then
+            If Not Common.EmptyString(COMPDATA.ParameterData.DefaultMaterial) Then
                 LST_DefaultMaterial.AFTListSetSelectedItem(COMPDATA.ParameterData.DefaultMaterial, True)
             End If
         End With

@@ -1,9 +1,9 @@
 Partial Class StartupControl
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents PNL_Banner As AFTPanel
+    Friend WithEvents PNL_Banner As RENVEVIAPanel
     Friend WithEvents PNL_OpenModel As System.Windows.Forms.Panel
-    Friend WithEvents PNL_OpenModelBanner As AFTPanel
+    Friend WithEvents PNL_OpenModelBanner As RENVEVIAPanel
     Friend WithEvents BTN_BrowseToFile As System.Windows.Forms.Button
     Friend WithEvents LBL_OtherFilesHeader As System.Windows.Forms.Label
     Friend WithEvents LLBL_File3 As System.Windows.Forms.LinkLabel
@@ -18,11 +18,11 @@ Partial Class StartupControl
     Friend WithEvents LBL_QuickStartHeader As System.Windows.Forms.Label
     Friend WithEvents LLBL_QuickStartEnglish As System.Windows.Forms.LinkLabel
     Friend WithEvents LBL_UserSetupHeader As System.Windows.Forms.Label
-    Friend WithEvents PNL_GettingStartedBanner As AFTPanel
+    Friend WithEvents PNL_GettingStartedBanner As RENVEVIAPanel
     Friend WithEvents PNL_FastTrack As System.Windows.Forms.Panel
     Friend WithEvents LBL_WorkingFluidHeader As System.Windows.Forms.Label
     Friend WithEvents LBL_ModelingPrefHeader As System.Windows.Forms.Label
-    Friend WithEvents PNL_FastTrackBanner As AFTPanel
+    Friend WithEvents PNL_FastTrackBanner As RENVEVIAPanel
     Friend WithEvents LLBL_CustomSetup As System.Windows.Forms.LinkLabel
     Friend WithEvents LLBL_LatestRelease As System.Windows.Forms.LinkLabel
     Friend WithEvents LLBL_QSVideoSI As System.Windows.Forms.LinkLabel

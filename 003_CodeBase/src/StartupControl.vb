@@ -15,7 +15,7 @@ Partial Friend Class StartupControl
     Private components As System.ComponentModel.IContainer
 
     Friend WithEvents BTN_CloseUnitTreeView As System.Windows.Forms.Button
-    Friend WithEvents CMB_PressureUnits As CodeBase.RENVEVIAComboBox
+    Friend WithEvents CMB_PressureUnits As CodeBase.AFTComboBox
     Friend WithEvents TXT_Pressure As System.Windows.Forms.TextBox
     Friend WithEvents LBL_FluidPressure As System.Windows.Forms.Label
     Friend WithEvents NavBarGroupPipeMaterial As DevExpress.XtraNavBar.NavBarGroupControlContainer
@@ -24,9 +24,9 @@ Partial Friend Class StartupControl
     Friend WithEvents LBL_OutputLanguage As Label
     Friend WithEvents ToolTip1 As ToolTip
     Friend WithEvents LBL_ModelPrefSummary As DevExpress.XtraEditors.LabelControl
-    Friend WithEvents LST_DefaultMaterial As CodeBase.RENVEVIAListBox
+    Friend WithEvents LST_DefaultMaterial As CodeBase.AFTListBox
     Friend WithEvents LBL_DefaultMaterial As Label
-    Friend WithEvents LST_Lanquage As CodeBase.RENVEVIAListBox
+    Friend WithEvents LST_Lanquage As CodeBase.AFTListBox
     Friend WithEvents LBL_PipeMatNote As Label
     Friend WithEvents CHK_UnitCompressedAir As System.Windows.Forms.CheckBox
     Friend WithEvents pnlAlert As Panel

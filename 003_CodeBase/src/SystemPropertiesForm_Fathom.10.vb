@@ -45,7 +45,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
         ' options show all project fluids. Any other usage type shows only the fluid at
         ' PipeFluidObjectIndex.
         If mvarFormUsageType = 1 Then
-            If CommonControls.GetOption(FRM_Constant, (-1)) <= 3 Then 'PT, VT, VP
+            If Common.GetOption(FRM_Constant, (-1)) <= 3 Then 'PT, VT, VP
                 StartingFluid = 1
                 EndingFluid = 1
             Else
@@ -137,7 +137,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
         Dim c As Integer
 
         If mvarFormUsageType = 1 Then
-            If CommonControls.GetOption(FRM_Constant, (-1)) <= 3 Then 'PT, VT, VP
+            If Common.GetOption(FRM_Constant, (-1)) <= 3 Then 'PT, VT, VP
                 StartingFluid = 1
                 EndingFluid = 1
 
@@ -610,10 +610,10 @@ Partial Friend Class SystemPropertiesForm_Fathom
         ' one.
         SolverError = SolverErrorEnum.NO_ERRORS
 
-        StateInp = CommonControls.GetOption(FRM_TorneviaPhase, (-1)) 'vapor/liquid
+        StateInp = Common.GetOption(FRM_TorneviaPhase, (-1)) 'vapor/liquid
 
-        TempInp = CommonNumbers.CSingle(TXT_Temperature.Text, False, False)
-        PressInp = CommonNumbers.CSingle(TXT_Pressure.Text, False, False)
+        TempInp = Common.CSingle(TXT_Temperature.Text, False, False)
+        PressInp = Common.CSingle(TXT_Pressure.Text, False, False)
         ' An empty unit target converts into internal units. The solids step below treats these
         ' values as deg. R, lbm/ft3 and lbm/s-ft.
         Temp = UNITS.ConvertTemperature(TempInp, CMB_TemperatureUnits.Text, "")

@@ -278,7 +278,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
                         ' The phase is read back from the frame after the options above were set.
                         ' A gas phase in a flow-type form rules out both HT variation methods.
-                        If mvarFormUsageType = FRMFLOWTYPE And CommonControls.GetOption(FRM_TorneviaPhase) = CP_GAS Then
+                        If mvarFormUsageType = FRMFLOWTYPE And Common.GetOption(FRM_TorneviaPhase) = CP_GAS Then
                             OPT_PropertyVariation_HT.Enabled = False
                             OPT_PropertyVariation_HTMultFluid.Enabled = False
                         End If
@@ -440,7 +440,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                             ' Mixtures can be created only for REFPROP fluids.
                             BTN_CreateMixture.Enabled = True
                         End If
-                        If mvarFormUsageType = FRMFLOWTYPE And CommonControls.GetOption(FRM_TorneviaPhase) = CP_GAS Then
+                        If mvarFormUsageType = FRMFLOWTYPE And Common.GetOption(FRM_TorneviaPhase) = CP_GAS Then
                             OPT_PropertyVariation_HT.Enabled = False
                             OPT_PropertyVariation_HTMultFluid.Enabled = False
                         End If
@@ -521,7 +521,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
         ' The option is read back from the frame just set, not from SystemData. Constant density
         ' can be checked only when the variation is neither constant-all nor constant-mass-energy.
         ' Otherwise it is forced off and disabled.
-        Select Case CInt(CommonControls.GetOption(FRM_Constant))
+        Select Case CInt(Common.GetOption(FRM_Constant))
             Case CONSTANT_ALL, CONSTANT_MASSENERGY
                 CHK_ConstantDensity.Enabled = False
                 CHK_ConstantDensity.CheckState = CheckState.Unchecked
@@ -559,7 +559,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
         If COMPDATA.SystemData.SlurryType = slrSlurryTypeEnum.slurrytypeAdvanved Then
             'Load slurry viscosity model from this system first as default model
-            CMB_SlurryModel.SelectedIndex = CMB_SlurryModel.RENVEVIAListGetIndex(COMPDATA.SystemData.ViscosityData.ViscosityModel)
+            CMB_SlurryModel.SelectedIndex = CMB_SlurryModel.AFTListGetIndex(COMPDATA.SystemData.ViscosityData.ViscosityModel)
             ' An unknown saved model is replaced by Newtonian in the saved data as well as the
             ' combo. The constant is used directly as the list index.
             If CMB_SlurryModel.SelectedIndex = -1 Then
@@ -569,21 +569,21 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
             ' With Jalbelia features on, the general viscosity combo also shows the saved model.
             If EnableJalbeliaFeatures = True Then
-                Dim ViscModelSelection As Integer = CMB_ViscModel.RENVEVIAListGetIndex(COMPDATA.SystemData.ViscosityData.ViscosityModel)
+                Dim ViscModelSelection As Integer = CMB_ViscModel.AFTListGetIndex(COMPDATA.SystemData.ViscosityData.ViscosityModel)
                 ' An unrecognised model falls back to the first list entry.
                 If ViscModelSelection < 0 Then
-                    CMB_ViscModel.SelectedItem = CMB_ViscModel.RENVEVIAList(0)
+                    CMB_ViscModel.SelectedItem = CMB_ViscModel.AFTList(0)
                 Else
-                    CMB_ViscModel.SelectedItem = CMB_ViscModel.RENVEVIAList(ViscModelSelection)
+                    CMB_ViscModel.SelectedItem = CMB_ViscModel.AFTList(ViscModelSelection)
                 End If
             End If
         Else
             With COMPDATA.SystemData.ViscosityData
-                Dim ViscModelSelection As Integer = CMB_ViscModel.RENVEVIAListGetIndex(.ViscosityModel)
+                Dim ViscModelSelection As Integer = CMB_ViscModel.AFTListGetIndex(.ViscosityModel)
                 If ViscModelSelection < 0 Then
-                    CMB_ViscModel.SelectedItem = CMB_ViscModel.RENVEVIAList(0)
+                    CMB_ViscModel.SelectedItem = CMB_ViscModel.AFTList(0)
                 Else
-                    CMB_ViscModel.SelectedItem = CMB_ViscModel.RENVEVIAList(ViscModelSelection)
+                    CMB_ViscModel.SelectedItem = CMB_ViscModel.AFTList(ViscModelSelection)
                 End If
 
                 ' The NSL constant controls are made visible for every model in the non-advanced

@@ -50,7 +50,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
             ' With no selection, the first list item is taken, so viscmodel always comes from
             ' an item.
             If .SelectedItem Is Nothing Then
-                .SelectedItem = .RENVEVIAList.Item(0)
+                .SelectedItem = .AFTList.Item(0)
             End If
             viscmodel = CInt(CMB_ViscModel.SelectedItem.value)
         End With

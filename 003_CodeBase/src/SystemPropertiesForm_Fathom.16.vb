@@ -63,11 +63,11 @@ Partial Friend Class SystemPropertiesForm_Fathom
 		Select Case CurrentFluidObj.IndependentVariableType
 			
 			Case GlobalMod.fluidIndependentVariableEnum.fluidIVTemperature
-				Temper = UNITS.ConvertTemperature(CommonNumbers.CSingle(TXT_Temperature.Text, False, False), CMB_TemperatureUnits.Text, CurrentFluidObj.TemperatureUnits)
+				Temper = UNITS.ConvertTemperature(Common.CSingle(TXT_Temperature.Text, False, False), CMB_TemperatureUnits.Text, CurrentFluidObj.TemperatureUnits)
 			Case GlobalMod.fluidIndependentVariableEnum.fluidIVEnthalpy
-				Temper = CommonNumbers.CSingle(TXT_Temperature.Text, False, False)
+				Temper = Common.CSingle(TXT_Temperature.Text, False, False)
 			Case GlobalMod.fluidIndependentVariableEnum.fluidIVQuality
-				Temper = CommonNumbers.CSingle(TXT_Temperature.Text, False, False)
+				Temper = Common.CSingle(TXT_Temperature.Text, False, False)
 			
 		End Select
 		
@@ -391,8 +391,8 @@ Partial Friend Class SystemPropertiesForm_Fathom
 		
 		FluidIndex = GetOption(FRM_TorneviaPhase, -1)
 		
-		Temper = CommonNumbers.CSingle(TXT_Temperature.Text, False, False)
-		If Not IsLDBFluid() Then Press = CommonNumbers.CSingle(TXT_Pressure.Text, False, False) Else Press = 500
+		Temper = Common.CSingle(TXT_Temperature.Text, False, False)
+		If Not IsLDBFluid() Then Press = Common.CSingle(TXT_Pressure.Text, False, False) Else Press = 500
 		
 		' An empty target unit converts to the base units the property calls take; the temperature
 		' is later labelled "deg. R" for GetSolidEffect.

@@ -13,7 +13,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
         Dim temp_sng As Single
 
         AcctProp = GetOption(FRM_TorneviaPhase, -1)
-        temp_sng = CommonNumbers.CSingle(TXT_Pressure.Text, False, False)
+        temp_sng = Common.CSingle(TXT_Pressure.Text, False, False)
         ' An empty target unit converts the entered pressure into internal units.
         PropertyValue = UNITS.ConvertPressure((temp_sng), CMB_PressureUnits.Text, "", True)
         ASMEMod97.CalcSteamCalcTempLimits(AcctProp, PropertyValue, TempMaxTemperature, TempMinTemperature)
@@ -45,30 +45,30 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
         'Check the density value
         If OPT_SubZeroDensity.Checked = True Then
-            CommonControls.CheckParameterMagnitude(TXT_SubZeroDensity, "Sub-Zero Density", 0.0!, 1, 0.0!, 2, Cancel, False)
+            Common.CheckParameterMagnitude(TXT_SubZeroDensity, "Sub-Zero Density", 0.0!, 1, 0.0!, 2, Cancel, False)
         End If
 
-        CommonControls.CheckParameterMagnitude(TXT_Density, "Density", 0.0!, 1, 0.0!, 2, Cancel, False)
+        Common.CheckParameterMagnitude(TXT_Density, "Density", 0.0!, 1, 0.0!, 2, Cancel, False)
         ' The laminar value is bounded above by the value currently in the turbulent box, so
         ' laminar may not exceed turbulent.
-        CommonControls.CheckParameterMagnitude(TXT_Laminar, "Laminar Reynolds Number", 0.0!, 1, CommonNumbers.CSingle(TXT_Turbulent.Text, False, False), 1, Cancel, False)
-        CommonControls.CheckParameterMagnitude(TXT_Turbulent, "Turbulent Reynolds Number", 0.0!, 1, 1.0!, 2, Cancel, False)
-        CommonControls.CheckParameterMagnitude(TXT_Viscosity, "Viscosity", 0.0!, 1, 0.0!, 2, Cancel, False)
+        Common.CheckParameterMagnitude(TXT_Laminar, "Laminar Reynolds Number", 0.0!, 1, Common.CSingle(TXT_Turbulent.Text, False, False), 1, Cancel, False)
+        Common.CheckParameterMagnitude(TXT_Turbulent, "Turbulent Reynolds Number", 0.0!, 1, 1.0!, 2, Cancel, False)
+        Common.CheckParameterMagnitude(TXT_Viscosity, "Viscosity", 0.0!, 1, 0.0!, 2, Cancel, False)
         JUNCTION.ChkSpecWinPress(TXT_VaporPressure, CMB_VaporPressureUnits, "Vapor Pressure", Cancel, True)
 
         Select Case CMB_ViscModel.SelectedIndex
             Case 1
-                CommonControls.CheckParameterMagnitude(TXT_Correction, "Correction Factor", 0.0!, 1, 0.0!, 2, Cancel, False)
-                CommonControls.CheckParameterMagnitude(TXT_Dryness, "Pulp & Dryness", 0.0!, 1, 100.0!, 0, Cancel, False)
+                Common.CheckParameterMagnitude(TXT_Correction, "Correction Factor", 0.0!, 1, 0.0!, 2, Cancel, False)
+                Common.CheckParameterMagnitude(TXT_Dryness, "Pulp & Dryness", 0.0!, 1, 100.0!, 0, Cancel, False)
             Case 2
-                CommonControls.CheckParameterMagnitude(TXT_Dryness, "Pulp & Dryness", 0.0!, 1, 100.0!, 0, Cancel, False)
+                Common.CheckParameterMagnitude(TXT_Dryness, "Pulp & Dryness", 0.0!, 1, 100.0!, 0, Cancel, False)
             Case 3
-                CommonControls.CheckParameterMagnitude(TXT_ViscModelValue_K, "K value", 0.0!, 1, 0.0!, 2, Cancel, False)
+                Common.CheckParameterMagnitude(TXT_ViscModelValue_K, "K value", 0.0!, 1, 0.0!, 2, Cancel, False)
 
             Case 4
                 ' The Bingham fields reuse the K and n text boxes for rigidity and yield stress.
-                CommonControls.CheckParameterMagnitude(TXT_ViscModelValue_K, "Coefficent of Rigidity", 0.0!, 1, 0.0!, 2, Cancel, False)
-                CommonControls.CheckParameterMagnitude(TXT_ViscModelValue_n, "Yield Stress", 0.0!, 1, 0.0!, 2, Cancel, False)
+                Common.CheckParameterMagnitude(TXT_ViscModelValue_K, "Coefficent of Rigidity", 0.0!, 1, 0.0!, 2, Cancel, False)
+                Common.CheckParameterMagnitude(TXT_ViscModelValue_n, "Yield Stress", 0.0!, 1, 0.0!, 2, Cancel, False)
         End Select
 
         ' Solids data is checked for types 1 to 4 only in settling-slurry mode. Type 5 always
@@ -127,7 +127,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
         AcctProp = GetOption(FRM_TorneviaPhase, -1)
 
-        temp_sng = CommonNumbers.CSingle(TXT_Pressure.Text, False, False)
+        temp_sng = Common.CSingle(TXT_Pressure.Text, False, False)
         PropertyValue = UNITS.ConvertPressure((temp_sng), CMB_PressureUnits.Text, "", True)
 
         'save the fluid definition for the gettorneviaproperty routine
@@ -222,10 +222,10 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
         AcctProp = GetOption(FRM_TorneviaPhase, -1)
 
-        temp_sng = CommonNumbers.CSingle(TXT_Temperature.Text, False, False)
+        temp_sng = Common.CSingle(TXT_Temperature.Text, False, False)
         Temperature = UNITS.ConvertTemperature(temp_sng, CMB_TemperatureUnits.Text, "")
 
-        temp_sng = CommonNumbers.CSingle(TXT_Pressure.Text, False, False)
+        temp_sng = Common.CSingle(TXT_Pressure.Text, False, False)
         Pressure = UNITS.ConvertPressure((temp_sng), CMB_PressureUnits.Text, "", True)
 
         PressureCalc = UNITS.ConvertPressure((temp_sng), CMB_PressureUnits.Text, "", True)
@@ -412,7 +412,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
         ' Everything in FRM_Constant is enabled and the property fields are disabled before the
         ' per-type rules re-enable what each type needs.
-        CommonControls.EnableControlsInContainer(Me, FRM_Constant, True, False, True)
+        Common.EnableControlsInContainer(Me, FRM_Constant, True, False, True)
         DisablePropertyDataFields()
 
         ' The ambient pressure box's colour serves as the normal, unhighlighted background.

@@ -44,23 +44,23 @@ Partial Class SystemPropertiesForm_Fathom
     Public WithEvents _FRM_TabFolder_0 As System.Windows.Forms.Panel
     Public WithEvents SSTab_FluidData As RENVEVIATabPage
     Public WithEvents TXT_VsmValue As System.Windows.Forms.TextBox
-    Public WithEvents CMB_VsmUnits As RENVEVIAComboBox
+    Public WithEvents CMB_VsmUnits As AFTComboBox
     Public WithEvents FRM_VsmCalc As System.Windows.Forms.GroupBox
     Public WithEvents OPT_SlurryCalcMethod_Minimal As System.Windows.Forms.RadioButton
     Public WithEvents OPT_SlurryCalcMethod_Simplified As System.Windows.Forms.RadioButton
     Public WithEvents OPT_SlurryCalcMethod_Detailed As System.Windows.Forms.RadioButton
     Public WithEvents FRM_CalcMethod As System.Windows.Forms.GroupBox
     Public WithEvents TXT_Mus As System.Windows.Forms.TextBox
-    Public WithEvents CMB_SlurryModel As RENVEVIAComboBox
+    Public WithEvents CMB_SlurryModel As AFTComboBox
     Public WithEvents TXT_SlurryAlias As System.Windows.Forms.TextBox
     Public WithEvents BTN_SlurryResetAlias As System.Windows.Forms.Button
     Public WithEvents CHK_SlurryViscosityOverride As System.Windows.Forms.CheckBox
-    Public WithEvents CMB_SlurryDensityUnits As RENVEVIAComboBox
-    Public WithEvents CMB_SlurryViscosityUnits As RENVEVIAComboBox
+    Public WithEvents CMB_SlurryDensityUnits As AFTComboBox
+    Public WithEvents CMB_SlurryViscosityUnits As AFTComboBox
     Public WithEvents TXT_PureFluidViscosity As System.Windows.Forms.TextBox
     Public WithEvents TXT_PureFluidDensity As System.Windows.Forms.TextBox
     Public WithEvents TXT_PureFluidVP As System.Windows.Forms.TextBox
-    Public WithEvents CMB_SlurryVPUnits As RENVEVIAComboBox
+    Public WithEvents CMB_SlurryVPUnits As AFTComboBox
     Public WithEvents TXT_SlurryViscosity As System.Windows.Forms.TextBox
     Public WithEvents TXT_SlurryDensity As System.Windows.Forms.TextBox
     Public WithEvents TXT_SlurryVP As System.Windows.Forms.TextBox

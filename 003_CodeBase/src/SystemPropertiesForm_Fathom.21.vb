@@ -460,7 +460,7 @@ ExitPoint:
         If (mvarFormUsageType = 1) Then Call SetHTOption()
 
 		'Only reload this if the standard items have been unloaded.
-        If CMB_ViscModel.RENVEVIAList.Count > 1 Then
+        If CMB_ViscModel.AFTList.Count > 1 Then
             ' Reloads with True when more than one item is listed. The Liquid handler reloads with
             ' False when at most one is.
             Call Load_ViscModel_Text(CMB_ViscModel, True)
@@ -483,7 +483,7 @@ ExitPoint:
         If (mvarFormUsageType = 1) Then Call SetHTOption()
 
 		'Only reload this if the standard items have been unloaded.
-		If CMB_ViscModel.RENVEVIAList.Count <= 1 Then
+		If CMB_ViscModel.AFTList.Count <= 1 Then
 			Call Load_ViscModel_Text(CMB_ViscModel, False)
         End If
 
@@ -529,11 +529,11 @@ ExitPoint:
         DoNotChangeSelection = True
         ' The selected model is read before the reload and restored after it. DoNotChangeSelection
         ' is held True across the reload and reset afterwards.
-        NonNewtModel = CType(CMB_ViscModel.RENVEVIAListSelectedValue(), viscModelConsts)
+        NonNewtModel = CType(CMB_ViscModel.AFTListSelectedValue(), viscModelConsts)
 
 		Call Load_ViscModel_Text(CMB_ViscModel, False)
 
-        CMB_ViscModel.RENVEVIAListSetSelectedItem(NonNewtModel, True)
+        CMB_ViscModel.AFTListSetSelectedItem(NonNewtModel, True)
         DoNotChangeSelection = False
 
         ' The K panel shows for usage type 1 only, and only when the model is not Newtonian,

@@ -32,9 +32,9 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
         'X can show power law and bingham plastic for english and metric, save previous selection
         DoNotChangeSelection = True
-        LocalViscModel = CMB_ViscModel.RENVEVIAListSelectedValue
+        LocalViscModel = CMB_ViscModel.AFTListSelectedValue
         PIPEMod.Load_ViscModel_Text(CMB_ViscModel, False)
-        CMB_ViscModel.RENVEVIAListSetSelectedItem(LocalViscModel, True)
+        CMB_ViscModel.AFTListSetSelectedItem(LocalViscModel, True)
         DoNotChangeSelection = False
 
         ' The non-Newtonian K frame shows only in usage type 1, and only for models other than
@@ -80,12 +80,12 @@ Partial Friend Class SystemPropertiesForm_Fathom
         'X make sure a DB option is selected
         If GetOption(_FRM_TabFolder_0, -1) = -1 Then OPT_Database_AFTStandard.Checked = True
 
-        PreviousViscModelValue = CMB_ViscModel.RENVEVIAListSelectedValue
+        PreviousViscModelValue = CMB_ViscModel.AFTListSelectedValue
         PIPEMod.Load_ViscModel_Text(CMB_ViscModel, False)
         ' While the form is loading, the earlier selection is not applied again.
         If LoadFlag = False Then
             'don't display combo sorted, find previous selection in unsorted list rows
-            CMB_ViscModel.SelectedIndex = CMB_ViscModel.RENVEVIAListGetIndex(PreviousViscModelValue)
+            CMB_ViscModel.SelectedIndex = CMB_ViscModel.AFTListGetIndex(PreviousViscModelValue)
         End If
 
         ArrangeForm()
@@ -95,9 +95,9 @@ Partial Friend Class SystemPropertiesForm_Fathom
         'user enters get enabled
 
         If OPT_SolidSource_User.Checked Or (OPT_SolidSource_Database.Checked And CHK_SolidMOverride.CheckState = CheckState.Checked) Then
-            CommonControls.EnableTextBox(TXT_SolidM, True, False, False)
+            Common.EnableTextBox(TXT_SolidM, True, False, False)
         Else
-            CommonControls.EnableTextBox(TXT_SolidM, False, False, False)
+            Common.EnableTextBox(TXT_SolidM, False, False, False)
             ' Enabled is set back to True after EnableTextBox is told False, so the box stays
             ' enabled.
             TXT_SolidM.Enabled = True
@@ -105,7 +105,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
         If OPT_SlurryCalcMethod_Detailed.Checked Then
             LBL_SolidD85.Enabled = False
-            CommonControls.EnableTextBox(TXT_SolidD85, False, True, False)
+            Common.EnableTextBox(TXT_SolidD85, False, True, False)
             CMB_SolidD85Units.Enabled = False
             CHK_SolidD85Override.Enabled = False
             CHK_SolidD85Override.CheckState = CheckState.Unchecked
@@ -120,15 +120,15 @@ Partial Friend Class SystemPropertiesForm_Fathom
         TXT_SolidM.Text = ""
         ' Calculated M is never typed in: the box is emptied and locked, and the calc button is
         ' disabled below.
-        CommonControls.EnableTextBox(TXT_SolidM, False, False, False)
-        CommonControls.ChangeTextBoxEditing(False, TXT_SolidM)
+        Common.EnableTextBox(TXT_SolidM, False, False, False)
+        Common.ChangeTextBoxEditing(False, TXT_SolidM)
 
         If OPT_SlurryCalcMethod_Detailed.Checked Then
             If OPT_SolidSource_User.Checked Then
                 ' With user-supplied solids in detailed mode, D85 is always typed in and cannot be
                 ' overridden.
                 LBL_SolidD85.Enabled = True
-                CommonControls.EnableTextBox(TXT_SolidD85, True, False, False)
+                Common.EnableTextBox(TXT_SolidD85, True, False, False)
                 CMB_SolidD85Units.Enabled = True
                 CHK_SolidD85Override.Enabled = False
             Else
@@ -136,11 +136,11 @@ Partial Friend Class SystemPropertiesForm_Fathom
                 ' With database solids, D85 can be edited only while its override is checked.
                 If CHK_SolidD85Override.CheckState = CheckState.Checked Then
                     LBL_SolidD85.Enabled = True
-                    CommonControls.EnableTextBox(TXT_SolidD85, True, True, False)
+                    Common.EnableTextBox(TXT_SolidD85, True, True, False)
                     CMB_SolidD85Units.Enabled = True
                 Else
                     LBL_SolidD85.Enabled = True
-                    CommonControls.EnableTextBox(TXT_SolidD85, False, False, False)
+                    Common.EnableTextBox(TXT_SolidD85, False, False, False)
 
                     TXT_SolidD85.Enabled = True
                     CMB_SolidD85Units.Enabled = False
@@ -285,7 +285,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
             ' Only power law (mode 0) and Bingham (mode 1) open the curve fit; other models close
             ' the form unused.
-            Select Case .RENVEVIAListSelectedValue
+            Select Case .AFTListSelectedValue
                 Case viscModelConsts.viscPowerLaw
                     Frm.ShowNSLData(Me, 0)
                     X = Frm.ShowDialog(Me)
@@ -322,8 +322,8 @@ Partial Friend Class SystemPropertiesForm_Fathom
         ' state.
         If Not OPT_NSLConstantCalculation_User.Checked Then Exit Sub
 
-        CommonControls.EnableTextBox(TXT_ViscModelValue_K, True, False, True)
-        CommonControls.EnableTextBox(TXT_ViscModelValue_n, True, False, True)
+        Common.EnableTextBox(TXT_ViscModelValue_K, True, False, True)
+        Common.EnableTextBox(TXT_ViscModelValue_n, True, False, True)
         BTN_NSLConstantCalculation.Enabled = False
 
     End Sub
@@ -331,8 +331,8 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
         If Not OPT_NSLConstantCalculation_Rheological.Checked Then Exit Sub
 
-        CommonControls.EnableTextBox(TXT_ViscModelValue_K, False, False, True)
-        CommonControls.EnableTextBox(TXT_ViscModelValue_n, False, False, True)
+        Common.EnableTextBox(TXT_ViscModelValue_K, False, False, True)
+        Common.EnableTextBox(TXT_ViscModelValue_n, False, False, True)
         BTN_NSLConstantCalculation.Enabled = True
 
     End Sub
@@ -355,12 +355,12 @@ Partial Friend Class SystemPropertiesForm_Fathom
         Me.LVW_AvailableFluids.Sort()
     End Sub
     Private Sub FillVsmCalcMethodCombo()
-        Dim repo As RENVEVIAComboBox = CMB_VSMCalcMethod
+        Dim repo As AFTComboBox = CMB_VSMCalcMethod
         repo.BindStart()
         ' The order is fixed: the handlers below take index 2 as "User Specified".
-        repo.RENVEVIAListAdd("Nomograph - Equation Limited", -1)
-        repo.RENVEVIAListAdd("Equation Only", -1)
-        repo.RENVEVIAListAdd("User Specified", -1)
+        repo.AFTListAdd("Nomograph - Equation Limited", -1)
+        repo.AFTListAdd("Equation Only", -1)
+        repo.AFTListAdd("User Specified", -1)
         repo.BindEnd()
         repo.SelectedIndex = 0
         repo = Nothing
@@ -369,12 +369,12 @@ Partial Friend Class SystemPropertiesForm_Fathom
         'These two methods do the same thing.
 
         If CMB_VSMCalcMethod.SelectedIndex = 2 Then
-            CommonControls.EnableTextBox(TXT_VsmValue, True, False, False)
-            CommonControls.ChangeTextBoxEditing(True, TXT_VsmValue)
+            Common.EnableTextBox(TXT_VsmValue, True, False, False)
+            Common.ChangeTextBoxEditing(True, TXT_VsmValue)
             CMB_VsmUnits.Enabled = True
         Else
-            CommonControls.EnableTextBox(TXT_VsmValue, False, False, True)
-            CommonControls.ChangeTextBoxEditing(False, TXT_VsmValue)
+            Common.EnableTextBox(TXT_VsmValue, False, False, True)
+            Common.ChangeTextBoxEditing(False, TXT_VsmValue)
             CMB_VsmUnits.Enabled = False
         End If
         ToggleHighlightTwice()
@@ -384,12 +384,12 @@ Partial Friend Class SystemPropertiesForm_Fathom
     ''' </summary>
     Private Sub CMB_VSMCalcMethod_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CMB_VSMCalcMethod.SelectedIndexChanged
         If CMB_VSMCalcMethod.SelectedIndex = 2 Then
-            CommonControls.EnableTextBox(TXT_VsmValue, True, False, False)
-            CommonControls.ChangeTextBoxEditing(True, TXT_VsmValue)
+            Common.EnableTextBox(TXT_VsmValue, True, False, False)
+            Common.ChangeTextBoxEditing(True, TXT_VsmValue)
             CMB_VsmUnits.Enabled = True
         Else
-            CommonControls.EnableTextBox(TXT_VsmValue, False, False, True)
-            CommonControls.ChangeTextBoxEditing(False, TXT_VsmValue)
+            Common.EnableTextBox(TXT_VsmValue, False, False, True)
+            Common.ChangeTextBoxEditing(False, TXT_VsmValue)
             CMB_VsmUnits.Enabled = False
         End If
         ToggleHighlightTwice()
@@ -601,7 +601,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
     End Sub
     Private Sub CMB_SlurryBulkModulusUnits_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CMB_SlurryBulkModulusUnits.SelectedIndexChanged
-        Dim repo As RENVEVIAComboBox = CMB_SlurryBulkModulusUnits
+        Dim repo As AFTComboBox = CMB_SlurryBulkModulusUnits
         Dim FromUnit As String
         Dim InValue As Single
 

@@ -4,7 +4,7 @@ Partial Class SystemPropertiesForm_Fathom
     Public WithEvents SSTab_ViscosityModel As RENVEVIATabPage
     Public WithEvents BTN_VariableG As Button
     Public WithEvents TXT_AmbientPressure As TextBox
-    Public WithEvents CMB_AmbientPressureUnits As RENVEVIAComboBox
+    Public WithEvents CMB_AmbientPressureUnits As AFTComboBox
     Public WithEvents TXT_Gravity As TextBox
     Public WithEvents LBL_AmbientPressure As Label
     Public WithEvents LBL_Gravity As Label

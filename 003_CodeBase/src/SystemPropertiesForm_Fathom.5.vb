@@ -66,10 +66,10 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
         With CMB_SlurryConcType
             .BindStart()
-            .RENVEVIAListAdd("Grams per Liter of Mixture", 0)
-            .RENVEVIAListAdd("Volume Fraction", 1)
-            .RENVEVIAListAdd("Mass Fraction", 2)
-            .RENVEVIAListAdd("Solids Ratio (M-solids/M-liquid)", 3)
+            .AFTListAdd("Grams per Liter of Mixture", 0)
+            .AFTListAdd("Volume Fraction", 1)
+            .AFTListAdd("Mass Fraction", 2)
+            .AFTListAdd("Solids Ratio (M-solids/M-liquid)", 3)
             .BindEnd()
             ' Jalbelia mode starts on grams per liter of mixture. Every other mode starts on
             ' volume fraction.
@@ -87,7 +87,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
             .BindStart()
             ' Solids are numbered from 1. Each item's value is its index into SolidsObj.
             For i = 1 To NumSolidsObjs
-                .RENVEVIAListAdd(SolidsObj(i).SolidName, i)
+                .AFTListAdd(SolidsObj(i).SolidName, i)
             Next i
             .BindEnd()
             ' With an empty solids list, the database source is disabled, so it cannot be chosen
@@ -186,7 +186,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                     ' The database source needs a selected solids name.
                     If EmptyString(CMB_SolidName.Text) Then
                         BadData = True
-                        MsgBox("Please select a solids name from the database or select 'No Solids Added'.", MsgBoxStyle.Exclamation, RENVEVIAAppName)
+                        MsgBox("Please select a solids name from the database or select 'No Solids Added'.", MsgBoxStyle.Exclamation, AFTAppName)
                     End If
 
                     ' The override check box changes only the name shown in the message. The box
@@ -310,7 +310,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
         ChangeFlag = Change_ComboBox_ListIndex(CMB_SlurryViscosityUnits, SystemData.ViscosityUnits, False, False, False)
         ChangeFlag = Change_ComboBox_ListIndex(CMB_SlurryVPUnits, SystemData.VaporPressureUnits, False, False, False)
 
-        CMB_SlurryModel.SelectedIndex = CMB_SlurryModel.RENVEVIAListGetIndex(SystemData.ViscosityData.ViscosityModel)
+        CMB_SlurryModel.SelectedIndex = CMB_SlurryModel.AFTListGetIndex(SystemData.ViscosityData.ViscosityModel)
 
         LoadEnvironmentInfo()
 

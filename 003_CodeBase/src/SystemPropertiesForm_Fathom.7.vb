@@ -29,7 +29,7 @@ Partial Class SystemPropertiesForm_Fathom
 
             ' This is called before any option in the Select Case is checked; calling it later
             ' would act on the values just set.
-            Call CommonControls.ClearOptions(FRM_SolidProps)
+            Call Common.ClearOptions(FRM_SolidProps)
 
             Select Case .FluidSolidSource
                 Case solidsourceEnum.solidsourceNone

@@ -15,7 +15,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
         If LoadFlag = True Then Exit Sub
         ' Override changes only touch the fields when option 2 of FRM_SolidProps is selected.
         ' Otherwise only the highlight is refreshed.
-        If CommonControls.GetOption(FRM_SolidProps, -1) = 2 Then
+        If Common.GetOption(FRM_SolidProps, -1) = 2 Then
             If CHK_SolidD50Override.CheckState = System.Windows.Forms.CheckState.Unchecked Then
                 EnableTextBox(TXT_SolidD50, False, False, False)
                 ChangeTextBoxEditing(False, TXT_SolidD50)
@@ -34,7 +34,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
     Private Sub CHK_SolidD85Override_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CHK_SolidD85Override.CheckStateChanged
         If LoadFlag = True Then Exit Sub
-        If CommonControls.GetOption(FRM_SolidProps, -1) = 2 Then
+        If Common.GetOption(FRM_SolidProps, -1) = 2 Then
             If CHK_SolidD85Override.CheckState = System.Windows.Forms.CheckState.Unchecked Then
                 EnableTextBox(TXT_SolidD85, False, False, False)
                 ChangeTextBoxEditing(False, TXT_SolidD85)
@@ -51,7 +51,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
     Private Sub CHK_SolidDensityOverride_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CHK_SolidDensityOverride.CheckStateChanged
         If LoadFlag = True Then Exit Sub
-        If CommonControls.GetOption(FRM_SolidProps, -1) = 2 Then
+        If Common.GetOption(FRM_SolidProps, -1) = 2 Then
             If CHK_SolidDensityOverride.CheckState = System.Windows.Forms.CheckState.Unchecked Then
                 EnableTextBox(TXT_SolidDensity, False, False, False)
                 ChangeTextBoxEditing(False, TXT_SolidDensity)
@@ -68,7 +68,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
     Private Sub CHK_SolidMOverride_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CHK_SolidMOverride.CheckStateChanged
         If LoadFlag = True Then Exit Sub
-        If CommonControls.GetOption(FRM_SolidProps, -1) = 2 Then
+        If Common.GetOption(FRM_SolidProps, -1) = 2 Then
             ' Unchecking disables both option buttons and the calculate button, and reloads M from
             ' the solid data, replacing the entered value.
             If CHK_SolidMOverride.CheckState = System.Windows.Forms.CheckState.Unchecked Then
@@ -106,7 +106,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
     Private Sub CHK_SolidTermVelParamOverride_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CHK_SolidTermVelParamOverride.CheckStateChanged
         If LoadFlag = True Then Exit Sub
-        If CommonControls.GetOption(FRM_SolidProps, -1) = 2 Then
+        If Common.GetOption(FRM_SolidProps, -1) = 2 Then
             If CHK_SolidTermVelParamOverride.CheckState = System.Windows.Forms.CheckState.Unchecked Then
                 EnableTextBox(TXT_SolidTermVelParam, False, False, False)
                 ChangeTextBoxEditing(False, TXT_SolidTermVelParam)
@@ -353,7 +353,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
         FluidAlreadyInProject = False
         ' Up to option 3 of FRM_Constant, only project fluids that are mixtures are compared.
         ' Above it, the top-level nodes of TVW_ProjectFluids are compared instead.
-        If CommonControls.GetOption(FRM_Constant, -1) <= 3 Then
+        If Common.GetOption(FRM_Constant, -1) <= 3 Then
             For i = 1 To SystemData.NumberOfProjectFluids
                 NewFluid = SystemData.ProjectFluid(i)
                 If NewFluid.CPNumFluidsInMixture > 0 Then

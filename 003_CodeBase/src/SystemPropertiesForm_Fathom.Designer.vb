@@ -9,7 +9,7 @@ Partial Class SystemPropertiesForm_Fathom
         InitializeComponent()
 
         'Instantiate the ListView column sorter and assign it to the ListView column sorter member variable
-        lvwColumnSorter = New CommonSort.ListViewColumnSorter()
+        lvwColumnSorter = New ListViewColumnSorter()
         LVW_AvailableFluids.ListViewItemSorter = lvwColumnSorter
 
         'Set the ForeColor of the form to the default text color

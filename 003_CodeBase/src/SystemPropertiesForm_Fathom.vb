@@ -26,10 +26,10 @@ Partial Friend Class SystemPropertiesForm_Fathom
     ''' </summary>
     Public ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents CHK_ATKFImproved As System.Windows.Forms.CheckBox
-    Friend WithEvents BTN_SameAsParent As AFTButtonSplit
+    Friend WithEvents BTN_SameAsParent As RENVEVIAButtonSplit
 
 
-    Private lvwColumnSorter As CommonSort.ListViewColumnSorter
+    Private lvwColumnSorter As ListViewColumnSorter
     Private SaveSystemData As COMPDATA.SystemProperties
 
     ''' <summary>

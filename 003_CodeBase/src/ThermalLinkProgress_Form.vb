@@ -99,7 +99,7 @@ Partial Class ThermalLinkProgress_Form
         ' The confirmation is asked only while no solver error is recorded; after an error, Cancel
         ' closes at once.
         If SolveMod.SolverError = SolveMod.SolverErrorEnum.NO_ERRORS Then
-            ResponseResult = Common_Mod.ShowMessage("Are you sure you want to cancel?",
+            ResponseResult = Common.ShowMessage("Are you sure you want to cancel?",
                                             MessageBoxButtons.YesNo,
                                             MessageBoxIcon.Warning,
                                             Me,

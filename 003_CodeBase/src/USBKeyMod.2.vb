@@ -707,17 +707,17 @@ Partial Module USBKeyMod
                 ' CInt throws OverflowException when the value returned by CLong lies outside the
                 ' Integer range. The Catch then skips the entry, so an ID that does not fit in an
                 ' Integer can never match CheckKeyID.
-                RegUserID = CInt(CommonNumbers.CLong(TempStr, False))
+                RegUserID = CInt(Common.CLong(TempStr, False))
                 ' The checksum is taken from the decrypted text, not from RegUserID. The step must
                 ' stay before the next decryption, because TempStr is overwritten there. If it
                 ' moved after, the ID's checksum would be computed from the decrypted checksum
                 ' string instead.
-                CheckCRC = CommonNumbers.GetCRCValue(TempStr)
+                CheckCRC = Common.GetCRCValue(TempStr)
 
                 ' Reuses TempStr for the second decryption. From this line on, TempStr no longer
                 ' holds the ID text.
                 TempStr = ENCRYP.Crypt("D", ENCRYP.GetKey(2), CRCVals(I))
-                RegUserCRC = CInt(CommonNumbers.CLong(TempStr, False))
+                RegUserCRC = CInt(Common.CLong(TempStr, False))
                 ' An entry counts only if both tests pass. First, the checksum recomputed from the
                 ' decrypted ID text must equal the stored value. Second, the ID must equal the key
                 ' being checked. An entry whose ID is right but whose checksum differs is ignored.

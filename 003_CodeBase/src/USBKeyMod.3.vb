@@ -41,11 +41,11 @@ Partial Module USBKeyMod
 
                 If CrefDat = "LASTKEY" Then Exit For
 
-                CheckSum = CommonNumbers.CLong(CrefDat, False)
+                CheckSum = Common.CLong(CrefDat, False)
                 sChk1 = CodeBase.CommonNumbers.GetCRCValue(CrefDat)
                 CrefDat = CodeBase.ENCRYP.Crypt("D", CodeBase.ENCRYP.GetKey(2), EnCrypted(I))
 
-                sChk2 = CommonNumbers.CLong(CrefDat, False)
+                sChk2 = Common.CLong(CrefDat, False)
 
                 If (sChk1 = sChk2) Then
                     If (CheckSum = CheckKeyID) Then
@@ -92,11 +92,11 @@ Partial Module USBKeyMod
 
                 If CrefDat = "LASTKEY" Then Exit For
 
-                CheckSum = CommonNumbers.CLong(CrefDat, False)
+                CheckSum = Common.CLong(CrefDat, False)
                 sChk1 = CodeBase.CommonNumbers.GetCRCValue(CrefDat)
                 CrefDat = CodeBase.ENCRYP.Crypt("D", CodeBase.ENCRYP.GetKey(2), EnCrypted(I))
 
-                sChk2 = CommonNumbers.CLong(CrefDat, False)
+                sChk2 = Common.CLong(CrefDat, False)
 
                 If (sChk1 = sChk2) Then
                     If (CheckSum = CheckKeyID) Then
@@ -189,11 +189,11 @@ Partial Module USBKeyMod
 
                 If CrefDat = "LASTKEY" Then Exit For
 
-                CheckSum = CommonNumbers.CLong(CrefDat, False)
+                CheckSum = Common.CLong(CrefDat, False)
                 sChk1 = CodeBase.CommonNumbers.GetCRCValue(CrefDat)
                 CrefDat = CodeBase.ENCRYP.Crypt("D", CodeBase.ENCRYP.GetKey(2), EnCrypted(I))
 
-                sChk2 = CommonNumbers.CLong(CrefDat, False)
+                sChk2 = Common.CLong(CrefDat, False)
 
                 If (sChk1 = sChk2) Then
                     If (CheckSum = CheckKeyID) Then
@@ -426,11 +426,11 @@ Partial Module USBKeyMod
 
                 If CrefDat = "LASTKEY" Then Exit For
 
-                CheckSum = CommonNumbers.CLong(CrefDat, False)
+                CheckSum = Common.CLong(CrefDat, False)
                 sChk1 = CodeBase.CommonNumbers.GetCRCValue(CrefDat)
                 CrefDat = CodeBase.ENCRYP.Crypt("D", CodeBase.ENCRYP.GetKey(2), EnCrypted(I))
 
-                sChk2 = CommonNumbers.CLong(CrefDat, False)
+                sChk2 = Common.CLong(CrefDat, False)
 
                 If (sChk1 = sChk2) Then
                     If (CheckSum = CheckKeyID) Then
@@ -614,11 +614,11 @@ Partial Module USBKeyMod
 
                 If CrefDat = "LASTKEY" Then Exit For
 
-                CheckSum = CommonNumbers.CLong(CrefDat, False)
+                CheckSum = Common.CLong(CrefDat, False)
                 sChk1 = CodeBase.CommonNumbers.GetCRCValue(CrefDat)
                 CrefDat = CodeBase.ENCRYP.Crypt("D", CodeBase.ENCRYP.GetKey(2), EnCrypted(I))
 
-                sChk2 = CommonNumbers.CLong(CrefDat, False)
+                sChk2 = Common.CLong(CrefDat, False)
 
                 If (sChk1 = sChk2) Then
                     If (CheckSum = CheckKeyID) Then

@@ -3,7 +3,7 @@ Option Explicit On
 
 Partial Module USBKeyMod
 
-	Private Sub AutoUpgradeKey(ByRef file As AKSHASP.HaspFile, ByRef FeatureNum As aftHASPProdNumEnum, ByRef AppVerValue As Single, ByRef LocalKeyID As Integer, ByRef FileNum As Integer)
+	Private Sub AutoUpgradeKey(ByRef file As AKSHASP.HaspFile, ByRef FeatureNum As renveviaHASPProdNumEnum, ByRef AppVerValue As Single, ByRef LocalKeyID As Integer, ByRef FileNum As Integer)
 		
 		'The AutoUpgradeKey function workds as follows.
 		' First you decide which file has the update code and memory locations
@@ -28,29 +28,29 @@ Partial Module USBKeyMod
 		AutoUpgrade = False
 		
 		Select Case FeatureNum
-			Case aftHASPProdNumEnum.aftHASPProdNumFathom, aftHASPProdNumEnum.aftHASPProdNumArrow, aftHASPProdNumEnum.aftHASPProdNumImpulse, aftHASPProdNumEnum.aftHASPProdNumMercury, aftHASPProdNumEnum.aftHASPProdNumTitan
+			Case renveviaHASPProdNumEnum.renveviaHASPProdNumFathom, renveviaHASPProdNumEnum.renveviaHASPProdNumArrow, renveviaHASPProdNumEnum.renveviaHASPProdNumImpulse, renveviaHASPProdNumEnum.renveviaHASPProdNumMercury, renveviaHASPProdNumEnum.renveviaHASPProdNumTitan
 				Call AutoUpdateCodesForApp(LocalKeyID, AutoUpgrade, NewCode)
 				
-			Case aftHASPProdNumEnum.aftHASPProdNumFthGSC, aftHASPProdNumEnum.aftHASPProdNumAroGSC
+			Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthGSC, renveviaHASPProdNumEnum.renveviaHASPProdNumAroGSC
 				Call AutoUpdateCodesForGSC(LocalKeyID, AutoUpgrade, NewCode)
 				
-			Case aftHASPProdNumEnum.aftHASPProdNumFthXTS, aftHASPProdNumEnum.aftHASPProdNumAroXTS
+			Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthXTS, renveviaHASPProdNumEnum.renveviaHASPProdNumAroXTS
 				Call AutoUpdateCodesForXTS(LocalKeyID, AutoUpgrade, NewCode)
 				
-			Case aftHASPProdNumEnum.aftHASPProdNumFthAPS, aftHASPProdNumEnum.aftHASPProdNumAroAPS
+			Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthAPS, renveviaHASPProdNumEnum.renveviaHASPProdNumAroAPS
 				Call AutoUpdateCodesForAPS(LocalKeyID, AutoUpgrade, NewCode)
 				
-			Case aftHASPProdNumEnum.aftHASPProdNumFthANS, aftHASPProdNumEnum.aftHASPProdNumAroANS
+			Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthANS, renveviaHASPProdNumEnum.renveviaHASPProdNumAroANS
 				Call AutoUpdateCodesForANS(LocalKeyID, AutoUpgrade, NewCode)
 				
-			Case aftHASPProdNumEnum.aftHASPProdNumFthSSL, aftHASPProdNumEnum.aftHASPProdNumImpSSL
+			Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthSSL, renveviaHASPProdNumEnum.renveviaHASPProdNumImpSSL
 				Call AutoUpdateCodesForSSL(LocalKeyID, AutoUpgrade, NewCode)
 				
-			Case aftHASPProdNumEnum.aftHASPProdNumTorneviaData
+			Case renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData
 				'Tornevia data files are not in the AutoUpdate system now.
 				' They are normal modules in the AutoUpgrade system
 				
-			Case aftHASPProdNumEnum.aftHASPProdNumEUS, aftHASPProdNumEnum.aftHASPProdNumSteamCalc, aftHASPProdNumEnum.aftHASPProdNumCPViewer, aftHASPProdNumEnum.aftHASPProdNumCPAddin
+			Case renveviaHASPProdNumEnum.renveviaHASPProdNumEUS, renveviaHASPProdNumEnum.renveviaHASPProdNumSteamCalc, renveviaHASPProdNumEnum.renveviaHASPProdNumCPViewer, renveviaHASPProdNumEnum.renveviaHASPProdNumCPAddin
 				Call AutoUpdateCodesForApp(LocalKeyID, AutoUpgrade, NewCode)
 				
 		End Select

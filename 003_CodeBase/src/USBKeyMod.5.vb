@@ -2,7 +2,7 @@ Imports System.Xml
 
 Partial Module USBKeyMod
 
-    Friend Sub LogIntoUSBKey(ByRef CheckType As Integer, ByRef FeatureNum As aftHASPProdNumEnum, ByRef ReturnMessage As String, ByRef CheckStatus As CopyControl.cccheckEnum, ByRef USBKeyErrorCode As Integer, ByRef KeyType As GlobalMod.aftHASPKeyType, ByRef NumNetUsers As Integer, ByRef ProdSerialNum As Integer, ByRef GetKeyInfo As Boolean)
+    Friend Sub LogIntoUSBKey(ByRef CheckType As Integer, ByRef FeatureNum As renveviaHASPProdNumEnum, ByRef ReturnMessage As String, ByRef CheckStatus As CopyControl.cccheckEnum, ByRef USBKeyErrorCode As Integer, ByRef KeyType As USBKeyMod.renveviaHASPKeyType, ByRef NumNetUsers As Integer, ByRef ProdSerialNum As Integer, ByRef GetKeyInfo As Boolean)
         Dim EncryptStr As String
         Dim InUseInfo As String
         Dim NumUsersStr As String
@@ -15,7 +15,7 @@ Partial Module USBKeyMod
         Dim CRCValue As Integer
         Dim CRCString As String
         Dim InUseError As Integer
-        Dim FeatureError As GlobalMod.aftHASPErrorEnum
+        Dim FeatureError As USBKeyMod.renveviaHASPErrorEnum
         Dim keyFeature As AKSHASP.HaspFeature
         Dim keyFile As AKSHASP.HaspFile
         Dim FileNum As Integer
@@ -47,52 +47,52 @@ Partial Module USBKeyMod
 
         If GlobalMod.DebugTokens Then
             FileNum = FreeFile()
-            FileOpen(FileNum, CommonFiles.BuildFilePath("Token.dbg", 1, 0), OpenMode.Append)
+            FileOpen(FileNum, Common.BuildFilePath("Token.dbg", 1, 0), OpenMode.Append)
             PrintLine(FileNum, "  In LogIntoUSBKey")
             FileClose(FileNum)
         End If
 
         If CheckType = 0 Then
             Select Case FeatureNum
-                Case aftHASPProdNumEnum.aftHASPProdNumFathom, aftHASPProdNumEnum.aftHASPProdNumArrow, aftHASPProdNumEnum.aftHASPProdNumImpulse, aftHASPProdNumEnum.aftHASPProdNumMercury, aftHASPProdNumEnum.aftHASPProdNumTitan, aftHASPProdNumEnum.aftHASPProdNumXStream
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFathom, renveviaHASPProdNumEnum.renveviaHASPProdNumArrow, renveviaHASPProdNumEnum.renveviaHASPProdNumImpulse, renveviaHASPProdNumEnum.renveviaHASPProdNumMercury, renveviaHASPProdNumEnum.renveviaHASPProdNumTitan, renveviaHASPProdNumEnum.renveviaHASPProdNumXStream
                     USBKeyID = 0
-                Case aftHASPProdNumEnum.aftHASPProdNumFthGSC, aftHASPProdNumEnum.aftHASPProdNumAroGSC
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthGSC, renveviaHASPProdNumEnum.renveviaHASPProdNumAroGSC
                     USBKeyIDGST = 0
-                Case aftHASPProdNumEnum.aftHASPProdNumFthXTS, aftHASPProdNumEnum.aftHASPProdNumAroXTS
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthXTS, renveviaHASPProdNumEnum.renveviaHASPProdNumAroXTS
                     USBKeyIDXTS = 0
-                Case aftHASPProdNumEnum.aftHASPProdNumFthSSL, aftHASPProdNumEnum.aftHASPProdNumImpSSL
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthSSL, renveviaHASPProdNumEnum.renveviaHASPProdNumImpSSL
                     USBKeyIDSSL = 0
-                Case aftHASPProdNumEnum.aftHASPProdNumImpPFA
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumImpPFA
                     USBKeyIDPFA = 0
-                Case aftHASPProdNumEnum.aftHASPProdNumFthAPS, aftHASPProdNumEnum.aftHASPProdNumAroAPS
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthAPS, renveviaHASPProdNumEnum.renveviaHASPProdNumAroAPS
                     USBKeyIDAPS = 0
-                Case aftHASPProdNumEnum.aftHASPProdNumFthANS, aftHASPProdNumEnum.aftHASPProdNumAroANS
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthANS, renveviaHASPProdNumEnum.renveviaHASPProdNumAroANS
                     USBKeyIDANS = 0
-                Case aftHASPProdNumEnum.aftHASPProdNumTorneviaData
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData
                     USBKeyIDCPData = 0
             End Select
         Else
             Select Case FeatureNum
-                Case aftHASPProdNumEnum.aftHASPProdNumFathom, aftHASPProdNumEnum.aftHASPProdNumArrow, aftHASPProdNumEnum.aftHASPProdNumImpulse, aftHASPProdNumEnum.aftHASPProdNumMercury, aftHASPProdNumEnum.aftHASPProdNumTitan, aftHASPProdNumEnum.aftHASPProdNumXStream
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFathom, renveviaHASPProdNumEnum.renveviaHASPProdNumArrow, renveviaHASPProdNumEnum.renveviaHASPProdNumImpulse, renveviaHASPProdNumEnum.renveviaHASPProdNumMercury, renveviaHASPProdNumEnum.renveviaHASPProdNumTitan, renveviaHASPProdNumEnum.renveviaHASPProdNumXStream
                     SavedKeyID = USBKeyID
-                Case aftHASPProdNumEnum.aftHASPProdNumFthGSC, aftHASPProdNumEnum.aftHASPProdNumAroGSC
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthGSC, renveviaHASPProdNumEnum.renveviaHASPProdNumAroGSC
                     SavedKeyID = USBKeyIDGST
-                Case aftHASPProdNumEnum.aftHASPProdNumFthXTS, aftHASPProdNumEnum.aftHASPProdNumAroXTS
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthXTS, renveviaHASPProdNumEnum.renveviaHASPProdNumAroXTS
                     SavedKeyID = USBKeyIDXTS
-                Case aftHASPProdNumEnum.aftHASPProdNumFthSSL, aftHASPProdNumEnum.aftHASPProdNumImpSSL
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthSSL, renveviaHASPProdNumEnum.renveviaHASPProdNumImpSSL
                     SavedKeyID = USBKeyIDSSL
-                Case aftHASPProdNumEnum.aftHASPProdNumImpPFA
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumImpPFA
                     SavedKeyID = USBKeyIDPFA
-                Case aftHASPProdNumEnum.aftHASPProdNumFthAPS, aftHASPProdNumEnum.aftHASPProdNumAroAPS
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthAPS, renveviaHASPProdNumEnum.renveviaHASPProdNumAroAPS
                     SavedKeyID = USBKeyIDAPS
-                Case aftHASPProdNumEnum.aftHASPProdNumFthANS, aftHASPProdNumEnum.aftHASPProdNumAroANS
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthANS, renveviaHASPProdNumEnum.renveviaHASPProdNumAroANS
                     SavedKeyID = USBKeyIDANS
-                Case aftHASPProdNumEnum.aftHASPProdNumTorneviaData
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData
                     SavedKeyID = USBKeyIDCPData
             End Select
         End If
 
-        FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorNone
+        FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorNone
         NumTries = 30
         ReturnMessage = ""
 
@@ -109,29 +109,29 @@ Partial Module USBKeyMod
 
         If GlobalMod.DebugTokens Then
             FileNum = FreeFile()
-            FileOpen(FileNum, CommonFiles.BuildFilePath("Token.dbg", 1, 0), OpenMode.Append)
+            FileOpen(FileNum, Common.BuildFilePath("Token.dbg", 1, 0), OpenMode.Append)
             Select Case FeatureNum
-                Case aftHASPProdNumEnum.aftHASPProdNumFathom, aftHASPProdNumEnum.aftHASPProdNumArrow, aftHASPProdNumEnum.aftHASPProdNumImpulse, aftHASPProdNumEnum.aftHASPProdNumMercury, aftHASPProdNumEnum.aftHASPProdNumTitan, aftHASPProdNumEnum.aftHASPProdNumXStream
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFathom, renveviaHASPProdNumEnum.renveviaHASPProdNumArrow, renveviaHASPProdNumEnum.renveviaHASPProdNumImpulse, renveviaHASPProdNumEnum.renveviaHASPProdNumMercury, renveviaHASPProdNumEnum.renveviaHASPProdNumTitan, renveviaHASPProdNumEnum.renveviaHASPProdNumXStream
                     PrintLine(FileNum, "===== Looking for the application on a USB Key =====")
-                Case aftHASPProdNumEnum.aftHASPProdNumFthCST, aftHASPProdNumEnum.aftHASPProdNumAroCST
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthCST, renveviaHASPProdNumEnum.renveviaHASPProdNumAroCST
                     PrintLine(FileNum, "===== Looking for the CST Module on a USB Key =====")
-                Case aftHASPProdNumEnum.aftHASPProdNumFthGSC, aftHASPProdNumEnum.aftHASPProdNumAroGSC
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthGSC, renveviaHASPProdNumEnum.renveviaHASPProdNumAroGSC
                     PrintLine(FileNum, "===== Looking for the GSC Module on a USB Key =====")
-                Case aftHASPProdNumEnum.aftHASPProdNumFthXTS, aftHASPProdNumEnum.aftHASPProdNumAroXTS
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthXTS, renveviaHASPProdNumEnum.renveviaHASPProdNumAroXTS
                     PrintLine(FileNum, "===== Looking for the XTS Module on a USB Key =====")
-                Case aftHASPProdNumEnum.aftHASPProdNumFthSSL, aftHASPProdNumEnum.aftHASPProdNumImpSSL
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthSSL, renveviaHASPProdNumEnum.renveviaHASPProdNumImpSSL
                     PrintLine(FileNum, "===== Looking for the SSL Module on a USB Key =====")
-                Case aftHASPProdNumEnum.aftHASPProdNumImpPFA
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumImpPFA
                     PrintLine(FileNum, "===== Looking for the PFA Module on a USB Key =====")
-                Case aftHASPProdNumEnum.aftHASPProdNumFthAPS, aftHASPProdNumEnum.aftHASPProdNumAroAPS
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthAPS, renveviaHASPProdNumEnum.renveviaHASPProdNumAroAPS
                     PrintLine(FileNum, "===== Looking for the APS Module on a USB Key =====")
-                Case aftHASPProdNumEnum.aftHASPProdNumFthANS, aftHASPProdNumEnum.aftHASPProdNumAroANS
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthANS, renveviaHASPProdNumEnum.renveviaHASPProdNumAroANS
                     PrintLine(FileNum, "===== Looking for the ANS Module on a USB Key =====")
-                Case aftHASPProdNumEnum.aftHASPProdNumFthNSL
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthNSL
                     PrintLine(FileNum, "===== Looking for the NSL Module on a USB Key =====")
-                Case aftHASPProdNumEnum.aftHASPProdNumTorneviaData
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData
                     PrintLine(FileNum, "===== Looking for the Tornevia data on a USB Key =====")
-                Case aftHASPProdNumEnum.aftHASPProdNumEUS, aftHASPProdNumEnum.aftHASPProdNumSteamCalc, aftHASPProdNumEnum.aftHASPProdNumCPViewer, aftHASPProdNumEnum.aftHASPProdNumCPAddin
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumEUS, renveviaHASPProdNumEnum.renveviaHASPProdNumSteamCalc, renveviaHASPProdNumEnum.renveviaHASPProdNumCPViewer, renveviaHASPProdNumEnum.renveviaHASPProdNumCPAddin
                     PrintLine(FileNum, "===== Looking for the application on a USB Key =====")
             End Select
             PrintLine(FileNum, "  CheckType   = " & CStr(CheckType))
@@ -142,38 +142,38 @@ Partial Module USBKeyMod
         OKToProceed = True
 
         If GlobalMod.DebugTokens Then
-            PrintLine(FileNum, "  Looking for feature #" & CommonStrings.ToSTR(FeatureNum) & ".")
+            PrintLine(FileNum, "  Looking for feature #" & GlobalMod.ToSTR(FeatureNum) & ".")
         End If
 
         If CheckType = 0 Or CheckType = 2 Then
             keyFeature = haspApp.FromProgNumFeature(FeatureNum)
             Status = CInt(keyFeature.SetOptions(8192, 0))
             If GlobalMod.DebugTokens Then
-                PrintLine(FileNum, "  SetOptions   = " & CommonStrings.ToSTR(Status))
+                PrintLine(FileNum, "  SetOptions   = " & GlobalMod.ToSTR(Status))
             End If
             haspKey = haspApp.Hasp(keyFeature)
             If haspKey Is Nothing Then
                 If GlobalMod.DebugTokens Then
                     PrintLine(FileNum, "  Error setting key to Feature.")
                 End If
-                FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorCannotFindKey
+                FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorCannotFindKey
                 OKToProceed = False
             End If
         Else
             Select Case FeatureNum
-                Case aftHASPProdNumEnum.aftHASPProdNumFathom
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFathom
                     haspKey = haspKeyProduct
-                Case aftHASPProdNumEnum.aftHASPProdNumFthGSC
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthGSC
                     haspKey = haspKeyGSC
-                Case aftHASPProdNumEnum.aftHASPProdNumFthXTS
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthXTS
                     haspKey = haspKeyXTS
-                Case aftHASPProdNumEnum.aftHASPProdNumFthSSL
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthSSL
                     haspKey = haspKeySSL
-                Case aftHASPProdNumEnum.aftHASPProdNumFthAPS
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthAPS
                     haspKey = haspKeyAPS
-                Case aftHASPProdNumEnum.aftHASPProdNumFthANS
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthANS
                     haspKey = haspKeyANS
-                Case aftHASPProdNumEnum.aftHASPProdNumTorneviaData
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData
                     haspKey = haspKeyTorneviaData
             End Select
         End If
@@ -185,18 +185,18 @@ Partial Module USBKeyMod
             Status = haspKey.Login(vendorCode)
             If Status <> 0 Then
                 If GlobalMod.DebugTokens Then
-                    PrintLine(FileNum, "  Feature #" & CommonStrings.ToSTR(FeatureNum) & " not available: " & StatusCode(Status))
+                    PrintLine(FileNum, "  Feature #" & GlobalMod.ToSTR(FeatureNum) & " not available: " & StatusCode(Status))
                 End If
-                FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorFeatureNotAvailable
+                FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorFeatureNotAvailable
                 OKToProceed = False
             ElseIf GlobalMod.DebugTokens Then
-                PrintLine(FileNum, "  Feature #" & CommonStrings.ToSTR(FeatureNum) & " OK")
+                PrintLine(FileNum, "  Feature #" & GlobalMod.ToSTR(FeatureNum) & " OK")
             End If
         ElseIf Not haspKey.IsLoggedIn() Then
             If GlobalMod.DebugTokens Then
-                PrintLine(FileNum, "  Feature #" & CommonStrings.ToSTR(FeatureNum) & " not logged in: " & StatusCode(Status))
+                PrintLine(FileNum, "  Feature #" & GlobalMod.ToSTR(FeatureNum) & " not logged in: " & StatusCode(Status))
             End If
-            FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorFeatureNotAvailable
+            FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorFeatureNotAvailable
             OKToProceed = False
         End If
 
@@ -210,7 +210,7 @@ Partial Module USBKeyMod
                     If GlobalMod.DebugTokens Then
                         PrintLine(FileNum, "  Error getting the key information: " & StatusCode(keyData.Status))
                     End If
-                    FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorCannotGetKeyInfo
+                    FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorCannotGetKeyInfo
                     OKToProceed = False
                 End If
             End If
@@ -229,36 +229,36 @@ Partial Module USBKeyMod
                     If GlobalMod.DebugTokens Then
                         PrintLine(FileNum, "  Error getting the key ID ")
                     End If
-                    FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorCannotParseXMLData
+                    FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorCannotParseXMLData
                     OKToProceed = False
                 Else
                     KeyID = CInt(xmlNodes.Item(0).InnerText)
                     If GlobalMod.DebugTokens Then
-                        PrintLine(FileNum, "  Read Key ID  = " & CommonStrings.ToSTR(KeyID))
-                        PrintLine(FileNum, "  Saved Key ID = " & CommonStrings.ToSTR(SavedKeyID))
+                        PrintLine(FileNum, "  Read Key ID  = " & GlobalMod.ToSTR(KeyID))
+                        PrintLine(FileNum, "  Saved Key ID = " & GlobalMod.ToSTR(SavedKeyID))
                     End If
                     If CheckType = 0 Then
                         Select Case FeatureNum
-                            Case aftHASPProdNumEnum.aftHASPProdNumFathom, aftHASPProdNumEnum.aftHASPProdNumArrow, aftHASPProdNumEnum.aftHASPProdNumImpulse, aftHASPProdNumEnum.aftHASPProdNumMercury, aftHASPProdNumEnum.aftHASPProdNumTitan, aftHASPProdNumEnum.aftHASPProdNumXStream
+                            Case renveviaHASPProdNumEnum.renveviaHASPProdNumFathom, renveviaHASPProdNumEnum.renveviaHASPProdNumArrow, renveviaHASPProdNumEnum.renveviaHASPProdNumImpulse, renveviaHASPProdNumEnum.renveviaHASPProdNumMercury, renveviaHASPProdNumEnum.renveviaHASPProdNumTitan, renveviaHASPProdNumEnum.renveviaHASPProdNumXStream
                                 USBKeyID = KeyID
-                            Case aftHASPProdNumEnum.aftHASPProdNumFthGSC, aftHASPProdNumEnum.aftHASPProdNumAroGSC
+                            Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthGSC, renveviaHASPProdNumEnum.renveviaHASPProdNumAroGSC
                                 USBKeyIDGST = KeyID
-                            Case aftHASPProdNumEnum.aftHASPProdNumFthXTS, aftHASPProdNumEnum.aftHASPProdNumAroXTS
+                            Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthXTS, renveviaHASPProdNumEnum.renveviaHASPProdNumAroXTS
                                 USBKeyIDXTS = KeyID
-                            Case aftHASPProdNumEnum.aftHASPProdNumFthSSL, aftHASPProdNumEnum.aftHASPProdNumImpSSL
+                            Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthSSL, renveviaHASPProdNumEnum.renveviaHASPProdNumImpSSL
                                 USBKeyIDSSL = KeyID
-                            Case aftHASPProdNumEnum.aftHASPProdNumImpPFA
+                            Case renveviaHASPProdNumEnum.renveviaHASPProdNumImpPFA
                                 USBKeyIDPFA = KeyID
-                            Case aftHASPProdNumEnum.aftHASPProdNumFthAPS, aftHASPProdNumEnum.aftHASPProdNumAroAPS
+                            Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthAPS, renveviaHASPProdNumEnum.renveviaHASPProdNumAroAPS
                                 USBKeyIDAPS = KeyID
-                            Case aftHASPProdNumEnum.aftHASPProdNumFthANS, aftHASPProdNumEnum.aftHASPProdNumAroANS
+                            Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthANS, renveviaHASPProdNumEnum.renveviaHASPProdNumAroANS
                                 USBKeyIDANS = KeyID
-                            Case aftHASPProdNumEnum.aftHASPProdNumTorneviaData
+                            Case renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData
                                 USBKeyIDCPData = KeyID
                         End Select
                     ElseIf CheckType <> 2 Then
                         If Not (KeyID = SavedKeyID) And SavedKeyID > 0 Then
-                            FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorKeyIDMismatch
+                            FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorKeyIDMismatch
                             OKToProceed = False
                         End If
                     End If
@@ -277,7 +277,7 @@ Partial Module USBKeyMod
                     OKToProceed = False
                 Else
                     KeyTypeStr = xmlNodes.Item(0).InnerText
-                    If CommonStrings.ToUpperAFT(KeyTypeStr).Trim() = "UNLIMITED" Then
+                    If GlobalMod.ToUpperAFT(KeyTypeStr).Trim() = "UNLIMITED" Then
                         MaxUsers = 250
                     Else
                         MaxUsers = CInt(KeyTypeStr)
@@ -285,25 +285,25 @@ Partial Module USBKeyMod
                     If MaxUsers = 0 Then
                         xmlNodes = xmlDoc.SelectNodes("hasp_info/keyspec/keycaps/rtc")
                         If xmlNodes Is Nothing Or xmlNodes.Count = 0 Then
-                            KeyType = GlobalMod.aftHASPKeyType.aftHASPKeyTypeMax
+                            KeyType = USBKeyMod.renveviaHASPKeyType.renveviaHASPKeyTypeMax
                         Else
-                            KeyType = GlobalMod.aftHASPKeyType.aftHASPKeyTypeTime
+                            KeyType = USBKeyMod.renveviaHASPKeyType.renveviaHASPKeyTypeTime
                         End If
                     ElseIf MaxUsers = 10 Then
-                        KeyType = GlobalMod.aftHASPKeyType.aftHASPKeyTypeNet10
+                        KeyType = USBKeyMod.renveviaHASPKeyType.renveviaHASPKeyTypeNet10
                     ElseIf MaxUsers = 50 Then
-                        KeyType = GlobalMod.aftHASPKeyType.aftHASPKeyTypeNet50
+                        KeyType = USBKeyMod.renveviaHASPKeyType.renveviaHASPKeyTypeNet50
                     Else
-                        KeyType = GlobalMod.aftHASPKeyType.aftHASPKeyTypeNet250
+                        KeyType = USBKeyMod.renveviaHASPKeyType.renveviaHASPKeyTypeNet250
                     End If
                     If GlobalMod.DebugTokens Then
                         Select Case KeyType
-                            Case GlobalMod.aftHASPKeyType.aftHASPKeyTypeMax
+                            Case USBKeyMod.renveviaHASPKeyType.renveviaHASPKeyTypeMax
                                 PrintLine(FileNum, "  Key Type     = single user stand-alone key")
-                            Case GlobalMod.aftHASPKeyType.aftHASPKeyTypeTime
+                            Case USBKeyMod.renveviaHASPKeyType.renveviaHASPKeyTypeTime
                                 PrintLine(FileNum, "  Key Type     = time-limited, stand-alone key")
                             Case Else
-                                PrintLine(FileNum, "  Key Type     = " & CommonStrings.ToSTR(MaxUsers) & " user network key")
+                                PrintLine(FileNum, "  Key Type     = " & GlobalMod.ToSTR(MaxUsers) & " user network key")
                         End Select
                     End If
                 End If
@@ -315,7 +315,7 @@ Partial Module USBKeyMod
                     If GlobalMod.DebugTokens Then
                         PrintLine(FileNum, "  Failed to get HaspFile object.")
                     End If
-                    FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorGeneralKeyReading
+                    FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorGeneralKeyReading
                     OKToProceed = False
                 End If
             End If
@@ -326,14 +326,14 @@ Partial Module USBKeyMod
                 keyData = keyFile.ReadByte()
                 If 0 <> keyData.Status Then
                     If GlobalMod.DebugTokens Then
-                        PrintLine(FileNum, "  Error getting byte #" & CommonStrings.ToSTR(MemPos) & " from key data version: " & StatusCode(keyData.Status))
+                        PrintLine(FileNum, "  Error getting byte #" & GlobalMod.ToSTR(MemPos) & " from key data version: " & StatusCode(keyData.Status))
                     End If
-                    FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorGeneralKeyReading
+                    FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorGeneralKeyReading
                     OKToProceed = False
                 Else
                     KeyDataVersion = keyData.Integer
                     If GlobalMod.DebugTokens Then
-                        PrintLine(FileNum, "  Key Data     = " & CommonStrings.ToSTR(KeyDataVersion))
+                        PrintLine(FileNum, "  Key Data     = " & GlobalMod.ToSTR(KeyDataVersion))
                     End If
                 End If
             End If
@@ -344,32 +344,32 @@ Partial Module USBKeyMod
                 keyData = keyFile.ReadByte()
                 If 0 <> keyData.Status Then
                     If GlobalMod.DebugTokens Then
-                        PrintLine(FileNum, "  Error getting byte #" & CommonStrings.ToSTR(MemPos) & " from active status: " & StatusCode(keyData.Status))
+                        PrintLine(FileNum, "  Error getting byte #" & GlobalMod.ToSTR(MemPos) & " from active status: " & StatusCode(keyData.Status))
                     End If
-                    FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorGeneralKeyReading
+                    FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorGeneralKeyReading
                     OKToProceed = False
                 Else
                     If GlobalMod.DebugTokens Then
-                        PrintLine(FileNum, "  Key Status   = " & CommonStrings.ToSTR(keyData.Integer))
+                        PrintLine(FileNum, "  Key Status   = " & GlobalMod.ToSTR(keyData.Integer))
                     End If
                     If keyData.Integer <> 1 Then
-                        FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorInactiveKey
+                        FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorInactiveKey
                         OKToProceed = False
                     End If
                 End If
             End If
 
             If OKToProceed And CheckType = 0 And KeyDataVersion >= 2 Then
-                KeyIDStr = CommonStrings.ToSTR(KeyID)
-                CRCValue = Math.Abs(CommonNumbers.GetCRCValue(KeyIDStr))
-                CRCString = CommonStrings.ToSTR(CRCValue)
+                KeyIDStr = GlobalMod.ToSTR(KeyID)
+                CRCValue = Math.Abs(Common.GetCRCValue(KeyIDStr))
+                CRCString = GlobalMod.ToSTR(CRCValue)
                 PairIndex = 0
                 Do While Not String.IsNullOrEmpty(CRCString)
                     If CRCString.Length = 1 Then
-                        IDPairValue = CommonNumbers.CInteger(CRCString, False)
+                        IDPairValue = Common.CInteger(CRCString, False)
                         CRCString = ""
                     Else
-                        IDPairValue = CommonNumbers.CInteger(CRCString.Substring(CRCString.Length - 2), False)
+                        IDPairValue = Common.CInteger(CRCString.Substring(CRCString.Length - 2), False)
                         CRCString = CRCString.Substring(0, CRCString.Length - 2)
                     End If
                     PairIndex += 1
@@ -379,16 +379,16 @@ Partial Module USBKeyMod
                         keyData = keyFile.ReadByte()
                         If 0 <> keyData.Status Then
                             If GlobalMod.DebugTokens Then
-                                PrintLine(FileNum, "  Error getting byte #" & CommonStrings.ToSTR(PairIndex) & " from KeyID: " & StatusCode(keyData.Status))
+                                PrintLine(FileNum, "  Error getting byte #" & GlobalMod.ToSTR(PairIndex) & " from KeyID: " & StatusCode(keyData.Status))
                             End If
-                            FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorGeneralKeyReading
+                            FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorGeneralKeyReading
                             OKToProceed = False
                         Else
                             If GlobalMod.DebugTokens Then
-                                PrintLine(FileNum, "  ID Pair(" & CommonStrings.ToSTR(PairIndex) & ")   = " & CommonStrings.ToSTR(keyData.Integer) & ", " & CommonStrings.ToSTR(IDPairValue))
+                                PrintLine(FileNum, "  ID Pair(" & GlobalMod.ToSTR(PairIndex) & ")   = " & GlobalMod.ToSTR(keyData.Integer) & ", " & GlobalMod.ToSTR(IDPairValue))
                             End If
                             If keyData.Integer <> IDPairValue Then
-                                FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorKeyIDInvalid
+                                FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorKeyIDInvalid
                                 OKToProceed = False
                             End If
                         End If
@@ -401,19 +401,19 @@ Partial Module USBKeyMod
 
             If OKToProceed And CheckType = 0 Then
                 Select Case FeatureNum
-                    Case aftHASPProdNumEnum.aftHASPProdNumFathom, aftHASPProdNumEnum.aftHASPProdNumArrow, aftHASPProdNumEnum.aftHASPProdNumImpulse, aftHASPProdNumEnum.aftHASPProdNumMercury, aftHASPProdNumEnum.aftHASPProdNumTitan, aftHASPProdNumEnum.aftHASPProdNumXStream
+                    Case renveviaHASPProdNumEnum.renveviaHASPProdNumFathom, renveviaHASPProdNumEnum.renveviaHASPProdNumArrow, renveviaHASPProdNumEnum.renveviaHASPProdNumImpulse, renveviaHASPProdNumEnum.renveviaHASPProdNumMercury, renveviaHASPProdNumEnum.renveviaHASPProdNumTitan, renveviaHASPProdNumEnum.renveviaHASPProdNumXStream
                         CheckForInvalidKey(haspKey, KeyID, FileNum, OKToProceed)
-                    Case aftHASPProdNumEnum.aftHASPProdNumEUS, aftHASPProdNumEnum.aftHASPProdNumSteamCalc, aftHASPProdNumEnum.aftHASPProdNumCPViewer, aftHASPProdNumEnum.aftHASPProdNumCPAddin
+                    Case renveviaHASPProdNumEnum.renveviaHASPProdNumEUS, renveviaHASPProdNumEnum.renveviaHASPProdNumSteamCalc, renveviaHASPProdNumEnum.renveviaHASPProdNumCPViewer, renveviaHASPProdNumEnum.renveviaHASPProdNumCPAddin
                         CheckForInvalidKey(haspKey, KeyID, FileNum, OKToProceed)
                 End Select
                 If Not OKToProceed Then
-                    FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorKeyWiped
+                    FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorKeyWiped
                 End If
             End If
 
             xmlDoc = Nothing
             If GlobalMod.DebugTokens Then
-                PrintLine(FileNum, "  OKToProceed  = " & CommonStrings.ToSTR(OKToProceed))
+                PrintLine(FileNum, "  OKToProceed  = " & GlobalMod.ToSTR(OKToProceed))
             End If
         End If
 
@@ -426,7 +426,7 @@ Partial Module USBKeyMod
                 If GlobalMod.DebugTokens Then
                     PrintLine(FileNum, "  Failed to get HaspFile object main memory.")
                 End If
-                FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorGeneralKeyReading
+                FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorGeneralKeyReading
                 OKToProceed = False
             End If
         End If
@@ -444,7 +444,7 @@ Partial Module USBKeyMod
                     If GlobalMod.DebugTokens Then
                         PrintLine(FileNum, "  Failed to determine file size.")
                     End If
-                    FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorGeneralKeyReading
+                    FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorGeneralKeyReading
                     OKToProceed = False
                 End If
             End If
@@ -453,17 +453,17 @@ Partial Module USBKeyMod
         If OKToProceed Then
             MemPos = GetMemoryOffsetFromApp(FeatureNum)
             If GlobalMod.DebugTokens Then
-                PrintLine(FileNum, "  Key ML       = " & CommonStrings.ToSTR(MemPos) & ", " & Convert.ToString(MemPos, 16).ToUpper() & "h")
+                PrintLine(FileNum, "  Key ML       = " & GlobalMod.ToSTR(MemPos) & ", " & Convert.ToString(MemPos, 16).ToUpper() & "h")
             End If
             If MemPos = 0 Then
-                FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorGeneralKeyReading
+                FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorGeneralKeyReading
                 OKToProceed = False
             End If
         End If
 
         If OKToProceed Then
             Select Case FeatureNum
-                Case aftHASPProdNumEnum.aftHASPProdNumTorneviaData
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData
                     AppVerStr = "10"
                     AppVerRun = 1
                 Case Else
@@ -475,14 +475,14 @@ Partial Module USBKeyMod
                 keyData = keyFile.ReadByte()
                 If 0 <> keyData.Status Then
                     If GlobalMod.DebugTokens Then
-                        PrintLine(FileNum, "  Error getting byte #" & CommonStrings.ToSTR(VerByte) & " from version: " & StatusCode(keyData.Status))
+                        PrintLine(FileNum, "  Error getting byte #" & GlobalMod.ToSTR(VerByte) & " from version: " & StatusCode(keyData.Status))
                     End If
-                    FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorGeneralKeyReading
+                    FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorGeneralKeyReading
                     OKToProceed = False
                     Exit For
                 End If
                 If GlobalMod.DebugTokens Then
-                    PrintLine(FileNum, "  Ver byte #" & CommonStrings.ToSTR(VerByte) & "  = " & Convert.ToChar(keyData.Long) & ", " & CommonStrings.ToSTR(keyData.Long))
+                    PrintLine(FileNum, "  Ver byte #" & GlobalMod.ToSTR(VerByte) & "  = " & Convert.ToChar(keyData.Long) & ", " & GlobalMod.ToSTR(keyData.Long))
                 End If
                 AppVerStr &= Convert.ToChar(keyData.Long)
             Next
@@ -493,46 +493,46 @@ Partial Module USBKeyMod
             If AppVerVal < AppVerRun Then
                 If GlobalMod.DebugTokens Then
                     PrintLine(FileNum, "  *** Version Error ***")
-                    PrintLine(FileNum, "  AppVerVal    = " & CommonStrings.ToSTR(AppVerVal))
+                    PrintLine(FileNum, "  AppVerVal    = " & GlobalMod.ToSTR(AppVerVal))
                     PrintLine(FileNum, "  AppVerStr    = " & AppVerStr)
-                    PrintLine(FileNum, "  AppVerRun    = " & CommonStrings.ToSTR(AppVerRun))
+                    PrintLine(FileNum, "  AppVerRun    = " & GlobalMod.ToSTR(AppVerRun))
                 End If
                 OrigAppVerVal = AppVerVal
                 AutoUpgradeKey(keyFile, FeatureNum, AppVerVal, KeyID, FileNum)
                 If AppVerVal < AppVerRun Then
-                    FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorWrongVersion
+                    FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorWrongVersion
                     OKToProceed = False
                 Else
-                    If FeatureNum = aftHASPProdNumEnum.aftHASPProdNumFathom Then
+                    If FeatureNum = renveviaHASPProdNumEnum.renveviaHASPProdNumFathom Then
                         If GlobalMod.DebugTokens Then
                             PrintLine(FileNum, "  Trying to Upgrade Modules")
                         End If
                         UpgradeVer = OrigAppVerVal
-                        AutoUpgradeKey(keyFile, aftHASPProdNumEnum.aftHASPProdNumFthGSC, UpgradeVer, KeyID, FileNum)
+                        AutoUpgradeKey(keyFile, renveviaHASPProdNumEnum.renveviaHASPProdNumFthGSC, UpgradeVer, KeyID, FileNum)
                         UpgradeVer = OrigAppVerVal
-                        AutoUpgradeKey(keyFile, aftHASPProdNumEnum.aftHASPProdNumFthXTS, UpgradeVer, KeyID, FileNum)
+                        AutoUpgradeKey(keyFile, renveviaHASPProdNumEnum.renveviaHASPProdNumFthXTS, UpgradeVer, KeyID, FileNum)
                         UpgradeVer = OrigAppVerVal
-                        AutoUpgradeKey(keyFile, aftHASPProdNumEnum.aftHASPProdNumFthSSL, UpgradeVer, KeyID, FileNum)
+                        AutoUpgradeKey(keyFile, renveviaHASPProdNumEnum.renveviaHASPProdNumFthSSL, UpgradeVer, KeyID, FileNum)
                         UpgradeVer = OrigAppVerVal
-                        AutoUpgradeKey(keyFile, aftHASPProdNumEnum.aftHASPProdNumFthAPS, UpgradeVer, KeyID, FileNum)
+                        AutoUpgradeKey(keyFile, renveviaHASPProdNumEnum.renveviaHASPProdNumFthAPS, UpgradeVer, KeyID, FileNum)
                         UpgradeVer = OrigAppVerVal
-                        AutoUpgradeKey(keyFile, aftHASPProdNumEnum.aftHASPProdNumFthANS, UpgradeVer, KeyID, FileNum)
-                    ElseIf FeatureNum = aftHASPProdNumEnum.aftHASPProdNumArrow Then
+                        AutoUpgradeKey(keyFile, renveviaHASPProdNumEnum.renveviaHASPProdNumFthANS, UpgradeVer, KeyID, FileNum)
+                    ElseIf FeatureNum = renveviaHASPProdNumEnum.renveviaHASPProdNumArrow Then
                         If GlobalMod.DebugTokens Then
                             PrintLine(FileNum, "  Trying to Upgrade Modules")
                         End If
                         UpgradeVer = OrigAppVerVal
-                        AutoUpgradeKey(keyFile, aftHASPProdNumEnum.aftHASPProdNumAroGSC, UpgradeVer, KeyID, FileNum)
+                        AutoUpgradeKey(keyFile, renveviaHASPProdNumEnum.renveviaHASPProdNumAroGSC, UpgradeVer, KeyID, FileNum)
                         UpgradeVer = OrigAppVerVal
-                        AutoUpgradeKey(keyFile, aftHASPProdNumEnum.aftHASPProdNumAroAPS, UpgradeVer, KeyID, FileNum)
+                        AutoUpgradeKey(keyFile, renveviaHASPProdNumEnum.renveviaHASPProdNumAroAPS, UpgradeVer, KeyID, FileNum)
                         UpgradeVer = OrigAppVerVal
-                        AutoUpgradeKey(keyFile, aftHASPProdNumEnum.aftHASPProdNumAroANS, UpgradeVer, KeyID, FileNum)
-                    ElseIf FeatureNum = aftHASPProdNumEnum.aftHASPProdNumImpulse Then
+                        AutoUpgradeKey(keyFile, renveviaHASPProdNumEnum.renveviaHASPProdNumAroANS, UpgradeVer, KeyID, FileNum)
+                    ElseIf FeatureNum = renveviaHASPProdNumEnum.renveviaHASPProdNumImpulse Then
                         If GlobalMod.DebugTokens Then
                             PrintLine(FileNum, "  Trying to Upgrade Modules")
                         End If
                         UpgradeVer = OrigAppVerVal
-                        AutoUpgradeKey(keyFile, aftHASPProdNumEnum.aftHASPProdNumImpSSL, UpgradeVer, KeyID, FileNum)
+                        AutoUpgradeKey(keyFile, renveviaHASPProdNumEnum.renveviaHASPProdNumImpSSL, UpgradeVer, KeyID, FileNum)
                     End If
                 End If
             End If
@@ -559,7 +559,7 @@ Partial Module USBKeyMod
                     PrintLine(FileNum, "  Error - Encryption profile invalid.")
                     PrintLine(FileNum, "  ReturnError = " & ReturnError)
                 End If
-                FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorInvalidEncrypt
+                FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorInvalidEncrypt
                 OKToProceed = False
             ElseIf GlobalMod.DebugTokens Then
                 PrintLine(FileNum, "  Encryption profile matches.")
@@ -567,10 +567,10 @@ Partial Module USBKeyMod
         End If
 
         If OKToProceed And CheckType = 0 And GetKeyInfo Then
-            If KeyType = GlobalMod.aftHASPKeyType.aftHASPKeyTypeMax Or KeyType = GlobalMod.aftHASPKeyType.aftHASPKeyTypeTime Then
+            If KeyType = USBKeyMod.renveviaHASPKeyType.renveviaHASPKeyTypeMax Or KeyType = USBKeyMod.renveviaHASPKeyType.renveviaHASPKeyTypeTime Then
                 MaxUsers = 1
                 If GlobalMod.DebugTokens Then
-                    PrintLine(FileNum, "  Max Users    = " & CommonStrings.ToSTR(MaxUsers) & "  (stand-alone)")
+                    PrintLine(FileNum, "  Max Users    = " & GlobalMod.ToSTR(MaxUsers) & "  (stand-alone)")
                 End If
             Else
                 keyData = haspKey.GetSessionInfo(haspKey.SessionInfo)
@@ -586,12 +586,12 @@ Partial Module USBKeyMod
                     If xmlNodes Is Nothing Or xmlNodes.Count = 0 Then
                         MaxUsers = 1
                         If GlobalMod.DebugTokens Then
-                            PrintLine(FileNum, "  Max Users    = " & CommonStrings.ToSTR(MaxUsers) & "  (error)")
+                            PrintLine(FileNum, "  Max Users    = " & GlobalMod.ToSTR(MaxUsers) & "  (error)")
                         End If
                     Else
                         MaxUsers = CInt(xmlNodes.Item(0).InnerText)
                         If GlobalMod.DebugTokens Then
-                            PrintLine(FileNum, "  Max Users    = " & CommonStrings.ToSTR(MaxUsers) & "  (network)")
+                            PrintLine(FileNum, "  Max Users    = " & GlobalMod.ToSTR(MaxUsers) & "  (network)")
                         End If
                     End If
                     If haspKey.HasLegacy() Then
@@ -613,7 +613,7 @@ Partial Module USBKeyMod
                                 End If
                             ElseIf GlobalMod.DebugTokens Then
                                 PrintLine(FileNum, "  Legacy Obj   = OK")
-                                PrintLine(FileNum, "  Idletime Set = " & CommonStrings.ToSTR(GlobalMod.USBNetworkIdleTimeMin))
+                                PrintLine(FileNum, "  Idletime Set = " & GlobalMod.ToSTR(GlobalMod.USBNetworkIdleTimeMin))
                             End If
                         End If
                     ElseIf GlobalMod.DebugTokens Then
@@ -624,71 +624,71 @@ Partial Module USBKeyMod
         End If
 
         If OKToProceed And GetKeyInfo Then
-            If KeyType = GlobalMod.aftHASPKeyType.aftHASPKeyTypeMax And CheckType = 0 And FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorNone Then
+            If KeyType = USBKeyMod.renveviaHASPKeyType.renveviaHASPKeyTypeMax And CheckType = 0 And FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorNone Then
                 Select Case FeatureNum
-                    Case aftHASPProdNumEnum.aftHASPProdNumFathom, aftHASPProdNumEnum.aftHASPProdNumArrow, aftHASPProdNumEnum.aftHASPProdNumImpulse, aftHASPProdNumEnum.aftHASPProdNumMercury, aftHASPProdNumEnum.aftHASPProdNumTitan, aftHASPProdNumEnum.aftHASPProdNumXStream
+                    Case renveviaHASPProdNumEnum.renveviaHASPProdNumFathom, renveviaHASPProdNumEnum.renveviaHASPProdNumArrow, renveviaHASPProdNumEnum.renveviaHASPProdNumImpulse, renveviaHASPProdNumEnum.renveviaHASPProdNumMercury, renveviaHASPProdNumEnum.renveviaHASPProdNumTitan, renveviaHASPProdNumEnum.renveviaHASPProdNumXStream
                         If COMMON.IsPrevAppRunning() Then
                             COMMON.ShowMessage("Another instance of " & GlobalMod.AFTAppName & " is running. Only one can be run with a USB key.", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Nothing, -1, MessageBoxDefaultButton.Button1, Nothing)
-                            FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorAlreadyRunning
+                            FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorAlreadyRunning
                         End If
                 End Select
             End If
 
-            If Not (KeyType = GlobalMod.aftHASPKeyType.aftHASPKeyTypeMax) And Not (KeyType = GlobalMod.aftHASPKeyType.aftHASPKeyTypeTime) And (CheckType = 0 Or CheckType = 2) And FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorFeatureNotAvailable Then
+            If Not (KeyType = USBKeyMod.renveviaHASPKeyType.renveviaHASPKeyTypeMax) And Not (KeyType = USBKeyMod.renveviaHASPKeyType.renveviaHASPKeyTypeTime) And (CheckType = 0 Or CheckType = 2) And FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorFeatureNotAvailable Then
                 If GlobalMod.DebugTokens Then
                     PrintLine(FileNum, "  Checkin In Use Status")
                 End If
                 CheckForKeyInUse(FeatureNum, AppVerStr, InUseInfo, NumUsersStr, InUseError)
                 If InUseError = 0 Then
-                    If CommonNumbers.CInteger(NumUsersStr, False) = 0 Then
+                    If Common.CInteger(NumUsersStr, False) = 0 Then
                         If GlobalMod.DebugTokens Then
                             PrintLine(FileNum, "  No users found on the key")
                         End If
-                    ElseIf CommonNumbers.CInteger(NumUsersStr, False) = 255 Then
+                    ElseIf Common.CInteger(NumUsersStr, False) = 255 Then
                         If GlobalMod.DebugTokens Then
                             PrintLine(FileNum, "  No license found on the key")
                         End If
                     Else
-                        InUseVerVal = CommonNumbers.CSingle(CommonNumbers.CDecimalRead(AppVerStr), False, False)
-                        If FeatureNum = aftHASPProdNumEnum.aftHASPProdNumTorneviaData Then
+                        InUseVerVal = Common.CSingle(Common.CDecimalRead(AppVerStr), False, False)
+                        If FeatureNum = renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData Then
                             If InUseVerVal >= 1 Then
-                                FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorInUse
+                                FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorInUse
                             End If
                         Else
                             If InUseVerVal >= COMMON.GetAppVersion("") - 0.001 Then
-                                FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorInUse
+                                FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorInUse
                             End If
                         End If
                         If GlobalMod.DebugTokens Then
                             PrintLine(FileNum, "  Num Users    = " & NumUsersStr)
                             PrintLine(FileNum, "  Ver String   = " & AppVerStr)
-                            PrintLine(FileNum, "  Ver Value    = " & CommonStrings.ToSTR(InUseVerVal))
-                            PrintLine(FileNum, "  FeatureError = " & CommonStrings.ToSTR(FeatureError))
+                            PrintLine(FileNum, "  Ver Value    = " & GlobalMod.ToSTR(InUseVerVal))
+                            PrintLine(FileNum, "  FeatureError = " & GlobalMod.ToSTR(FeatureError))
                         End If
                     End If
                 ElseIf GlobalMod.DebugTokens Then
-                    PrintLine(FileNum, "  In Use Error = " & CommonStrings.ToSTR(InUseError))
+                    PrintLine(FileNum, "  In Use Error = " & GlobalMod.ToSTR(InUseError))
                 End If
             End If
-        ElseIf Not OKToProceed And FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorNone Then
-            FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorGeneralKeyReading
+        ElseIf Not OKToProceed And FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorNone Then
+            FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorGeneralKeyReading
         End If
 
-        If FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorNone And CheckType = 0 Then
+        If FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorNone And CheckType = 0 Then
             Select Case FeatureNum
-                Case aftHASPProdNumEnum.aftHASPProdNumFathom
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFathom
                     haspKeyProduct = haspKey
-                Case aftHASPProdNumEnum.aftHASPProdNumFthGSC
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthGSC
                     haspKeyGSC = haspKey
-                Case aftHASPProdNumEnum.aftHASPProdNumFthXTS
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthXTS
                     haspKeyXTS = haspKey
-                Case aftHASPProdNumEnum.aftHASPProdNumFthSSL
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthSSL
                     haspKeySSL = haspKey
-                Case aftHASPProdNumEnum.aftHASPProdNumFthAPS
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthAPS
                     haspKeyAPS = haspKey
-                Case aftHASPProdNumEnum.aftHASPProdNumFthANS
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumFthANS
                     haspKeyANS = haspKey
-                Case aftHASPProdNumEnum.aftHASPProdNumTorneviaData
+                Case renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData
                     haspKeyTorneviaData = haspKey
             End Select
         ElseIf CheckType = 2 Then
@@ -697,20 +697,20 @@ Partial Module USBKeyMod
                 If Status = 0 Then
                     PrintLine(FileNum, "Logout of feature OK")
                 Else
-                    PrintLine(FileNum, "Logout of feature ERROR = " & CommonStrings.ToSTR(Status))
+                    PrintLine(FileNum, "Logout of feature ERROR = " & GlobalMod.ToSTR(Status))
                 End If
             End If
         ElseIf CheckType = 0 Then
             Status = haspKey.Logout()
         End If
 
-        If FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorNone Then
+        If FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorNone Then
             CheckStatus = CopyControl.cccheckEnum.cccheckTokenFound
-        ElseIf FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorWrongVersion Then
+        ElseIf FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorWrongVersion Then
             CheckStatus = CopyControl.cccheckEnum.cccheckWrongVersion
-        ElseIf FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorKeyIDMismatch Then
+        ElseIf FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorKeyIDMismatch Then
             CheckStatus = CopyControl.cccheckEnum.cccheckUSBKeyChanged
-        ElseIf FeatureError = GlobalMod.aftHASPErrorEnum.aftHASPErrorInUse Then
+        ElseIf FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorInUse Then
             CheckStatus = CopyControl.cccheckEnum.cccheckExceededUsers
             ReturnMessage = "A USB key could be found but all licenses may be in use. Please try again later."
         Else
@@ -719,9 +719,9 @@ Partial Module USBKeyMod
         USBKeyErrorCode = FeatureError
 
         If GlobalMod.DebugTokens Then
-            PrintLine(FileNum, "  OKToProceed  = " & CommonStrings.ToSTR(OKToProceed))
-            PrintLine(FileNum, "  FeatureError = " & CommonStrings.ToSTR(FeatureError))
-            PrintLine(FileNum, "  Returning CheckStatus = " & CommonStrings.ToSTR(CheckStatus))
+            PrintLine(FileNum, "  OKToProceed  = " & GlobalMod.ToSTR(OKToProceed))
+            PrintLine(FileNum, "  FeatureError = " & GlobalMod.ToSTR(FeatureError))
+            PrintLine(FileNum, "  Returning CheckStatus = " & GlobalMod.ToSTR(CheckStatus))
             FileClose(FileNum)
         End If
 

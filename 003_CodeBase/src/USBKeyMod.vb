@@ -26,7 +26,7 @@ Partial Module USBKeyMod
     ' Key is configured at the factory with the SAC configuration file.
     ' SAC configuration is a customer selected application number and indicates the customer number that the user belongs to
     '   and what products they may run
-    Private Sub CheckForKeyInUse(ByRef FeatureNum As aftHASPProdNumEnum, ByRef AppVersionString As String, ByRef AppFeatureString As String, ByRef AppNumUsersString As String, ByRef ErrFlag As Integer)
+    Private Sub CheckForKeyInUse(ByRef FeatureNum As renveviaHASPProdNumEnum, ByRef AppVersionString As String, ByRef AppFeatureString As String, ByRef AppNumUsersString As String, ByRef ErrFlag As Integer)
 
         Dim ByteCount As Integer
         ' ErrFlag stays 0 only when every step succeeds. Codes 1 to 5 return at once with the
@@ -125,14 +125,14 @@ Partial Module USBKeyMod
                         If Result.Long = 0 Then
                             ByteCount = 0
                         Else
-                            ByteCount = Int(CommonStrings.ToSTR(Result.Long)) * 10
+                            ByteCount = Int(GlobalMod.ToSTR(Result.Long)) * 10
                         End If
                     Else
 
                         If Result.Long = 0 Then
                             ByteCount = 0
                         Else
-                            ByteCount = ByteCount + Int(CommonStrings.ToSTR(Result.Long))
+                            ByteCount = ByteCount + Int(GlobalMod.ToSTR(Result.Long))
                         End If
                     End If
 

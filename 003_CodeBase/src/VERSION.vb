@@ -102,13 +102,13 @@ Module VERSION
     If VersionType = 0 Then
       If ViewerVersion Then
         'Get rid of the Viewer that is tacked onto the end of the name for the viewer versions
-        VersionString = RENVEVIAAppName.Substring(0, RENVEVIAAppName.Length - 7).Trim + " " & VerStr
+        VersionString = AFTAppName.Substring(0, AFTAppName.Length - 7).Trim + " " & VerStr
       ElseIf DemoType = 0 Then
-        VersionString = RENVEVIAAppName & " " & VerStr
+        VersionString = AFTAppName & " " & VerStr
       Else
         ' When DemoType is nonzero, the last five characters of the name are dropped before the
         ' version is added.
-        VersionString = RENVEVIAAppName.Substring(0, RENVEVIAAppName.Length - 5) & " " & VerStr
+        VersionString = AFTAppName.Substring(0, AFTAppName.Length - 5) & " " & VerStr
       End If
       ' The suffixes are always added in this order: pipe count, then detail, then the minor
       ' version string.
@@ -248,8 +248,8 @@ Module VERSION
 
     ' GetAppVersionString strips the " Viewer" Spacer back off this name for viewer builds, so the
     ' two lengths must stay matched.
-    RENVEVIAAppName = "RENVEVIA " & AppName & Spacer
-    RENVEVIAAppNameVer = "RENVEVIA " & AppNameVer & Spacer
+    AFTAppName = "RENVEVIA " & AppName & Spacer
+    AFTAppNameVer = "RENVEVIA " & AppNameVer & Spacer
 
     'Do we have a demo type?
     DemoType = 0
@@ -370,7 +370,7 @@ Module VERSION
     System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
     ' The cursor is reset first so that a wait cursor left by the caller does not stay over the
     ' message box.
-    Dim Text1 As String = "This operation cannot be performed with the Student Version of " & RENVEVIAAppName & "."
+    Dim Text1 As String = "This operation cannot be performed with the Student Version of " & AFTAppName & "."
     ShowMessage(Text1, MessageBoxButtons.OK, MessageBoxIcon.Information, Nothing, -1, MessageBoxDefaultButton.Button1, Nothing)
 
   End Sub

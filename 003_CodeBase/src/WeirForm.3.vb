@@ -10,22 +10,22 @@ Partial Class WeirForm
     ''' These controls are Public so that shared junction-editor code can reach them; the c-prefixed
     ''' properties below hand out the controls that the shared interfaces expect.
     ''' </summary>
-    Public WithEvents CMB_NotchWidthUnits As RENVEVIAComboBox
+    Public WithEvents CMB_NotchWidthUnits As AFTComboBox
     Public WithEvents TXT_NotchWidth As TextBox
     Public WithEvents LBL_NotchWidth As Label
     Public WithEvents LBL_WeirType As Label
-    Public WithEvents CMB_WeirType As RENVEVIAComboBox
+    Public WithEvents CMB_WeirType As AFTComboBox
     Public WithEvents LBL_NumContractEx As Label
-    Public WithEvents CMB_NumContractions As RENVEVIAComboBox
+    Public WithEvents CMB_NumContractions As AFTComboBox
     Public WithEvents LBL_NumContractions As Label
     Public WithEvents FRM_DownstreamArea As GroupBox
     Public WithEvents OPT_DownstreamArea_Infinite As RadioButton
     Public WithEvents OPT_DownstreamArea_Constant As RadioButton
     Public WithEvents OPT_DownstreamArea_Variable As RadioButton
-    Public WithEvents CMB_DownstreamAreaUnits As RENVEVIAComboBox
+    Public WithEvents CMB_DownstreamAreaUnits As AFTComboBox
     Public WithEvents TXT_DownstreamArea As TextBox
     Public WithEvents GRD_DownstreamArea As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic
-    Public WithEvents CMB_DownstreamBottomElevation As RENVEVIAComboBox
+    Public WithEvents CMB_DownstreamBottomElevation As AFTComboBox
     Public WithEvents TXT_DownstreamBottomElevation As TextBox
     Public WithEvents LBL_DownstreamBottomElevation As Label
     Public WithEvents FRM_Pipes As GroupBox
@@ -36,15 +36,15 @@ Partial Class WeirForm
     Public WithEvents FRM_Elevation As GroupBox
     Public WithEvents CHK_ElevationSame As CheckBox
     Public WithEvents TXT_ElevationOut As TextBox
-    Public WithEvents CMB_ElevationUnits As RENVEVIAComboBox
+    Public WithEvents CMB_ElevationUnits As AFTComboBox
     Public WithEvents TXT_Elevation As TextBox
     Public WithEvents LBL_ElevationOut As Label
     Public WithEvents LBL_ElevationIn As Label
-    Public WithEvents CMB_NotchElevation As RENVEVIAComboBox
+    Public WithEvents CMB_NotchElevation As AFTComboBox
     Public WithEvents TXT_NotchElevation As TextBox
     Public WithEvents LBL_NotchElevation As Label
     Public WithEvents BTN_Help As Button
-    Public WithEvents CMB_InitialTemperatureUnits As RENVEVIAComboBox
+    Public WithEvents CMB_InitialTemperatureUnits As AFTComboBox
     Public WithEvents TXT_InitialTemperature As TextBox
     Public WithEvents LBL_InitialTemperature As Label
 
@@ -86,7 +86,7 @@ Partial Class WeirForm
     ''' One member serves both iCommonJunctionForm and iOverrideCustomJctEditForm, so either
     ''' interface returns the same combo box, and a change made through one shows through the other.
     ''' </summary>
-    Public ReadOnly Property cCMB_CustomList() As RENVEVIAComboBox Implements iCommonJunctionForm.cCMB_CustomList, iOverrideCustomJctEditForm.cCMB_CustomList
+    Public ReadOnly Property cCMB_CustomList() As AFTComboBox Implements iCommonJunctionForm.cCMB_CustomList, iOverrideCustomJctEditForm.cCMB_CustomList
 
         Get
             Return CMB_CustomList
@@ -94,7 +94,7 @@ Partial Class WeirForm
 
     End Property
 
-    Public ReadOnly Property cCMB_Name() As RENVEVIAComboBox Implements iCommonJunctionForm.cCMB_Name, iOverrideCustomJctEditForm.cCMB_Name
+    Public ReadOnly Property cCMB_Name() As AFTComboBox Implements iCommonJunctionForm.cCMB_Name, iOverrideCustomJctEditForm.cCMB_Name
         Get
             Return CMB_Name
         End Get
@@ -161,25 +161,25 @@ Partial Class WeirForm
         End Get
     End Property
 
-    Public ReadOnly Property cCMB_ElevationUnits() As RENVEVIAComboBox Implements iCommonJunctionForm.cCMB_ElevationUnits, iOverrideCustomJctEditForm.cCMB_ElevationUnits
+    Public ReadOnly Property cCMB_ElevationUnits() As AFTComboBox Implements iCommonJunctionForm.cCMB_ElevationUnits, iOverrideCustomJctEditForm.cCMB_ElevationUnits
         Get
             Return CMB_ElevationUnits
         End Get
     End Property
 
-    Public ReadOnly Property cCMB_IconSize() As RENVEVIAComboBox Implements iCommonJunctionForm.cCMB_IconSize, iOverrideCustomJctEditForm.cCMB_IconSize
+    Public ReadOnly Property cCMB_IconSize() As AFTComboBox Implements iCommonJunctionForm.cCMB_IconSize, iOverrideCustomJctEditForm.cCMB_IconSize
         Get
             Return CMB_IconSize
         End Get
     End Property
 
-    Public ReadOnly Property cCMB_InitialPressureUnits() As RENVEVIAComboBox Implements iCommonJunctionForm.cCMB_InitialPressureUnits, iOverrideCustomJctEditForm.cCMB_InitialPressureUnits
+    Public ReadOnly Property cCMB_InitialPressureUnits() As AFTComboBox Implements iCommonJunctionForm.cCMB_InitialPressureUnits, iOverrideCustomJctEditForm.cCMB_InitialPressureUnits
         Get
             Return CMB_InitialPressureUnits
         End Get
     End Property
 
-    Public ReadOnly Property cCMB_InitialTemperatureUnits() As RENVEVIAComboBox Implements iCommonJunctionForm.cCMB_InitialTemperatureUnits, iOverrideCustomJctEditForm.cCMB_InitialTemperatureUnits
+    Public ReadOnly Property cCMB_InitialTemperatureUnits() As AFTComboBox Implements iCommonJunctionForm.cCMB_InitialTemperatureUnits, iOverrideCustomJctEditForm.cCMB_InitialTemperatureUnits
         Get
             Return CMB_InitialTemperatureUnits
         End Get

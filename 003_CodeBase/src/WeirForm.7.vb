@@ -24,7 +24,7 @@ Partial Friend Class WeirForm
             ' stops the frame from being rebuilt with no event.
             If .SelectedIndex >= 0 Then
                 'Set appropriate options for a given event for first transient
-                LoadFieldsforEvent(CType(.RENVEVIAListSelectedValue, eventEnum), FRM_EventTab_FirstEvent, Me, 0)
+                LoadFieldsforEvent(CType(.AFTListSelectedValue, eventEnum), FRM_EventTab_FirstEvent, Me, 0)
             End If
         End With
     End Sub
@@ -34,7 +34,7 @@ Partial Friend Class WeirForm
             ' Same guard as the first event. Index 1 sends the fields to the second event frame.
             If .SelectedIndex >= 0 Then
                 'Set appropriate options for a given event for second transient
-                LoadFieldsforEvent(CType(.RENVEVIAListSelectedValue, eventEnum), FRM_EventTab_SecondEvent, Me, 1)
+                LoadFieldsforEvent(CType(.AFTListSelectedValue, eventEnum), FRM_EventTab_SecondEvent, Me, 1)
             End If
         End With
     End Sub
@@ -616,7 +616,7 @@ Partial Friend Class WeirForm
         '   This subroutine will arrange the controls
         '   based on what type of weir was selected.
 
-        Select Case CMB_WeirType.RENVEVIAListSelectedValue
+        Select Case CMB_WeirType.AFTListSelectedValue
 
             ' The schematic image index follows the weir type order: 0 rectangular, 1 V-notch, 2
             ' suppressed rectangular.
@@ -643,7 +643,7 @@ Partial Friend Class WeirForm
                 ' "Degrees" entry with value 0.
                 With CMB_NotchWidthUnits
                     .BindStart()
-                    .RENVEVIAListAdd("Degrees", 0)
+                    .AFTListAdd("Degrees", 0)
                     .BindEnd()
                 End With
 

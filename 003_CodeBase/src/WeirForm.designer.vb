@@ -7,12 +7,12 @@ Partial Class WeirForm
     Public WithEvents FRM_UpstreamArea As System.Windows.Forms.GroupBox
     Public WithEvents OPT_UpstreamArea_Constant As System.Windows.Forms.RadioButton
     Public WithEvents OPT_UpstreamArea_Variable As System.Windows.Forms.RadioButton
-    Public WithEvents CMB_UpstreamAreaUnits As RENVEVIAComboBox
+    Public WithEvents CMB_UpstreamAreaUnits As AFTComboBox
     Public WithEvents TXT_UpstreamArea As System.Windows.Forms.TextBox
     Public WithEvents GRD_UpstreamArea As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic
     Public WithEvents TXT_UpstreamWeirHeight As System.Windows.Forms.TextBox
-    Public WithEvents CMB_UpstreamWeirHeightUnits As RENVEVIAComboBox
-    Public WithEvents CMB_SurfacePressureUnits As RENVEVIAComboBox
+    Public WithEvents CMB_UpstreamWeirHeightUnits As AFTComboBox
+    Public WithEvents CMB_SurfacePressureUnits As AFTComboBox
     Public WithEvents TXT_SurfacePressure As System.Windows.Forms.TextBox
     Public WithEvents IMG_WeirSchematic As System.Windows.Forms.PictureBox
     Public WithEvents LBL_TankHeightExplanation As System.Windows.Forms.Label
@@ -37,14 +37,14 @@ Partial Class WeirForm
     Public WithEvents OPT_StartTransient_Single As System.Windows.Forms.RadioButton
     Public WithEvents OPT_StartTransient_DualSequential As System.Windows.Forms.RadioButton
     Public WithEvents FRM_EventTab_FirstEvent As System.Windows.Forms.Panel
-    Public WithEvents CMB_EventParameter_FirstEvent As RENVEVIAComboBox
-    Public WithEvents CMB_EventValueUnits_FirstEvent As RENVEVIAComboBox
+    Public WithEvents CMB_EventParameter_FirstEvent As AFTComboBox
+    Public WithEvents CMB_EventValueUnits_FirstEvent As AFTComboBox
     Public WithEvents TXT_EventValue_FirstEvent As System.Windows.Forms.TextBox
-    Public WithEvents CMB_EventFirstLocation_FirstEvent As RENVEVIAComboBox
-    Public WithEvents CMB_EventFirstObject_FirstEvent As RENVEVIAComboBox
-    Public WithEvents CMB_EventSecondLocation_FirstEvent As RENVEVIAComboBox
-    Public WithEvents CMB_EventSecondObject_FirstEvent As RENVEVIAComboBox
-    Public WithEvents CMB_EventOperator_FirstEvent As RENVEVIAComboBox
+    Public WithEvents CMB_EventFirstLocation_FirstEvent As AFTComboBox
+    Public WithEvents CMB_EventFirstObject_FirstEvent As AFTComboBox
+    Public WithEvents CMB_EventSecondLocation_FirstEvent As AFTComboBox
+    Public WithEvents CMB_EventSecondObject_FirstEvent As AFTComboBox
+    Public WithEvents CMB_EventOperator_FirstEvent As AFTComboBox
     Public WithEvents LBL_EventParameter_FirstEvent As System.Windows.Forms.Label
     Public WithEvents LBL_EventValue_FirstEvent As System.Windows.Forms.Label
 End Class
