@@ -318,7 +318,7 @@ End Function
 		'TEST1 - THE APP IS CHECKING INTO SEE IF ANY OTHER COPIES ARE RUNNING - APPLIES ONLY TO PROD. NUMBERS 1, 6, 9, 11 OR 16
 		If CheckType = 0 And ToUpperAFT(Left(LicenseType, 3)) = "STA" Then
 			Select Case iModuleNumber
-				Case renveviaHASPProdNumEnum.renvevia3DMESH, renveviaHASPProdNumEnum.renveviaFANSYS, renveviaHASPProdNumEnum.renveviaPumpSYS, renveviaHASPProdNumEnum.renveviaPIPESYS, renveviaHASPProdNumEnum.renveviaFLOWSYS
+				Case renveviaHASPProdNumEnum.renveviaHASPProdNumFathom, renveviaHASPProdNumEnum.renveviaHASPProdNumArrow, renveviaHASPProdNumEnum.renveviaHASPProdNumImpulse, renveviaHASPProdNumEnum.renveviaHASPProdNumMercury, renveviaHASPProdNumEnum.renveviaHASPProdNumTitan
 					If CodeBase.Common.IsPrevAppRunning Then
 						MsgBox("Another instance of " & AFTAppName & " is running. Only one can be run with a Standalone Crypkey License.", MsgBoxStyle.Exclamation, AFTAppName)
 						LogMessage("Another instance of " & AFTAppName & " is running. Only one can be run with a Standalone Crypkey License.")

@@ -39,7 +39,7 @@ Partial Class NFPAGroupSelectForm
         '
         'BTN_Ok
         '
-        Me.BTN_Ok.Image = My.Resources.Resources.renvevia16_check
+        Me.BTN_Ok.Image = My.Resources.Resources.aft16_check
         Me.BTN_Ok.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.BTN_Ok.Location = New System.Drawing.Point(151, 181)
         Me.BTN_Ok.Name = "BTN_Ok"
@@ -50,7 +50,7 @@ Partial Class NFPAGroupSelectForm
         '
         'BTN_Cancel
         '
-        Me.BTN_Cancel.Image = My.Resources.Resources.renvevia16_db_cancel_2
+        Me.BTN_Cancel.Image = My.Resources.Resources.aft16_db_cancel_2
         Me.BTN_Cancel.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.BTN_Cancel.Location = New System.Drawing.Point(232, 181)
         Me.BTN_Cancel.Name = "BTN_Cancel"

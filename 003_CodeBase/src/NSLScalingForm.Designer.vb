@@ -113,7 +113,7 @@ Partial Class NSLScalingForm
         Me.TAB_RawData.Text = "Raw Data"
         'BTN_EditGrid
         Me.BTN_EditGrid.ContextMenuStrip = Me.mEditGrid
-        Me.BTN_EditGrid.Image = My.Resources.Resources.renvevia16_Table_Draw
+        Me.BTN_EditGrid.Image = My.Resources.Resources.aft16_Table_Draw
         Me.BTN_EditGrid.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.BTN_EditGrid.Location = New System.Drawing.Point(16, 507)
         Me.BTN_EditGrid.Name = "BTN_EditGrid"
@@ -128,7 +128,7 @@ Partial Class NSLScalingForm
         Me.mEditGrid.Name = "ContextMenuStrip1"
         Me.mEditGrid.Size = New System.Drawing.Size(292, 142)
         'mPaste
-        Me.mPaste.Image = My.Resources.Resources.renvevia16_Paste
+        Me.mPaste.Image = My.Resources.Resources.aft16_Paste
         Me.mPaste.Name = "mPaste"
         Me.mPaste.Size = New System.Drawing.Size(291, 22)
         Me.mPaste.Text = "&Paste"
@@ -137,7 +137,7 @@ Partial Class NSLScalingForm
         Me.mClearRawData.Size = New System.Drawing.Size(291, 22)
         Me.mClearRawData.Text = "Clear &Raw Data Table"
         'mClear
-        Me.mClear.Image = My.Resources.Resources.renvevia16_Eraser
+        Me.mClear.Image = My.Resources.Resources.aft16_Eraser
         Me.mClear.Name = "mClear"
         Me.mClear.Size = New System.Drawing.Size(291, 22)
         Me.mClear.Text = "Clear All Data"
@@ -146,7 +146,7 @@ Partial Class NSLScalingForm
         Me.mImport.Size = New System.Drawing.Size(291, 22)
         Me.mImport.Text = "Import From File..."
         'mCopy
-        Me.mCopy.Image = My.Resources.Resources.renvevia16_Copy
+        Me.mCopy.Image = My.Resources.Resources.aft16_Copy
         Me.mCopy.Name = "mCopy"
         Me.mCopy.Size = New System.Drawing.Size(291, 22)
         Me.mCopy.Text = "C&opy to Clipboard"
@@ -158,7 +158,7 @@ Partial Class NSLScalingForm
         Me.mChangeMaxDataPoints.Size = New System.Drawing.Size(291, 22)
         Me.mChangeMaxDataPoints.Text = "Change Maximum Allowed Data Points..."
         'BTN_Graph
-        Me.BTN_Graph.Image = My.Resources.Resources.renvevia16_chart_curve
+        Me.BTN_Graph.Image = My.Resources.Resources.aft16_chart_curve
         Me.BTN_Graph.ImageAlign = System.Drawing.ContentAlignment.TopCenter
         Me.BTN_Graph.Location = New System.Drawing.Point(601, 489)
         Me.BTN_Graph.Name = "BTN_Graph"
@@ -347,7 +347,7 @@ Partial Class NSLScalingForm
         Me.CHK_ScaleupPlots.Text = "Cross-Plot Scale-Up Curves"
         Me.CHK_ScaleupPlots.UseVisualStyleBackColor = True
         'BTN_CustomGraph
-        Me.BTN_CustomGraph.Image = My.Resources.Resources.renvevia16_chart_curve_edit
+        Me.BTN_CustomGraph.Image = My.Resources.Resources.aft16_chart_curve_edit
         Me.BTN_CustomGraph.Location = New System.Drawing.Point(546, 494)
         Me.BTN_CustomGraph.Name = "BTN_CustomGraph"
         Me.BTN_CustomGraph.Size = New System.Drawing.Size(25, 25)
@@ -355,7 +355,7 @@ Partial Class NSLScalingForm
         Me.ToolTip1.SetToolTip(Me.BTN_CustomGraph, "Format Graph")
         Me.BTN_CustomGraph.UseVisualStyleBackColor = True
         'BTN_PrintGraph
-        Me.BTN_PrintGraph.Image = My.Resources.Resources.renvevia16_Print
+        Me.BTN_PrintGraph.Image = My.Resources.Resources.aft16_Print
         Me.BTN_PrintGraph.Location = New System.Drawing.Point(521, 494)
         Me.BTN_PrintGraph.Name = "BTN_PrintGraph"
         Me.BTN_PrintGraph.Size = New System.Drawing.Size(25, 25)
@@ -363,7 +363,7 @@ Partial Class NSLScalingForm
         Me.ToolTip1.SetToolTip(Me.BTN_PrintGraph, "Print Graph")
         Me.BTN_PrintGraph.UseVisualStyleBackColor = True
         'BTN_CopyXYData
-        Me.BTN_CopyXYData.Image = My.Resources.Resources.renvevia16_database_copy
+        Me.BTN_CopyXYData.Image = My.Resources.Resources.aft16_database_copy
         Me.BTN_CopyXYData.Location = New System.Drawing.Point(496, 494)
         Me.BTN_CopyXYData.Name = "BTN_CopyXYData"
         Me.BTN_CopyXYData.Size = New System.Drawing.Size(25, 25)
@@ -634,7 +634,7 @@ Partial Class NSLScalingForm
         Me.BTN_Help.BackColor = System.Drawing.SystemColors.Control
         Me.BTN_Help.Cursor = System.Windows.Forms.Cursors.Default
         Me.BTN_Help.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.BTN_Help.Image = My.Resources.Resources.renvevia16_Help
+        Me.BTN_Help.Image = My.Resources.Resources.aft16_Help
         Me.BTN_Help.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.BTN_Help.Location = New System.Drawing.Point(716, 92)
         Me.BTN_Help.Name = "BTN_Help"
@@ -648,7 +648,7 @@ Partial Class NSLScalingForm
         Me.BTN_Cancel.Cursor = System.Windows.Forms.Cursors.Default
         Me.BTN_Cancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.BTN_Cancel.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.BTN_Cancel.Image = My.Resources.Resources.renvevia16_db_cancel_2
+        Me.BTN_Cancel.Image = My.Resources.Resources.aft16_db_cancel_2
         Me.BTN_Cancel.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.BTN_Cancel.Location = New System.Drawing.Point(716, 62)
         Me.BTN_Cancel.Name = "BTN_Cancel"
@@ -661,7 +661,7 @@ Partial Class NSLScalingForm
         Me.BTN_OK.BackColor = System.Drawing.SystemColors.Control
         Me.BTN_OK.Cursor = System.Windows.Forms.Cursors.Default
         Me.BTN_OK.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.BTN_OK.Image = My.Resources.Resources.renvevia16_check
+        Me.BTN_OK.Image = My.Resources.Resources.aft16_check
         Me.BTN_OK.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.BTN_OK.Location = New System.Drawing.Point(716, 32)
         Me.BTN_OK.Name = "BTN_OK"

@@ -85,7 +85,7 @@ Partial Class PumpGraphForm
         Me.BTN_Close.Cursor = System.Windows.Forms.Cursors.Default
         Me.BTN_Close.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.BTN_Close.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.BTN_Close.Image = Global.CodeBase.My.Resources.Resources.renvevia16_check
+        Me.BTN_Close.Image = Global.CodeBase.My.Resources.Resources.aft16_check
         Me.BTN_Close.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.BTN_Close.Location = New System.Drawing.Point(689, 12)
         Me.BTN_Close.Name = "BTN_Close"

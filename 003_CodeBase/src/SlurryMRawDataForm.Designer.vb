@@ -159,7 +159,7 @@
             Me.BTN_Help.BackColor = System.Drawing.SystemColors.Control
             Me.BTN_Help.Cursor = System.Windows.Forms.Cursors.Default
             Me.BTN_Help.ForeColor = System.Drawing.SystemColors.ControlText
-            Me.BTN_Help.Image = My.Resources.Resources.renvevia16_Help
+            Me.BTN_Help.Image = My.Resources.Resources.aft16_Help
             Me.BTN_Help.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
             Me.BTN_Help.Location = New System.Drawing.Point(693, 478)
             Me.BTN_Help.Name = "BTN_Help"
@@ -175,7 +175,7 @@
             Me.BTN_Cancel.Cursor = System.Windows.Forms.Cursors.Default
             Me.BTN_Cancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
             Me.BTN_Cancel.ForeColor = System.Drawing.SystemColors.ControlText
-            Me.BTN_Cancel.Image = My.Resources.Resources.renvevia16_db_cancel_2
+            Me.BTN_Cancel.Image = My.Resources.Resources.aft16_db_cancel_2
             Me.BTN_Cancel.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
             Me.BTN_Cancel.Location = New System.Drawing.Point(590, 478)
             Me.BTN_Cancel.Name = "BTN_Cancel"
@@ -190,7 +190,7 @@
             Me.BTN_OK.BackColor = System.Drawing.SystemColors.Control
             Me.BTN_OK.Cursor = System.Windows.Forms.Cursors.Default
             Me.BTN_OK.ForeColor = System.Drawing.SystemColors.ControlText
-            Me.BTN_OK.Image = My.Resources.Resources.renvevia16_check
+            Me.BTN_OK.Image = My.Resources.Resources.aft16_check
             Me.BTN_OK.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
             Me.BTN_OK.Location = New System.Drawing.Point(494, 478)
             Me.BTN_OK.Name = "BTN_OK"
@@ -225,14 +225,14 @@
             '
             'mPaste
             '
-            Me.mPaste.Image = My.Resources.Resources.renvevia16_Paste
+            Me.mPaste.Image = My.Resources.Resources.aft16_Paste
             Me.mPaste.Name = "mPaste"
             Me.mPaste.Size = New System.Drawing.Size(291, 22)
             Me.mPaste.Text = "&Paste"
             '
             'mClear
             '
-            Me.mClear.Image = My.Resources.Resources.renvevia16_Eraser_2
+            Me.mClear.Image = My.Resources.Resources.aft16_Eraser_2
             Me.mClear.Name = "mClear"
             Me.mClear.Size = New System.Drawing.Size(291, 22)
             Me.mClear.Text = "Clear All Data"
@@ -245,7 +245,7 @@
             '
             'mCopy
             '
-            Me.mCopy.Image = My.Resources.Resources.renvevia16_Copy
+            Me.mCopy.Image = My.Resources.Resources.aft16_Copy
             Me.mCopy.Name = "mCopy"
             Me.mCopy.Size = New System.Drawing.Size(291, 22)
             Me.mCopy.Text = "C&opy to Clipboard"
@@ -302,7 +302,7 @@
             'BTN_EditGrid
             '
             Me.BTN_EditGrid.ContextMenuStrip = Me.mEditGrid
-            Me.BTN_EditGrid.Image = My.Resources.Resources.renvevia16_Table_Draw
+            Me.BTN_EditGrid.Image = My.Resources.Resources.aft16_Table_Draw
             Me.BTN_EditGrid.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
             Me.BTN_EditGrid.Location = New System.Drawing.Point(10, 472)
             Me.BTN_EditGrid.Name = "BTN_EditGrid"

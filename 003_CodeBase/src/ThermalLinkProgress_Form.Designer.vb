@@ -255,7 +255,7 @@
         Me.BTN_ViewOutput.Cursor = System.Windows.Forms.Cursors.Default
         Me.BTN_ViewOutput.Enabled = False
         Me.BTN_ViewOutput.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.BTN_ViewOutput.Image = My.Resources.Resources.renvevia16_Datasheet_View
+        Me.BTN_ViewOutput.Image = My.Resources.Resources.aft16_Datasheet_View
         Me.BTN_ViewOutput.Location = New System.Drawing.Point(234, 4)
         Me.BTN_ViewOutput.Name = "BTN_ViewOutput"
         Me.BTN_ViewOutput.RightToLeft = System.Windows.Forms.RightToLeft.No
