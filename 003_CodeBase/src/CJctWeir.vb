@@ -3,7 +3,6 @@ Option Explicit On
 
 Imports C1.Win.C1FlexGrid
 Imports C1.Win.C1FlexGrid.Classic
-Imports GlobalMod
 ''' <summary>
 ''' Weir junction type data for a CJctCommon parent, which is reached through
 ''' JctObj(ParentJctIndex). Inputs are stored in user units, each with its own units string, and a
