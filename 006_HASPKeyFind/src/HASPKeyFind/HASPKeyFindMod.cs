@@ -115,7 +115,7 @@ namespace HASPKeyFind
             userchangeAddFirstUser = 2
         }
 
-        private static string DecimalSymbol;
+        private static string DecimalSymbol = Strings.Mid(Strings.Format(1, "0.0"), 2, 1);
         private const string Comma = ",";
 
         private static AKSHASP.HaspApplication haspApp;
@@ -699,8 +699,7 @@ namespace HASPKeyFind
                 ReturnError = "";
                 ReturnString = "";
                 long Length = Strings.Len(EncryptString);
-                Type classType = System.Type.GetTypeFromCLSID(new Guid("DC021E48-1883-44FE-83B9-45F4D9C71BEB"));
-                AKSHASP.HaspApplication haspApplication = (AKSHASP.HaspApplication)Activator.CreateInstance(classType);
+                AKSHASP.HaspApplication haspApplication = new AKSHASP.HaspApplication();
                 AKSHASP.HaspCollection collection = (AKSHASP.HaspCollection)haspApplication.Collection;
                 if (null == collection)
                 {

@@ -46,7 +46,7 @@ namespace HASPKeyFind.My
                         {
 
                             // Attempt to establish a handler for the shutdown of the application so that we can save settings.
-                            global::Microsoft.VisualBasic.ApplicationServices.ApplicationBase app = My.MyProject.Application;
+                            global::Microsoft.VisualBasic.ApplicationServices.WindowsFormsApplicationBase app = My.MyProject.Application;
                             app.Shutdown += new global::Microsoft.VisualBasic.ApplicationServices.ShutdownEventHandler(AutoSaveSettings);
                             MySettings.addedHandler = true;
                         }
