@@ -10,13 +10,17 @@ log=$(mktemp)
 
 # Projects built, in order (stand-ins first, then the parts, then the tests).
 projects=(
+  stubs/AKSHASP/AKSHASP.csproj
   004_IQTransfer/src/IQTransfer.vbproj
   002_CodeBase/src/CodeBase.vbproj
   tests/IQTransfer.Tests/IQTransfer.Tests.vbproj
+  006_HASPKeyFind/src/HASPKeyFind.csproj
+  tests/HASPKeyFind.Tests/HASPKeyFind.Tests.csproj
 )
 # net48 test assemblies run under mono.
 mono_tests=(
   tests/IQTransfer.Tests/bin/Debug/net48/IQTransfer.Tests.dll
+  tests/HASPKeyFind.Tests/bin/Debug/net48/HASPKeyFind.Tests.dll
 )
 # test projects run with dotnet test.
 dotnet_tests=(
