@@ -13,7 +13,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 			Case FluidTypeEnum.FluidTypeCustom
 				BTN_Add.Enabled = True
 			Case FluidTypeEnum.FluidTypeTornevia
-				If TorneviaStatus = TorneviaStatusEnum.TorneviaAvailable Then
+				If TorneviaStatus = TorneviaStatusEnum.torneviaLoaded Then
 					BTN_Add.Enabled = True
 				Else
 					BTN_Add.Enabled = False
