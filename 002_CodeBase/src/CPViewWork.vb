@@ -1621,7 +1621,7 @@ Friend Module CPViewWork
     'add the data for a loaded or purecomponent
 
     With WorkingFluidObj
-      ' CPFluidIR above 0 means a pure fluid; otherwise the working fluid is built as a mixture.
+      ' CPFluid_IR above 0 means a pure fluid; otherwise the working fluid is built as a mixture.
       If Len(.FluidName) > 0 Then
         Select Case WorkingFluidObj.CPFluid_IR
           Case Is > 0
@@ -1757,7 +1757,8 @@ Friend Module CPViewWork
     WorkingFluidObj = New CFluid
 
     With WorkingFluidObj
-      .FluidType = FluidType
+      ' CFluid keeps a Tornevia fluid as type 2 (pure) or 3 (mixture); its record is written by type.
+      .FluidType = If(FluidType = Fluid.FluidTypes.Mixture, 3, 2)
       .MixtureFractionType = MixtureBasis
 
       If Fluid.SysPropFluidType(thisTreeNode.Name) = 1 Then

@@ -1170,12 +1170,12 @@ ReadOutputPrefErr:
         If currentLine > 0 Then
             WorkingFluidObj = Nothing
             ' A new fluid object replaces the previous one. The basis read from the file is then
-            ' replaced by the fluid's own fraction type.
+            ' replaced by the fluid's own fraction type, where the fluid record holds one.
             WorkingFluidObj = New CFluid()
             WorkingFluidObj.ParseData(inputString)
 
             'Update the mixture basis...
-            MixtureBasis = WorkingFluidObj.MixtureFractionType
+            If WorkingFluidObj.MixtureFractionType > 0 Then MixtureBasis = WorkingFluidObj.MixtureFractionType
 
             'Add this data to the tree...
             LoadTorneviaIntoTree()
