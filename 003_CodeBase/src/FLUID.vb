@@ -3,15 +3,6 @@ Option Explicit On
 
 Partial Friend Module FLUID
 
-    Friend Enum phaseEnum
-        phaseSupercritical = -3
-        phaseSuperheated = -2
-        phaseSubcooled = -1
-        phaseSaturatedLiquid = 0
-        phaseSaturatedVapor = 1
-        phaseSaturated = 2
-    End Enum
-
     Friend Enum stmcalcPropEnum
         stmcalcPressure = 1
         stmcalcTemperature = 2
@@ -295,36 +286,6 @@ Partial Friend Module FLUID
         End If
 
         CheckTorneviaVersion = versionOfCPDatabase
-
-    End Function
-
-    ''' <summary>
-    ''' Returns the first line of the file as the version. Any failure to open or read returns
-    ''' "0".
-    ''' </summary>
-    Friend Function GetCPVersionFromFile(ByRef CPVerFilePath As String) As String
-        Dim CPVersion As String
-        Dim LocalFileNum As Integer
-        Dim ContentsOfVersionFile As String
-
-
-        Try
-            LocalFileNum = FreeFile()
-            FileOpen(LocalFileNum, CPVerFilePath, OpenMode.Input, OpenAccess.Default, OpenShare.Shared, -1)
-            ContentsOfVersionFile = LineInput(LocalFileNum)
-            FileClose(LocalFileNum)
-
-            CPVersion = ContentsOfVersionFile
-        Catch ex As Exception
-            If (LocalFileNum > 0) Then
-                FileClose(LocalFileNum)
-            End If
-
-            CPVersion = "0"
-        End Try
-
-
-        Return CPVersion
 
     End Function
 
