@@ -10,13 +10,17 @@ log=$(mktemp)
 
 # Projects built, in order (stand-ins first, then the parts, then the tests).
 projects=(
+  stubs/C1.Win.C1FlexGrid/C1.Win.C1FlexGrid.csproj
+  stubs/C1.Win.C1FlexGrid.Classic/C1.Win.C1FlexGrid.Classic.csproj
   004_IQTransfer/src/IQTransfer.vbproj
   002_CodeBase/src/CodeBase.vbproj
   tests/IQTransfer.Tests/IQTransfer.Tests.vbproj
+  tests/CodeBase.Grid.Tests/CodeBase.Grid.Tests.vbproj
 )
 # net48 test assemblies run under mono.
 mono_tests=(
   tests/IQTransfer.Tests/bin/Debug/net48/IQTransfer.Tests.dll
+  tests/CodeBase.Grid.Tests/bin/Debug/net48/CodeBase.Grid.Tests.dll
 )
 # test projects run with dotnet test.
 dotnet_tests=(

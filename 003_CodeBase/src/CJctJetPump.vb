@@ -364,54 +364,54 @@ Public Sub LoadJctTypeMDHeader(ByRef LocalGrid As C1.Win.C1FlexGrid.Classic.C1Fl
                 GridCol = GridCol + 1
                 .Col = GridCol
                 .Text = "P Ratio @" & vbCrLf & "Zero Flow"
-                SetGridColAlignment(LocalGrid, C1.Win.C1FlexGrid.TextAlignEnum.RightBottom, GridCol, 1, C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
+                SetGridColAlignment(LocalGrid, Global.C1.Win.C1FlexGrid.TextAlignEnum.RightBottom, GridCol, 1, Global.C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
             Case jctjetpumplistItems.jctjetpumpPRatioMax
                 GridCol = GridCol + 1
                 .Col = GridCol
                 .Text = "P Ratio @" & vbCrLf & "Max Flow"
-                SetGridColAlignment(LocalGrid, C1.Win.C1FlexGrid.TextAlignEnum.RightBottom, GridCol, 1, C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
+                SetGridColAlignment(LocalGrid, Global.C1.Win.C1FlexGrid.TextAlignEnum.RightBottom, GridCol, 1, Global.C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
             Case jctjetpumplistItems.jctjetpumpMaxFlow
                 GridCol = GridCol + 1
                 .Col = GridCol
                 .Text = "Max Flow"
-                SetGridColAlignment(LocalGrid, C1.Win.C1FlexGrid.TextAlignEnum.RightBottom, GridCol, 1, C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
+                SetGridColAlignment(LocalGrid, Global.C1.Win.C1FlexGrid.TextAlignEnum.RightBottom, GridCol, 1, Global.C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
             Case jctjetpumplistItems.jctjetpumpSupplyFlow
                 GridCol = GridCol + 1
                 .Col = GridCol
                 .Text = "Supply Flow"
-                SetGridColAlignment(LocalGrid, C1.Win.C1FlexGrid.TextAlignEnum.RightBottom, GridCol, 1, C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
+                SetGridColAlignment(LocalGrid, Global.C1.Win.C1FlexGrid.TextAlignEnum.RightBottom, GridCol, 1, Global.C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
                 GridCol = GridCol + 1
                 .Col = GridCol
                 .Text = "Supply Flow" & vbCrLf & "Units"
-                SetGridColAlignment(LocalGrid, C1.Win.C1FlexGrid.TextAlignEnum.LeftBottom, GridCol, 1, C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
+                SetGridColAlignment(LocalGrid, Global.C1.Win.C1FlexGrid.TextAlignEnum.LeftBottom, GridCol, 1, Global.C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
             Case jctjetpumplistItems.jctjetpumpSupplyPressure
                 GridCol = GridCol + 1
                 .Col = GridCol
                 .Text = "Supply Pressure"
-                SetGridColAlignment(LocalGrid, C1.Win.C1FlexGrid.TextAlignEnum.RightBottom, GridCol, 1, C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
+                SetGridColAlignment(LocalGrid, Global.C1.Win.C1FlexGrid.TextAlignEnum.RightBottom, GridCol, 1, Global.C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
                 GridCol = GridCol + 1
                 .Col = GridCol
                 .Text = "Supply Pressure" & vbCrLf & "Units"
-                SetGridColAlignment(LocalGrid, C1.Win.C1FlexGrid.TextAlignEnum.LeftBottom, GridCol, 1, C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
+                SetGridColAlignment(LocalGrid, Global.C1.Win.C1FlexGrid.TextAlignEnum.LeftBottom, GridCol, 1, Global.C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
             Case jctjetpumplistItems.jctjetpumpSupplyTemp
                 GridCol = GridCol + 1
                 .Col = GridCol
                 .Text = "Supply Temperature"
-                SetGridColAlignment(LocalGrid, C1.Win.C1FlexGrid.TextAlignEnum.RightBottom, GridCol, 1, C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
+                SetGridColAlignment(LocalGrid, Global.C1.Win.C1FlexGrid.TextAlignEnum.RightBottom, GridCol, 1, Global.C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
                 GridCol = GridCol + 1
                 .Col = GridCol
                 .Text = "Supply Temperature" & vbCrLf & "Units"
-                SetGridColAlignment(LocalGrid, C1.Win.C1FlexGrid.TextAlignEnum.LeftBottom, GridCol, 1, C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
+                SetGridColAlignment(LocalGrid, Global.C1.Win.C1FlexGrid.TextAlignEnum.LeftBottom, GridCol, 1, Global.C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
             Case jctjetpumplistItems.jctjetpumplistOptFlag
                 GridCol = GridCol + 1
                 .Col = GridCol
                 .Text = "Sizing" & vbCrLf & "Level"
-                SetGridColAlignment(LocalGrid, C1.Win.C1FlexGrid.TextAlignEnum.CenterBottom, GridCol, 1, C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
+                SetGridColAlignment(LocalGrid, Global.C1.Win.C1FlexGrid.TextAlignEnum.CenterBottom, GridCol, 1, Global.C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
             Case jctjetpumplistItems.jctjetpumplistCostDBDesc
                 GridCol = GridCol + 1
                 .Col = GridCol
                 .Text = "Jct. Cost" & vbCrLf & "Database"
-                SetGridColAlignment(LocalGrid, C1.Win.C1FlexGrid.TextAlignEnum.LeftBottom, GridCol, 1, C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
+                SetGridColAlignment(LocalGrid, Global.C1.Win.C1FlexGrid.TextAlignEnum.LeftBottom, GridCol, 1, Global.C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
         End Select
     End With
 End Sub
@@ -637,7 +637,7 @@ Public Function CopyJctTypeDataFromGrid(ByRef SourceJct As CJctCommon, ByRef GEG
         ' Only rows whose column 1 box is checked are copied, and their row data is matched
         ' against the item IDs.
         For Row = 0 To GEGrid.Rows - 1
-            If GEGrid.Cell(C1.Win.C1FlexGrid.Classic.CellPropertySettings.flexcpChecked, Row, 1) = C1.Win.C1FlexGrid.Classic.CellCheckedSettings.flexChecked Then
+            If GEGrid.Cell(Global.C1.Win.C1FlexGrid.Classic.CellPropertySettings.flexcpChecked, Row, 1) = Global.C1.Win.C1FlexGrid.Classic.CellCheckedSettings.flexChecked Then
                 Select Case GEGrid.RowData(Row)
                     Case CJctJetPump.jctjetpumplistItems.jctjetpumpPRatioZero : PRatioZeroFlowRatio = .PRatioZeroFlowRatio
                     Case CJctJetPump.jctjetpumplistItems.jctjetpumpPRatioMax : PRatioMaxFlowRatio = .PRatioMaxFlowRatio

@@ -550,9 +550,9 @@ Friend Class CJctVolBal
             For RowNum = .Rows - 1 To 0 Step -1
                 ' This junction has one elevation, so the inlet row is relabelled and the outlet
                 ' row is dropped.
-                If .Cell(C1.Win.C1FlexGrid.Classic.CellPropertySettings.flexcpText, RowNum, 3) = "Inlet Elevation" Then
+                If .Cell(Global.C1.Win.C1FlexGrid.Classic.CellPropertySettings.flexcpText, RowNum, 3) = "Inlet Elevation" Then
                     .TextMatrix(RowNum, 3) = "Elevation"
-                ElseIf .Cell(C1.Win.C1FlexGrid.Classic.CellPropertySettings.flexcpText, RowNum, 3) = "Outlet Elevation" Then
+                ElseIf .Cell(Global.C1.Win.C1FlexGrid.Classic.CellPropertySettings.flexcpText, RowNum, 3) = "Outlet Elevation" Then
                     .RemoveItem(RowNum)
                 End If
             Next

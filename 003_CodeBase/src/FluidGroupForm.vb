@@ -156,8 +156,8 @@ Friend Class FluidGroupForm
 
         Call SetFonts(Me)
 
-        GRD_Groups.AllowSorting = C1.Win.C1FlexGrid.AllowSortingEnum.None
-        GRD_Fluid.AllowSorting = C1.Win.C1FlexGrid.AllowSortingEnum.None
+        GRD_Groups.AllowSorting = Global.C1.Win.C1FlexGrid.AllowSortingEnum.None
+        GRD_Fluid.AllowSorting = Global.C1.Win.C1FlexGrid.AllowSortingEnum.None
 
         ' The temporary pipe only carries group fluid data to and from the properties dialog.
         FormPipeObj = Nothing

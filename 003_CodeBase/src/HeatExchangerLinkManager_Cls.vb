@@ -1324,9 +1324,9 @@ Public Class HeatExchangerLinkManager_Cls
     End Enum
     Friend Sub SetLinkGridAlignment(ByRef LocalGrid As AFTGrid)
         Dim ColIndex As Integer
-        SetGridColAlignment(LocalGrid, C1.Win.C1FlexGrid.TextAlignEnum.CenterTop, grdHeatExchangerLinkEnum.grdLinkColFixed, 1, C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
+        SetGridColAlignment(LocalGrid, Global.C1.Win.C1FlexGrid.TextAlignEnum.CenterTop, grdHeatExchangerLinkEnum.grdLinkColFixed, 1, Global.C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
         For ColIndex = grdHeatExchangerLinkEnum.grdLinkColFathomJctTag To grdHeatExchangerLinkEnum.grdLinkColArrowJctTag
-            SetGridColAlignment(LocalGrid, C1.Win.C1FlexGrid.TextAlignEnum.RightBottom, ColIndex, 1, C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
+            SetGridColAlignment(LocalGrid, Global.C1.Win.C1FlexGrid.TextAlignEnum.RightBottom, ColIndex, 1, Global.C1.Win.C1FlexGrid.TextAlignEnum.CenterTop)
         Next
     End Sub
     Friend Sub FillLinkGrid(ByRef LocalGrid As AFTGrid, MakeGridReadOnly As Boolean)
@@ -1354,7 +1354,7 @@ Public Class HeatExchangerLinkManager_Cls
             Next LinkIndex
         End With
         SizeLinkGrid(LocalGrid)
-        If MakeGridReadOnly Then LocalGrid.Editable = C1.Win.C1FlexGrid.Classic.EditableSettings.flexEDNone
+        If MakeGridReadOnly Then LocalGrid.Editable = Global.C1.Win.C1FlexGrid.Classic.EditableSettings.flexEDNone
         With LocalGrid
             .Row = -1
             .Col = -1

@@ -202,17 +202,17 @@
             '
             'GRD_Data
             '
-            Me.GRD_Data.AllowUserResizing = C1.Win.C1FlexGrid.Classic.AllowUserResizeSettings.flexResizeNone
+            Me.GRD_Data.AllowUserResizing = Global.C1.Win.C1FlexGrid.Classic.AllowUserResizeSettings.flexResizeNone
             Me.GRD_Data.ColumnInfo = "10,1,0,0,0,95,Columns:"
-            Me.GRD_Data.Editable = C1.Win.C1FlexGrid.Classic.EditableSettings.flexEDKbdMouse
-            Me.GRD_Data.ExplorerBar = C1.Win.C1FlexGrid.Classic.ExplorerBarSettings.flexExSortShow
+            Me.GRD_Data.Editable = Global.C1.Win.C1FlexGrid.Classic.EditableSettings.flexEDKbdMouse
+            Me.GRD_Data.ExplorerBar = Global.C1.Win.C1FlexGrid.Classic.ExplorerBarSettings.flexExSortShow
             Me.GRD_Data.GridColorFixed = System.Drawing.SystemColors.ControlDark
             Me.GRD_Data.Location = New System.Drawing.Point(10, 9)
             Me.GRD_Data.Name = "GRD_Data"
             Me.GRD_Data.NodeClosedPicture = Nothing
             Me.GRD_Data.NodeOpenPicture = Nothing
             Me.GRD_Data.OutlineCol = -1
-            Me.GRD_Data.ShowButtons = C1.Win.C1FlexGrid.ShowButtonsEnum.Always
+            Me.GRD_Data.ShowButtons = Global.C1.Win.C1FlexGrid.ShowButtonsEnum.Always
             Me.GRD_Data.Size = New System.Drawing.Size(249, 425)
             Me.GRD_Data.TabIndex = 12
             Me.GRD_Data.TreeColor = System.Drawing.Color.DarkGray

@@ -363,7 +363,7 @@ Partial Friend Class WeirForm
             Case mClear.Name
                 ' Clearing content also wipes the header cells, so they are rebuilt right after
                 ' for the tab that is open.
-                g.Clear(C1.Win.C1FlexGrid.ClearFlags.Content)
+                g.Clear(Global.C1.Win.C1FlexGrid.ClearFlags.Content)
                 If TAB_Specs.SelectedTab Is TAB_WeirModel Then
                     'Weir Model info tab selected
                     Call LoadAreaGridHeaders(g, UnitString)
