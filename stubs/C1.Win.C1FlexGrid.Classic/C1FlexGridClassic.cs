@@ -320,9 +320,16 @@ namespace C1.Win.C1FlexGrid.Classic
         {
             get
             {
-                if (editing) return editor.Text;
+                if (editing) return EditorText();
                 return row >= 0 && col >= 0 && row < rows.Count && col < cols.Count ? rows[row].Cells[col].Text : "";
             }
+        }
+
+        // A drop-down list closed with no item picked leaves the cell's text as it was.
+        string EditorText()
+        {
+            var combo = editor as ComboBox;
+            return combo != null && combo.SelectedIndex < 0 ? rows[editRow].Cells[editCol].Text : editor.Text;
         }
 
         string ListFor(int c) { return ComboList.Length > 0 ? ComboList : cols[c].ComboList; }
@@ -384,7 +391,7 @@ namespace C1.Win.C1FlexGrid.Classic
             ValidateEdit?.Invoke(this, v);
             if (v.Cancel) return false;
             int r = editRow, c = editCol;
-            rows[r].Cells[c].Text = editor.Text;
+            rows[r].Cells[c].Text = EditorText();
             CloseEditor();
             AfterEdit?.Invoke(this, new RowColEventArgs(r, c));
             return true;
@@ -450,7 +457,7 @@ namespace C1.Win.C1FlexGrid.Classic
         protected override void OnKeyPress(KeyPressEventArgs e)
         {
             base.OnKeyPress(e);
-            if (!char.IsControl(e.KeyChar) && row >= 0 && col >= 0 && rows[row].Cells[col].Checked == 0 && !ListFor(col).Contains("|"))
+            if (!char.IsControl(e.KeyChar) && row >= 0 && col >= 0 && rows[row].Cells[col].Checked == 0 && ListFor(col).Length == 0)
                 StartEditing(row, col, e.KeyChar.ToString());
         }
         protected override void OnMouseWheel(MouseEventArgs e)

@@ -9,6 +9,9 @@ Public Class AFTGridTests
         Sub Press(key As Char)
             OnKeyPress(New KeyPressEventArgs(key))
         End Sub
+        Sub DoubleClickCurrentCell()
+            OnDoubleClick(EventArgs.Empty)
+        End Sub
         Sub ClickCell(row As Integer, col As Integer)
             Dim x = ColWidth(col) \ 2, y = RowHeight(row) \ 2
             For c = 0 To col - 1 : x += ColWidth(c) : Next
@@ -86,6 +89,26 @@ Public Class AFTGridTests
             grid.AutoSizeCol(2, 20)
             Assert.Equal(fitted + 20, grid.ColWidth(2))
             Assert.True(fitted > 100)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PickingFromACellsListRaisesComboCloseUpWithThePickedText()
+        Using form As New Form
+            Dim grid = ShowGrid(form)
+            grid.TextMatrix(2, 1) = "Laminar"
+            grid.set_ColComboList(1, "Laminar|Turbulent")
+            Dim picked As String = Nothing
+            AddHandler grid.ComboCloseUp, Sub(s, e) picked = grid.EditText & " over " & grid.TextMatrix(e.Row, e.Col)
+            grid.Select(2, 1)
+            grid.DoubleClickCurrentCell()
+            Dim list = CType(grid.Editor, ComboBox)
+            list.SelectedIndex = 1
+            list.DroppedDown = False
+            Application.DoEvents()
+            Assert.Equal("Turbulent over Laminar", picked)
+            Assert.Equal("Turbulent", grid.TextMatrix(2, 1))
+            Assert.Null(grid.Editor)
         End Using
     End Sub
 End Class
