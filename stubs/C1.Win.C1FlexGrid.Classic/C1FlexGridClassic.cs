@@ -62,12 +62,15 @@ namespace C1.Win.C1FlexGrid.Classic
         readonly List<ColInfo> cols = new List<ColInfo>();
         int fixedRows = 1, fixedCols = 1, row = -1, col = -1, rowSel = -1, colSel = -1, topRow, leftCol;
         Control editor; int editRow = -1, editCol = -1; bool editing;
+        readonly VScrollBar vbar = new VScrollBar { Dock = DockStyle.Right, Visible = false, LargeChange = 1 };
 
         public C1FlexGridClassic()
         {
             SetStyle(ControlStyles.UserPaint | ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.Selectable, true);
             BackColor = SystemColors.Window;
             TabStop = true;
+            vbar.Scroll += (s, e) => TopRow = vbar.Value;
+            Controls.Add(vbar);
             TextMatrix = new TextMatrixIndexer(this);
             Cell = new CellIndexer(this);
             RowData = new GridIndexer<object>(get_RowData, set_RowData);
@@ -484,9 +487,9 @@ namespace C1.Win.C1FlexGrid.Classic
                 var order = ViewOrder(cols.Count, fixedCols, LeftCol).ToList();
                 foreach (int c in order)
                 {
-                    if (x > Width) break;
+                    if (x > CellsWidth) break;
                     int w = ColWidth[c];
-                    if (ExtendLastCol && c == order[order.Count - 1]) w = Math.Max(w, Width - x);
+                    if (ExtendLastCol && c == order[order.Count - 1]) w = Math.Max(w, CellsWidth - x);
                     yield return new KeyValuePair<int, Rectangle>(r * cols.Count + c, new Rectangle(x, y, w, h));
                     x += w;
                 }
@@ -497,6 +500,18 @@ namespace C1.Win.C1FlexGrid.Classic
         {
             foreach (var p in CellLayout()) if (p.Key == r * cols.Count + c) return new Rectangle(p.Value.X + 1, p.Value.Y + 1, p.Value.Width - 1, p.Value.Height - 1);
             return Rectangle.Empty;
+        }
+        int CellsWidth { get { return Width - (vbar.Visible ? vbar.Width : 0); } }
+        // The scroll bar shows when the rows are higher than the grid; it moves TopRow.
+        void UpdateScrollBar()
+        {
+            int first = fixedRows + FrozenRows, height = 0;
+            for (int r = 0; r < rows.Count; r++) height += RowHeight[r];
+            vbar.Visible = height > Height && rows.Count > first;
+            if (!vbar.Visible) return;
+            vbar.Minimum = first;
+            vbar.Maximum = rows.Count - 1;
+            vbar.Value = Math.Min(Math.Max(TopRow, first), rows.Count - 1);
         }
         bool RowInView(int r) { var b = CellBounds(r, Math.Max(col, 0)); return !b.IsEmpty && b.Bottom <= Height; }
         bool HitTest(Point p, out int r, out int c)
@@ -510,6 +525,7 @@ namespace C1.Win.C1FlexGrid.Classic
         protected override void OnPaint(PaintEventArgs e)
         {
             var g = e.Graphics;
+            UpdateScrollBar();
             g.Clear(BackColor);
             using (var fixedPen = new Pen(GridColorFixed))
             using (var linePen = new Pen(SystemColors.ControlLight))
