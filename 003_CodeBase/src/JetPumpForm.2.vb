@@ -141,7 +141,7 @@ Partial Friend Class JetPumpForm
 		End Get
 	End Property
 	
-	Public ReadOnly Property cTab_Specs() As AFTTabPage Implements JUNCTION.iCommonJunctionForm.cTab_Specs
+	Public ReadOnly Property cTab_Specs() As RENVEVIATabPage Implements JUNCTION.iCommonJunctionForm.cTab_Specs
 		Get
 			' Returns the Notes tab. This form has no specifications tab, so callers get a real
 			' page that exists on the form.

@@ -35,7 +35,7 @@ Partial Friend Class JetPumpForm
     Public WithEvents CMB_SupplyTempUnits As AFTComboBox
     Public WithEvents TXT_SupplyTemp As System.Windows.Forms.TextBox
     Public WithEvents FRM_Temp As System.Windows.Forms.GroupBox
-    Friend WithEvents TAB_DesignAlerts As AFTTabPage
+    Friend WithEvents TAB_DesignAlerts As RENVEVIATabPage
 
     Private mvarFormUsage As GlobalMod.specwinUsageEnum
     Friend FormJctObj As CJctCommon

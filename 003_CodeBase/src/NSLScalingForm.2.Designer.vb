@@ -37,7 +37,7 @@ Partial Class NSLScalingForm
     Friend WithEvents CHK_CrossPlotCorrelation As System.Windows.Forms.CheckBox
     Friend WithEvents OPT_GraphType_Log As System.Windows.Forms.RadioButton
     Friend WithEvents OPT_GraphType_Linear As System.Windows.Forms.RadioButton
-    Friend WithEvents GRA_Curve As AFTGraph
+    Friend WithEvents GRA_Curve As RENVEVIAGraph
     Friend WithEvents BTN_CustomGraph As System.Windows.Forms.Button
     Friend WithEvents BTN_PrintGraph As System.Windows.Forms.Button
     Friend WithEvents BTN_CopyXYData As System.Windows.Forms.Button

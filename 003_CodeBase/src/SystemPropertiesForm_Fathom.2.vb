@@ -60,7 +60,7 @@ Partial Class SystemPropertiesForm_Fathom
     Public WithEvents Label14 As System.Windows.Forms.Label
     Public WithEvents FRM_FluidProps As System.Windows.Forms.GroupBox
     Public WithEvents _FRM_TabFolder_1 As System.Windows.Forms.Panel
-    Public WithEvents SSTab_SlurryData As AFTTabPage
+    Public WithEvents SSTab_SlurryData As RENVEVIATabPage
     Public WithEvents CMB_ViscModel As AFTComboBox
     Public WithEvents TXT_Correction As System.Windows.Forms.TextBox
     Public WithEvents OPT_CorrectionFactor_User As System.Windows.Forms.RadioButton

@@ -11,8 +11,8 @@ Partial Class SystemPropertiesForm_Fathom
         Me.BTN_Cancel = New System.Windows.Forms.Button
         Me.BTN_Help = New System.Windows.Forms.Button
         Me.BTN_EditFluids = New System.Windows.Forms.Button
-        Me.SSTab = New AFTTab
-        Me.SSTab_FluidData = New AFTTabPage
+        Me.SSTab = New RENVEVIATab
+        Me.SSTab_FluidData = New RENVEVIATabPage
         Me._FRM_TabFolder_0 = New System.Windows.Forms.Panel
         Me.OPT_Database_RefProp = New System.Windows.Forms.RadioButton
         Me.OPT_Database_ASMESteam = New System.Windows.Forms.RadioButton
@@ -106,7 +106,7 @@ Partial Class SystemPropertiesForm_Fathom
         Me.LBL_BayerA = New System.Windows.Forms.Label
         Me.LBL_BayerTC = New System.Windows.Forms.Label
         Me.LBL_BayerTA = New System.Windows.Forms.Label
-        Me.SSTab_SlurryData = New AFTTabPage
+        Me.SSTab_SlurryData = New RENVEVIATabPage
         Me._FRM_TabFolder_1 = New System.Windows.Forms.Panel
         Me.FRM_VsmCalc = New System.Windows.Forms.GroupBox
         Me.CMB_VSMCalcMethod = New AFTComboBox
@@ -192,7 +192,7 @@ Partial Class SystemPropertiesForm_Fathom
         Me.LBL_SimpleFluidWater = New System.Windows.Forms.Label
         Me.LBL_SimpleFluidName = New System.Windows.Forms.Label
         Me.Label14 = New System.Windows.Forms.Label
-        Me.SSTab_ViscosityModel = New AFTTabPage
+        Me.SSTab_ViscosityModel = New RENVEVIATabPage
         Me._FRM_TabFolder_2 = New System.Windows.Forms.Panel
         Me.TXT_NewtonianOnlyWarning = New System.Windows.Forms.TextBox
         Me.FRM_Nonnewtonian = New System.Windows.Forms.Panel
@@ -221,7 +221,7 @@ Partial Class SystemPropertiesForm_Fathom
         Me.TXT_Dryness = New System.Windows.Forms.TextBox
         Me.Label2 = New System.Windows.Forms.Label
         Me.LBL_Dryness = New System.Windows.Forms.Label
-        Me.SSTab_SystemData = New AFTTabPage
+        Me.SSTab_SystemData = New RENVEVIATabPage
         Me._FRM_TabFolder_3 = New System.Windows.Forms.Panel
         Me.FRM_Environment = New System.Windows.Forms.GroupBox
         Me.BTN_PAmbientTable = New System.Windows.Forms.Button
@@ -270,7 +270,7 @@ Partial Class SystemPropertiesForm_Fathom
         Me.mSlurryData = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator
         Me.mAllData = New System.Windows.Forms.ToolStripMenuItem
-        Me.BTN_SameAsParent = New AFTButtonSplit
+        Me.BTN_SameAsParent = New RENVEVIAButtonSplit
         CType(Me.SSTab, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SSTab.SuspendLayout()
         Me.SSTab_FluidData.SuspendLayout()

@@ -26,7 +26,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
     ''' </summary>
     Public ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents CHK_ATKFImproved As System.Windows.Forms.CheckBox
-    Friend WithEvents BTN_SameAsParent As AFTButtonSplit
+    Friend WithEvents BTN_SameAsParent As RENVEVIAButtonSplit
 
 
     Private lvwColumnSorter As CommonSort.ListViewColumnSorter

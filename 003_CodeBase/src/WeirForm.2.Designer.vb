@@ -21,7 +21,7 @@ Partial Class WeirForm
     Public WithEvents FRM_ApplyTransient As GroupBox
     Public WithEvents OPT_ApplyTransient_None As RadioButton
     Public WithEvents OPT_ApplyTransient_Ignore As RadioButton
-    Friend WithEvents TAB_Optional As AFTTabPage
+    Friend WithEvents TAB_Optional As RENVEVIATabPage
     Public WithEvents _FRM_TabFolder_3 As Panel
     Public WithEvents FRM_SpecialCondition As GroupBox
     Public WithEvents OPT_SpecialCondition_None As RadioButton
@@ -44,11 +44,11 @@ Partial Class WeirForm
     Public WithEvents FRM_ReferencePressure As GroupBox
     Public WithEvents TXT_ReferencePressure As TextBox
     Public WithEvents CMB_ReferencePressureUnits As AFTComboBox
-    Friend WithEvents TAB_Notes As AFTTabPage
+    Friend WithEvents TAB_Notes As RENVEVIATabPage
     Public WithEvents _FRM_TabFolder_4 As Panel
     Public WithEvents TXT_Notes As TextBox
     Public WithEvents BTN_ClearText As Button
-    Friend WithEvents TAB_Status As AFTTabPage
+    Friend WithEvents TAB_Status As RENVEVIATabPage
     Public WithEvents _FRM_TabFolder_5 As Panel
     Public WithEvents LST_Undefined As AFTListBox
     Public WithEvents LBL_Undefined As Label
@@ -58,12 +58,12 @@ Partial Class WeirForm
     Friend WithEvents mImport As ToolStripMenuItem
     Friend WithEvents mCopy As ToolStripMenuItem
     Friend WithEvents mAddTime As ToolStripMenuItem
-    Friend WithEvents TAB_TransientData As AFTTab
-    Friend WithEvents TAB_TransientData_FirstTransient As AFTTabPage
-    Friend WithEvents TAB_TransientData_SecondTransient As AFTTabPage
-    Friend WithEvents TAB_Event As AFTTab
-    Friend WithEvents TAB_Event_FirstEvent As AFTTabPage
-    Friend WithEvents TAB_Event_SecondEvent As AFTTabPage
+    Friend WithEvents TAB_TransientData As RENVEVIATab
+    Friend WithEvents TAB_TransientData_FirstTransient As RENVEVIATabPage
+    Friend WithEvents TAB_TransientData_SecondTransient As RENVEVIATabPage
+    Friend WithEvents TAB_Event As RENVEVIATab
+    Friend WithEvents TAB_Event_FirstEvent As RENVEVIATabPage
+    Friend WithEvents TAB_Event_SecondEvent As RENVEVIATabPage
     Public WithEvents CMB_UpstreamBottomElevation As AFTComboBox
     Public WithEvents TXT_UpstreamBottomElevation As TextBox
     Public WithEvents LBL_UpstreamBottomElevation As Label

@@ -143,7 +143,7 @@ Partial Friend Class WeirForm
         End Get
     End Property
 
-    Public ReadOnly Property cTAB_Event_FirstEvent() As AFTTabPage Implements iCommonJunctionTransientForm.cTAB_Event_FirstEvent
+    Public ReadOnly Property cTAB_Event_FirstEvent() As RENVEVIATabPage Implements iCommonJunctionTransientForm.cTAB_Event_FirstEvent
         Get
             cTAB_Event_FirstEvent = TAB_Event_FirstEvent
         End Get
@@ -233,7 +233,7 @@ Partial Friend Class WeirForm
         End Get
     End Property
 
-    Public ReadOnly Property cTAB_Event_SecondEvent() As AFTTabPage Implements iCommonJunctionTransientForm.cTAB_Event_SecondEvent
+    Public ReadOnly Property cTAB_Event_SecondEvent() As RENVEVIATabPage Implements iCommonJunctionTransientForm.cTAB_Event_SecondEvent
         Get
             cTAB_Event_SecondEvent = TAB_Event_SecondEvent
         End Get
@@ -335,7 +335,7 @@ Partial Friend Class WeirForm
         End Get
     End Property
 
-    Public ReadOnly Property cTAB_TransientData_FirstTransient() As AFTTabPage Implements iCommonJunctionTransientForm.cTAB_TransientData_FirstTransient
+    Public ReadOnly Property cTAB_TransientData_FirstTransient() As RENVEVIATabPage Implements iCommonJunctionTransientForm.cTAB_TransientData_FirstTransient
         Get
             cTAB_TransientData_FirstTransient = TAB_TransientData_FirstTransient
         End Get
@@ -371,7 +371,7 @@ Partial Friend Class WeirForm
         End Get
     End Property
 
-    Public ReadOnly Property cTAB_TransientData_SecondTransient() As AFTTabPage Implements iCommonJunctionTransientForm.cTAB_TransientData_SecondTransient
+    Public ReadOnly Property cTAB_TransientData_SecondTransient() As RENVEVIATabPage Implements iCommonJunctionTransientForm.cTAB_TransientData_SecondTransient
         Get
             cTAB_TransientData_SecondTransient = TAB_TransientData_SecondTransient
         End Get
@@ -422,9 +422,9 @@ Partial Friend Class WeirForm
         End Get
     End Property
 
-    Public ReadOnly Property cTAB_FailureTransientData_ClosingTransient() As AFTTabPage Implements iCommonJunctionTransientForm.cTAB_FailureTransientData_ClosingTransient
+    Public ReadOnly Property cTAB_FailureTransientData_ClosingTransient() As RENVEVIATabPage Implements iCommonJunctionTransientForm.cTAB_FailureTransientData_ClosingTransient
         Get
-            cTAB_FailureTransientData_ClosingTransient = CType(Nothing, AFTTabPage)
+            cTAB_FailureTransientData_ClosingTransient = CType(Nothing, RENVEVIATabPage)
         End Get
     End Property
 
@@ -452,9 +452,9 @@ Partial Friend Class WeirForm
         End Get
     End Property
 
-    Public ReadOnly Property cTAB_FailureTransientData_OpeningTransient() As AFTTabPage Implements iCommonJunctionTransientForm.cTAB_FailureTransientData_OpeningTransient
+    Public ReadOnly Property cTAB_FailureTransientData_OpeningTransient() As RENVEVIATabPage Implements iCommonJunctionTransientForm.cTAB_FailureTransientData_OpeningTransient
         Get
-            cTAB_FailureTransientData_OpeningTransient = CType(Nothing, AFTTabPage)
+            cTAB_FailureTransientData_OpeningTransient = CType(Nothing, RENVEVIATabPage)
         End Get
     End Property
 
@@ -518,7 +518,7 @@ Partial Friend Class WeirForm
         Dim TransData As CRawDataSet
         Dim HaveData As Boolean
 
-        Dim tabctl As AFTTabPage
+        Dim tabctl As RENVEVIATabPage
         tabctl = TAB_Transient
 
         'Get and load the transient data set

@@ -28,10 +28,10 @@ Partial Friend Class WeirForm
     Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents mChangeMaxDataPoints As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents BTN_EditDownstreamAreaGrid As CodeBase.AFTButtonSplit
-    Friend WithEvents BTN_EditUpstreamAreaGrid As CodeBase.AFTButtonSplit
-    Friend WithEvents BTN_EditTransGrid_FirstTransient As CodeBase.AFTButtonSplit
-    Friend WithEvents BTN_EditTransGrid_SecondTransient As CodeBase.AFTButtonSplit
+    Friend WithEvents BTN_EditDownstreamAreaGrid As CodeBase.RENVEVIAButtonSplit
+    Friend WithEvents BTN_EditUpstreamAreaGrid As CodeBase.RENVEVIAButtonSplit
+    Friend WithEvents BTN_EditTransGrid_FirstTransient As CodeBase.RENVEVIAButtonSplit
+    Friend WithEvents BTN_EditTransGrid_SecondTransient As CodeBase.RENVEVIAButtonSplit
 
     ''' <summary>
     ''' Both flags start False; nothing in these declarations sets them, so they remain False until
