@@ -10,13 +10,21 @@ log=$(mktemp)
 
 # Projects built, in order (stand-ins first, then the parts, then the tests).
 projects=(
+  stubs/DevExpress.Utils/DevExpress.Utils.csproj
+  stubs/DevExpress.XtraEditors/DevExpress.XtraEditors.csproj
+  stubs/DevExpress.XtraCharts/DevExpress.XtraCharts.csproj
+  stubs/DevExpress.XtraTreeList/DevExpress.XtraTreeList.csproj
+  stubs/DevExpress.XtraNavBar/DevExpress.XtraNavBar.csproj
+  stubs/DevExpress.Spreadsheet/DevExpress.Spreadsheet.csproj
   004_IQTransfer/src/IQTransfer.vbproj
   002_CodeBase/src/CodeBase.vbproj
   tests/IQTransfer.Tests/IQTransfer.Tests.vbproj
+  tests/CodeBase.Controls.Tests/CodeBase.Controls.Tests.vbproj
 )
 # net48 test assemblies run under mono.
 mono_tests=(
   tests/IQTransfer.Tests/bin/Debug/net48/IQTransfer.Tests.dll
+  tests/CodeBase.Controls.Tests/bin/Debug/net48/CodeBase.Controls.Tests.dll
 )
 # test projects run with dotnet test.
 dotnet_tests=(
