@@ -16,15 +16,19 @@ projects=(
   stubs/DevExpress.XtraTreeList/DevExpress.XtraTreeList.csproj
   stubs/DevExpress.XtraNavBar/DevExpress.XtraNavBar.csproj
   stubs/DevExpress.Spreadsheet/DevExpress.Spreadsheet.csproj
+  stubs/AKSHASP/AKSHASP.csproj
   004_IQTransfer/src/IQTransfer.vbproj
   002_CodeBase/src/CodeBase.vbproj
   tests/IQTransfer.Tests/IQTransfer.Tests.vbproj
   tests/CodeBase.Controls.Tests/CodeBase.Controls.Tests.vbproj
+  006_HASPKeyFind/src/HASPKeyFind.csproj
+  tests/HASPKeyFind.Tests/HASPKeyFind.Tests.csproj
 )
 # net48 test assemblies run under mono.
 mono_tests=(
   tests/IQTransfer.Tests/bin/Debug/net48/IQTransfer.Tests.dll
   tests/CodeBase.Controls.Tests/bin/Debug/net48/CodeBase.Controls.Tests.dll
+  tests/HASPKeyFind.Tests/bin/Debug/net48/HASPKeyFind.Tests.dll
 )
 # test projects run with dotnet test.
 dotnet_tests=(
