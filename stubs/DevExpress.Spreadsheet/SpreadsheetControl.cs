@@ -112,11 +112,15 @@ namespace DevExpress.XtraSpreadsheet
                     using (var f = new Font("Arial", (float)cell.Font.Size, cell.Font.Bold ? FontStyle.Bold : FontStyle.Regular, GraphicsUnit.Point))
                         TextRenderer.DrawText(g, text, f, Rectangle.Inflate(rect, -2, 0), cell.Font.Color, flags);
                 }
+                // Inside a merged range only the borders along its edges are drawn.
                 var own = CellRect(cell.RowIndex, cell.ColumnIndex, xs, ys);
-                if (cell.Top != BorderLineStyle.None) using (var p = BorderPen(cell.Top)) g.DrawLine(p, own.Left, own.Top, own.Right, own.Top);
-                if (cell.Bottom != BorderLineStyle.None) using (var p = BorderPen(cell.Bottom)) g.DrawLine(p, own.Left, own.Bottom, own.Right, own.Bottom);
-                if (cell.Left != BorderLineStyle.None) using (var p = BorderPen(cell.Left)) g.DrawLine(p, own.Left, own.Top, own.Left, own.Bottom);
-                if (cell.Right != BorderLineStyle.None) using (var p = BorderPen(cell.Right)) g.DrawLine(p, own.Right, own.Top, own.Right, own.Bottom);
+                var edge = merged.Count > 0 ? merged[0] : null;
+                bool top = edge == null || cell.RowIndex == edge.TopRowIndex, bottom = edge == null || cell.RowIndex == edge.BottomRowIndex;
+                bool left = edge == null || cell.ColumnIndex == edge.LeftColumnIndex, right = edge == null || cell.ColumnIndex == edge.RightColumnIndex;
+                if (top && cell.Top != BorderLineStyle.None) using (var p = BorderPen(cell.Top)) g.DrawLine(p, own.Left, own.Top, own.Right, own.Top);
+                if (bottom && cell.Bottom != BorderLineStyle.None) using (var p = BorderPen(cell.Bottom)) g.DrawLine(p, own.Left, own.Bottom, own.Right, own.Bottom);
+                if (left && cell.Left != BorderLineStyle.None) using (var p = BorderPen(cell.Left)) g.DrawLine(p, own.Left, own.Top, own.Left, own.Bottom);
+                if (right && cell.Right != BorderLineStyle.None) using (var p = BorderPen(cell.Right)) g.DrawLine(p, own.Right, own.Top, own.Right, own.Bottom);
             }
         }
     }
