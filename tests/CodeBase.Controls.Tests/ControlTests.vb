@@ -1,9 +1,26 @@
 Imports CodeBase
 
 Public Class ControlTests
+    ' The protected mouse handlers are reached the way the window reaches them.
+    Private Class ProbeTrackBar
+        Inherits RENVEVIATrackBar
+        Sub Press(ByVal X As Integer)
+            OnMouseDown(New MouseEventArgs(MouseButtons.Left, 1, X, 10, 0))
+            OnMouseUp(New MouseEventArgs(MouseButtons.Left, 1, X, 10, 0))
+        End Sub
+    End Class
+
+    Private Class ProbeSplitButton
+        Inherits RENVEVIAButtonSplit
+        Sub ClickAt(ByVal X As Integer)
+            OnMouseDown(New MouseEventArgs(MouseButtons.Left, 1, X, 10, 0))
+            OnClick(EventArgs.Empty)
+        End Sub
+    End Class
+
     <Fact>
-    Public Sub TheTrackBarKeepsItsValueInRangeAndReportsEachChange()
-        Using Bar As New RENVEVIATrackBar With {.Minimum = 1, .Maximum = 30, .Size = New Size(108, 21), .ThumbSize = 8}
+    Public Sub TheTrackBarKeepsItsValueInRangeAndFollowsTheMouse()
+        Using Bar As New ProbeTrackBar With {.Minimum = 1, .Maximum = 30, .Size = New Size(108, 21), .ThumbSize = 8}
             Dim Changes As Integer
             AddHandler Bar.ValueChanged, Sub() Changes += 1
             Bar.Value = 40
@@ -12,18 +29,28 @@ Public Class ControlTests
             Bar.Value = -5
             Assert.Equal(1, Bar.Value)
             Assert.Equal(2, Changes)
-            Assert.Equal(1, Bar.ValueAt(0))
-            Assert.Equal(30, Bar.ValueAt(104))
+            Bar.Press(54)
+            Assert.Equal(16, Bar.Value)
+            Bar.Press(200)
+            Assert.Equal(30, Bar.Value)
         End Using
     End Sub
 
     <Fact>
-    Public Sub TheSplitButtonOpensItsMenuOnlyFromTheArrow()
-        Using Button As New RENVEVIAButtonSplit With {.Size = New Size(100, 24)}, Menu As New ContextMenuStrip
-            Assert.False(Button.IsOnSplit(95))
+    Public Sub TheSplitButtonOpensItsMenuFromTheArrowAndClicksElsewhere()
+        Using Owner As New Form, Button As New ProbeSplitButton With {.Size = New Size(100, 24)}, Menu As New ContextMenuStrip
+            Menu.Items.Add("Clear")
+            Owner.Controls.Add(Button)
+            Owner.Show()
             Button.SplitMenuStrip = Menu
-            Assert.True(Button.IsOnSplit(95))
-            Assert.False(Button.IsOnSplit(40))
+            Dim Clicks As Integer
+            AddHandler Button.Click, Sub() Clicks += 1
+            Button.ClickAt(95)
+            Assert.True(Menu.Visible)
+            Assert.Equal(0, Clicks)
+            Menu.Close()
+            Button.ClickAt(40)
+            Assert.Equal(1, Clicks)
         End Using
     End Sub
 
