@@ -43,7 +43,7 @@ namespace DevExpress.XtraCharts
         }
 
         /// <summary>The colour a series is drawn in: its view's, or the palette's for its index.</summary>
-        public Color SeriesColor(int index)
+        internal Color SeriesColor(int index)
         {
             var c = Series[index].View.Color;
             return c.IsEmpty ? Palette[index % Palette.Length] : c;

@@ -140,7 +140,6 @@ namespace DevExpress.XtraTreeList
         }
 
         public TreeListColumnCollection Columns { get; }
-        public List<TreeListNode> Nodes { get { return roots; } }
         public TreeListOptionsSelection OptionsSelection { get; } = new TreeListOptionsSelection();
         public TreeListOptionsView OptionsView { get; } = new TreeListOptionsView();
         public ToolTipController ToolTipController { get { return toolTipController; } set { toolTipController = value; } }
