@@ -13,6 +13,8 @@ projects=(
   004_IQTransfer/src/IQTransfer.vbproj
   002_CodeBase/src/CodeBase.vbproj
   tests/IQTransfer.Tests/IQTransfer.Tests.vbproj
+  007_ParametricDataDotNetStandard/src/ParametricDataDotNetStandard.csproj
+  tests/ParametricData.Tests/ParametricData.Tests.csproj
 )
 # net48 test assemblies run under mono.
 mono_tests=(
@@ -20,6 +22,7 @@ mono_tests=(
 )
 # test projects run with dotnet test.
 dotnet_tests=(
+  tests/ParametricData.Tests/ParametricData.Tests.csproj
 )
 
 for p in "${projects[@]}"; do

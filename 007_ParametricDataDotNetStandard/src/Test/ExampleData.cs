@@ -435,7 +435,7 @@ namespace ParametricDataDotNetStandard.Test
                     for (int projIndex = 0; projIndex <= maxVarIndex; ++projIndex)
                     {
                         outputCheck.Clear();
-                        ParametricDataDotNetStandard.Model.ParametricStudyModel.ProjectionChecks(seriesType, creationTryX, new List<int>(zDataSourceIndex), projIndex, useProjection, maxVarIndex, outputCheck);
+                        ParametricDataDotNetStandard.Model.ParametricStudyModel.ProjectionChecks(seriesType, creationTryX, new List<int> { zDataSourceIndex }, projIndex, useProjection, maxVarIndex, outputCheck);
                         if (outputCheck.Count == 0)
                         {
                             projectionDataSourceIndex = projIndex;
@@ -463,9 +463,10 @@ namespace ParametricDataDotNetStandard.Test
                     // decide whether this combination is valid.
                     outputCheck.Clear();
 
+                    ParametricDataDotNetStandard.Model.ParametricStudyModel.UniformDataCheck(s_testStudy.Model, seriesType, creationTryX, new List<int> { zDataSourceIndex }, outputCheck);
                     ParametricDataDotNetStandard.Model.ParametricStudyModel.XIndependentsChecks(seriesType, true, creationTryX, maxVarIndex, outputCheck);
-                    ParametricDataDotNetStandard.Model.ParametricStudyModel.ZIndependentChecks(seriesType, creationTryX, new List<int>(zDataSourceIndex), maxVarIndex, outputCheck);
-                    ParametricDataDotNetStandard.Model.ParametricStudyModel.ProjectionChecks(seriesType, creationTryX, new List<int>(zDataSourceIndex), projectionDataSourceIndex, useProjection, maxVarIndex, outputCheck);
+                    ParametricDataDotNetStandard.Model.ParametricStudyModel.ZIndependentChecks(seriesType, creationTryX, new List<int> { zDataSourceIndex }, maxVarIndex, outputCheck);
+                    ParametricDataDotNetStandard.Model.ParametricStudyModel.ProjectionChecks(seriesType, creationTryX, new List<int> { zDataSourceIndex }, projectionDataSourceIndex, useProjection, maxVarIndex, outputCheck);
                     ParametricDataDotNetStandard.Model.ParametricStudyModel.YDependentsChecks(seriesType, true, creationTryYDisplayNames, layers, outputCheck);
                     ParametricDataDotNetStandard.Model.ParametricStudyModel.BubbleSizeChecks(seriesType, bubbleSizeIndex, layers, outputCheck);
                     ParametricDataDotNetStandard.Model.ParametricStudyModel.ColormapChecks(seriesType, colormapDataIndex, useColormap, layers, outputCheck);
@@ -474,7 +475,7 @@ namespace ParametricDataDotNetStandard.Test
                     // accepted charts, not all combinations tried.
                     if (outputCheck.Count == 0)
                     {
-                        var newChart = s_testStudy.Model.CreateNewChartOrAddToExistingChart(seriesType, creationTryX, creationTryYDisplayNames, true, -1, new List<int>(zDataSourceIndex), bubbleSizeIndex, useColormap, colormapDataIndex, useProjection, projectionDataSourceIndex, seriesStack);
+                        var newChart = s_testStudy.Model.CreateNewChartOrAddToExistingChart(seriesType, creationTryX, creationTryYDisplayNames, true, -1, new List<int> { zDataSourceIndex }, bubbleSizeIndex, useColormap, colormapDataIndex, useProjection, projectionDataSourceIndex, seriesStack);
                         s_testStudy.Model.AddChart(newChart);
                         testNumber++;
                     }
