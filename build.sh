@@ -10,10 +10,13 @@ log=$(mktemp)
 
 # Projects built, in order (stand-ins first, then the parts, then the tests).
 projects=(
+  stubs/SciChart/SciChart.csproj
+  stubs/DevExpress.Xpf/DevExpress.Xpf.csproj
   004_IQTransfer/src/IQTransfer.vbproj
   002_CodeBase/src/CodeBase.vbproj
   tests/IQTransfer.Tests/IQTransfer.Tests.vbproj
   007_ParametricDataDotNetStandard/src/ParametricDataDotNetStandard.csproj
+  005_Viewer/src/Viewer.csproj
   tests/ParametricData.Tests/ParametricData.Tests.csproj
 )
 # net48 test assemblies run under mono.

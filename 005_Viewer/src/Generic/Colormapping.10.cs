@@ -8,7 +8,7 @@ namespace Viewer.Generic
     /// <summary>
     /// Colormaps are exposed as static properties, and each entry is a fully opaque WPF Color.
     /// </summary>
-    internal static class Colormapping
+    internal static partial class Colormapping
     {
         /// <summary>
         /// A value scaled to the range 0 to 1 maps to index value * (Count - 1). Index 0 is cyan

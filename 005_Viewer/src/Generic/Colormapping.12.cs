@@ -6,7 +6,7 @@ namespace Viewer.Generic;
 /// <summary>
 /// Holds fixed colour scales as static, read-only data with no state to set up or dispose.
 /// </summary>
-internal static class Colormapping
+internal static partial class Colormapping
 {
     /// <summary>
     /// Expression-bodied, so every read of this property builds a new list of 128 colours. Callers

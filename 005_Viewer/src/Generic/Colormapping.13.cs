@@ -9,7 +9,7 @@ namespace Viewer.Generic;
 /// the most negative end and the last index the most positive, so any consumer that maps values to
 /// indices relies on this order.
 /// </summary>
-internal static class Colormapping
+internal static partial class Colormapping
 {
     /// <summary>
     /// Always returns 128 colours, all fully opaque. They form four blocks of 32: dark blue rising

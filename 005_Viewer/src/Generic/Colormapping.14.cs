@@ -9,7 +9,7 @@ namespace Viewer.Generic
     /// scaling to 0..127; for example a value at 40% of its range picks index (int)(0.4 * 127) =
     /// 50, a green.
     /// </summary>
-    internal static class Colormapping
+    internal static partial class Colormapping
     {
         /// <summary>
         /// Every colour is fully opaque, so overlapping series never blend through alpha. The list

@@ -7,7 +7,7 @@ namespace Viewer.Generic
   /// <summary>
   /// Holds only palette data and no state, so reading it from several threads needs no locking.
   /// </summary>
-  internal static class Colormapping
+  internal static partial class Colormapping
   {
     /// <summary>
     /// The arrow body builds a new immutable list on every read, so each access allocates every

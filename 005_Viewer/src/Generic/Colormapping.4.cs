@@ -4,7 +4,7 @@ namespace Viewer.Generic;
 /// The class holds no state. The only member is the colour scale, and it is returned as an
 /// immutable list, so a caller cannot change the colours another caller sees.
 /// </summary>
-internal static class Colormapping
+internal static partial class Colormapping
 {
     /// <summary>
     /// Because this is an expression-bodied property, the collection expression runs on every read,

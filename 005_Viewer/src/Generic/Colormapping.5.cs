@@ -8,7 +8,7 @@ namespace Viewer.Generic;
 /// Holds fixed colour scales for the charts. Each scale is exposed as an immutable list, so callers
 /// cannot reorder or replace entries and change what other charts show.
 /// </summary>
-internal static class Colormapping
+internal static partial class Colormapping
 {
     /// <summary>
     /// Index 0 is white and index 127 is black, and lightness never rises as the index grows, so

@@ -8,7 +8,7 @@ namespace Viewer.Generic;
     /// Holds the fixed colour scales used to colour plotted values. It has no state, so the scale
     /// is the same no matter where or how often it is read.
     /// </summary>
-    internal static class Colormapping
+    internal static partial class Colormapping
     {
         internal static IImmutableList<Color > Summer =>
             new[]

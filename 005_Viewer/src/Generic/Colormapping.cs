@@ -46,7 +46,7 @@ internal static partial class Colormapping
             ParametricDataDotNetStandard.Model.SeriesModel.Colormaps.Hot => Hot[fractionAsInt],
             ParametricDataDotNetStandard.Model.SeriesModel.Colormaps.Coolwarm => Coolwarm[fractionAsInt],
             ParametricDataDotNetStandard.Model.SeriesModel.Colormaps.Seismic => Seismic[fractionAsInt],
-            ParametricDataDotNetStandard.Model.SeriesModel.Colormaps.Hsv => HSV[fractionAsInt],
+            ParametricDataDotNetStandard.Model.SeriesModel.Colormaps.HSV => HSV[fractionAsInt],
             _ => throw new NotImplementedException()
         };
     }
@@ -74,7 +74,7 @@ internal static partial class Colormapping
                 ParametricDataDotNetStandard.Model.SeriesModel.Colormaps.Hot => Hot[i],
                 ParametricDataDotNetStandard.Model.SeriesModel.Colormaps.Coolwarm => Coolwarm[i],
                 ParametricDataDotNetStandard.Model.SeriesModel.Colormaps.Seismic => Seismic[i],
-                ParametricDataDotNetStandard.Model.SeriesModel.Colormaps.Hsv => HSV[i],
+                ParametricDataDotNetStandard.Model.SeriesModel.Colormaps.HSV => HSV[i],
                 _ => throw new NotImplementedException()
             };
             // Offsets run from 0 to 1 inclusive, so stop 0 sits at 0.0 and stop 127 sits at 1.0.

@@ -7,7 +7,6 @@ using System.Windows.Media;
 
 using DevExpress.Xpf.Core;
 
-using ParametricDataDotNetStandard.DataApi;
 
 namespace Viewer.Generic;
 

@@ -6,7 +6,6 @@ using System.ComponentModel;
 using System.Runtime.CompilerServices;
 using System.Windows;
 
-using ParametricDataDotNetStandard.DataApi;
 
 namespace Viewer.Generic;
 

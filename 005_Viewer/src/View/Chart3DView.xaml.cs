@@ -87,9 +87,9 @@ namespace Viewer.View
             // Unknown axis types throw; an axis that is not present is ignored below.
             SciChart.Charting3D.Axis.IAxis3D axis = axisType switch
             {
-                AxisModel.AxisTypes.XAxis => Surface.XAxis,
-                AxisModel.AxisTypes.YAxis => Surface.YAxis,
-                AxisModel.AxisTypes.ZAxis => Surface.ZAxis,
+                AxisModel.AxisTypes.X => Surface.XAxis,
+                AxisModel.AxisTypes.Y => Surface.YAxis,
+                AxisModel.AxisTypes.Z => Surface.ZAxis,
                 _ => throw new System.InvalidOperationException(),
             };
 

@@ -83,8 +83,8 @@ namespace Viewer.View
             var themeProvider = SciChart.Charting.ThemeManager.ThemeProvider;
             SciChart.Charting.Visuals.Axes.IAxis axis = axisType switch
             {
-                AxisModel.AxisTypes.XAxis => Surface.XAxes.GetAxisById(axisKey.ToString()),
-                AxisModel.AxisTypes.YAxis or AxisModel.AxisTypes.ZAxis => Surface.YAxes.GetAxisById(axisKey.ToString()),
+                AxisModel.AxisTypes.X => Surface.XAxes.GetAxisById(axisKey.ToString()),
+                AxisModel.AxisTypes.Y or AxisModel.AxisTypes.Z => Surface.YAxes.GetAxisById(axisKey.ToString()),
                 _ => throw new System.InvalidOperationException(),
             };
 
@@ -136,13 +136,13 @@ namespace Viewer.View
                     // A zero gap draws an unbroken line.
                     renderableSeries.StrokeDashArray = new double[2] { 1, 0 };
                     break;
-                case LineStyles.Dashed:
+                case LineStyles.Dash:
                     renderableSeries.StrokeDashArray = new double[2] { 4 * baseLength, 3 * baseLength };
                     break;
-                case LineStyles.Dotted:
+                case LineStyles.Dot:
                     renderableSeries.StrokeDashArray = new double[2] { baseLength, baseLength };
                     break;
-                case LineStyles.DotDash:
+                case LineStyles.DashDot:
                     renderableSeries.StrokeDashArray = new double[4] { 4 * baseLength, 3 * baseLength, baseLength, 3 * baseLength };
                     break;
                 case LineStyles.LongDash:

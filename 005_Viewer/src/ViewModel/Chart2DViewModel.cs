@@ -7,7 +7,7 @@ using System.Collections.ObjectModel;
 using System.Linq;
 using Viewer.Generic;
 using Viewer.Generic.ChartLibrary;
-using Viewer.SeriesDisplayTools;
+using ChartLibrary = Viewer.Generic.ChartLibrary;
 
 namespace Viewer.ViewModel
 {
@@ -142,10 +142,10 @@ namespace Viewer.ViewModel
 
             switch (axisModel.AxisType)
             {
-                case ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Independent:
+                case ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.X:
                     XAxisViewModels.Add(axisViewModel);
                     break;
-                case ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Dependent:
+                case ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Y:
                 case ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Z:
                     YAxisViewModels.Add(axisViewModel);
                     break;
@@ -165,10 +165,10 @@ namespace Viewer.ViewModel
 
             switch (axisModel.AxisType)
             {
-                case ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Independent:
+                case ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.X:
                     XAxisViewModels.Add(axisViewModel);
                     break;
-                case ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Dependent:
+                case ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Y:
                 case ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Z:
                     YAxisViewModels.Add(axisViewModel);
                     break;
@@ -209,7 +209,7 @@ namespace Viewer.ViewModel
                 DrawMinorGridLines = axisModel.MajorGridlineVisible,
             };
 
-            if (axisType == ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Independent)
+            if (axisType == ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.X)
             {
                 temporaryAxisViewModel.AxisAlignment = axisModel.UseFarAxisPosition ? AxisAlignment.Top : AxisAlignment.Bottom;
                 // The Id must be the axis key as a string. Series, zero lines and slicers find
@@ -241,9 +241,9 @@ namespace Viewer.ViewModel
         /// </summary>
         private protected override void AxisUpdate(int targetAxisKey)
         {
-            Axis2DLibrary.SetAlignment(_chartModel.Axes[targetAxisKey], _axisModelKeyToViewModel[targetAxisKey]);
-            Axis2DLibrary.SetTitleFontSize(_chartModel.Axes[targetAxisKey], _axisModelKeyToViewModel[targetAxisKey]);
-            Axis2DLibrary.SetId(_chartModel.Axes[targetAxisKey], _axisModelKeyToViewModel[targetAxisKey]);
+            Axis2DLibrary.SetAlignment(_chartModel.Axes[targetAxisKey], (IAxisViewModel)_axisModelKeyToViewModel[targetAxisKey]);
+            Axis2DLibrary.SetTitleFontSize(_chartModel.Axes[targetAxisKey], (IAxisViewModel)_axisModelKeyToViewModel[targetAxisKey]);
+            Axis2DLibrary.SetId(_chartModel.Axes[targetAxisKey], (IAxisViewModel)_axisModelKeyToViewModel[targetAxisKey]);
             UpdateAxisMajorGridlineStyle(targetAxisKey);
 
             //Axis zero line
@@ -252,7 +252,7 @@ namespace Viewer.ViewModel
 
         public void UpdateAxisAlignment(int targetAxisKey)
         {
-            Axis2DLibrary.SetAlignment(_chartModel.Axes[targetAxisKey], _axisModelKeyToViewModel[targetAxisKey]);
+            Axis2DLibrary.SetAlignment(_chartModel.Axes[targetAxisKey], (IAxisViewModel)_axisModelKeyToViewModel[targetAxisKey]);
         }
 
         public void UpdateAxisFontSize(int targetAxisKey)
@@ -264,11 +264,11 @@ namespace Viewer.ViewModel
             {
                 UpdateSlicerFontSize(SlicerIsDependent(axisKey), dataSourceIndex);
             }
-            Axis2DLibrary.SetTitleFontSize(_chartModel.Axes[targetAxisKey], _axisModelKeyToViewModel[targetAxisKey]);
+            Axis2DLibrary.SetTitleFontSize(_chartModel.Axes[targetAxisKey], (IAxisViewModel)_axisModelKeyToViewModel[targetAxisKey]);
         }
         public void UpdateAxisId(int targetAxisKey)
         {
-            Axis2DLibrary.SetId(_chartModel.Axes[targetAxisKey], _axisModelKeyToViewModel[targetAxisKey]);
+            Axis2DLibrary.SetId(_chartModel.Axes[targetAxisKey], (IAxisViewModel)_axisModelKeyToViewModel[targetAxisKey]);
         }
 
         /// <summary>
@@ -292,7 +292,7 @@ namespace Viewer.ViewModel
             
 
 
-            bool isXAxis = targetAxisModel.AxisType == ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Independent;
+            bool isXAxis = targetAxisModel.AxisType == ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.X;
 
             if (isXAxis)
             {
@@ -326,7 +326,7 @@ namespace Viewer.ViewModel
         {
             foreach (var axisModel in _chartModel.Axes.Values)
             {
-                if (_chartModel.ChartType == ParametricDataDotNetStandard.Model.ChartModel.ChartTypes.Contour && axisModel.AxisType == ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Dependent)
+                if (_chartModel.ChartType == ParametricDataDotNetStandard.Model.ChartModel.ChartTypes.XZ && axisModel.AxisType == ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Y)
                     continue;
 
                 CreateOrUpdateAxisZeroLine(axisModel.AxisKey);
@@ -384,11 +384,11 @@ namespace Viewer.ViewModel
         public void UpdateAxisDelete(int targetAxisKey, ParametricDataDotNetStandard.Model.AxisModel.AxisTypes axisType)
         {
             var axisViewModel = (NumericAxisViewModel)_axisModelKeyToViewModel[targetAxisKey];
-            if (axisType == ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Independent)
+            if (axisType == ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.X)
             {
                 XAxisViewModels.Remove(axisViewModel);
             }
-            else if (axisType == ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Dependent)
+            else if (axisType == ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Y)
             {
                 YAxisViewModels.Remove(axisViewModel);
             }
@@ -414,7 +414,7 @@ namespace Viewer.ViewModel
             if (!_seriesModelKeyToPrimaryViewModel.ContainsKey(targetSeriesKey))
             {
                 var viewModel = Series2DLibrary.CreateViewModel(_chartModel.Series[targetSeriesKey]);
-                _seriesModelKeyToPrimaryViewModel.Add(targetSeriesKey, viewModel);
+                _seriesModelKeyToPrimaryViewModel.Add(targetSeriesKey, (BaseSciChartElementViewModel)viewModel);
                 RenderableSeriesViewModels.Add(viewModel);
             }
         }
@@ -698,7 +698,7 @@ namespace Viewer.ViewModel
             {
                 localIndicies[_chartModel.Series[targetSeriesKey].ProjectionDataSourceIndex] = i;
                 var viewModel = Series2DLibrary.CreateViewModel(_chartModel.Series[targetSeriesKey]);
-                _seriesModelKeyToProjectionViewModels[targetSeriesKey].Add(viewModel);
+                _seriesModelKeyToProjectionViewModels[targetSeriesKey].Add((BaseSciChartElementViewModel)viewModel);
                 RenderableSeriesViewModels.Add(viewModel);
             }
         }
@@ -809,15 +809,15 @@ namespace Viewer.ViewModel
             {
                 switch (axisModel.AxisType)
                 {
-                    case ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Independent:
+                    case ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.X:
                         var dataSourceIndiciesIndependent = _chartModel.GetXDataSourceIndiciesOnXAxis(axisModel.AxisKey);
                         foreach (var item in dataSourceIndiciesIndependent)
                         {
                             CreateSlicer(item, axisModel.AxisKey);
                         }
                         break;
-                    case ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Dependent:
-                        if (_chartModel.ChartType != ParametricDataDotNetStandard.Model.ChartModel.ChartTypes.Contour)
+                    case ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Y:
+                        if (_chartModel.ChartType != ParametricDataDotNetStandard.Model.ChartModel.ChartTypes.XZ)
                         {
                             var dataSourceIndiciesDependent = _chartModel.GetYDataSourceIndiciesOnYAxis(axisModel.AxisKey);
                             foreach (var item in dataSourceIndiciesDependent)
@@ -854,7 +854,7 @@ namespace Viewer.ViewModel
             {
                 // A slicer on the independent axis marks an X position, so it is a vertical line.
                 // All other axes get horizontal lines.
-                if (axisModel.AxisType == ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Independent)
+                if (axisModel.AxisType == ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.X)
                 {
                     _foregroundSlicers.Add((targetDataSourceIndex, axisModel.AxisKey), new VerticalLineAnnotationViewModel() { FontSize = axisModel.FontSize });
                     _backgroundSlicers.Add((targetDataSourceIndex, axisModel.AxisKey), new VerticalLineAnnotationViewModel() { FontSize = axisModel.FontSize });
@@ -924,7 +924,7 @@ namespace Viewer.ViewModel
         private bool SlicerIsDependent(int axisKey)
         {
             var axisModel = _chartModel.Axes[axisKey];
-            return axisModel.AxisType != ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Independent;
+            return axisModel.AxisType != ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.X;
         }
         /// <summary>
         /// Three things have to agree for the update to not be skipped. 1) data source Index, 2) Axis Type, 3) Dependency.
@@ -941,10 +941,10 @@ namespace Viewer.ViewModel
             if (slicerDataSourceIndex != targetDataSourceIndex)
                 return false;
 
-            if (axisModel.AxisType == ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Independent && !targetIsDependent)
+            if (axisModel.AxisType == ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.X && !targetIsDependent)
                 return true;
 
-            if (axisModel.AxisType == ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Dependent && targetIsDependent)
+            if (axisModel.AxisType == ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Y && targetIsDependent)
                 return true;
 
             if (axisModel.AxisType == ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.Z && targetIsDependent)

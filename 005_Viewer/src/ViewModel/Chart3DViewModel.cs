@@ -72,7 +72,7 @@ namespace Viewer.ViewModel
             {
                 switch (chartModelAxis.AxisType)
                 {
-                    case AxisModel.AxisTypes.XAxis:
+                    case AxisModel.AxisTypes.X:
                     {
                         var dataSourceIndices = _chartModel.GetXDataSourceIndiciesOnXAxis(chartModelAxis.AxisKey);
                     
@@ -84,7 +84,7 @@ namespace Viewer.ViewModel
                         break;
                     }
                     
-                    case AxisModel.AxisTypes.YAxis:
+                    case AxisModel.AxisTypes.Y:
                     {
                         var dataSourceIndices = _chartModel.GetYDataSourceIndiciesOnYAxis(chartModelAxis.AxisKey);
                     
@@ -96,7 +96,7 @@ namespace Viewer.ViewModel
                         break;
                     }
                     
-                    case AxisModel.AxisTypes.ZAxis:
+                    case AxisModel.AxisTypes.Z:
                     {
                         var dataSourceIndices = _chartModel.GetZDataSourceIndiciesOnZAxis(chartModelAxis.AxisKey);
                     
@@ -133,7 +133,7 @@ namespace Viewer.ViewModel
 
             switch (targetAxis.AxisType)
             {
-                case AxisModel.AxisTypes.XAxis:
+                case AxisModel.AxisTypes.X:
                     normal = PlaneNormal.XAxis;
                     // X and Z planes sit at the currently selected value of an input parameter,
                     // taken from the first row of that independent data source.
@@ -141,13 +141,13 @@ namespace Viewer.ViewModel
                         .IndependentData[targetDataSourceIndex][0][_currentIndices[targetDataSourceIndex]];
                     break;
 
-                case AxisModel.AxisTypes.ZAxis:
+                case AxisModel.AxisTypes.Z:
                     normal = PlaneNormal.ZAxis;
                     verticalPosition = _parametricStudyModel.RawData
                         .IndependentData[targetDataSourceIndex][0][_currentIndices[targetDataSourceIndex]];
                     break;
 
-                case AxisModel.AxisTypes.YAxis:
+                case AxisModel.AxisTypes.Y:
                     normal = PlaneNormal.YAxis;
                     // Y planes sit at the result value of the current selection, so the dependent
                     // point is evaluated for all current indices and the entry for this data
@@ -233,15 +233,15 @@ namespace Viewer.ViewModel
 
             switch (axisModel.AxisType)
             {
-                case AxisModel.AxisTypes.XAxis:
+                case AxisModel.AxisTypes.X:
                     XAxis3DViewModel = axisViewModel;
                     break;
                 
-                case AxisModel.AxisTypes.YAxis:
+                case AxisModel.AxisTypes.Y:
                     YAxis3DViewModel = axisViewModel;
                     break;
                 
-                case AxisModel.AxisTypes.ZAxis:
+                case AxisModel.AxisTypes.Z:
                     ZAxis3DViewModel = axisViewModel;
                     break;
 
@@ -538,7 +538,7 @@ namespace Viewer.ViewModel
 
         private bool SlicerIsDependent(int axisKey)
         {
-            return _chartModel.Axes[axisKey].AxisType == AxisModel.AxisTypes.YAxis;
+            return _chartModel.Axes[axisKey].AxisType == AxisModel.AxisTypes.Y;
         }
 
         private bool SlicerKeyMatchesTarget(int slicerDataSourceIndex, int slicerAxisKey, int targetDataSourceIndex, bool targetIsDependent)
@@ -550,9 +550,9 @@ namespace Viewer.ViewModel
 
             // A slicer on X or Z matches an independent target and a slicer on Y matches a
             // dependent target; the data source index must match in both cases.
-            return (axis.AxisType == AxisModel.AxisTypes.XAxis && !targetIsDependent) ||
-                   (axis.AxisType == AxisModel.AxisTypes.YAxis && targetIsDependent) ||
-                   (axis.AxisType == AxisModel.AxisTypes.ZAxis && !targetIsDependent);
+            return (axis.AxisType == AxisModel.AxisTypes.X && !targetIsDependent) ||
+                   (axis.AxisType == AxisModel.AxisTypes.Y && targetIsDependent) ||
+                   (axis.AxisType == AxisModel.AxisTypes.Z && !targetIsDependent);
         }
 
         private IEnumerable<(int, int)> SlicerMatchingTargets(bool isDependent, int targetDataSourceIndex )
@@ -589,8 +589,8 @@ namespace Viewer.ViewModel
             {
                 switch (_chartModel.Axes[target.Item2].AxisType)
                 {
-                    case AxisModel.AxisTypes.XAxis:
-                    case AxisModel.AxisTypes.ZAxis:
+                    case AxisModel.AxisTypes.X:
+                    case AxisModel.AxisTypes.Z:
                     {
                         _sectionPlanes[target].Position =
                             _parametricStudyModel.RawData
@@ -599,7 +599,7 @@ namespace Viewer.ViewModel
                         break;
                     }
 
-                    case AxisModel.AxisTypes.YAxis:
+                    case AxisModel.AxisTypes.Y:
                     {
                         // The dependent point is evaluated from the whole current selection each
                         // time a Y plane is moved.

@@ -18,6 +18,7 @@ using Viewer.Generic;
 using System.Collections.ObjectModel;
 using Viewer.Generic.ChartLibrary;
 using _3D = SciChart.Charting3D.Visuals.RenderableSeries;
+using ChartLibrary = Viewer.Generic.ChartLibrary;
 
 namespace Viewer.ViewModel
 {
@@ -210,7 +211,7 @@ namespace Viewer.ViewModel
             foreach (KeyValuePair<int, AxisModel> kvp in _chartModel.Axes)
             {
                 // Skip the axisModel if wrong type of chartModel
-                if (_chartModel.ChartType == ChartModel.ChartTypes.Chart3D && kvp.Value.AxisType == AxisModel.AxisTypes.Y)
+                if (_chartModel.ChartType == ChartModel.ChartTypes.XZ && kvp.Value.AxisType == AxisModel.AxisTypes.Y)
                 {
                     continue;
                 }
@@ -289,7 +290,7 @@ namespace Viewer.ViewModel
 
             foreach (int targetAxisKey in _chartModel.Axes.Keys)
             {
-                if (_chartModel.ChartType == ChartModel.ChartTypes.Chart3D && _chartModel.Axes[targetAxisKey].AxisType == AxisModel.AxisTypes.Y)
+                if (_chartModel.ChartType == ChartModel.ChartTypes.XZ && _chartModel.Axes[targetAxisKey].AxisType == AxisModel.AxisTypes.Y)
                     continue; // Skip the Y axis for 3D charts
 
                 AxisUpdateVisibleRange(targetAxisKey);
@@ -308,7 +309,7 @@ namespace Viewer.ViewModel
             BaseChartTitleVisible = _chartModel.ShowTitle;
             BaseChartShowCrosshair = _chartModel.ShowCrosshair;
             // Rollover is only shown on 2D charts, whatever the model setting says.
-            BaseChartShowRollover = ((_chartModel.ChartType == ChartModel.ChartTypes.Chart2D) && _chartModel.ShowRollover);
+            BaseChartShowRollover = ((_chartModel.ChartType == ChartModel.ChartTypes.XY) && _chartModel.ShowRollover);
             BaseChartLegendVisible = _chartModel.LegendData.Show;
             BaseChartLegendCheckboxesVisible = _chartModel.LegendData.ShowChecks;
             BaseChartUpdateLegendPositioning();

@@ -505,17 +505,17 @@ namespace Viewer.ViewModel
                                     @"\Resources\Icons\ChartLine.svg", new Size(16, 16)
                                     );
                                 break;
-                            case SeriesModel.SeriesTypes.SolidLine:
+                            case SeriesModel.SeriesTypes.Area:
                                 image = LoadResource.LoadSvg(
                                     @"\Resources\Icons\ChartArea.svg", new Size(16, 16)
                                     );
                                 break;
-                            case SeriesModel.SeriesTypes.BarChart:
+                            case SeriesModel.SeriesTypes.Column:
                                 image = LoadResource.LoadSvg(
                                     @"\Resources\Icons\ChartColumn.svg", new Size(16, 16)
                                     );
                                 break;
-                            case SeriesModel.SeriesTypes.Scatter:
+                            case SeriesModel.SeriesTypes.Bubble:
                                 image = LoadResource.LoadSvg(
                                     @"\Resources\Icons\ChartBubble.svg", new Size(16, 16)
                                     );
@@ -535,7 +535,7 @@ namespace Viewer.ViewModel
                                     @"\Resources\Icons\Chart3DScatter.svg", new Size(16, 16)
                                     );
                                 break;
-                            case SeriesModel.SeriesTypes.ColumnScatter3D:
+                            case SeriesModel.SeriesTypes.Column3D:
                                 image = LoadResource.LoadSvg(
                                     @"\Resources\Icons\Chart3DColumn.svg", new Size(16, 16)
                                     );

@@ -29,7 +29,7 @@ namespace Viewer.ViewModel
         public GradientLegendViewModel()
         {
             _seriesTitle = "Test Series Title";
-            _colorMap = SeriesModel.Colormaps.Jet;
+            _colorMap = SeriesModel.Colormaps.Viridis;
             _minimumValue = 0f;
             _maximumValue = 97f;
         }

@@ -157,23 +157,23 @@ internal class QuickAddViewModel : ViewModelBase
         {
             switch ((SeriesModel.SeriesTypes)QuickViewSeriesType)
             {
-                case SeriesModel.SeriesTypes.XY:
-                case SeriesModel.SeriesTypes.XandYList:
-                case SeriesModel.SeriesTypes.XYErrorBars:
-                case SeriesModel.SeriesTypes.Tabulation:
+                case SeriesModel.SeriesTypes.Line:
+                case SeriesModel.SeriesTypes.Area:
+                case SeriesModel.SeriesTypes.Column:
+                case SeriesModel.SeriesTypes.Bubble:
                     return "Y Axes";
 
-                case SeriesModel.SeriesTypes.HeightMap:
+                case SeriesModel.SeriesTypes.Contour:
                     return "Elevation isolines";
 
-                case SeriesModel.SeriesTypes.ColormapMap:
+                case SeriesModel.SeriesTypes.Heatmap:
                     return "Heatmap color";
 
-                case SeriesModel.SeriesTypes.XvsY:
-                case SeriesModel.SeriesTypes.Pie:
-                case SeriesModel.SeriesTypes.VerticalBars:
-                case SeriesModel.SeriesTypes.Donut:
-                case SeriesModel.SeriesTypes.StackedVerticalBars:
+                case SeriesModel.SeriesTypes.Scatter3D:
+                case SeriesModel.SeriesTypes.Column3D:
+                case SeriesModel.SeriesTypes.Waterfall3D:
+                case SeriesModel.SeriesTypes.Surface3D:
+                case SeriesModel.SeriesTypes.Bubble3D:
                     return "Y Axis";
             }
             return "Y Axes";
@@ -903,18 +903,18 @@ internal class QuickAddViewModel : ViewModelBase
                 case ChartTypes.XY:
                     typeCorrespondsToChart = chartType == ChartTypes.XY;
                     break;
-                case ChartTypes.MultiDimensional: 
-                    typeCorrespondsToChart = chartType == ChartTypes.MultiDimensional;
+                case ChartTypes.XZ: 
+                    typeCorrespondsToChart = chartType == ChartTypes.XZ;
                     if (typeCorrespondsToChart)
                     {
                         // A multi-dimensional chart accepts only one colormap series. A second one
                         // is reported as incompatible.
-                        if(QuickViewSeriesType == SeriesModel.SeriesTypes.ColormapMap)
+                        if(QuickViewSeriesType == SeriesModel.SeriesTypes.Heatmap)
                         {
                             bool colormapExistsInChart = false;
                             foreach (var seriesViewModel in _mainViewModel.SelectedChartSeriesCollection!)
                             {
-                                if (seriesViewModel.SeriesType == SeriesModel.SeriesTypes.ColormapMap)
+                                if (seriesViewModel.SeriesType == SeriesModel.SeriesTypes.Heatmap)
                                 {
                                     colormapExistsInChart = true;
                                     break;
@@ -925,8 +925,8 @@ internal class QuickAddViewModel : ViewModelBase
                     }
 
                     break;
-                case ChartTypes.Bar:
-                    typeCorrespondsToChart = (chartType == ChartTypes.Bar);
+                case ChartTypes.XYZ:
+                    typeCorrespondsToChart = (chartType == ChartTypes.XYZ);
                     break;
                 default: throw new InvalidOperationException();
             }

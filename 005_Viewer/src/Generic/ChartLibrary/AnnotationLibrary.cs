@@ -1,4 +1,3 @@
-using ParametricDataDotNetStandard.DataApi;
 using ParametricDataDotNetStandard.Model;
 
 using SciChart.Charting.Model.ChartSeries;
@@ -14,7 +13,7 @@ internal static class AnnotationLibrary
 	{
 		// Independent axes are horizontal, so their zero line is vertical; every other axis type
 		// gets a horizontal line.
-		return axisModel.AxisType == AxisModel.AxisTypes.Independent
+		return axisModel.AxisType == AxisModel.AxisTypes.X
 			? new VerticalLineAnnotationViewModel()
 			: new HorizontalLineAnnotationViewModel();
 	}
@@ -34,7 +33,7 @@ internal static class AnnotationLibrary
 
 	internal static void SetZeroLineAxisId(AxisModel axisModel, LineAnnotationViewModel viewModel)
 	{
-		if (axisModel.AxisType == AxisModel.AxisTypes.Independent)
+		if (axisModel.AxisType == AxisModel.AxisTypes.X)
 		{
 			// Axis ids are the axis key as text and must match the ids given to the chart axes.
 			viewModel.XAxisId = axisModel.AxisKey.ToString();
@@ -159,14 +158,14 @@ internal static class AnnotationLibrary
 	/// </summary>
 	public static void SetSlicerPosition(ParametricStudyModel dataModel, ChartModel chartModel, int axisKey, int dataSourceIndex, System.Collections.Generic.List<int> indicies, LineAnnotationWithLabelsBaseViewModel foregroundViewModel, LineAnnotationWithLabelsBaseViewModel backgroundViewModel)
 	{
-		if (chartModel.Axes[axisKey].AxisType == AxisModel.AxisTypes.Independent)
+		if (chartModel.Axes[axisKey].AxisType == AxisModel.AxisTypes.X)
 		{
 			// The same value goes to both lines so the outline stays aligned with the coloured
 			// line.
 			foregroundViewModel.X1 = dataModel.RawData.IndependentData[dataSourceIndex][0][indicies[dataSourceIndex]];
 			backgroundViewModel.X1 = dataModel.RawData.IndependentData[dataSourceIndex][0][indicies[dataSourceIndex]];
 		}
-		else if (chartModel.Axes[axisKey].AxisType == AxisModel.AxisTypes.IndependentR)
+		else if (chartModel.Axes[axisKey].AxisType == AxisModel.AxisTypes.Z)
 		{
 			foregroundViewModel.Y1 = dataModel.RawData.IndependentData[dataSourceIndex][0][indicies[dataSourceIndex]];
 			backgroundViewModel.Y1 = dataModel.RawData.IndependentData[dataSourceIndex][0][indicies[dataSourceIndex]];

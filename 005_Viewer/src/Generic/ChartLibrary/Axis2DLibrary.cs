@@ -15,7 +15,7 @@ internal static class Axis2DLibrary
         {
             AxisModel.AxisTypes.X      => axisModel.UseFarAxisPosition ? AxisAlignment.Top   : AxisAlignment.Bottom,
             AxisModel.AxisTypes.Y      => axisModel.UseFarAxisPosition ? AxisAlignment.Right : AxisAlignment.Left,
-            AxisModel.AxisTypes.Colour => axisModel.UseFarAxisPosition ? AxisAlignment.Right : AxisAlignment.Left,
+            AxisModel.AxisTypes.Z => axisModel.UseFarAxisPosition ? AxisAlignment.Right : AxisAlignment.Left,
             _ => throw new InvalidOperationException(),
         };
     }
@@ -33,7 +33,7 @@ internal static class Axis2DLibrary
         {
             AxisModel.AxisTypes.X => axisModel.AxisKey.ToString(),
             AxisModel.AxisTypes.Y => axisModel.AxisKey.ToString(),
-            AxisModel.AxisTypes.Colour => axisModel.AxisKey.ToString(),
+            AxisModel.AxisTypes.Z => axisModel.AxisKey.ToString(),
             _ => throw new InvalidOperationException(),
         })!;
     }

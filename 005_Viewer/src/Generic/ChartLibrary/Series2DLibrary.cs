@@ -8,7 +8,6 @@ using Viewer.Generic.SciChartWrapper;
 using System.Windows;
 using System.Windows.Media;
 using ParametricDataDotNetStandard.Model;
-using ParametricDataDotNetStandard.Utilities;
 
 namespace Viewer.Generic.ChartLibrary;
 
@@ -27,11 +26,11 @@ internal static class Series2DLibrary
         return seriesModel.SeriesType switch
         {
             SeriesModel.SeriesTypes.Line => new LineRenderableSeriesViewModel(),
-            SeriesModel.SeriesTypes.StackedMountain => new StackedMountainRenderableSeriesViewModel(),
-            SeriesModel.SeriesTypes.StackedColumn => new StackedColumnRenderableSeriesViewModel(),
+            SeriesModel.SeriesTypes.Area => new StackedMountainRenderableSeriesViewModel(),
+            SeriesModel.SeriesTypes.Column => new StackedColumnRenderableSeriesViewModel(),
             SeriesModel.SeriesTypes.Bubble => new BubbleRenderableSeriesViewModel(),
-            SeriesModel.SeriesTypes.UniformHeatmap => new UniformContourRenderableSeriesViewModel(),
-            SeriesModel.SeriesTypes.NonuniformHeatmap => new NonUniformHeatmapRenderableSeriesViewModel(),
+            SeriesModel.SeriesTypes.Contour => new UniformContourRenderableSeriesViewModel(),
+            SeriesModel.SeriesTypes.Heatmap => new NonUniformHeatmapRenderableSeriesViewModel(),
             _ => throw new InvalidOperationException(),
         };
     }
@@ -55,9 +54,9 @@ internal static class Series2DLibrary
         var color =
             seriesModel.ColorSource switch
             {
-                SeriesModel.ColorSources.VariableColormap => ColorHelper.ToMediaColor(dataModel.DependentColors[seriesModel.YDataSourceIndex]),
-                SeriesModel.ColorSources.ConstantColor => ColorHelper.ToMediaColor(seriesModel.ColorCustom),
-                SeriesModel.ColorSources.ConstantColormap => Colormapping.GetNearestColormapColor(0, seriesModel.Colormap),
+                SeriesModel.ColorSources.YDataSource => ColorHelper.ToMediaColor(dataModel.DependentColors[seriesModel.YDataSourceIndex]),
+                SeriesModel.ColorSources.Custom => ColorHelper.ToMediaColor(seriesModel.ColorCustom),
+                SeriesModel.ColorSources.Colormap => Colormapping.GetNearestColormapColor(0, seriesModel.Colormap),
                 _ => throw new NotImplementedException(),
             };
         // The override is applied after the source lookup, so it replaces the color for every
@@ -67,7 +66,7 @@ internal static class Series2DLibrary
             color = overrideColor.Value;
         }
         renderableSeriesModel.Stroke = color;
-        if (seriesModel.SeriesType == SeriesModel.SeriesTypes.StackedColumn)
+        if (seriesModel.SeriesType == SeriesModel.SeriesTypes.Column)
         {
             var columnRenderableSeriesModel = (StackedColumnRenderableSeriesViewModel)renderableSeriesModel;
             // Column and mountain fills always use the custom color at half opacity, whatever the
@@ -78,7 +77,7 @@ internal static class Series2DLibrary
                 Opacity = 0.5,
             };
         }
-        else if (seriesModel.SeriesType == SeriesModel.SeriesTypes.StackedMountain)
+        else if (seriesModel.SeriesType == SeriesModel.SeriesTypes.Area)
         {
             var mountainRenderableSeriesModel = (StackedMountainRenderableSeriesViewModel)renderableSeriesModel;
             mountainRenderableSeriesModel.Fill = new SolidColorBrush
@@ -130,9 +129,9 @@ internal static class Series2DLibrary
         var color =
             seriesModel.ColorSource switch
             {
-                SeriesModel.ColorSources.VariableColormap => ColorHelper.ToMediaColor(dataModel.DependentColors[seriesModel.YDataSourceIndex]),
-                SeriesModel.ColorSources.ConstantColor => ColorHelper.ToMediaColor(seriesModel.ColorCustom),
-                SeriesModel.ColorSources.ConstantColormap => Colormapping.GetNearestColormapColor(0f, seriesModel.Colormap),
+                SeriesModel.ColorSources.YDataSource => ColorHelper.ToMediaColor(dataModel.DependentColors[seriesModel.YDataSourceIndex]),
+                SeriesModel.ColorSources.Custom => ColorHelper.ToMediaColor(seriesModel.ColorCustom),
+                SeriesModel.ColorSources.Colormap => Colormapping.GetNearestColormapColor(0f, seriesModel.Colormap),
                 _ => throw new NotImplementedException(),
             };
         // Marker settings apply only to line series. Other series types are left unchanged.
@@ -142,7 +141,7 @@ internal static class Series2DLibrary
             {
                 lineRenderableSeriesModel.PointMarker = seriesModel.MarkerType switch
                 {
-                    SeriesModel.MarkerTypes.Ellipse => new EllipsePointMarker(),
+                    SeriesModel.MarkerTypes.Circle => new EllipsePointMarker(),
                     SeriesModel.MarkerTypes.Square => new SquarePointMarker(),
                     SeriesModel.MarkerTypes.Triangle => new TrianglePointMarker(),
                     SeriesModel.MarkerTypes.Cross => new CrossPointMarker(),
@@ -174,7 +173,7 @@ internal static class Series2DLibrary
         renderableSeriesModel.XAxisId = seriesModel.XAxisKey.ToString();
         // Series from three-dimensional chart types are drawn with the Z independent on the
         // vertical axis, so the Z axis key is used as the Y axis id.
-        if (SeriesModel.SeriesTypeInfos[seriesModel.SeriesType].ChartType == ChartModel.ChartTypes.ThreeDimensions)
+        if (SeriesModel.SeriesTypeInfos[seriesModel.SeriesType].ChartType == ChartModel.ChartTypes.XZ)
         {
             renderableSeriesModel.YAxisId = seriesModel.ZAxisKey.ToString();
         }
@@ -198,7 +197,7 @@ internal static class Series2DLibrary
             seriesModel.ColormapMaxValue);
         // Only constant colormap series get a per-point palette. Every other color source gets
         // null, which clears any palette left from an earlier setting.
-        renderableSeriesModel.PaletteProvider = seriesModel.ColorSource == SeriesModel.ColorSources.ConstantColormap
+        renderableSeriesModel.PaletteProvider = seriesModel.ColorSource == SeriesModel.ColorSources.Colormap
             ? paletteProvider
             : null;
     }
@@ -216,11 +215,11 @@ internal static class Series2DLibrary
         // projection index gives it a unique group id; for example, key 3 with the default
         // projection -1 gives "3-1". A nonzero group is shared by every series that has that
         // number.
-        if (seriesModel.SeriesType == SeriesModel.SeriesTypes.StackedColumn)
+        if (seriesModel.SeriesType == SeriesModel.SeriesTypes.Column)
         {
             ((StackedColumnRenderableSeriesViewModel)renderableSeriesModel).StackedGroupId = seriesModel.StackingGroup == 0 ? seriesModel.SeriesKey.ToString() + projectionIndex.ToString() : seriesModel.StackingGroup.ToString();
         }
-        else if (seriesModel.SeriesType == SeriesModel.SeriesTypes.StackedMountain)
+        else if (seriesModel.SeriesType == SeriesModel.SeriesTypes.Area)
         {
             ((StackedMountainRenderableSeriesViewModel)renderableSeriesModel).StackedGroupId = seriesModel.StackingGroup == 0 ? seriesModel.SeriesKey.ToString() + projectionIndex.ToString() : seriesModel.StackingGroup.ToString();
         }
@@ -264,13 +263,13 @@ internal static class Series2DLibrary
             Minimum = min,
             GradientStops = Colormapping.GetGradientFromColormap(seriesModel.Colormap)
         };
-        if (seriesModel.SeriesType == SeriesModel.SeriesTypes.NonuniformHeatmap)
+        if (seriesModel.SeriesType == SeriesModel.SeriesTypes.Heatmap)
         {
             var heatmapRenderableSeriesModel = (NonUniformHeatmapRenderableSeriesViewModel)renderableSeriesModel;
             heatmapRenderableSeriesModel.ColorMap = palette;
             heatmapRenderableSeriesModel.AntiAliasing = true;
         }
-        else if (seriesModel.SeriesType == SeriesModel.SeriesTypes.UniformHeatmap)
+        else if (seriesModel.SeriesType == SeriesModel.SeriesTypes.Contour)
         {
             var contourSeriesModel = (UniformContourRenderableSeriesViewModel)renderableSeriesModel;
             contourSeriesModel.ColorMap = palette;
@@ -286,7 +285,7 @@ internal static class Series2DLibrary
     internal static void SetContourStyling(ParametricStudyModel dataModel, SeriesModel seriesModel, BaseSciChartElementViewModel baseViewModel)
     {
         var renderableSeriesModel = (IRenderableSeriesViewModel)baseViewModel;
-        if (seriesModel.SeriesType == SeriesModel.SeriesTypes.UniformHeatmap)
+        if (seriesModel.SeriesType == SeriesModel.SeriesTypes.Contour)
         {
             var contourModel = (UniformContourRenderableSeriesViewModel)renderableSeriesModel;
             contourModel.AntiAliasing = true;
@@ -358,19 +357,19 @@ internal static class Series2DLibrary
         var seriesModel = chartModel.Series[targetSeriesKeyPrimary];
         renderableSeriesModel.DataSeries = seriesModel.SeriesType switch
         {
-            SeriesModel.SeriesTypes.Line or SeriesModel.SeriesTypes.StackedMountain or SeriesModel.SeriesTypes.StackedColumn
+            SeriesModel.SeriesTypes.Line or SeriesModel.SeriesTypes.Area or SeriesModel.SeriesTypes.Column
             => GetXyDataSeries(localIndicies, dataModel, seriesModel.XDataSourceIndex, seriesModel.YDataSourceIndex, seriesModel.ColormapDataSourceIndex, seriesModel.ColormapSourceIsIndependent),
             SeriesModel.SeriesTypes.Bubble
             => GetXyzDataSeries(localIndicies, dataModel, seriesModel.XDataSourceIndex, seriesModel.YDataSourceIndex, seriesModel.BubbleDataSourceIndex, seriesModel.ColormapDataSourceIndex, seriesModel.ColormapSourceIsIndependent),
-            SeriesModel.SeriesTypes.UniformHeatmap
+            SeriesModel.SeriesTypes.Contour
             => GetUniformHeatmapDataSeries(localIndicies, dataModel, seriesModel.XDataSourceIndex, seriesModel.YDataSourceIndex, seriesModel.ZDataSourceIndex),
-            SeriesModel.SeriesTypes.NonuniformHeatmap
+            SeriesModel.SeriesTypes.Heatmap
             => GetNonUniformHeatmapDataSeries(localIndicies, dataModel, seriesModel.XDataSourceIndex, seriesModel.YDataSourceIndex, seriesModel.ZDataSourceIndex),
-            SeriesModel.SeriesTypes.BoxAndWhisker => throw new InvalidOperationException(),
-            SeriesModel.SeriesTypes.Candlestick => throw new InvalidOperationException(),
-            SeriesModel.SeriesTypes.Digital => throw new InvalidOperationException(),
-            SeriesModel.SeriesTypes.Hlc => throw new InvalidOperationException(),
-            SeriesModel.SeriesTypes.Impulse => throw new InvalidOperationException(),
+            SeriesModel.SeriesTypes.Scatter3D => throw new InvalidOperationException(),
+            SeriesModel.SeriesTypes.Column3D => throw new InvalidOperationException(),
+            SeriesModel.SeriesTypes.Waterfall3D => throw new InvalidOperationException(),
+            SeriesModel.SeriesTypes.Surface3D => throw new InvalidOperationException(),
+            SeriesModel.SeriesTypes.Bubble3D => throw new InvalidOperationException(),
             _ => throw new NotImplementedException(),
         };
     }
@@ -403,24 +402,24 @@ internal static class Series2DLibrary
         {
             // Update manually
             case SeriesModel.SeriesTypes.Line:
-            case SeriesModel.SeriesTypes.StackedMountain:
-            case SeriesModel.SeriesTypes.StackedColumn:
+            case SeriesModel.SeriesTypes.Area:
+            case SeriesModel.SeriesTypes.Column:
                 UpdateXyDataSeries((XyDataSeries<float>)renderableSeriesModel.DataSeries, localIndicies, dataModel, seriesModel.XDataSourceIndex, seriesModel.YDataSourceIndex, seriesModel.ColormapDataSourceIndex, seriesModel.ColormapSourceIsIndependent);
                 break;
             case SeriesModel.SeriesTypes.Bubble:
                 UpdateXyzDataSeries((XyzDataSeries<float, float, float>)renderableSeriesModel.DataSeries, localIndicies, dataModel, seriesModel.XDataSourceIndex, seriesModel.YDataSourceIndex, seriesModel.BubbleDataSourceIndex, seriesModel.ColormapDataSourceIndex, seriesModel.ColormapSourceIsIndependent);
                 break;
-            case SeriesModel.SeriesTypes.UniformHeatmap:
+            case SeriesModel.SeriesTypes.Contour:
                 UpdateUniformHeatmapDataSeries((UniformHeatmapDataSeries<float, float, float>)renderableSeriesModel.DataSeries, localIndicies, dataModel, seriesModel.XDataSourceIndex, seriesModel.YDataSourceIndex, seriesModel.ZDataSourceIndex);
                 break;
-            case SeriesModel.SeriesTypes.NonuniformHeatmap:
+            case SeriesModel.SeriesTypes.Heatmap:
                 UpdateNonUniformHeatmapDataSeries((NonUniformHeatmapDataSeries<float>)renderableSeriesModel.DataSeries, localIndicies, dataModel, seriesModel.XDataSourceIndex, seriesModel.YDataSourceIndex, seriesModel.ZDataSourceIndex);
                 break;
-            case SeriesModel.SeriesTypes.BoxAndWhisker:
-            case SeriesModel.SeriesTypes.Candlestick:
-            case SeriesModel.SeriesTypes.Digital:
-            case SeriesModel.SeriesTypes.Hlc:
-            case SeriesModel.SeriesTypes.Impulse:
+            case SeriesModel.SeriesTypes.Scatter3D:
+            case SeriesModel.SeriesTypes.Column3D:
+            case SeriesModel.SeriesTypes.Waterfall3D:
+            case SeriesModel.SeriesTypes.Surface3D:
+            case SeriesModel.SeriesTypes.Bubble3D:
                 throw new InvalidOperationException();
             default: throw new NotImplementedException();
         }

@@ -26,19 +26,19 @@ namespace Viewer.Generic.ChartLibrary
 
             switch (seriesModel.SeriesType)
             {
-                case SeriesModel.SeriesTypes.SCATTER:
+                case SeriesModel.SeriesTypes.Scatter3D:
                     viewModel = new ScatterRenderableSeries3DViewModel();
                     break;
-                case SeriesModel.SeriesTypes.COLUMN:
+                case SeriesModel.SeriesTypes.Column3D:
                     viewModel = new ColumnRenderableSeries3DViewModel();
                     break;
-                case SeriesModel.SeriesTypes.WATERFALL:
+                case SeriesModel.SeriesTypes.Waterfall3D:
                     viewModel = new WaterfallRenderableSeries3DViewModel();
                     break;
-                case SeriesModel.SeriesTypes.SURFACE:
+                case SeriesModel.SeriesTypes.Surface3D:
                     viewModel = new SurfaceMeshRenderableSeries3DViewModel();
                     break;
-                case SeriesModel.SeriesTypes.BUBBLE:
+                case SeriesModel.SeriesTypes.Bubble3D:
                     viewModel = new ScatterRenderableSeries3DViewModel();
                     break;
                 default:
@@ -74,13 +74,13 @@ namespace Viewer.Generic.ChartLibrary
             Color color;
             switch (seriesModel.ColorSource)
             {
-                case SeriesModel.ColorSources.DEPENDENT:
+                case SeriesModel.ColorSources.YDataSource:
                     color = dataModel.DependentColors[seriesModel.YDataSourceIndex].ToMediaColor();
                     break;
-                case SeriesModel.ColorSources.CUSTOM:
+                case SeriesModel.ColorSources.Custom:
                     color = seriesModel.ColorCustom.ToMediaColor();
                     break;
-                case SeriesModel.ColorSources.COLORMAP:
+                case SeriesModel.ColorSources.Colormap:
                     color = Colormapping.GetNearestColormapColor(0.0f, seriesModel.Colormap);
                     break;
                 default:
@@ -93,22 +93,22 @@ namespace Viewer.Generic.ChartLibrary
 
                     switch (seriesModel.MarkerType)
                     {
-                        case SeriesModel.MarkerTypes.SPHERE:
+                        case SeriesModel.MarkerTypes.Circle:
                             scatterViewModel.PointMarker = new SpherePointMarker3D();
                             break;
-                        case SeriesModel.MarkerTypes.CUBE:
+                        case SeriesModel.MarkerTypes.Square:
                             scatterViewModel.PointMarker = new CubePointMarker3D();
                             break;
-                        case SeriesModel.MarkerTypes.PYRAMID:
+                        case SeriesModel.MarkerTypes.Triangle:
                             scatterViewModel.PointMarker = new PyramidPointMarker3D();
                             break;
-                        case SeriesModel.MarkerTypes.QUAD:
+                        case SeriesModel.MarkerTypes.Cross:
                             scatterViewModel.PointMarker = new QuadPointMarker3D();
                             break;
-                        case SeriesModel.MarkerTypes.TRIANGLE:
+                        case SeriesModel.MarkerTypes.InvertedTriangle:
                             scatterViewModel.PointMarker = new TrianglePointMarker3D();
                             break;
-                        case SeriesModel.MarkerTypes.PIXEL:
+                        case SeriesModel.MarkerTypes.X:
                             scatterViewModel.PointMarker = new PixelPointMarker3D();
                             break;
                         default:
@@ -156,13 +156,13 @@ namespace Viewer.Generic.ChartLibrary
             Color color;
             switch (seriesModel.ColorSource)
             {
-                case SeriesModel.ColorSources.DEPENDENT:
+                case SeriesModel.ColorSources.YDataSource:
                     color = dataModel.DependentColors[seriesModel.YDataSourceIndex].ToMediaColor();
                     break;
-                case SeriesModel.ColorSources.CUSTOM:
+                case SeriesModel.ColorSources.Custom:
                     color = seriesModel.ColorCustom.ToMediaColor();
                     break;
-                case SeriesModel.ColorSources.COLORMAP:
+                case SeriesModel.ColorSources.Colormap:
                     color = Colormapping.GetNearestColormapColor(0.0f, seriesModel.Colormap);
                     break;
                 default:
@@ -175,7 +175,7 @@ namespace Viewer.Generic.ChartLibrary
 
             switch (seriesModel.SeriesType)
             {
-                case SeriesModel.SeriesTypes.SURFACE:
+                case SeriesModel.SeriesTypes.Surface3D:
                     viewModel.Stroke = color;
 
                     // The cast holds because the SURFACE type is created with a surface mesh view
@@ -184,7 +184,7 @@ namespace Viewer.Generic.ChartLibrary
                     meshViewModel.MeshColorPalette = new SolidColorBrushPalette { Fill = color };
 
                     break;
-                case SeriesModel.SeriesTypes.WATERFALL:
+                case SeriesModel.SeriesTypes.Waterfall3D:
                     viewModel.Stroke = color;
                     break;
             }
@@ -201,7 +201,7 @@ namespace Viewer.Generic.ChartLibrary
             SciChartWrapperMeshPalette paletteProvider = new SciChartWrapperMeshPalette(dataModel, seriesModel);
             // The provider is constructed on every call even though it is only attached for
             // COLORMAP; for other sources the provider is removed.
-            viewModel.PaletteProvider = seriesModel.ColorSource == SeriesModel.ColorSources.COLORMAP ? paletteProvider : null;
+            viewModel.PaletteProvider = seriesModel.ColorSource == SeriesModel.ColorSources.Colormap ? paletteProvider : null;
         }
 
         internal static void Set3DSurfaceOpacity(SeriesModel seriesModel, BaseSciChartElementViewModel baseViewModel, Color? overrideColor = null)
@@ -210,7 +210,7 @@ namespace Viewer.Generic.ChartLibrary
 
             switch (seriesModel.SeriesType)
             {
-                case SeriesModel.SeriesTypes.SURFACE:
+                case SeriesModel.SeriesTypes.Surface3D:
                     SurfaceMeshRenderableSeries3DViewModel meshViewModel = (SurfaceMeshRenderableSeries3DViewModel)viewModel;
                     meshViewModel.Opacity = 1.0;
                     break;
@@ -223,7 +223,7 @@ namespace Viewer.Generic.ChartLibrary
 
             switch (seriesModel.SeriesType)
             {
-                case SeriesModel.SeriesTypes.SURFACE:
+                case SeriesModel.SeriesTypes.Surface3D:
                     SurfaceMeshRenderableSeries3DViewModel meshViewModel = (SurfaceMeshRenderableSeries3DViewModel)viewModel;
                     meshViewModel.DrawSkirt = false;
                     break;
@@ -234,7 +234,7 @@ namespace Viewer.Generic.ChartLibrary
         {
             switch (seriesModel.SeriesType)
             {
-                case SeriesModel.SeriesTypes.WATERFALL:
+                case SeriesModel.SeriesTypes.Waterfall3D:
                     WaterfallRenderableSeries3DViewModel waterfallViewModel = (WaterfallRenderableSeries3DViewModel)viewModel;
                     waterfallViewModel.StrokeThickness = 2.0f;
                     break;
@@ -256,15 +256,15 @@ namespace Viewer.Generic.ChartLibrary
             IDataSeries3D dataSeries;
             switch (seriesModel.SeriesType)
             {
-                case SeriesModel.SeriesTypes.SCATTER:
-                case SeriesModel.SeriesTypes.COLUMN:
-                case SeriesModel.SeriesTypes.BUBBLE:
+                case SeriesModel.SeriesTypes.Scatter3D:
+                case SeriesModel.SeriesTypes.Column3D:
+                case SeriesModel.SeriesTypes.Bubble3D:
                     dataSeries = GetXyzDataSeries3D(localIndicies, dataModel, seriesModel);
                     break;
-                case SeriesModel.SeriesTypes.WATERFALL:
+                case SeriesModel.SeriesTypes.Waterfall3D:
                     dataSeries = GetWaterfallDataSeries3D(localIndicies, dataModel, seriesModel.XDataSourceIndex, seriesModel.YDataSourceIndex, seriesModel.ZDataSourceIndex, seriesModel.ColormapDataSourceIndex);
                     break;
-                case SeriesModel.SeriesTypes.SURFACE:
+                case SeriesModel.SeriesTypes.Surface3D:
                     dataSeries = GetNonUniformGridDataSeries3D(localIndicies, dataModel, seriesModel.XDataSourceIndex, seriesModel.YDataSourceIndex, seriesModel.ZDataSourceIndex, seriesModel.ColormapDataSourceIndex);
                     break;
                 default:
@@ -286,15 +286,15 @@ namespace Viewer.Generic.ChartLibrary
 
             switch (seriesModel.SeriesType)
             {
-                case SeriesModel.SeriesTypes.SCATTER:
-                case SeriesModel.SeriesTypes.COLUMN:
-                case SeriesModel.SeriesTypes.BUBBLE:
+                case SeriesModel.SeriesTypes.Scatter3D:
+                case SeriesModel.SeriesTypes.Column3D:
+                case SeriesModel.SeriesTypes.Bubble3D:
                     UpdateXyzDataSeries3D((XyzDataSeries3D<float>)viewModel.DataSeries, localIndicies, dataModel, seriesModel);
                     break;
-                case SeriesModel.SeriesTypes.WATERFALL:
+                case SeriesModel.SeriesTypes.Waterfall3D:
                     UpdateWaterfallDataSeries3D((WaterfallDataSeries3D<float>)viewModel.DataSeries, localIndicies, dataModel, seriesModel.XDataSourceIndex, seriesModel.YDataSourceIndex, seriesModel.ZDataSourceIndex, seriesModel.ColormapDataSourceIndex);
                     break;
-                case SeriesModel.SeriesTypes.SURFACE:
+                case SeriesModel.SeriesTypes.Surface3D:
                     UpdateNonUniformGridDataSeries3D((NonUniformGridDataSeries3D<float>)viewModel.DataSeries, localIndicies, dataModel, seriesModel.XDataSourceIndex, seriesModel.YDataSourceIndex, seriesModel.ZDataSourceIndex, seriesModel.ColormapDataSourceIndex);
                     break;
                 default:
@@ -311,13 +311,13 @@ namespace Viewer.Generic.ChartLibrary
             Color color;
             switch (seriesModel.ColorSource)
             {
-                case SeriesModel.ColorSources.DEPENDENT:
+                case SeriesModel.ColorSources.YDataSource:
                     color = dataModel.DependentColors[seriesModel.YDataSourceIndex].ToMediaColor();
                     break;
-                case SeriesModel.ColorSources.CUSTOM:
+                case SeriesModel.ColorSources.Custom:
                     color = seriesModel.ColorCustom.ToMediaColor();
                     break;
-                case SeriesModel.ColorSources.COLORMAP:
+                case SeriesModel.ColorSources.Colormap:
                     color = Colormapping.GetNearestColormapColor(0.0f, seriesModel.Colormap);
                     break;
                 default:
@@ -335,7 +335,7 @@ namespace Viewer.Generic.ChartLibrary
             // recomputed and stays 1.
             float valueMin = 1.0f;
             float valueMax = 10.0f;
-            if (seriesModel.SeriesType == SeriesModel.SeriesTypes.BUBBLE)
+            if (seriesModel.SeriesType == SeriesModel.SeriesTypes.Bubble3D)
             {
                 valueMin = dataModel.ProcessedData.DependentMinimums[seriesModel.BubbleDataSourceIndex];
                 valueMax = dataModel.ProcessedData.DependentMaximums[seriesModel.BubbleDataSourceIndex];
@@ -369,7 +369,7 @@ namespace Viewer.Generic.ChartLibrary
                     float z = independentData[zIndex][0][xIndicie];
                     var point = dataModel.GetDependentPoint(indexList);
                     float y = point[yIndex];
-                    if (seriesModel.SeriesType == SeriesModel.SeriesTypes.BUBBLE)
+                    if (seriesModel.SeriesType == SeriesModel.SeriesTypes.Bubble3D)
                     {
                         // Linear map of the bubble value from [valueMin, valueMax] onto [1, 10];
                         // for example with min 0, max 50 and value 25 the size is 1 + 9 * 25 / 50
@@ -377,7 +377,7 @@ namespace Viewer.Generic.ChartLibrary
                         // and the division gives NaN or infinity.
                         bubbleSize = bubbleMinSize + bubbleRange * (point[seriesModel.BubbleDataSourceIndex] - valueMin) / valueRange;
                     }
-                    if (seriesModel.ColorSource == SeriesModel.ColorSources.COLORMAP)
+                    if (seriesModel.ColorSource == SeriesModel.ColorSources.Colormap)
                     {
                         // The value is normalised to 0..1 against the series' colormap limits; for
                         // example limits 10..30 and a value of 15 give 0.25. Equal limits make
@@ -407,13 +407,13 @@ namespace Viewer.Generic.ChartLibrary
             Color color;
             switch (seriesModel.ColorSource)
             {
-                case SeriesModel.ColorSources.DEPENDENT:
+                case SeriesModel.ColorSources.YDataSource:
                     color = dataModel.DependentColors[seriesModel.YDataSourceIndex].ToMediaColor();
                     break;
-                case SeriesModel.ColorSources.CUSTOM:
+                case SeriesModel.ColorSources.Custom:
                     color = seriesModel.ColorCustom.ToMediaColor();
                     break;
-                case SeriesModel.ColorSources.COLORMAP:
+                case SeriesModel.ColorSources.Colormap:
                     color = Colormapping.GetNearestColormapColor(0.0f, seriesModel.Colormap);
                     break;
                 default:
@@ -428,7 +428,7 @@ namespace Viewer.Generic.ChartLibrary
 
             float valueMin = 1.0f;
             float valueMax = 10.0f;
-            if (seriesModel.SeriesType == SeriesModel.SeriesTypes.BUBBLE)
+            if (seriesModel.SeriesType == SeriesModel.SeriesTypes.Bubble3D)
             {
                 valueMin = dataModel.ProcessedData.DependentMinimums[seriesModel.BubbleDataSourceIndex];
                 valueMax = dataModel.ProcessedData.DependentMaximums[seriesModel.BubbleDataSourceIndex];
@@ -451,11 +451,11 @@ namespace Viewer.Generic.ChartLibrary
                     float z = independentData[zIndex][0][xIndicie];
                     var point = dataModel.GetDependentPoint(indexList);
                     float y = point[yIndex];
-                    if (seriesModel.SeriesType == SeriesModel.SeriesTypes.BUBBLE)
+                    if (seriesModel.SeriesType == SeriesModel.SeriesTypes.Bubble3D)
                     {
                         bubbleSize = bubbleMinSize + bubbleRange * (point[seriesModel.BubbleDataSourceIndex] - valueMin) / valueRange;
                     }
-                    if (seriesModel.ColorSource == SeriesModel.ColorSources.COLORMAP)
+                    if (seriesModel.ColorSource == SeriesModel.ColorSources.Colormap)
                     {
                         // When the colormap source is an independent, its value is taken from that
                         // independent's first value list at the position the current slice index

@@ -1,4 +1,3 @@
-using ParametricDataDotNetStandard.DataApi;
 
 using SciChart.Charting.Visuals.PaletteProviders;
 

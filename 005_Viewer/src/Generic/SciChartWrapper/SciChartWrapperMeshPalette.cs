@@ -32,16 +32,16 @@ internal class SciChartWrapperMeshPalette(ParametricStudyModel dataModel, Series
 		// Any colour source besides the three listed throws.
 		Color mediaColor = _seriesModel.ColorSource switch
 		{
-			ParametricDataDotNetStandard.Model.SeriesModel.ColorSources.DependentColor => ColorHelper.ToMediaColor(_dataModel.DependentColors[_seriesModel.YDataSourceIndex]),
-			ParametricDataDotNetStandard.Model.SeriesModel.ColorSources.CustomColor => ColorHelper.ToMediaColor(_seriesModel.ColorCustom),
+			ParametricDataDotNetStandard.Model.SeriesModel.ColorSources.YDataSource => ColorHelper.ToMediaColor(_dataModel.DependentColors[_seriesModel.YDataSourceIndex]),
+			ParametricDataDotNetStandard.Model.SeriesModel.ColorSources.Custom => ColorHelper.ToMediaColor(_seriesModel.ColorCustom),
 			ParametricDataDotNetStandard.Model.SeriesModel.ColorSources.Colormap => Colormapping.GetNearestColormapColor(0f, _seriesModel.Colormap),
 			_ => throw new NotImplementedException()
 		};
 
 		return _seriesModel.ColorSource switch
 		{
-			ParametricDataDotNetStandard.Model.SeriesModel.ColorSources.DependentColor => mediaColor,
-			ParametricDataDotNetStandard.Model.SeriesModel.ColorSources.CustomColor => mediaColor,
+			ParametricDataDotNetStandard.Model.SeriesModel.ColorSources.YDataSource => mediaColor,
+			ParametricDataDotNetStandard.Model.SeriesModel.ColorSources.Custom => mediaColor,
 			ParametricDataDotNetStandard.Model.SeriesModel.ColorSources.Colormap => Colors.Green,
 			_ => throw new NotImplementedException()
 		};

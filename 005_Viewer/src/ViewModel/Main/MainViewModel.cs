@@ -15,8 +15,6 @@ using ParametricDataDotNetStandard.Model;
 using ParametricDataDotNetStandard.Test;
 
 using Viewer.Generic;
-using Viewer.View.Charts;
-using Viewer.View.Main;
 
 namespace Viewer.ViewModel.Main;
 
@@ -854,7 +852,7 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
             GlobalMsgService!.ShowMessage(string.Join('\n', details), "Import Error", MessageButton.OK, MessageIcon.Error);
             return;
         }
-        ParametricStudyModel temp = ParametricStudyModel.ImportFromString(System.Windows.Clipboard.GetText(), ref details);
+        ParametricStudyModel temp = ParametricStudyModel.ImportFromString(System.Windows.Clipboard.GetText(), out details);
         // Any message in details aborts the import, and all the messages are shown together one
         // per line.
         if (details.Count > 0)
@@ -968,7 +966,7 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
         {
             foreach (var series in chart.Series.Values)
             {
-                series.ColorSource = SeriesModel.ColorSources.Primary;
+                series.ColorSource = SeriesModel.ColorSources.YDataSource;
                 // Raised for each series, although one raise after the loop would give the same
                 // result.
                 RaisePropertyChanged(nameof(SelectedSeriesColorsource));
@@ -1291,7 +1289,7 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
     /// <summary>
     /// Get whether or not the grid is currently an X axis.
     /// </summary>
-    public bool SelectedAxisIsX => SelectedAxis is null || SelectedAxis.AxisType == AxisModel.AxisTypes.XAxis;
+    public bool SelectedAxisIsX => SelectedAxis is null || SelectedAxis.AxisType == AxisModel.AxisTypes.X;
     /// <summary>
     /// Get whether or not the grid is currently an X axis or Y axis (2D Chart).
     /// </summary>
@@ -1990,7 +1988,7 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
 
         // There must also be another axis of the same type. For example, a chart with one X axis
         // and two Y axes can lose a Y axis but not its X axis. A Z axis can never be deleted here.
-        return nonDependentSeriesExist && GlobalValidModelLoadedWithData && SelectedAxisDefined && SelectedChartXAxes is not null && SelectedChartYAxes is not null && ((SelectedAxis!.AxisType == AxisModel.AxisTypes.XAxis && SelectedChartXAxes.Count > 1) || (SelectedAxis.AxisType == AxisModel.AxisTypes.YAxis && SelectedChartYAxes.Count > 1));
+        return nonDependentSeriesExist && GlobalValidModelLoadedWithData && SelectedAxisDefined && SelectedChartXAxes is not null && SelectedChartYAxes is not null && ((SelectedAxis!.AxisType == AxisModel.AxisTypes.X && SelectedChartXAxes.Count > 1) || (SelectedAxis.AxisType == AxisModel.AxisTypes.Y && SelectedChartYAxes.Count > 1));
     }
     /// <summary>
     /// Command to reset the name of the selected axis to whatever data sources are assigned to the axis.
@@ -2015,17 +2013,17 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
         HashSet<string> uniNames = new();
         foreach (var series in SelectedChartSeriesCollection!)
         {
-            if (SelectedAxis!.AxisType == AxisModel.AxisTypes.XAxis && series.XAxisKey == SelectedAxis.AxisKey)
+            if (SelectedAxis!.AxisType == AxisModel.AxisTypes.X && series.XAxisKey == SelectedAxis.AxisKey)
             {
                 // X and Z titles come from the independent collection names, and Y titles from the
                 // dependent names. This matches the sources each axis type can carry.
                 _ = uniNames.Add(GlobalIndependentCollectionNames![series.XDataSourceIndex]);
             }
-            else if (SelectedAxis!.AxisType == AxisModel.AxisTypes.YAxis && series.YAxisKey == SelectedAxis.AxisKey)
+            else if (SelectedAxis!.AxisType == AxisModel.AxisTypes.Y && series.YAxisKey == SelectedAxis.AxisKey)
             {
                 _ = uniNames.Add(GlobalDependentNames![series.YDataSourceIndex]);
             }
-            else if (SelectedAxis!.AxisType == AxisModel.AxisTypes.ZAxis && series.ZAxisKey == SelectedAxis.AxisKey)
+            else if (SelectedAxis!.AxisType == AxisModel.AxisTypes.Z && series.ZAxisKey == SelectedAxis.AxisKey)
             {
                 _ = uniNames.Add(GlobalIndependentCollectionNames![series.ZDataSourceIndex]);
             }
@@ -2385,7 +2383,7 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
     {
         get
         {
-            return SelectedChartDefined ? SelectedChart!.LegendData.Location : LegendModel.Locations.NW;
+            return SelectedChartDefined ? SelectedChart!.LegendData.Location : LegendModel.Locations.TopLeft;
         }
         set
         {
@@ -2478,7 +2476,7 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
         {
             // These are filtered copies, rebuilt on each read. They are null, not empty, when no
             // chart is defined.
-            return SelectedChartDefined ? new ObservableCollection<AxisModel>(SelectedChart!.Axes.Values.Where(x => x.AxisType == AxisModel.AxisTypes.XAxis)) : null;
+            return SelectedChartDefined ? new ObservableCollection<AxisModel>(SelectedChart!.Axes.Values.Where(x => x.AxisType == AxisModel.AxisTypes.X)) : null;
         }
     }
     /// <summary>
@@ -2488,7 +2486,7 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
     {
         get
         {
-            return SelectedChartDefined ? new ObservableCollection<AxisModel>(SelectedChart!.Axes.Values.Where(x => x.AxisType == AxisModel.AxisTypes.YAxis)) : null;
+            return SelectedChartDefined ? new ObservableCollection<AxisModel>(SelectedChart!.Axes.Values.Where(x => x.AxisType == AxisModel.AxisTypes.Y)) : null;
         }
     }
     /// <summary>
@@ -2498,7 +2496,7 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
     {
         get
         {
-            return SelectedChartDefined ? new ObservableCollection<AxisModel>(SelectedChart!.Axes.Values.Where(x => x.AxisType == AxisModel.AxisTypes.ZAxis)) : null;
+            return SelectedChartDefined ? new ObservableCollection<AxisModel>(SelectedChart!.Axes.Values.Where(x => x.AxisType == AxisModel.AxisTypes.Z)) : null;
         }
     }
     /// <summary>
@@ -2704,7 +2702,7 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
             return;
         }
         // A null result means no axis was created, and the UI is left unchanged.
-        AxisModel? newAxis = SelectedChart2DViewModel.CreateNewEmptyAxis(AxisModel.AxisTypes.XAxis, "Empty X Axis", null);
+        AxisModel? newAxis = SelectedChart2DViewModel.CreateNewEmptyAxis(AxisModel.AxisTypes.X, "Empty X Axis", null);
         if (newAxis is null)
         {
             return;
@@ -2739,7 +2737,7 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
             return;
         }
 
-        AxisModel? newAxis = SelectedChart2DViewModel.CreateNewEmptyAxis(AxisModel.AxisTypes.YAxis, "Empty Y Axis", null);
+        AxisModel? newAxis = SelectedChart2DViewModel.CreateNewEmptyAxis(AxisModel.AxisTypes.Y, "Empty Y Axis", null);
         if (newAxis is null)
         {
             return;
@@ -2876,7 +2874,7 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
     /// <summary>
     /// Get whether or not the currently selected series type requires / allows custom colormap and using source is true.
     /// </summary>
-    public bool SelectedSeriesColormapInUse => SelectedSeriesAllowsColormap && SelectedSeries!.ColorSource == SeriesModel.ColorSources.ColormapSeriesData;
+    public bool SelectedSeriesColormapInUse => SelectedSeriesAllowsColormap && SelectedSeries!.ColorSource == SeriesModel.ColorSources.Colormap;
     /// <summary>
     /// Get whether or not the currently selected series type requires bubbles.
     /// </summary>
@@ -2896,7 +2894,7 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
     /// <summary>
     /// Get whether or not the currently selected series type allows marker styling.
     /// </summary>
-    public bool SelectedSeriesAllowsMarkerStyling => SelectedSeriesDefined && (SelectedSeries!.SeriesType == SeriesModel.SeriesTypes.Line || SelectedSeries!.SeriesType == SeriesModel.SeriesTypes.StepLine);
+    public bool SelectedSeriesAllowsMarkerStyling => SelectedSeriesDefined && (SelectedSeries!.SeriesType == SeriesModel.SeriesTypes.Line || SelectedSeries!.SeriesType == SeriesModel.SeriesTypes.Scatter3D);
     /// <summary>
     /// Get whether or not the currently selected series type allows marker showing / hiding.
     /// </summary>
@@ -3123,11 +3121,11 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
         {
             if (!SelectedSeriesDefined)
             {
-                return SeriesModel.ColorSources.Primary;
+                return SeriesModel.ColorSources.YDataSource;
             }
             // Series types that require a colormap always report the colormap source, whatever
             // ColorSource is stored.
-            return SeriesModel.SeriesTypeInfos![SelectedSeries!.SeriesType].RequiresColormap ? SeriesModel.ColorSources.ColormapSeriesData : SelectedSeries.ColorSource;
+            return SeriesModel.SeriesTypeInfos![SelectedSeries!.SeriesType].RequiresColormap ? SeriesModel.ColorSources.Colormap : SelectedSeries.ColorSource;
         }
         set
         {
@@ -3404,7 +3402,7 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
     {
         get
         {
-            return SelectedSeries is not null ? SelectedSeries.MarkerType : SeriesModel.MarkerTypes.Pixel;
+            return SelectedSeries is not null ? SelectedSeries.MarkerType : SeriesModel.MarkerTypes.X;
         }
         set
         {
@@ -3575,7 +3573,7 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
     {
         get
         {
-            return SelectedSeries is not null ? SelectedSeries.Colormap : SeriesModel.Colormaps.MatplotlibViridis;
+            return SelectedSeries is not null ? SelectedSeries.Colormap : SeriesModel.Colormaps.Viridis;
         }
         set
         {
@@ -3714,7 +3712,7 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
         // For example, XDataSourceIndex 1 with collection "Geometry" gives "New X Axis
         // [Geometry]". The new axis starts at that source's overall min and max.
         string name = $"New X Axis [{GlobalModel.RawData.IndependentCollectionNames[SelectedSeries.XDataSourceIndex]}]";
-        AxisModel? newAxis = SelectedChart2DViewModel.CreateNewEmptyAxis(AxisModel.AxisTypes.XAxis, name, new SciChart.Data.Model.DoubleRange(minimum, maximum));
+        AxisModel? newAxis = SelectedChart2DViewModel.CreateNewEmptyAxis(AxisModel.AxisTypes.X, name, new SciChart.Data.Model.DoubleRange(minimum, maximum));
         if (newAxis is null)
         {
             return;
@@ -3760,7 +3758,7 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
         // The name uses the dependent parameter name. For example, index 0 named "Drag" gives "New
         // Y Axis [Drag]".
         string name = $"New Y Axis [{GlobalModel.RawData.DependentParameterNames[SelectedSeries.YDataSourceIndex]}]";
-        AxisModel? newAxis = SelectedChart2DViewModel.CreateNewEmptyAxis(AxisModel.AxisTypes.YAxis, name, new SciChart.Data.Model.DoubleRange(minimum, maximum));
+        AxisModel? newAxis = SelectedChart2DViewModel.CreateNewEmptyAxis(AxisModel.AxisTypes.Y, name, new SciChart.Data.Model.DoubleRange(minimum, maximum));
         if (newAxis is null)
         {
             return;
