@@ -146,7 +146,6 @@ namespace DevExpress.Xpf.Core
                 Content = content;
                 _window = new Window
                 {
-                    Owner = owner.OwnerWindow,
                     Content = content,
                     ContentTemplateSelector = owner.DocumentTemplateSelector,
                 };
@@ -169,7 +168,21 @@ namespace DevExpress.Xpf.Core
             public bool DestroyOnClose { get; set; }
             public bool Destroyed { get; private set; }
 
-            public void Show() => _window.Show();
+            /// <summary>Until the owner window has loaded, showing waits for it.</summary>
+            public void Show()
+            {
+                Window ownerWindow = _owner.OwnerWindow;
+                if (ownerWindow is not null && !ownerWindow.IsLoaded)
+                {
+                    ownerWindow.Loaded += (sender, e) => Show();
+                    return;
+                }
+                if (!Destroyed)
+                {
+                    _window.Owner = ownerWindow;
+                    _window.Show();
+                }
+            }
             public void Hide() => _window.Hide();
             public void Activate() => _window.Activate();
 

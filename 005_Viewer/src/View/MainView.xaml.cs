@@ -1,9 +1,11 @@
+using DevExpress.Mvvm;
 using DevExpress.Xpf.Core;
 using System;
 using System.IO;
 using System.Security.Cryptography;
 using System.Text;
 using System.Windows;
+using System.Windows.Controls;
 using Viewer.Generic.SciChartWrapper;
 using Viewer.ViewModel.Main;
 
@@ -23,6 +25,14 @@ namespace Viewer.View
 
         public MainView(string[] startupArgs) : this()
         {
+            // The view models find the document and message-box services in the default service
+            // container; they are registered before the view model loads a study from the arguments.
+            ServiceContainer.Default.RegisterService(new DXMessageBoxService());
+            ServiceContainer.Default.RegisterService(new WindowedDocumentUIService
+            {
+                OwnerWindow = this,
+                DocumentTemplateSelector = (DataTemplateSelector)FindResource("ChildViewTemplateSelector")
+            });
             this.DataContext = new MainViewModel(startupArgs);
         }
 

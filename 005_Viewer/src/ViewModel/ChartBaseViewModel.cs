@@ -95,9 +95,9 @@ namespace Viewer.ViewModel
             ObservableCollection<GradientLegendViewModel> temp = new ObservableCollection<GradientLegendViewModel>();
             foreach (SeriesModel seriesModel in _chartModel.Series.Values)
             {
-                // A gradient legend only appears for custom-coloured series that ask for one. The
+                // A gradient legend only appears for colormap-coloured series that ask for one. The
                 // collection is rebuilt and replaced in full, so the property change fires once.
-                if (seriesModel.ColormapShowLegend && seriesModel.ColorSource == SeriesModel.ColorSources.Custom)
+                if (seriesModel.ColormapShowLegend && seriesModel.ColorSource == SeriesModel.ColorSources.Colormap)
                 {
                     GradientLegendViewModel newVM = new GradientLegendViewModel();
                     newVM.SeriesTitle = seriesModel.Title;

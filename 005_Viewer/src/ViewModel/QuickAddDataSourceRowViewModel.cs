@@ -37,6 +37,12 @@ namespace Viewer.ViewModel
                 if(_allowsMultipleSelection != value)
                 {
                     _allowsMultipleSelection = value;
+                    // A single-selection row keeps only its first ticked source.
+                    if (!value)
+                    {
+                        foreach (var item in _itemNamesAndStates.Where(item => item.IsChecked).Skip(1).ToList())
+                            item.IsChecked = false;
+                    }
                     RaisePropertyChanged(nameof(AllowsMultipleSelection));
                 }
             }

@@ -42,10 +42,10 @@ internal class SeriesColorViewModel : ViewModelBase
     {
         if (_mainViewModel == null || _mainViewModel.GlobalModel == null || !_mainViewModel.SelectedSeriesKey.HasValue) return;
 
-        var key = _mainViewModel.SelectedSeriesKey.Value;
+        // The series' Y data source indexes DependentColors.
+        var index = _mainViewModel.SelectedSeries!.YDataSourceIndex;
 
-        // The selected key indexes DependentColors, so it must be a valid dependent index.
-        _mainViewModel.SelectedSeriesColor = _mainViewModel.GlobalModel.DependentColors[key];
+        _mainViewModel.SelectedSeriesColor = _mainViewModel.GlobalModel.DependentColors[index];
         RaisePropertyChanged(nameof(CurrentColor));
     }
 }
