@@ -12,9 +12,12 @@ log=$(mktemp)
 projects=(
   stubs/SciChart/SciChart.csproj
   stubs/DevExpress.Xpf/DevExpress.Xpf.csproj
+  stubs/AKSHASP/AKSHASP.csproj
   004_IQTransfer/src/IQTransfer.vbproj
   002_CodeBase/src/CodeBase.vbproj
   tests/IQTransfer.Tests/IQTransfer.Tests.vbproj
+  006_HASPKeyFind/src/HASPKeyFind.csproj
+  tests/HASPKeyFind.Tests/HASPKeyFind.Tests.csproj
   007_ParametricDataDotNetStandard/src/ParametricDataDotNetStandard.csproj
   005_Viewer/src/Viewer.csproj
   tests/ParametricData.Tests/ParametricData.Tests.csproj
@@ -22,6 +25,7 @@ projects=(
 # net48 test assemblies run under mono.
 mono_tests=(
   tests/IQTransfer.Tests/bin/Debug/net48/IQTransfer.Tests.dll
+  tests/HASPKeyFind.Tests/bin/Debug/net48/HASPKeyFind.Tests.dll
 )
 # test projects run with dotnet test.
 dotnet_tests=(
