@@ -113,20 +113,35 @@ namespace DevExpress.Xpf.Core
     {
         public MessageResult Show(string messageBoxText, string caption, MessageButton button, MessageIcon icon, MessageResult defaultResult)
         {
-            MessageBoxResult result = MessageBox.Show(messageBoxText, caption, (MessageBoxButton)button, icon switch
+            MessageBoxImage image = icon switch
             {
                 MessageIcon.Error => MessageBoxImage.Error,
                 MessageIcon.Question => MessageBoxImage.Question,
                 MessageIcon.Warning => MessageBoxImage.Warning,
                 MessageIcon.Information => MessageBoxImage.Information,
                 _ => MessageBoxImage.None,
-            }, (MessageBoxResult)defaultResult);
-            return (MessageResult)result switch
+            };
+            MessageBoxResult defaultButton = defaultResult switch
             {
-                _ when result == MessageBoxResult.OK => MessageResult.OK,
-                _ when result == MessageBoxResult.Cancel => MessageResult.Cancel,
-                _ when result == MessageBoxResult.Yes => MessageResult.Yes,
-                _ when result == MessageBoxResult.No => MessageResult.No,
+                MessageResult.OK => MessageBoxResult.OK,
+                MessageResult.Cancel => MessageBoxResult.Cancel,
+                MessageResult.Yes => MessageBoxResult.Yes,
+                MessageResult.No => MessageBoxResult.No,
+                _ => MessageBoxResult.None,
+            };
+            MessageBoxButton buttons = button switch
+            {
+                MessageButton.OKCancel => MessageBoxButton.OKCancel,
+                MessageButton.YesNoCancel => MessageBoxButton.YesNoCancel,
+                MessageButton.YesNo => MessageBoxButton.YesNo,
+                _ => MessageBoxButton.OK,
+            };
+            return MessageBox.Show(messageBoxText, caption, buttons, image, defaultButton) switch
+            {
+                MessageBoxResult.OK => MessageResult.OK,
+                MessageBoxResult.Cancel => MessageResult.Cancel,
+                MessageBoxResult.Yes => MessageResult.Yes,
+                MessageBoxResult.No => MessageResult.No,
                 _ => MessageResult.None,
             };
         }
