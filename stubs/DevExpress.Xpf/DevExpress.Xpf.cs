@@ -150,10 +150,15 @@ namespace DevExpress.Xpf.Core
     /// <summary>Shows each document's view model in its own window, through DocumentTemplateSelector.</summary>
     public class WindowedDocumentUIService : IDocumentManagerService, IDocumentOwner
     {
+        /// <summary>
+        /// A document in its own window. Closing asks the content first (unless forced); a document
+        /// with DestroyOnClose is then destroyed and leaves Documents, any other one is only hidden.
+        /// </summary>
         private class Document : IDocument
         {
             private readonly WindowedDocumentUIService _owner;
             private readonly Window _window;
+            private bool _forcing;
 
             public Document(WindowedDocumentUIService owner, object content)
             {
@@ -167,7 +172,10 @@ namespace DevExpress.Xpf.Core
                 _window.Activated += (sender, e) => owner.ActiveDocument = this;
                 _window.Closing += (sender, e) =>
                 {
-                    (Content as IDocumentContent)?.OnClose(e);
+                    if (!_forcing)
+                    {
+                        (Content as IDocumentContent)?.OnClose(e);
+                    }
                     if (!e.Cancel && !DestroyOnClose)
                     {
                         e.Cancel = true;
@@ -198,21 +206,22 @@ namespace DevExpress.Xpf.Core
                     _window.Show();
                 }
             }
+
             public void Hide() => _window.Hide();
             public void Activate() => _window.Activate();
 
             public void Close(bool force = true)
             {
-                if (force)
+                _forcing = force;
+                if (_window.IsLoaded)
                 {
-                    (Content as IDocumentContent)?.OnClose(new CancelEventArgs());
+                    _window.Close();
+                }
+                else if (force && DestroyOnClose)
+                {
                     Destroy();
-                    _window.Close();
                 }
-                else
-                {
-                    _window.Close();
-                }
+                _forcing = false;
             }
 
             private void Destroy()
