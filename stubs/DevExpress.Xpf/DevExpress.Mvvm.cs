@@ -70,7 +70,6 @@ namespace DevExpress.Mvvm
         object Title { get; set; }
         bool DestroyOnClose { get; set; }
         void Show();
-        void Hide();
         void Close(bool force = true);
     }
 
@@ -78,7 +77,6 @@ namespace DevExpress.Mvvm
     {
         IDocument ActiveDocument { get; set; }
         IEnumerable<IDocument> Documents { get; }
-        event EventHandler ActiveDocumentChanged;
         IDocument CreateDocument(string documentType, object viewModel, object parameter, object parentViewModel);
     }
 

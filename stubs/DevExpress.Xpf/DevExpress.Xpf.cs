@@ -207,7 +207,6 @@ namespace DevExpress.Xpf.Core
                 }
             }
 
-            public void Hide() => _window.Hide();
             public void Activate() => _window.Activate();
 
             public void Close(bool force = true)
@@ -244,8 +243,6 @@ namespace DevExpress.Xpf.Core
 
         public IEnumerable<IDocument> Documents => _documents.ToList();
 
-        public event EventHandler ActiveDocumentChanged;
-
         public IDocument ActiveDocument
         {
             get => _activeDocument;
@@ -257,7 +254,6 @@ namespace DevExpress.Xpf.Core
                 }
                 _activeDocument = value;
                 (value as Document)?.Activate();
-                ActiveDocumentChanged?.Invoke(this, EventArgs.Empty);
             }
         }
 
@@ -305,9 +301,6 @@ namespace DevExpress.Xpf.Editors
 {
     public class EditValueChangedEventArgs : RoutedEventArgs
     {
-        public EditValueChangedEventArgs(object oldValue, object newValue) { OldValue = oldValue; NewValue = newValue; }
-        public object OldValue { get; }
-        public object NewValue { get; }
     }
 
     public delegate void EditValueChangedEventHandler(object sender, EditValueChangedEventArgs e);
@@ -319,7 +312,7 @@ namespace DevExpress.Xpf.Editors
         protected override void OnValueChanged(double oldValue, double newValue)
         {
             base.OnValueChanged(oldValue, newValue);
-            EditValueChanged?.Invoke(this, new EditValueChangedEventArgs(oldValue, newValue));
+            EditValueChanged?.Invoke(this, new EditValueChangedEventArgs());
         }
     }
 
@@ -373,8 +366,5 @@ namespace DevExpress.Xpf.Ribbon
 
     public class RibbonDefaultPageCategory : RibbonPageCategoryBase { }
 
-    public class RibbonPage : FrameworkElement
-    {
-        public string Caption { get; set; }
-    }
+    public class RibbonPage : FrameworkElement { }
 }
