@@ -16,6 +16,8 @@ projects=(
   stubs/DevExpress.XtraTreeList/DevExpress.XtraTreeList.csproj
   stubs/DevExpress.XtraNavBar/DevExpress.XtraNavBar.csproj
   stubs/DevExpress.Spreadsheet/DevExpress.Spreadsheet.csproj
+  stubs/SciChart/SciChart.csproj
+  stubs/DevExpress.Xpf/DevExpress.Xpf.csproj
   stubs/AKSHASP/AKSHASP.csproj
   stubs/C1.Win.C1FlexGrid/C1.Win.C1FlexGrid.csproj
   stubs/C1.Win.C1FlexGrid.Classic/C1.Win.C1FlexGrid.Classic.csproj
@@ -26,6 +28,9 @@ projects=(
   006_HASPKeyFind/src/HASPKeyFind.csproj
   tests/HASPKeyFind.Tests/HASPKeyFind.Tests.csproj
   tests/CodeBase.Grid.Tests/CodeBase.Grid.Tests.vbproj
+  007_ParametricDataDotNetStandard/src/ParametricDataDotNetStandard.csproj
+  005_Viewer/src/Viewer.csproj
+  tests/ParametricData.Tests/ParametricData.Tests.csproj
 )
 # net48 test assemblies run under mono.
 mono_tests=(
@@ -36,6 +41,7 @@ mono_tests=(
 )
 # test projects run with dotnet test.
 dotnet_tests=(
+  tests/ParametricData.Tests/ParametricData.Tests.csproj
 )
 
 for p in "${projects[@]}"; do
