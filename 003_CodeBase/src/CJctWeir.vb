@@ -3335,10 +3335,10 @@ Friend Class CJctWeir
 
 	''' <summary>
 	''' Replaces this junction's optimize flag and constraint list with a copy of those on the given
-	''' valve junction.
+	''' weir junction.
 	''' </summary>
-	Public Sub CopyOptimizationData(ByRef OtherValve As CJctValve)
-		Dim CopyValve As CJctValve
+	Public Sub CopyOptimizationData(ByRef OtherValve As CJctWeir)
+		Dim CopyValve As CJctWeir
 		Dim i, ConstraintCount As Integer
 		Dim tempString As String
 

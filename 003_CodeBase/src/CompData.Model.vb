@@ -1,0 +1,54 @@
+' The pipe-network program's model objects, the constants of its data strings and object lists,
+' and the enums of its change-parameter calls.
+Partial Public Module CompData
+
+    Friend Enum ChangeParamsEnum As Integer
+        prmPipeOptLevel = 1
+        prmPipeSpecialCond
+        prmJctWeirType
+        prmJctWeirSurfacePres
+        prmJctWeirNotchWidth
+        prmJctWeirChannelWidth
+        prmJctWeirUpstreamBottomElev
+        prmJctWeirUpstreamWeirHeight
+        prmJctWeirUpstreamArea
+        prmJctWeirDownstreamBottomElev
+        prmJctWeirDownstreamWeirHeight
+        prmJctWeirDownstreamArea
+    End Enum
+
+    Friend Enum ChangeCodeEnum As Integer
+        chngcodeSet = 0
+    End Enum
+
+    Friend Enum ChangeObjErrorEnum As Integer
+        chngerrNone = 0
+        chngerrInvalidParamID
+        chngerrParamValueInvalid
+        chngerrParamConflict
+    End Enum
+
+    ' Object types, and the data set kinds a raw data reference stands for.
+    Friend Const OT_PIPE As Integer = 1
+    Friend Const OT_JUNCTION As Integer = 2
+    Friend Const JCT_SET As Integer = 1
+    Friend Const JCT_TYPE_SPECIFIC_SET As Integer = 2
+    Friend Const ANODE_PUMP As Integer = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP
+    ' Fields of a scenario's object list entry (CScenario.GetJctTagAndNameFromList).
+    Friend Const JDS_TAG As Integer = 1
+    Friend Const JDS_SUBTYPE As Integer = 2
+    Friend Const JDS_NAME As Integer = 3
+    ' CJctCommon.CopyMeFrom command that copies the raw data file name only.
+    Friend Const diCommand_RAW_DATA_FILE_NAME As Integer = 10
+
+    Friend SystemData As SystemProperties
+    Friend WkspGroups As New CGroupManager
+    Friend ScenarioMgr As New CScenarioManager
+    Friend RawDataManager As New CRawDataManager
+    Friend AllJctTypeObj As New CJctCommon
+    Friend GeneralPref As New CGeneralPreferences
+    Friend WorkspacePref As New CWorkspacePreferences
+    Friend CustomJctObj() As CCustomJct
+    Friend NumCustomJcts As Integer
+
+End Module

@@ -1,0 +1,59 @@
+' The pipe-network program's junctions and pipes, its language, and the enums its junction, pipe
+' and raw-data classes use.
+Partial Module GlobalMod
+
+    ''' <summary>The junctions and pipes of the model, 1 to MaxJctIndex and 1 to MaxPipeIndex; JctObj(0) is a scratch junction.</summary>
+    Friend JctObj() As CJctCommon
+    Friend PipeObj() As CPipe
+    Friend MaxJctIndex As Integer
+    Friend MaxPipeIndex As Integer
+    Friend LanguageObj As New CLanguage
+    Friend SuppressClearOutput As Boolean
+
+    ''' <summary>Saved state of the model; ModelSaved and ModelNotSaved match the Boolean ModelSavedFlag.</summary>
+    Friend Enum ModelSaveFlagEnum As Integer
+        ModelSaved = -1
+        ModelNotSaved = 0
+        modelNotSavedDoNotEraseOutput = 1
+        MODEL_CLEAR_OUTPUTS = 2
+    End Enum
+
+    Friend Enum JunctiontypeEnum As Integer
+        JunctiontypeWeir = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.WEIR
+    End Enum
+
+    Friend Enum analysisTypeEnum As Integer
+        analysisTypeSteady = 0
+        analysisTypeTransientXTS = 1
+    End Enum
+
+    Friend Enum datasourceEnum As Integer
+        datasourceCurrent = 0
+        datasourceScenario = 1
+    End Enum
+
+    Friend Enum specwinUsageEnum As Integer
+        specwinUsageNormal = 0
+        specwinUsageNormalNoJump = 1
+        specwinUsageGlobalEdit = 2
+        specwinUsageDataReview = 3
+        specwinUsageCustomJctEdit = 4
+        specwinUsageCustomJctReview = 5
+    End Enum
+
+    Friend Enum solverValueTypeEnum As Integer
+        solverValueSteady = 0
+        solverValueTransient = 1
+    End Enum
+
+    Friend Enum WeirTypeEnum As Integer
+        RectangularSharp = 0
+        VNotchSharp = 1
+        Cipolletti = 2
+    End Enum
+
+    Friend Enum WeirEquationEnum As Integer
+        Francis = 0
+    End Enum
+
+End Module
