@@ -10,6 +10,36 @@ Partial Module GlobalMod
     Friend LanguageObj As New CLanguage
     Friend SuppressClearOutput As Boolean
 
+    ' The host program's windows (stand-ins in Host/).
+    Friend FORMMDI As New MDIForm
+    Friend FORMInput As New InputForm
+    Friend FORMWorkspace As New WorkspaceForm
+    Friend FORMMenus As New MenusForm
+    Friend FORMOutput As New OutputForm
+
+    Friend Enum FormEnum As Integer
+        formProcessSystem = 19
+    End Enum
+
+    Friend Enum MenuIDEnum As Integer
+        Menu_MDI_ProblemSetup = 2
+        Menu_MDI_Calculate = 4
+    End Enum
+
+    Friend Enum PrimaryWindowEnum As Integer
+        MODEL_DATA_WINDOW = 1
+    End Enum
+
+    Friend Enum costcalcmodeEnum As Integer
+        costcalcFullCost = 1
+    End Enum
+
+    Friend Enum PipeDrawModeEnum As Integer
+        Line = 0
+        Orthogonal = 1
+        Isometric = 2
+    End Enum
+
     ''' <summary>Saved state of the model; ModelSaved and ModelNotSaved match the Boolean ModelSavedFlag.</summary>
     Friend Enum ModelSaveFlagEnum As Integer
         ModelSaved = -1
