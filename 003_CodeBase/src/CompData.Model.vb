@@ -50,5 +50,13 @@ Partial Public Module CompData
     Friend WorkspacePref As New CWorkspacePreferences
     Friend CustomJctObj() As CCustomJct
     Friend NumCustomJcts As Integer
+    ''' <summary>The solids of the model, 1-based (entry 0 is not used).</summary>
+    Friend SolidsObj As New List(Of CSolids) From {Nothing}
+
+    Friend ReadOnly Property NumSolidsObjs() As Integer
+        Get
+            Return SolidsObj.Count - 1
+        End Get
+    End Property
 
 End Module

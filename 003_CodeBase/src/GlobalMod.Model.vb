@@ -52,6 +52,19 @@ Partial Module GlobalMod
         JunctiontypeWeir = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.WEIR
     End Enum
 
+    Friend Enum fluidPropertyTypeEnum As Integer
+        fluidPropertyDensity = 0
+        fluidPropertyViscosity
+        fluidPropertySpecificHeat
+        fluidPropertyConductivity
+        fluidPropertyVaporPressure
+        fluidPropertyEnthalpy
+        fluidPropertyBulkModulus
+        fluidPropertyYieldStress
+        fluidPropertyRigidityCoef
+        fluidPropertyDensityTable
+    End Enum
+
     Friend Enum analysisTypeEnum As Integer
         analysisTypeSteady = 0
         analysisTypeTransientXTS = 1

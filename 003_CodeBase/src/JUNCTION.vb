@@ -43,7 +43,7 @@ Module JUNCTION
         Property cRawDataFileName() As String
         Sub cSetupFormBeforeLoad()
         Sub cShowCustomJctEdit(ByRef CustomIndex As Integer)
-        ReadOnly Property cTab_Specs() As AFTTabPage
+        ReadOnly Property cTab_Specs() As RENVEVIATabPage
         ReadOnly Property cTXT_BaseArea() As TextBox
         ReadOnly Property cTXT_DesignFactorJct() As TextBox
         ReadOnly Property cTXT_Elevation() As TextBox
@@ -115,12 +115,12 @@ Module JUNCTION
         ReadOnly Property cOPT_StartTransient_DualSequential() As RadioButton
         ReadOnly Property cOPT_StartTransient_Single() As RadioButton
         ReadOnly Property cOPT_StartTransient_Time() As RadioButton
-        ReadOnly Property cTAB_Event_FirstEvent() As AFTTabPage
-        ReadOnly Property cTAB_Event_SecondEvent() As AFTTabPage
-        ReadOnly Property cTAB_FailureTransientData_ClosingTransient() As AFTTabPage
-        ReadOnly Property cTAB_FailureTransientData_OpeningTransient() As AFTTabPage
-        ReadOnly Property cTAB_TransientData_FirstTransient() As AFTTabPage
-        ReadOnly Property cTAB_TransientData_SecondTransient() As AFTTabPage
+        ReadOnly Property cTAB_Event_FirstEvent() As RENVEVIATabPage
+        ReadOnly Property cTAB_Event_SecondEvent() As RENVEVIATabPage
+        ReadOnly Property cTAB_FailureTransientData_ClosingTransient() As RENVEVIATabPage
+        ReadOnly Property cTAB_FailureTransientData_OpeningTransient() As RENVEVIATabPage
+        ReadOnly Property cTAB_TransientData_FirstTransient() As RENVEVIATabPage
+        ReadOnly Property cTAB_TransientData_SecondTransient() As RENVEVIATabPage
         ReadOnly Property cTXT_EventValue_FirstEvent() As TextBox
         ReadOnly Property cTXT_EventValue_SecondEvent() As TextBox
     End Interface
@@ -148,7 +148,7 @@ Module JUNCTION
         ReadOnly Property cOPT_InitialPressureHead() As RadioButton
         ReadOnly Property cOPT_InitialPressurePressure() As RadioButton
         Sub cShowCustomJctEdit(ByRef LocalParentForm As Form, ByRef CustomIndex As Integer)
-        ReadOnly Property cTab_Specs() As AFTTabPage
+        ReadOnly Property cTab_Specs() As RENVEVIATabPage
         ReadOnly Property cTXT_DesignFactorJct() As TextBox
         ReadOnly Property cTXT_Elevation() As TextBox
         ReadOnly Property cTXT_ElevationOut() As TextBox
