@@ -38,6 +38,10 @@ Friend Class CJctCommon
     Private mvarDesignAlert As New List(Of Integer)
     Private mvarDesignAlertVersion As New List(Of Integer)
 
+    ''' <summary>Messages of the junction's last checks (AddStringToErrorArray).</summary>
+    Public ErrorArray As New List(Of String)
+
+    Public JPump As New CJctPump
     Public JWeir As New CJctWeir
     Public JJetPump As New CJctJetPump
     Public JVolBal As New CJctVolBal
@@ -155,6 +159,31 @@ Friend Class CJctCommon
         NumberAndName = If(WithPrefix, "J", "") & CStr(Number)
         If Name.Trim <> "" Then NumberAndName &= " (" & Name.Trim & ")"
     End Function
+
+    Public Sub AddStringToErrorArray(ByVal Message As String)
+        ErrorArray.Add(Message)
+    End Sub
+
+    ''' <summary>The pump configuration (1-based) whose raw data file is RefKey, or 0.</summary>
+    Public Function GetRawDataConfigIndex(ByVal RefKey As String) As Integer
+        For i As Integer = 1 To JPump.NumConfigs
+            If JPump.PumpConfig(i).RawDataFileName = RefKey Then Return i
+        Next
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' Adds the rows of the data all junctions share to the global edit grid, each unchecked: the
+    ''' junction types then relabel or add their own rows.
+    ''' </summary>
+    Public Sub FillEditGridJctCommon(ByVal Grid As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic, ByVal Parent As CJctCommon, ByVal Unused As Boolean)
+        AddCheckBoxGridHeaderSection(Grid, "Junction", 0, 0, False)
+        AddCheckBoxGridRow(Grid, "Inlet Elevation", CStr(Parent.Elevation), 0, 1, Parent.ElevationUnits, False, "")
+        AddCheckBoxGridRow(Grid, "Outlet Elevation", CStr(Parent.ElevationOut), 0, 2, Parent.ElevationUnits, False, "")
+        AddCheckBoxGridRow(Grid, "Initial Pressure", CStr(Parent.InitialPressure), 0, 3, Parent.InitialPressureUnits, False, "")
+        AddCheckBoxGridRow(Grid, "Initial Temperature", CStr(Parent.InitialTemperature), 0, 4, Parent.InitialTemperatureUnits, False, "")
+        AddCheckBoxGridRow(Grid, "Design Factor", CStr(Parent.DesignFactor), 0, 5, "", False, "")
+    End Sub
 
     '--- design alerts
 

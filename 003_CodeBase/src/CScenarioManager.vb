@@ -83,6 +83,18 @@ Friend Class CScenarioManager
         End Get
     End Property
 
+    ''' <summary>
+    ''' Reads a raw data set at IPos of the scenario string and at ParentPos of the parent's; the
+    ''' result is the scenario's set, and Source says whether it differs from the parent's.
+    ''' </summary>
+    Public Function BuildRawDataScenarioData(ByVal ActionType As Integer, ByRef IPos As Integer, ByVal ScenarioString As String, ByRef ParentPos As Integer, ByVal ParentString As String, ByVal SepType As Integer, ByRef Source As datasourceEnum, ByVal DefaultSource As datasourceEnum, ByVal ScenarioName As String) As String
+        Dim ScenarioSet As New CRawDataSet, ParentSet As New CRawDataSet
+        ScenarioSet.ParseDataSetData(ScenarioString, IPos)
+        ParentSet.ParseDataSetData(ParentString, ParentPos)
+        Source = If(ScenarioSet.HasDataChanged(ParentSet), datasourceEnum.datasourceScenario, DefaultSource)
+        Return "," & ScenarioSet.BuildDataSetData(False)
+    End Function
+
     ''' <summary>Gives each raw data set a reference from every junction of every scenario that uses it (scenario ScenNum only when above 0).</summary>
     Public Sub SetRawDataRefForScenarios(ByVal ScenNum As Integer)
         If JctObj Is Nothing Then Exit Sub

@@ -41,6 +41,26 @@ Partial Public Module CompData
     ' CJctCommon.CopyMeFrom command that copies the raw data file name only.
     Friend Const diCommand_RAW_DATA_FILE_NAME As Integer = 10
 
+    ''' <summary>The flow and pressure parameter types new junctions take.</summary>
+    Partial Structure ParameterSpecs
+        Dim FlowType As Integer
+        Dim PressureType As Integer
+    End Structure
+
+    ''' <summary>The transient run's settings.</summary>
+    Friend Structure TransientControlSettings
+        Public StartTimeSeconds As Single
+    End Structure
+
+    Friend TransientControl As TransientControlSettings
+
+    ''' <summary>The name of junction type JctType, e.g. "Jet Pump" for 18.</summary>
+    Friend Function JunctionTypeText(ByVal JctType As Integer) As String
+        Dim Name As String = [Enum].GetName(GetType(ArrowAPI.GlobalDeclarationsJunctionTypeEnum), JctType)
+        If Name Is Nothing Then Return ""
+        Return Globalization.CultureInfo.InvariantCulture.TextInfo.ToTitleCase(Name.Replace("_", " ").ToLowerInvariant())
+    End Function
+
     Friend SystemData As SystemProperties
     Friend WkspGroups As New CGroupManager
     Friend ScenarioMgr As New CScenarioManager

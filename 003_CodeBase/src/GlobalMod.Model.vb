@@ -65,6 +65,51 @@ Partial Module GlobalMod
         fluidPropertyDensityTable
     End Enum
 
+    ''' <summary>Gravitational acceleration, ft/s2, where the model has a variable gravity.</summary>
+    Friend G As Single = 32.17404F
+
+    ''' <summary>How a transient's times are taken: relative, absolute, or from one or two events.</summary>
+    Friend Enum AbsoluteTimeEnum As Integer
+        RelativeTime = 0
+        AbsoluteTime = 1
+        SingleEvent = 2
+        CyclicDualEvent = 3
+        SequentialDualEvent = 4
+    End Enum
+
+    Friend Enum TransientSpecialConditionEnum As Integer
+        TransientSpecialConditionNone = 0
+        TransientSpecialConditionIgnoreTransient = 1
+        TransientSpecialConditionFlowOnly = 2
+    End Enum
+
+    Friend Enum specialconditionEnum As Integer
+        Specialconditiontypenone = 0
+        Specialconditiontypeignore = 1
+    End Enum
+
+    ''' <summary>Curve fit types; an XY interpolation reads a raw data set (as CFluid's fit type 2).</summary>
+    Friend Enum curvefittypeEnums As Integer
+        headcapacitycurve = 1
+        curvefittypeXYInterpolation = 2
+    End Enum
+
+    ''' <summary>Where a transient event is measured; the pipe kinds come first (PIPEMod.EventParameterType).</summary>
+    Friend Enum EventEnum As Integer
+        EventTypeNone = 0
+        EventTypePipe = 1
+        EventTypePipeDifferential = 2
+        EventTypeJct = 3
+        EventTypeElbow = 4
+        EventTypeWYE = 5
+    End Enum
+
+    Friend Enum solidsourceEnum As Integer
+        solidsourceNone = 0
+        solidsourceDatabase = 1
+        solidsourceUser = 2
+    End Enum
+
     Friend Enum analysisTypeEnum As Integer
         analysisTypeSteady = 0
         analysisTypeTransientXTS = 1

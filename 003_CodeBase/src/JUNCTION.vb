@@ -158,4 +158,18 @@ Module JUNCTION
         ReadOnly Property cTXT_Notes() As TextBox
     End Interface
 
+    ''' <summary>"Rectangular Sharp", "V Notch Sharp" or "Cipolletti": the weir type's name in words.</summary>
+    Friend Function GetWeirTypeText(ByVal WeirType As WeirTypeEnum) As String
+        Return NameInWords([Enum].GetName(GetType(WeirTypeEnum), WeirType))
+    End Function
+
+    Friend Function GetWeirEquationText(ByVal WeirEquation As WeirEquationEnum) As String
+        Return NameInWords([Enum].GetName(GetType(WeirEquationEnum), WeirEquation))
+    End Function
+
+    Private Function NameInWords(ByVal Name As String) As String
+        If Name Is Nothing Then Return "None"
+        Return System.Text.RegularExpressions.Regex.Replace(Name, "(?<=[a-z])(?=[A-Z])", " ")
+    End Function
+
 End Module
