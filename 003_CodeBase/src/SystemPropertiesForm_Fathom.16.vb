@@ -420,18 +420,18 @@ Partial Friend Class SystemPropertiesForm_Fathom
 		' choice applies to the property calls.
 		SystemData.InterpolationAccuracy = GetOption(FRM_PropertyAccuracy, -1)
 		
-		DensityLb_Ft3 = CSng(Tornevia.RENVEVIAGetTorneviaPropertyPT(2, PressureFPSA, TemperatureFPSA, 0, ErrorCounter, FluidIndex, False, 1))
+		DensityLb_Ft3 = CSng(Tornevia.AFTGetTorneviaPropertyPT(2, PressureFPSA, TemperatureFPSA, 0, ErrorCounter, FluidIndex, False, 1))
 		If ErrorCounter > 0 Then
 			TorneviaError(ErrorCounter, "", True)
 			System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 			Exit Sub
 		End If
 		
-		ViscosityLbm_Sec_Ft = CSng(Tornevia.RENVEVIAGetTorneviaPropertyPT(6, PressureFPSA, TemperatureFPSA, 0, ErrorCounter, FluidIndex, False, 1))
+		ViscosityLbm_Sec_Ft = CSng(Tornevia.AFTGetTorneviaPropertyPT(6, PressureFPSA, TemperatureFPSA, 0, ErrorCounter, FluidIndex, False, 1))
 		
 		' If phase option 0 returns a zero viscosity, the call is repeated with index 1.
 		If ViscosityLbm_Sec_Ft = 0 And FluidIndex = 0 Then
-			ViscosityLbm_Sec_Ft = CSng(Tornevia.RENVEVIAGetTorneviaPropertyPT(6, PressureFPSA, TemperatureFPSA, 0, ErrorCounter, 1, False, 1))
+			ViscosityLbm_Sec_Ft = CSng(Tornevia.AFTGetTorneviaPropertyPT(6, PressureFPSA, TemperatureFPSA, 0, ErrorCounter, 1, False, 1))
 		End If
 		
 		' Vapor pressure is computed only for phase option 0 on a non-LDB fluid; in every other
@@ -439,7 +439,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 		If IsLDBFluid() Then
 			VaporPressure = 0
 		ElseIf FluidIndex = 0 Then 
-			VaporPressure = CSng(Tornevia.RENVEVIAGetTorneviaPropertyPT(0, 0, TemperatureFPSA, - 1, ErrorCounter, FluidIndex, False, 1))
+			VaporPressure = CSng(Tornevia.AFTGetTorneviaPropertyPT(0, 0, TemperatureFPSA, - 1, ErrorCounter, FluidIndex, False, 1))
 		Else 
 			VaporPressure = 0
 		End If
