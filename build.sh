@@ -10,6 +10,8 @@ log=$(mktemp)
 
 # Projects built, in order (stand-ins first, then the parts, then the tests).
 projects=(
+  stubs/Shafer/Shafer.csproj
+  stubs/CrypKeyCOM7Lib/CrypKeyCOM7Lib.csproj
   004_IQTransfer/src/IQTransfer.vbproj
   002_CodeBase/src/CodeBase.vbproj
   tests/IQTransfer.Tests/IQTransfer.Tests.vbproj
@@ -21,6 +23,9 @@ mono_tests=(
 # test projects run with dotnet test.
 dotnet_tests=(
 )
+
+echo "== build stubs/native/libwinstubs.so"
+gcc -shared -fPIC -O2 -o stubs/native/libwinstubs.so stubs/native/winstubs.c || { echo "BUILD FAILED: stubs/native"; status=1; }
 
 for p in "${projects[@]}"; do
   echo "== build $p"

@@ -1,0 +1,416 @@
+/*
+ * Stand-in for the Windows DLL entry points that CodeBase declares (kernel32, user32, advapi32,
+ * shell32, shfolder) and for the steam-table and liquor-property DLLs (STMCLC32.DLL, AHEAProps.dll),
+ * so that the Declare and DllImport lines stay as written. Mono maps each DLL name to this library
+ * through the <dllmap> entries in CodeBase.exe.config. Built by build.sh:
+ *   gcc -shared -fPIC -O2 -o stubs/native/libwinstubs.so stubs/native/winstubs.c
+ * Real work: INI files (GetPrivateProfileString, WritePrivateProfileString, GetProfileString),
+ * folder paths (SHGetFolderPath, SHGetSpecialFolderLocation, SHGetPathFromIDList), user and
+ * computer name, named mutexes within the machine, current directory, DLL directory.
+ * Plain stand-ins (say what they return): SHBrowseForFolder returns 0 (no folder chosen: no shell
+ * dialog here); SendMessage returns 0 (no Windows message queue); GetClassName and GetWindowLong
+ * return 0; the registry calls return 2 (key not found); the steam-table and liquor entry points
+ * are not served here (no steam or liquor property data): StmProp sets ErrFlag to 1, StmCalc
+ * returns 0, the liquor routines set their value to 0.
+ */
+#define _GNU_SOURCE
+#include <ctype.h>
+#include <dirent.h>
+#include <errno.h>
+#include <fcntl.h>
+#include <limits.h>
+#include <pwd.h>
+#include <stdio.h>
+#include <stdlib.h>
+#include <string.h>
+#include <sys/file.h>
+#include <sys/stat.h>
+#include <unistd.h>
+
+/* Mono reads errno as the last error of a call declared with SetLastError (every Declare). */
+#define last_error errno
+
+/* ---- paths: Windows text to this machine ---------------------------------------------- */
+
+/* Backslashes become slashes, and each part that does not exist is looked up without regard
+ * to case in its folder (as MONO_IOMAP=all does for managed file access). */
+static void unix_path(const char *in, char *out, size_t n)
+{
+    size_t i, j = 0;
+    if (!in) { out[0] = 0; return; }
+    if (isalpha((unsigned char)in[0]) && in[1] == ':') in += 2;
+    for (i = 0; in[i] && j + 1 < n; i++) out[j++] = in[i] == '\\' ? '/' : in[i];
+    out[j] = 0;
+    if (access(out, F_OK) == 0) return;
+    char fixed[PATH_MAX] = "", part[PATH_MAX];
+    const char *p = out;
+    if (*p == '/') { strcpy(fixed, "/"); while (*p == '/') p++; }
+    while (*p) {
+        size_t k = strcspn(p, "/");
+        snprintf(part, sizeof part, "%.*s", (int)k, p);
+        char probe[PATH_MAX];
+        snprintf(probe, sizeof probe, "%s%s", fixed, part);
+        if (access(probe, F_OK) != 0) {
+            DIR *d = opendir(fixed[0] ? fixed : ".");
+            struct dirent *e;
+            while (d && (e = readdir(d)))
+                if (strcasecmp(e->d_name, part) == 0) { snprintf(part, sizeof part, "%s", e->d_name); break; }
+            if (d) closedir(d);
+        }
+        strncat(fixed, part, sizeof fixed - strlen(fixed) - 2);
+        p += k;
+        while (*p == '/') p++;
+        if (*p) strcat(fixed, "/");
+    }
+    snprintf(out, n, "%s", fixed);
+}
+
+static void home_dir(char *out, size_t n)
+{
+    const char *h = getenv("HOME");
+    if (!h || !*h) { struct passwd *pw = getpwuid(getuid()); h = pw ? pw->pw_dir : "/tmp"; }
+    snprintf(out, n, "%s", h);
+}
+
+/* ---- INI files -------------------------------------------------------------------------- */
+
+static char *read_file(const char *path)
+{
+    FILE *f = fopen(path, "rb");
+    if (!f) return NULL;
+    fseek(f, 0, SEEK_END);
+    long len = ftell(f);
+    fseek(f, 0, SEEK_SET);
+    char *buf = malloc(len + 2);
+    size_t got = fread(buf, 1, len, f);
+    buf[got] = 0;
+    fclose(f);
+    return buf;
+}
+
+static char *trim(char *s)
+{
+    while (*s == ' ' || *s == '\t') s++;
+    char *e = s + strlen(s);
+    while (e > s && (e[-1] == ' ' || e[-1] == '\t' || e[-1] == '\r' || e[-1] == '\n')) *--e = 0;
+    return s;
+}
+
+/* Appends one name followed by its NUL to a double-NUL list; returns 0 when the buffer is full. */
+static int list_add(char *buf, int size, int *pos, const char *name)
+{
+    int len = (int)strlen(name);
+    if (*pos + len + 2 > size) {
+        int room = size - *pos - 2;
+        if (room > 0) { memcpy(buf + *pos, name, room); *pos += room; }
+        if (size >= 2) { buf[size - 2] = 0; buf[size - 1] = 0; *pos = size - 2; }
+        return 0;
+    }
+    memcpy(buf + *pos, name, len + 1);
+    *pos += len + 1;
+    buf[*pos] = 0;
+    return 1;
+}
+
+static int get_ini(const char *app, const char *key, const char *def, char *ret, int size, const char *path)
+{
+    if (!ret || size <= 0) return 0;
+    ret[0] = 0;
+    if (size > 1) ret[1] = 0;
+    char *text = path ? read_file(path) : NULL;
+    int pos = 0, in_section = 0, found = 0;
+    if (text) {
+        char *save = NULL;
+        for (char *line = strtok_r(text, "\n", &save); line; line = strtok_r(NULL, "\n", &save)) {
+            char *l = trim(line);
+            if (*l == '[') {
+                char *end = strchr(l, ']');
+                if (end) *end = 0;
+                in_section = app && strcasecmp(trim(l + 1), app) == 0;
+                if (!app && !list_add(ret, size, &pos, trim(l + 1))) break;
+                continue;
+            }
+            if (!app || !in_section || *l == ';') continue;
+            char *eq = strchr(l, '=');
+            if (!eq) continue;
+            *eq = 0;
+            char *name = trim(l), *value = trim(eq + 1);
+            if (!key) { if (!list_add(ret, size, &pos, name)) break; continue; }
+            if (strcasecmp(name, key) == 0) {
+                size_t vl = strlen(value);
+                if (vl >= 2 && (value[0] == '"' || value[0] == '\'') && value[vl - 1] == value[0]) { value[vl - 1] = 0; value++; }
+                snprintf(ret, size, "%s", value);
+                found = 1;
+                break;
+            }
+        }
+        free(text);
+    }
+    if (!app || !key) return pos;
+    if (!found) {
+        char d[4096];
+        snprintf(d, sizeof d, "%s", def ? def : "");
+        snprintf(ret, size, "%s", trim(d));
+    }
+    return (int)strlen(ret);
+}
+
+/* Sets, adds or (value NULL) deletes one key; key NULL deletes the whole section. */
+static int set_ini(const char *app, const char *key, const char *value, const char *path)
+{
+    if (!app || !path) { last_error = 87; return 0; }
+    char *text = read_file(path);
+    FILE *out;
+    char tmp[PATH_MAX + 8];
+    snprintf(tmp, sizeof tmp, "%s.tmp", path);
+    if (!(out = fopen(tmp, "wb"))) { free(text); last_error = 5; return 0; }
+    int in_section = 0, seen_section = 0, done = 0;
+    if (text) {
+        char *p = text;
+        while (*p) {
+            char *nl = strchr(p, '\n');
+            size_t len = nl ? (size_t)(nl - p + 1) : strlen(p);
+            char line[8192];
+            snprintf(line, sizeof line, "%.*s", (int)len, p);
+            char copy[8192];
+            strcpy(copy, line);
+            char *l = trim(copy);
+            if (*l == '[') {
+                if (in_section && !done && key && value) { fprintf(out, "%s=%s\r\n", key, value); done = 1; }
+                char *end = strchr(l, ']');
+                if (end) *end = 0;
+                in_section = strcasecmp(trim(l + 1), app) == 0;
+                if (in_section) seen_section = 1;
+                if (!(in_section && !key)) fputs(line, out);
+            } else if (in_section) {
+                if (!key) { /* section dropped */ }
+                else {
+                    char *eq = strchr(l, '=');
+                    if (eq) *eq = 0;
+                    if (eq && strcasecmp(trim(l), key) == 0) {
+                        if (value && !done) fprintf(out, "%s=%s\r\n", key, value);
+                        done = 1;
+                    } else if (*l || !value || done) fputs(line, out);
+                }
+            } else fputs(line, out);
+            p += len;
+            if (!nl) { if (len && line[len - 1] != '\n') fputs("\r\n", out); break; }
+        }
+        free(text);
+    }
+    if (key && value && !done) {
+        if (!seen_section) fprintf(out, "[%s]\r\n", app);
+        fprintf(out, "%s=%s\r\n", key, value);
+    }
+    fclose(out);
+    if (rename(tmp, path) != 0) { unlink(tmp); last_error = 5; return 0; }
+    return 1;
+}
+
+/* When the file is named without a folder, Windows keeps it in the Windows folder; here that
+ * is the user's home folder. */
+static void ini_path(const char *file, char *out, size_t n)
+{
+    char p[PATH_MAX];
+    unix_path(file, p, sizeof p);
+    if (strchr(p, '/')) { snprintf(out, n, "%s", p); return; }
+    char h[PATH_MAX];
+    home_dir(h, sizeof h);
+    snprintf(out, n, "%s/%s", h, p);
+}
+
+int GetPrivateProfileStringA(const char *app, const char *key, const char *def, char *ret, int size, const char *file)
+{
+    char p[PATH_MAX];
+    ini_path(file ? file : "win.ini", p, sizeof p);
+    return get_ini(app, key, def, ret, size, p);
+}
+
+int WritePrivateProfileStringA(const char *app, const char *key, const char *value, const char *file)
+{
+    char p[PATH_MAX];
+    ini_path(file ? file : "win.ini", p, sizeof p);
+    return set_ini(app, key, value, p);
+}
+
+int GetProfileStringA(const char *app, const char *key, const char *def, char *ret, int size)
+{
+    return GetPrivateProfileStringA(app, key, def, ret, size, "win.ini");
+}
+
+/* ---- user, computer, process ------------------------------------------------------------ */
+
+static int copy_name(const char *name, char *buf, unsigned int *size)
+{
+    unsigned int len = (unsigned int)strlen(name);
+    if (!buf || !size || *size < len + 1) { if (size) *size = len + 1; last_error = 111; return 0; }
+    memcpy(buf, name, len + 1);
+    *size = len;
+    return 1;
+}
+
+/* Name lengths are passed by address (LPDWORD), as the Windows calls take them. */
+int GetUserNameA(char *buf, unsigned int *size)
+{
+    struct passwd *pw = getpwuid(geteuid());
+    const char *n = pw ? pw->pw_name : getenv("USER");
+    int ok = copy_name(n ? n : "", buf, size);
+    if (ok) (*size)++; /* GetUserName counts the terminating NUL */
+    return ok;
+}
+
+int GetComputerNameA(char *buf, unsigned int *size)
+{
+    char host[256] = "";
+    gethostname(host, sizeof host - 1);
+    for (char *c = host; *c; c++) { if (*c == '.') { *c = 0; break; } *c = (char)toupper((unsigned char)*c); }
+    return copy_name(host, buf, size);
+}
+
+/* A named mutex is a lock file in the temporary folder held for the life of the process; a
+ * second process that opens the same name gets ERROR_ALREADY_EXISTS (183). */
+long CreateMutexA(long attributes, long owner, const char *name)
+{
+    (void)attributes; (void)owner;
+    last_error = 0;
+    if (!name) return 1;
+    char safe[256], path[PATH_MAX];
+    size_t j = 0;
+    for (size_t i = 0; name[i] && j + 1 < sizeof safe; i++) safe[j++] = isalnum((unsigned char)name[i]) ? name[i] : '_';
+    safe[j] = 0;
+    snprintf(path, sizeof path, "/tmp/winstubs-mutex-%u-%s", (unsigned)getuid(), safe);
+    int fd = open(path, O_CREAT | O_RDWR, 0600);
+    if (fd < 0) { last_error = 5; return 0; }
+    last_error = flock(fd, LOCK_EX | LOCK_NB) != 0 ? 183 : 0;
+    return fd + 1;
+}
+
+int SetCurrentDirectoryA(const char *path)
+{
+    char p[PATH_MAX];
+    unix_path(path, p, sizeof p);
+    if (chdir(p) != 0) { last_error = 3; return 0; }
+    return 1;
+}
+
+/* The folder is kept for the process; libraries that Mono loads through the dllmaps are found
+ * beside the assembly in any case. */
+static char dll_directory[PATH_MAX];
+int SetDllDirectoryA(const char *path)
+{
+    if (!path) { dll_directory[0] = 0; return 1; }
+    char p[PATH_MAX];
+    unix_path(path, p, sizeof p);
+    struct stat st;
+    if (*p && (stat(p, &st) != 0 || !S_ISDIR(st.st_mode))) { last_error = 3; return 0; }
+    snprintf(dll_directory, sizeof dll_directory, "%s", p);
+    return 1;
+}
+int SetDllDirectory(const char *path) { return SetDllDirectoryA(path); }
+int SetDllDirectoryW(const char *path) { return SetDllDirectoryA(path); }
+
+/* ---- folders ---------------------------------------------------------------------------- */
+
+/* The same folders that Mono gives for Environment.GetFolderPath, so native and managed agree. */
+static int folder_path(long csidl, char *out, size_t n)
+{
+    char h[PATH_MAX];
+    const char *x;
+    home_dir(h, sizeof h);
+    switch (csidl & 0xFF) {
+    case 0x00: case 0x10: snprintf(out, n, "%s/Desktop", h); break;            /* desktop */
+    case 0x05: snprintf(out, n, "%s", h); break;                               /* documents */
+    case 0x1A:                                                                 /* user application data */
+        x = getenv("XDG_CONFIG_HOME");
+        if (x && *x) snprintf(out, n, "%s", x); else snprintf(out, n, "%s/.config", h);
+        break;
+    case 0x1C:                                                                 /* local application data */
+        x = getenv("XDG_DATA_HOME");
+        if (x && *x) snprintf(out, n, "%s", x); else snprintf(out, n, "%s/.local/share", h);
+        break;
+    case 0x23: snprintf(out, n, "/usr/share"); break;                          /* all users' application data */
+    case 0x24: case 0x25: snprintf(out, n, "/usr/lib"); break;                 /* windows, system */
+    case 0x26: snprintf(out, n, "/usr/lib"); break;                            /* program files */
+    default: return 0;
+    }
+    if (csidl & 0x8000) mkdir(out, 0755);
+    return 1;
+}
+
+long SHGetFolderPathA(long owner, long csidl, long token, long flags, char *path)
+{
+    (void)owner; (void)token; (void)flags;
+    char p[PATH_MAX];
+    if (!folder_path(csidl, p, sizeof p)) return 0x80070057L; /* E_INVALIDARG */
+    snprintf(path, 260, "%s", p);
+    return 0;
+}
+
+/* An item ID list is kept as the folder's path in allocated memory; GlobalFree releases it. */
+long SHGetSpecialFolderLocation(long owner, long csidl, long *idl)
+{
+    (void)owner;
+    char p[PATH_MAX];
+    if (!idl) return 0x80070057L;
+    if (!folder_path(csidl, p, sizeof p)) { *idl = 0; return 0x80070057L; }
+    *idl = (long)strdup(p);
+    return 0;
+}
+
+long SHGetPathFromIDList(long idl, char *path)
+{
+    if (!idl || !path) return 0;
+    snprintf(path, 260, "%s", (const char *)idl);
+    return 1;
+}
+long SHGetPathFromIDListA(long idl, char *path) { return SHGetPathFromIDList(idl, path); }
+
+long GlobalFree(long mem) { free((void *)mem); return 0; }
+
+/* No shell folder dialog here: the call returns 0, which callers read as cancelled. */
+long SHBrowseForFolder(void *bi) { (void)bi; return 0; }
+long SHBrowseForFolderA(void *bi) { (void)bi; return 0; }
+
+/* ---- windows ---------------------------------------------------------------------------- */
+
+/* There is no Windows message queue under Mono: messages are not delivered and 0 is returned. */
+long SendMessageA(long hwnd, long msg, long wparam, long lparam) { (void)hwnd; (void)msg; (void)wparam; (void)lparam; return 0; }
+long SendMessage(long hwnd, long msg, long wparam, long lparam) { return SendMessageA(hwnd, msg, wparam, lparam); }
+long GetWindowLongA(long hwnd, long index) { (void)hwnd; (void)index; return 0; }
+long GetClassNameA(long hwnd, char *name, long max) { (void)hwnd; if (name && max > 0) name[0] = 0; return 0; }
+long ClientToScreen(long hwnd, void *point) { (void)hwnd; (void)point; return 1; }
+
+/* ---- registry: none here ---------------------------------------------------------------- */
+
+long RegOpenKeyExA(long root, const char *sub, long options, long sam, long *result) { (void)root; (void)sub; (void)options; (void)sam; if (result) *result = 0; return 2; }
+long RegQueryValueExA(long key, const char *name, long reserved, long *type, char *data, long *size) { (void)key; (void)name; (void)reserved; (void)type; (void)data; (void)size; return 2; }
+long RegCloseKey(long key) { (void)key; return 0; }
+
+/* ---- steam tables and liquor properties: no data here ----------------------------------- */
+/* Mono reaches these through <dllentry> names in the config, as the decorated names of the
+ * DLL (_STMPROP@100, _STMCALC@20) are no C names. */
+
+/* StmProp: 25 arguments by address; the last is the error flag, set to 1 (not calculated). */
+void STMPROP(void *a1, void *a2, void *a3, void *a4, void *a5, void *a6, void *a7, void *a8, void *a9,
+             void *a10, void *a11, void *a12, void *a13, void *a14, void *a15, void *a16, void *a17,
+             void *a18, void *a19, void *a20, void *a21, void *a22, void *a23, void *a24, int *err)
+{
+    (void)a1; (void)a2; (void)a3; (void)a4; (void)a5; (void)a6; (void)a7; (void)a8; (void)a9;
+    (void)a10; (void)a11; (void)a12; (void)a13; (void)a14; (void)a15; (void)a16; (void)a17;
+    (void)a18; (void)a19; (void)a20; (void)a21; (void)a22; (void)a23; (void)a24;
+    if (err) *err = 1;
+}
+
+/* StmCalc returns 0. */
+double STMCALC(int *i, int *j, int *k, double *l, double *m) { (void)i; (void)j; (void)k; (void)l; (void)m; return 0; }
+
+/* Bayer liquor routines: the value is set to 0 and the units are left as they are. */
+#define LIQUOR(name) void name(double *t, double *ta, double *tc, double *al, double *toc, double *so4, \
+    double *cl, double *value, void *units) { (void)t; (void)ta; (void)tc; (void)al; (void)toc; (void)so4; \
+    (void)cl; (void)units; if (value) *value = 0; }
+LIQUOR(BayerDensity_F)
+LIQUOR(BayerViscosity_F)
+LIQUOR(BayerSpecHeat_F)
+LIQUOR(BayerSpecEnth_F)
+LIQUOR(BayerThermCond_F)
+LIQUOR(BayerPH2O_F)
