@@ -303,8 +303,9 @@ End Function
 			.GetLicenseFileString("MODULE" & ToSTR(iModuleNumber), "LICENSE_RESTRICTION_DATE", RIStartDate1, 11)
 			.GetLicenseFileString("MODULE" & ToSTR(iModuleNumber), "VERSION", RIVersion, 4)
 		End With
-		' This module is always checked against version 1, whatever version the caller passes.
-		If iModuleNumber = RENVEVIAApps.CCV Then
+		' The Tornevia data module is always checked against version 1, whatever version the caller
+		' passes (as CheckELicense exempts it from the version test).
+		If iModuleNumber = renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData Then
 			iVersionNumber = CSng(1)
 		End If
 		LogMessage("LICENSE_TYPE..." & LicenseType)
@@ -318,7 +319,7 @@ End Function
 		'TEST1 - THE APP IS CHECKING INTO SEE IF ANY OTHER COPIES ARE RUNNING - APPLIES ONLY TO PROD. NUMBERS 1, 6, 9, 11 OR 16
 		If CheckType = 0 And ToUpperRENVEVIA(Left(LicenseType, 3)) = "STA" Then
 			Select Case iModuleNumber
-				Case renveviaHASPProdNumEnum.renvevia3DMESH, renveviaHASPProdNumEnum.renveviaFANSYS, renveviaHASPProdNumEnum.renveviaPumpSYS, renveviaHASPProdNumEnum.renveviaPIPESYS, renveviaHASPProdNumEnum.renveviaFLOWSYS
+				Case renveviaHASPProdNumEnum.renveviaHASPProdNumFathom, renveviaHASPProdNumEnum.renveviaHASPProdNumArrow, renveviaHASPProdNumEnum.renveviaHASPProdNumImpulse, renveviaHASPProdNumEnum.renveviaHASPProdNumMercury, renveviaHASPProdNumEnum.renveviaHASPProdNumTitan
 					If CodeBase.Common.IsPrevAppRunning Then
 						MsgBox("Another instance of " & RENVEVIAAppName & " is running. Only one can be run with a Standalone Crypkey License.", MsgBoxStyle.Exclamation, RENVEVIAAppName)
 						LogMessage("Another instance of " & RENVEVIAAppName & " is running. Only one can be run with a Standalone Crypkey License.")
@@ -369,7 +370,7 @@ End Function
 				checkoutReturn = CheckOutModule(iModuleNumber)
 				If Left(checkoutReturn, 2) = "OK" Then
 					'Crypkey License was checked out succesfully - check back in if this is an online check
-					If CheckType = CodeBase.MiscAed.frmInternetRENVEVIASingle.enumCheckCode.CheckIn Then
+					If CheckType = 2 Then
 						checkoutReturn = CheckInModule(iModuleNumber)
 						If Left(checkoutReturn, 2) = "OK" Then
 							'Crypkey License was checked in succesfully
