@@ -15,10 +15,12 @@ projects=(
   004_IQTransfer/src/IQTransfer.vbproj
   002_CodeBase/src/CodeBase.vbproj
   tests/IQTransfer.Tests/IQTransfer.Tests.vbproj
+  tests/CodeBase.Licence.Tests/CodeBase.Licence.Tests.vbproj
 )
 # net48 test assemblies run under mono.
 mono_tests=(
   tests/IQTransfer.Tests/bin/Debug/net48/IQTransfer.Tests.dll
+  tests/CodeBase.Licence.Tests/bin/Debug/net48/CodeBase.Licence.Tests.dll
 )
 # test projects run with dotnet test.
 dotnet_tests=(
