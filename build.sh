@@ -10,16 +10,20 @@ log=$(mktemp)
 
 # Projects built, in order (stand-ins first, then the parts, then the tests).
 projects=(
+  stubs/AKSHASP/AKSHASP.csproj
   stubs/Shafer/Shafer.csproj
   stubs/CrypKeyCOM7Lib/CrypKeyCOM7Lib.csproj
   004_IQTransfer/src/IQTransfer.vbproj
   002_CodeBase/src/CodeBase.vbproj
   tests/IQTransfer.Tests/IQTransfer.Tests.vbproj
+  006_HASPKeyFind/src/HASPKeyFind.csproj
+  tests/HASPKeyFind.Tests/HASPKeyFind.Tests.csproj
   tests/CodeBase.Licence.Tests/CodeBase.Licence.Tests.vbproj
 )
 # net48 test assemblies run under mono.
 mono_tests=(
   tests/IQTransfer.Tests/bin/Debug/net48/IQTransfer.Tests.dll
+  tests/HASPKeyFind.Tests/bin/Debug/net48/HASPKeyFind.Tests.dll
   tests/CodeBase.Licence.Tests/bin/Debug/net48/CodeBase.Licence.Tests.dll
 )
 # test projects run with dotnet test.
