@@ -14,6 +14,7 @@ projects=(
   stubs/Shafer/Shafer.csproj
   stubs/CrypKeyCOM7Lib/CrypKeyCOM7Lib.csproj
   004_IQTransfer/src/IQTransfer.vbproj
+  001_CodeBase/src/eLManager.csproj
   002_CodeBase/src/CodeBase.vbproj
   tests/IQTransfer.Tests/IQTransfer.Tests.vbproj
   006_HASPKeyFind/src/HASPKeyFind.csproj

@@ -17,7 +17,9 @@ internal partial class eLManager : Form
         Normal,
         CheckInExit,
         NetworkLicenseCheckOut,
-        GenerateHashCodeSetup
+        GenerateHashCodeSetup,
+        Display,
+        Activate
     }
 
     [STAThread]

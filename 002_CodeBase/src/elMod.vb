@@ -93,7 +93,7 @@ Module elMod
     ''' The three five-letter placeholders are replaced in elLoadRegistrationInfo, so each must
     ''' appear only once in the template.
     ''' </summary>
-    Private sXml As String = "<clientinfo><LicenseCode>CCCCC</LicenseCode>" &
+    Friend sXml As String = "<clientinfo><LicenseCode>CCCCC</LicenseCode>" &
                              "<VirtualMachine>VVVVV</VirtualMachine>" &
                              "<SessionName>SSSSS</SessionName></clientinfo>"
 
@@ -720,7 +720,7 @@ Module elMod
     ''' <param name="ModuleNumber"></param>
     ''' <param name="errmsg"></param>
     ''' <returns></returns>
-    Public Function CheckinFeature(ModuleNumber As String, errmsg As String) As Boolean
+    Public Function CheckinFeature(ModuleNumber As String, ByRef errmsg As String) As Boolean
 
         Dim Status As Integer
         Dim FeatureStatus As Integer

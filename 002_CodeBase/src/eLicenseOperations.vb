@@ -1,0 +1,87 @@
+''' <summary>
+''' The licence work of the eLManager window (001_CodeBase), done through elMod. The window finds
+''' this class by its name at run time, so eLManager's assembly needs no reference back to this one.
+''' </summary>
+Friend Class eLicenseOperations
+    Implements ILicenceOperations
+
+    Public Function Status() As String Implements ILicenceOperations.Status
+        Dim RegMsg As String = ""
+        Dim Msg As String = ""
+        Dim LicenseStatus As Shafer.LicenseStatus
+        Dim Text As String = If(elLoadRegistrationInfo(RegMsg), "License Code: " & elLicenseCode, "Registration: " & RegMsg) & vbCrLf
+        Dim Licensed As Boolean = elCheckLicenseStatus(LicenseStatus, Msg)
+        Text &= "License Status: " & elGetLicenseStatus(LicenseStatus, "") & vbCrLf
+        If Not Licensed Then Return Text & "Not licensed: " & Msg
+        Return Text & "License type: " & If(elLicenseStandalone, "Standalone", "Network") & vbCrLf &
+                      "Expires: " & elExpirationDate & vbCrLf & SetAFTFeatures()
+    End Function
+
+    ''' <summary>
+    ''' The code must pass the test that elLoadRegistrationInfo applies to the registration file
+    ''' before the server is asked. Only a licence the server grants is kept in that file.
+    ''' </summary>
+    Public Function Activate(LicenceCode As String, ByRef Message As String) As Boolean Implements ILicenceOperations.Activate
+        If String.IsNullOrEmpty(LicenceCode) OrElse Not IsKey(LicenceCode) Then
+            Message = "Not a license code: """ & LicenceCode & """"
+            Return False
+        End If
+        Dim LicenseStatus As Shafer.LicenseStatus
+        ' The library is initialised by the status check.
+        elCheckLicenseStatus(LicenseStatus, Message)
+        ShaferError = oShafer.NSLTestInternetConnection()
+        If ShaferError <> 0 Then
+            Message = "No internet connection available"
+            Return False
+        End If
+        elRegistraionString = sXml.Replace("CCCCC", LicenceCode).Replace("SSSSS", elSessionName).Replace("VVVVV", elVirtualString)
+        ShaferError = oShafer.GetLicense(LicenceCode, elRegistraionString)
+        If ShaferError <> 0 Then
+            Shafer.GetErrorMessage(ShaferError, Message)
+            Return False
+        End If
+        My.Computer.FileSystem.WriteAllText(elGlobalRegFile, LicenceCode, False)
+        Return elCheckLicenseStatus(LicenseStatus, Message)
+    End Function
+
+    Public Function CheckOut(ByRef Message As String) As Boolean Implements ILicenceOperations.CheckOut
+        If elFeaturesCurrent.Count = 0 Then elGetFeatures()
+        For Each Code As String In elFeaturesCurrent.Keys
+            If Not CheckoutFeature(Code, Message) Then Return False
+        Next
+        Return True
+    End Function
+
+    Public Function CheckIn(ByRef Message As String) As Boolean Implements ILicenceOperations.CheckIn
+        If elFeaturesCurrent.Count = 0 Then elGetFeatures()
+        For Each Code As String In elFeaturesCurrent.Keys
+            If Not CheckinFeature(Code, Message) Then Return False
+        Next
+        Return True
+    End Function
+
+    Public Function ReturnLicence(ByRef Message As String) As Boolean Implements ILicenceOperations.ReturnLicence
+        ShaferError = oShafer.ReturnLicense(elLicenseCode)
+        If ShaferError <> 0 Then
+            Shafer.GetErrorMessage(ShaferError, Message)
+            Return False
+        End If
+        Return True
+    End Function
+
+    Public Function ComputerId() As String Implements ILicenceOperations.ComputerId
+        Dim Id As String = ""
+        oShafer.NSAGetComputerID(Id)
+        Return Id
+    End Function
+
+    Public Sub ShowLog(Text As String) Implements ILicenceOperations.ShowLog
+        Dim LogForm As New eLLog
+        LogForm.DisplayText = Text
+        LogForm.ShowDialog()
+    End Sub
+
+    Public Sub [End]() Implements ILicenceOperations.End
+        elEnd()
+    End Sub
+End Class
