@@ -1,8 +1,8 @@
 // Stand-in for the eLicense library wrapper `Shafer` that elMod.vb calls (the client of a licence
-// server reached through AFTeLicense.dll). No licence server can be reached from here, so this
-// stand-in always refuses: the product is never activated, no feature is authorised, nothing is
-// checked out, no trial runs, and no licence or registration file is written. Only the members
-// that elMod calls are here.
+// server, shipped as AFTeLicense.dll). No licence server can be reached from here, so this
+// stand-in answers in its place and always refuses: the product is never activated, no feature is
+// authorised, nothing is checked out, no trial runs, and no licence or registration file is
+// written. Only the members that elMod calls are here.
 using System;
 
 public class Shafer
@@ -11,6 +11,7 @@ public class Shafer
     {
         NSL_SUCCESS = 0,
         NSL_E_NO_CONNECTION = -1,
+        NSL_E_REFUSED = -7,
         NSL_E_NOT_INITIALIZED = -2,
         NSL_E_NO_LICENSE = -3,
         NSL_E_NO_FIELD = -4,
@@ -58,6 +59,7 @@ public class Shafer
         {
             case Errors.NSL_SUCCESS: message = "NSL: success"; break;
             case Errors.NSL_E_NO_CONNECTION: message = "NSL: no connection to the licence server"; break;
+            case Errors.NSL_E_REFUSED: message = "NSL: the licence server refuses the request"; break;
             case Errors.NSL_E_NOT_INITIALIZED: message = "NSL: the licence library is not initialised"; break;
             case Errors.NSL_E_NO_LICENSE: message = "NSL: this computer holds no licence"; break;
             case Errors.NSL_E_NO_FIELD: message = "NSL: the licence has no such field"; break;
@@ -82,9 +84,10 @@ public class Shafer
         return (int)Errors.NSL_SUCCESS;
     }
 
-    public int NSLTestInternetConnection() => (int)Errors.NSL_E_NO_CONNECTION;
-    public int GetLicense(string licenseCode, string registration) => (int)Errors.NSL_E_NO_CONNECTION;
-    public int ReturnLicense(string licenseCode) => (int)Errors.NSL_E_NO_CONNECTION;
+    // The stand-in answers in place of the licence server, and refuses.
+    public int NSLTestInternetConnection() => (int)Errors.NSL_SUCCESS;
+    public int GetLicense(string licenseCode, string registration) => (int)Errors.NSL_E_REFUSED;
+    public int ReturnLicense(string licenseCode) => (int)Errors.NSL_E_REFUSED;
 
     public int GetFeatureStatus(string featureCode, ref int status)
     {
@@ -95,10 +98,10 @@ public class Shafer
     public int CheckoutFloatingFeature(string licenseCode, string featureCode, ref int status)
     {
         status = (int)FEATSTATUS.FEATSTATUS_UNAUTH;
-        return (int)Errors.NSL_E_NO_CONNECTION;
+        return (int)Errors.NSL_E_REFUSED;
     }
 
-    public int CheckinFloatingFeature(string licenseCode, string featureCode) => (int)Errors.NSL_E_NO_CONNECTION;
+    public int CheckinFloatingFeature(string licenseCode, string featureCode) => (int)Errors.NSL_E_REFUSED;
 
     public int GetAAFieldValue(string field, ref string value)
     {
@@ -131,7 +134,7 @@ public class Shafer
     }
 
     public int ApplicationStart(string user, string language, string version, string build, string edition, string status)
-        => (int)Errors.NSL_E_NO_CONNECTION;
+        => (int)Errors.NSL_E_REFUSED;
 
     public int ApplicationEndNSL()
     {
@@ -170,15 +173,15 @@ public class Shafer
     public static int NSAAppStart(byte[] clientData, byte[] info, ref uint transactionId)
     {
         transactionId = 0;
-        return (int)Errors.NSL_E_NO_CONNECTION;
+        return (int)Errors.NSL_E_REFUSED;
     }
 
     public static int NSASysInfo(byte[] user, byte[] language, byte[] version, byte[] build, byte[] edition,
                                  byte[] status, byte[] application, ref uint transactionId)
     {
         transactionId = 0;
-        return (int)Errors.NSL_E_NO_CONNECTION;
+        return (int)Errors.NSL_E_REFUSED;
     }
 
-    public static int NSASendCache(byte[] user, uint transactionId) => (int)Errors.NSL_E_NO_CONNECTION;
+    public static int NSASendCache(byte[] user, uint transactionId) => (int)Errors.NSL_E_REFUSED;
 }
