@@ -8,7 +8,8 @@
  * folder paths (SHGetFolderPath, SHGetSpecialFolderLocation, SHGetPathFromIDList), user and
  * computer name, named mutexes within the machine, current directory, DLL directory.
  * Plain stand-ins (say what they return): SHBrowseForFolder returns 0 (no folder chosen: no shell
- * dialog here); SendMessage returns 0 (no Windows message queue); GetClassName and GetWindowLong
+ * dialog here); SendMessage does EM_SETREADONLY and LB_SETTABSTOPS on the Mono control and
+ * returns 0 for other messages (no Windows message queue); GetClassName and GetWindowLong
  * return 0; the registry calls return 2 (key not found); the steam-table and liquor entry points
  * are not served here (no steam or liquor property data): StmProp sets ErrFlag to 1, StmCalc
  * returns 0, the liquor routines set their value to 0.
@@ -16,6 +17,7 @@
 #define _GNU_SOURCE
 #include <ctype.h>
 #include <dirent.h>
+#include <dlfcn.h>
 #include <errno.h>
 #include <fcntl.h>
 #include <limits.h>
@@ -373,8 +375,50 @@ long SHBrowseForFolderA(void *bi) { (void)bi; return 0; }
 
 /* ---- windows ---------------------------------------------------------------------------- */
 
-/* There is no Windows message queue under Mono: messages are not delivered and 0 is returned. */
-long SendMessageA(long hwnd, long msg, long wparam, long lparam) { (void)hwnd; (void)msg; (void)wparam; (void)lparam; return 0; }
+/* There is no Windows message queue under Mono. The messages that the code sends to its own
+ * controls are done on the control itself, through the running Mono (its embedding calls are
+ * found in the process): EM_SETREADONLY sets TextBoxBase.ReadOnly. Other messages return 0. */
+static void *mono_call(const char *method, void *target, void **args)
+{
+    void *(*image_loaded)(const char *) = dlsym(RTLD_DEFAULT, "mono_image_loaded");
+    void *(*desc_new)(const char *, int) = dlsym(RTLD_DEFAULT, "mono_method_desc_new");
+    void *(*desc_search)(void *, void *) = dlsym(RTLD_DEFAULT, "mono_method_desc_search_in_image");
+    void *(*invoke)(void *, void *, void **, void **) = dlsym(RTLD_DEFAULT, "mono_runtime_invoke");
+    if (!image_loaded || !desc_new || !desc_search || !invoke) return NULL;
+    void *image = image_loaded("System.Windows.Forms");
+    void *m = image ? desc_search(desc_new(method, 1), image) : NULL;
+    void *exc = NULL;
+    void *r = m ? invoke(m, target, args, &exc) : NULL;
+    return exc ? NULL : r;
+}
+
+#define EM_SETREADONLY 0x00CF
+#define LB_SETTABSTOPS 0x0192
+long SendMessageA(long hwnd, long msg, long wparam, long lparam)
+{
+    if (msg != EM_SETREADONLY && msg != LB_SETTABSTOPS) return 0;
+    void *args[1] = { &hwnd };
+    void *control = mono_call("System.Windows.Forms.Control:FromHandle(intptr)", NULL, args);
+    if (!control) return 0;
+    unsigned char flag = 1;
+    if (msg == EM_SETREADONLY) {
+        flag = wparam != 0;
+        args[0] = &flag;
+        mono_call("System.Windows.Forms.TextBoxBase:set_ReadOnly(bool)", control, args);
+        return 1;
+    }
+    /* LB_SETTABSTOPS: wparam tab stops at lparam become the list box's custom tab offsets. */
+    void *offsets = mono_call("System.Windows.Forms.ListBox:get_CustomTabOffsets()", control, NULL);
+    if (!offsets) return 0;
+    mono_call("System.Windows.Forms.ListBox/IntegerCollection:Clear()", offsets, NULL);
+    for (long i = 0; i < wparam; i++) {
+        args[0] = (int *)lparam + i;
+        mono_call("System.Windows.Forms.ListBox/IntegerCollection:Add(int)", offsets, args);
+    }
+    args[0] = &flag;
+    mono_call("System.Windows.Forms.ListBox:set_UseCustomTabOffsets(bool)", control, args);
+    return 1;
+}
 long SendMessage(long hwnd, long msg, long wparam, long lparam) { return SendMessageA(hwnd, msg, wparam, lparam); }
 long GetWindowLongA(long hwnd, long index) { (void)hwnd; (void)index; return 0; }
 long GetClassNameA(long hwnd, char *name, long max) { (void)hwnd; if (name && max > 0) name[0] = 0; return 0; }
