@@ -1,18 +1,17 @@
 /*
- * Stand-in for the Windows DLL entry points that CodeBase declares (kernel32, user32, advapi32,
- * shell32, shfolder) and for the steam-table and liquor-property DLLs (STMCLC32.DLL, AHEAProps.dll),
- * so that the Declare and DllImport lines stay as written. Mono maps each DLL name to this library
- * through the <dllmap> entries in CodeBase.exe.config. Built by build.sh:
+ * Stand-in for the Windows DLL entry points that CodeBase calls (kernel32, user32, shell32) and for
+ * the steam-table and liquor-property DLLs (STMCLC32.DLL, AHEAProps.dll), so that the Declare and
+ * DllImport lines stay as written. Mono maps each DLL name to this library through the <dllmap>
+ * entries in CodeBase.exe.config. Built by build.sh:
  *   gcc -shared -fPIC -O2 -o stubs/native/libwinstubs.so stubs/native/winstubs.c
- * Real work: INI files (GetPrivateProfileString, WritePrivateProfileString, GetProfileString),
- * folder paths (SHGetFolderPath, SHGetSpecialFolderLocation, SHGetPathFromIDList), user and
- * computer name, named mutexes within the machine, current directory, DLL directory.
+ * Real work: INI files (GetPrivateProfileString, WritePrivateProfileString), named mutexes within
+ * the machine (CreateMutex), current directory, DLL directory, folder item lists
+ * (SHGetSpecialFolderLocation, SHGetPathFromIDList, GlobalFree), and SendMessage's EM_SETREADONLY
+ * and LB_SETTABSTOPS, done on the Mono control itself.
  * Plain stand-ins (say what they return): SHBrowseForFolder returns 0 (no folder chosen: no shell
- * dialog here); SendMessage does EM_SETREADONLY and LB_SETTABSTOPS on the Mono control and
- * returns 0 for other messages (no Windows message queue); GetClassName and GetWindowLong
- * return 0; the registry calls return 2 (key not found); the steam-table and liquor entry points
- * are not served here (no steam or liquor property data): StmProp sets ErrFlag to 1, StmCalc
- * returns 0, the liquor routines set their value to 0.
+ * dialog here); SendMessage returns 0 for other messages (no Windows message queue); the
+ * steam-table and liquor entry points are not served here (no steam or liquor property data):
+ * StmProp sets its error flag to 1, StmCalc returns 0, the liquor routines set their value to 0.
  */
 #define _GNU_SOURCE
 #include <ctype.h>
@@ -235,39 +234,7 @@ int WritePrivateProfileStringA(const char *app, const char *key, const char *val
     return set_ini(app, key, value, p);
 }
 
-int GetProfileStringA(const char *app, const char *key, const char *def, char *ret, int size)
-{
-    return GetPrivateProfileStringA(app, key, def, ret, size, "win.ini");
-}
-
-/* ---- user, computer, process ------------------------------------------------------------ */
-
-static int copy_name(const char *name, char *buf, unsigned int *size)
-{
-    unsigned int len = (unsigned int)strlen(name);
-    if (!buf || !size || *size < len + 1) { if (size) *size = len + 1; last_error = 111; return 0; }
-    memcpy(buf, name, len + 1);
-    *size = len;
-    return 1;
-}
-
-/* Name lengths are passed by address (LPDWORD), as the Windows calls take them. */
-int GetUserNameA(char *buf, unsigned int *size)
-{
-    struct passwd *pw = getpwuid(geteuid());
-    const char *n = pw ? pw->pw_name : getenv("USER");
-    int ok = copy_name(n ? n : "", buf, size);
-    if (ok) (*size)++; /* GetUserName counts the terminating NUL */
-    return ok;
-}
-
-int GetComputerNameA(char *buf, unsigned int *size)
-{
-    char host[256] = "";
-    gethostname(host, sizeof host - 1);
-    for (char *c = host; *c; c++) { if (*c == '.') { *c = 0; break; } *c = (char)toupper((unsigned char)*c); }
-    return copy_name(host, buf, size);
-}
+/* ---- process ------------------------------------------------------------------------------ */
 
 /* A named mutex is a lock file in the temporary folder held for the life of the process; a
  * second process that opens the same name gets ERROR_ALREADY_EXISTS (183). */
@@ -309,7 +276,6 @@ int SetDllDirectoryA(const char *path)
     return 1;
 }
 int SetDllDirectory(const char *path) { return SetDllDirectoryA(path); }
-int SetDllDirectoryW(const char *path) { return SetDllDirectoryA(path); }
 
 /* ---- folders ---------------------------------------------------------------------------- */
 
@@ -339,15 +305,6 @@ static int folder_path(long csidl, char *out, size_t n)
     return 1;
 }
 
-long SHGetFolderPathA(long owner, long csidl, long token, long flags, char *path)
-{
-    (void)owner; (void)token; (void)flags;
-    char p[PATH_MAX];
-    if (!folder_path(csidl, p, sizeof p)) return 0x80070057L; /* E_INVALIDARG */
-    snprintf(path, 260, "%s", p);
-    return 0;
-}
-
 /* An item ID list is kept as the folder's path in allocated memory; GlobalFree releases it. */
 long SHGetSpecialFolderLocation(long owner, long csidl, long *idl)
 {
@@ -365,13 +322,11 @@ long SHGetPathFromIDList(long idl, char *path)
     snprintf(path, 260, "%s", (const char *)idl);
     return 1;
 }
-long SHGetPathFromIDListA(long idl, char *path) { return SHGetPathFromIDList(idl, path); }
 
 long GlobalFree(long mem) { free((void *)mem); return 0; }
 
 /* No shell folder dialog here: the call returns 0, which callers read as cancelled. */
 long SHBrowseForFolder(void *bi) { (void)bi; return 0; }
-long SHBrowseForFolderA(void *bi) { (void)bi; return 0; }
 
 /* ---- windows ---------------------------------------------------------------------------- */
 
@@ -420,15 +375,6 @@ long SendMessageA(long hwnd, long msg, long wparam, long lparam)
     return 1;
 }
 long SendMessage(long hwnd, long msg, long wparam, long lparam) { return SendMessageA(hwnd, msg, wparam, lparam); }
-long GetWindowLongA(long hwnd, long index) { (void)hwnd; (void)index; return 0; }
-long GetClassNameA(long hwnd, char *name, long max) { (void)hwnd; if (name && max > 0) name[0] = 0; return 0; }
-long ClientToScreen(long hwnd, void *point) { (void)hwnd; (void)point; return 1; }
-
-/* ---- registry: none here ---------------------------------------------------------------- */
-
-long RegOpenKeyExA(long root, const char *sub, long options, long sam, long *result) { (void)root; (void)sub; (void)options; (void)sam; if (result) *result = 0; return 2; }
-long RegQueryValueExA(long key, const char *name, long reserved, long *type, char *data, long *size) { (void)key; (void)name; (void)reserved; (void)type; (void)data; (void)size; return 2; }
-long RegCloseKey(long key) { (void)key; return 0; }
 
 /* ---- steam tables and liquor properties: no data here ----------------------------------- */
 /* Mono reaches these through <dllentry> names in the config, as the decorated names of the
