@@ -42,7 +42,7 @@ Module Encryp
 
             Randomize()
             Range = 255
-            OneCharAsc = Rnd() * 10000 Mod Range + 1 'contains an ansi code between 1 - 255
+            OneCharAsc = Int(Rnd() * 10000 Mod Range) + 1 'contains an ansi code between 1 - 255
 
             Rtn = Hex(OneCharAsc)
 
@@ -60,7 +60,7 @@ Module Encryp
                 End If
 
                 SrcAsc = SrcAsc Xor Asc(Mid(Key, KeyPos, 1))
-                Rtn = Rtn & Format(Hex(SrcAsc), "@@")
+                Rtn = Rtn & Hex(SrcAsc).PadLeft(2)
                 OneCharAsc = SrcAsc
 
             Next SrcPos

@@ -1,0 +1,60 @@
+Imports CodeBase
+
+''' <summary>
+''' Each licence check refuses through the stand-ins (no USB key, CrypKey and the eLicense server
+''' refuse), as the program runs them after its start.
+''' </summary>
+Public Class LicenceCheckTests
+    Shared Sub New()
+        ' The program's start (StartForm_Load), with its user data folder in a scratch place.
+        Environment.SetEnvironmentVariable("APPDATA", Path.Combine(Path.GetTempPath(), "licence-tests"))
+        EXE_Mode = True
+        SetVersionInfo()
+        SetupGlobalPaths()
+        SetInitialFileNames()
+    End Sub
+
+    <Fact>
+    Public Sub UsbKeyLoginFindsNoKey()
+        Dim Msg As String = "", Status As CopyControl.cccheckEnum, ErrorCode, Users, Serial As Integer
+        Dim KeyType As USBKeyMod.renveviaHASPKeyType
+        LogIntoUSBKey(0, renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData, Msg, Status, ErrorCode, KeyType, Users, Serial, False)
+        Assert.NotEqual(CopyControl.cccheckEnum.cccheckTokenFound, Status)
+    End Sub
+
+    <Fact>
+    Public Sub CrypKeyFindsNoLicenceAndStartsNoTrial()
+        Dim Msg As String = "", ErrorCode As String = ""
+        Assert.False(CheckCrypKey(0, renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData, Msg, ErrorCode, 0, 0))
+        Assert.Equal("LIC file does not exist in directory", ErrorCode)
+        Assert.False(New CCrypkey().CheckTrial("", ErrorCode))
+        Assert.StartsWith("Cannot Activate Trial License", ErrorCode)
+    End Sub
+
+    <Fact>
+    Public Sub ELicenseCheckNeedsARegistration()
+        Dim Msg As String = "", Code As String = ""
+        Assert.False(elMod.CheckELicense(0, renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData, Msg, Code))
+        Assert.Contains("File Not Found", Msg)
+        Assert.False(elMod.elInitializedForAFT)
+    End Sub
+
+    ' Behind the registration: the library reports the product not activated, and the server
+    ' refuses a feature check-out with its own message.
+    <Fact>
+    Public Sub ELicenseLibraryReportsNotActivatedAndRefusesCheckOut()
+        Dim Status As Shafer.LicenseStatus, Msg As String = ""
+        Assert.False(elCheckLicenseStatus(Status, Msg))
+        Assert.Equal("Not Activated", elGetLicenseStatus(Status, Msg))
+        elGetFeatures()
+        Assert.False(CheckoutFeature("M10", Msg))
+        Assert.Contains("licence server refuses", Msg)
+    End Sub
+
+    <Fact>
+    Public Sub TorneviaDataStaysUnlicensed()
+        TorneviaStatus = 1
+        CheckTorneviaProtection("", True)
+        Assert.Equal(0, TorneviaStatus)
+    End Sub
+End Class
