@@ -37,6 +37,7 @@ internal partial class eLManager
         this.txtStatus.ScrollBars = ScrollBars.Vertical;
         this.txtStatus.Size = new System.Drawing.Size(460, 180);
         this.txtStatus.TabIndex = 0;
+        this.txtStatus.TabStop = false;
         //
         // lblLicenceCode
         //
