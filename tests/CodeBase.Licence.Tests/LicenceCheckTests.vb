@@ -57,4 +57,33 @@ Public Class LicenceCheckTests
         CheckTorneviaProtection("", True)
         Assert.Equal(0, TorneviaStatus)
     End Sub
+
+    ' On failure the program asks what to do in the "License Error" dialog, then lists the chosen
+    ' check's diagnostics (CopyControl.CheckAppProtection, ShowMoreInfo).
+    <Fact>
+    Public Sub LicenceErrorDialogsOfferAndListTheDiagnostics()
+        Using Dialog As New GeneralOptionsForm
+            Dialog.Text = "License Error"
+            Dialog.NumOptions = 3 + 1
+            Dialog.OPT_GeneralOptions_Option0.Text = "View additional USB key information"
+            Dialog.OPT_GeneralOptions_Option1.Text = "View Crypkey information"
+            Dialog.OPT_GeneralOptions_Option2.Text = "View eLicense information"
+            Dialog.OPT_GeneralOptions_Option3.Text = "Just quit"
+            Dialog.OPT_GeneralOptions_Option2.Checked = True
+            Dialog.Show()
+            Dialog.BTN_OK.PerformClick()
+            Assert.Equal(DialogResult.OK, Dialog.DialogResult)
+            Assert.Equal(2, Dialog.OptChosen)
+        End Using
+        Dim Msg As String = "", Code As String = ""
+        elMod.CheckELicense(0, renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData, Msg, Code)
+        Using Info As New InfoForm
+            Info.Text = "eLicense Diagnostics"
+            AddStringArrayToListBox(Info.LST_Info, Msg, True)
+            Info.HideHelp()
+            Info.ShowData()
+            Info.Show()
+            Assert.Contains(Info.LST_Info.Items.Cast(Of String), Function(Line) Line.Contains("File Not Found"))
+        End Using
+    End Sub
 End Class
