@@ -1,16 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Friend Module FLUID
-
-    Friend Enum phaseEnum
-        phaseSupercritical = -3
-        phaseSuperheated = -2
-        phaseSubcooled = -1
-        phaseSaturatedLiquid = 0
-        phaseSaturatedVapor = 1
-        phaseSaturated = 2
-    End Enum
+Partial Friend Module FLUID
 
     Friend Enum stmcalcPropEnum
         stmcalcPressure = 1
@@ -46,8 +37,6 @@ Friend Module FLUID
         allowphaseVaporOnly = 2
     End Enum
 
-
-    Friend Declare Function StmCalc Lib "stmclc32.dll" Alias "_STMCALC@20" (ByRef i As Integer, ByRef j As Integer, ByRef k As Integer, ByRef L As Double, ByRef M As Double) As Double
 
     Friend NumTorneviaFluids As Integer
     Friend TorneviaFluid() As TorneviaDiskFluidInfo
@@ -117,7 +106,7 @@ Friend Module FLUID
             Return True
         Else
 
-            ShowMessage("Unable to import the selected Tornevia mixture file. One or more of the Tornevia mixture components are unavailable in " + RENVEVIAAppName + ".", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Nothing, -1, MessageBoxDefaultButton.Button1, Nothing)
+            ShowMessage("Unable to import the selected Tornevia mixture file. One or more of the Tornevia mixture components are unavailable in " + AFTAppName + ".", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Nothing, -1, MessageBoxDefaultButton.Button1, Nothing)
             Return False
         End If
     End Function
@@ -277,16 +266,16 @@ Friend Module FLUID
             ' GetCPVersionFromFile returns "0" when the file cannot be read, so "0" is
             ' reported as missing data files rather than a wrong version.
             If CPVerFromFile = "0" Or String.IsNullOrEmpty(CPVerFromFile) Then
-                errorMessage = "Cannot find the Tornevia data files. Please check the path listed for 'TorneviaDataPath' in the 'control.renvevia' file and restart " + RENVEVIAAppName + "."
+                errorMessage = "Cannot find the Tornevia data files. Please check the path listed for 'TorneviaDataPath' in the 'control.renvevia' file and restart " + AFTAppName + "."
             Else
-                errorMessage = RENVEVIAAppName + " cannot work with the version of Tornevia database currently installed."
+                errorMessage = AFTAppName + " cannot work with the version of Tornevia database currently installed."
                 errorMessage = errorMessage + vbCrLf + vbCrLf + "Required version: " + TorneviaVersionRequired
                 errorMessage = errorMessage + vbCrLf + "Installed version: " + CPVerFromFile
                 ' The whole strings are compared as numbers to choose the advice. An installed
                 ' "4.0" against a required "3.2" asks for a newer application, while an older
                 ' database asks for a newer database.
                 If CSingle(CPVerFromFile, False, False) > CSingle(TorneviaVersionRequired, False, False) Then
-                    errorMessage = errorMessage + vbCrLf + vbCrLf + "Please install an updated version of " + RENVEVIAAppName + "."
+                    errorMessage = errorMessage + vbCrLf + vbCrLf + "Please install an updated version of " + AFTAppName + "."
                 Else
                     errorMessage = errorMessage + vbCrLf + vbCrLf + "Please install an updated version of Tornevia Property Database which can be downloaded from RENVEVIA's website."
                 End If
@@ -297,36 +286,6 @@ Friend Module FLUID
         End If
 
         CheckTorneviaVersion = versionOfCPDatabase
-
-    End Function
-
-    ''' <summary>
-    ''' Returns the first line of the file as the version. Any failure to open or read returns
-    ''' "0".
-    ''' </summary>
-    Friend Function GetCPVersionFromFile(ByRef CPVerFilePath As String) As String
-        Dim CPVersion As String
-        Dim LocalFileNum As Integer
-        Dim ContentsOfVersionFile As String
-
-
-        Try
-            LocalFileNum = FreeFile()
-            FileOpen(LocalFileNum, CPVerFilePath, OpenMode.Input, OpenAccess.Default, OpenShare.Shared, -1)
-            ContentsOfVersionFile = LineInput(LocalFileNum)
-            FileClose(LocalFileNum)
-
-            CPVersion = ContentsOfVersionFile
-        Catch ex As Exception
-            If (LocalFileNum > 0) Then
-                FileClose(LocalFileNum)
-            End If
-
-            CPVersion = "0"
-        End Try
-
-
-        Return CPVersion
 
     End Function
 
@@ -1295,7 +1254,7 @@ Friend Module FLUID
             Exit Sub
         End If
 
-        Dim CompToFind As String = ToUpperRENVEVIA(NF.TXT_Name.Text)
+        Dim CompToFind As String = ToUpperAFT(NF.TXT_Name.Text)
         NF.Close()
 
         Dim NumFoundFields As Integer = 0
@@ -1304,15 +1263,15 @@ Friend Module FLUID
         With ListView1
 
             For ItemIndex As Int16 = 0 To (.Items.Count - 1)
-                ' Matching ignores case through ToUpperRENVEVIA. Sub-items are searched only
+                ' Matching ignores case through ToUpperAFT. Sub-items are searched only
                 ' when the item text does not match, and each matching sub-item adds its own
                 ' result line. One fluid can therefore appear more than once.
-                If ToUpperRENVEVIA(.Items(ItemIndex).Text).IndexOf(CompToFind) >= 0 Then
+                If ToUpperAFT(.Items(ItemIndex).Text).IndexOf(CompToFind) >= 0 Then
                     NumFoundFields = NumFoundFields + 1
                     SRF.RENVEVIAListAdd(.Items(ItemIndex).Text, SysPropGetIR(.Items(ItemIndex).Tag))
                 Else
                     For ItemSubIndex = 1 To .Columns.Count - 1
-                        If ToUpperRENVEVIA(.Items(ItemIndex).SubItems(ItemSubIndex).Text).IndexOf(ToUpperRENVEVIA(CompToFind)) >= 0 Then
+                        If ToUpperAFT(.Items(ItemIndex).SubItems(ItemSubIndex).Text).IndexOf(ToUpperAFT(CompToFind)) >= 0 Then
                             NumFoundFields = NumFoundFields + 1
                             SRF.RENVEVIAListAdd(.Items(ItemIndex).SubItems(ItemSubIndex).Text & " (" & .Items(ItemIndex).Text & ")", SysPropGetIR(.Items(ItemIndex).Tag))
                         End If

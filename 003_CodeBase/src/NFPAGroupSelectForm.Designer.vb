@@ -25,7 +25,7 @@ Partial Class NFPAGroupSelectForm
         Me.Label1 = New System.Windows.Forms.Label()
         Me.BTN_Ok = New System.Windows.Forms.Button()
         Me.BTN_Cancel = New System.Windows.Forms.Button()
-        Me.AFTLST_NFPAGroupSelect = New CodeBase.RENVEVIAListBox()
+        Me.AFTLST_NFPAGroupSelect = New CodeBase.AFTListBox()
         Me.SuspendLayout()
         '
         'Label1
@@ -39,7 +39,7 @@ Partial Class NFPAGroupSelectForm
         '
         'BTN_Ok
         '
-        Me.BTN_Ok.Image = My.Resources.Resources.renvevia16_check
+        Me.BTN_Ok.Image = My.Resources.Resources.aft16_check
         Me.BTN_Ok.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.BTN_Ok.Location = New System.Drawing.Point(151, 181)
         Me.BTN_Ok.Name = "BTN_Ok"
@@ -50,7 +50,7 @@ Partial Class NFPAGroupSelectForm
         '
         'BTN_Cancel
         '
-        Me.BTN_Cancel.Image = My.Resources.Resources.renvevia16_db_cancel_2
+        Me.BTN_Cancel.Image = My.Resources.Resources.aft16_db_cancel_2
         Me.BTN_Cancel.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.BTN_Cancel.Location = New System.Drawing.Point(232, 181)
         Me.BTN_Cancel.Name = "BTN_Cancel"
@@ -92,5 +92,5 @@ Partial Class NFPAGroupSelectForm
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents BTN_Ok As System.Windows.Forms.Button
     Friend WithEvents BTN_Cancel As System.Windows.Forms.Button
-    Friend WithEvents AFTLST_NFPAGroupSelect As RENVEVIAListBox
+    Friend WithEvents AFTLST_NFPAGroupSelect As AFTListBox
 End Class
