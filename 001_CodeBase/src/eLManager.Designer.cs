@@ -6,8 +6,8 @@ internal partial class eLManager
 {
     private System.ComponentModel.IContainer components = null;
     internal TextBox txtStatus;
-    internal Label lblLicenceCode;
-    internal TextBox txtLicenceCode;
+    internal Label lblLicenseCode;
+    internal TextBox txtLicenseCode;
     internal Button btnActivate;
     internal Button btnCheckOut;
     internal Button btnCheckIn;
@@ -18,8 +18,8 @@ internal partial class eLManager
     private void InitializeComponent()
     {
         this.txtStatus = new TextBox();
-        this.lblLicenceCode = new Label();
-        this.txtLicenceCode = new TextBox();
+        this.lblLicenseCode = new Label();
+        this.txtLicenseCode = new TextBox();
         this.btnActivate = new Button();
         this.btnCheckOut = new Button();
         this.btnCheckIn = new Button();
@@ -39,19 +39,19 @@ internal partial class eLManager
         this.txtStatus.TabIndex = 0;
         this.txtStatus.TabStop = false;
         //
-        // lblLicenceCode
+        // lblLicenseCode
         //
-        this.lblLicenceCode.AutoSize = true;
-        this.lblLicenceCode.Location = new System.Drawing.Point(12, 205);
-        this.lblLicenceCode.Name = "lblLicenceCode";
-        this.lblLicenceCode.Text = "License Code:";
+        this.lblLicenseCode.AutoSize = true;
+        this.lblLicenseCode.Location = new System.Drawing.Point(12, 205);
+        this.lblLicenseCode.Name = "lblLicenseCode";
+        this.lblLicenseCode.Text = "License Code:";
         //
-        // txtLicenceCode
+        // txtLicenseCode
         //
-        this.txtLicenceCode.Location = new System.Drawing.Point(100, 202);
-        this.txtLicenceCode.Name = "txtLicenceCode";
-        this.txtLicenceCode.Size = new System.Drawing.Size(281, 20);
-        this.txtLicenceCode.TabIndex = 1;
+        this.txtLicenseCode.Location = new System.Drawing.Point(100, 202);
+        this.txtLicenseCode.Name = "txtLicenseCode";
+        this.txtLicenseCode.Size = new System.Drawing.Size(281, 20);
+        this.txtLicenseCode.TabIndex = 1;
         //
         // btnActivate
         //
@@ -114,8 +114,8 @@ internal partial class eLManager
         this.CancelButton = this.btnClose;
         this.ClientSize = new System.Drawing.Size(484, 271);
         this.Controls.Add(this.txtStatus);
-        this.Controls.Add(this.lblLicenceCode);
-        this.Controls.Add(this.txtLicenceCode);
+        this.Controls.Add(this.lblLicenseCode);
+        this.Controls.Add(this.txtLicenseCode);
         this.Controls.Add(this.btnActivate);
         this.Controls.Add(this.btnCheckOut);
         this.Controls.Add(this.btnCheckIn);

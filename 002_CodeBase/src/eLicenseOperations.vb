@@ -3,9 +3,9 @@
 ''' this class by its name at run time, so eLManager's assembly needs no reference back to this one.
 ''' </summary>
 Friend Class eLicenseOperations
-    Implements ILicenceOperations
+    Implements ILicenseOperations
 
-    Public Function Status() As String Implements ILicenceOperations.Status
+    Public Function Status() As String Implements ILicenseOperations.Status
         Dim RegMsg As String = ""
         Dim Msg As String = ""
         Dim LicenseStatus As Shafer.LicenseStatus
@@ -21,9 +21,9 @@ Friend Class eLicenseOperations
     ''' The code must pass the test that elLoadRegistrationInfo applies to the registration file
     ''' before the server is asked. Only a licence the server grants is kept in that file.
     ''' </summary>
-    Public Function Activate(LicenceCode As String, ByRef Message As String) As Boolean Implements ILicenceOperations.Activate
-        If String.IsNullOrEmpty(LicenceCode) OrElse Not IsKey(LicenceCode) Then
-            Message = "Not a license code: """ & LicenceCode & """"
+    Public Function Activate(LicenseCode As String, ByRef Message As String) As Boolean Implements ILicenseOperations.Activate
+        If String.IsNullOrEmpty(LicenseCode) OrElse Not IsKey(LicenseCode) Then
+            Message = "Not a license code: """ & LicenseCode & """"
             Return False
         End If
         Dim LicenseStatus As Shafer.LicenseStatus
@@ -34,17 +34,17 @@ Friend Class eLicenseOperations
             Message = "No internet connection available"
             Return False
         End If
-        elRegistraionString = sXml.Replace("CCCCC", LicenceCode).Replace("SSSSS", elSessionName).Replace("VVVVV", elVirtualString)
-        ShaferError = oShafer.GetLicense(LicenceCode, elRegistraionString)
+        elRegistraionString = sXml.Replace("CCCCC", LicenseCode).Replace("SSSSS", elSessionName).Replace("VVVVV", elVirtualString)
+        ShaferError = oShafer.GetLicense(LicenseCode, elRegistraionString)
         If ShaferError <> 0 Then
             Shafer.GetErrorMessage(ShaferError, Message)
             Return False
         End If
-        My.Computer.FileSystem.WriteAllText(elGlobalRegFile, LicenceCode, False)
+        My.Computer.FileSystem.WriteAllText(elGlobalRegFile, LicenseCode, False)
         Return elCheckLicenseStatus(LicenseStatus, Message)
     End Function
 
-    Public Function CheckOut(ByRef Message As String) As Boolean Implements ILicenceOperations.CheckOut
+    Public Function CheckOut(ByRef Message As String) As Boolean Implements ILicenseOperations.CheckOut
         If elFeaturesCurrent.Count = 0 Then elGetFeatures()
         For Each Code As String In elFeaturesCurrent.Keys
             If Not CheckoutFeature(Code, Message) Then Return False
@@ -52,7 +52,7 @@ Friend Class eLicenseOperations
         Return True
     End Function
 
-    Public Function CheckIn(ByRef Message As String) As Boolean Implements ILicenceOperations.CheckIn
+    Public Function CheckIn(ByRef Message As String) As Boolean Implements ILicenseOperations.CheckIn
         If elFeaturesCurrent.Count = 0 Then elGetFeatures()
         For Each Code As String In elFeaturesCurrent.Keys
             If Not CheckinFeature(Code, Message) Then Return False
@@ -60,7 +60,7 @@ Friend Class eLicenseOperations
         Return True
     End Function
 
-    Public Function ReturnLicence(ByRef Message As String) As Boolean Implements ILicenceOperations.ReturnLicence
+    Public Function ReturnLicense(ByRef Message As String) As Boolean Implements ILicenseOperations.ReturnLicense
         ShaferError = oShafer.ReturnLicense(elLicenseCode)
         If ShaferError <> 0 Then
             Shafer.GetErrorMessage(ShaferError, Message)
@@ -69,19 +69,19 @@ Friend Class eLicenseOperations
         Return True
     End Function
 
-    Public Function ComputerId() As String Implements ILicenceOperations.ComputerId
+    Public Function ComputerId() As String Implements ILicenseOperations.ComputerId
         Dim Id As String = ""
         oShafer.NSAGetComputerID(Id)
         Return Id
     End Function
 
-    Public Sub ShowLog(Text As String) Implements ILicenceOperations.ShowLog
+    Public Sub ShowLog(Text As String) Implements ILicenseOperations.ShowLog
         Dim LogForm As New eLLog
         LogForm.DisplayText = Text
         LogForm.ShowDialog()
     End Sub
 
-    Public Sub [End]() Implements ILicenceOperations.End
+    Public Sub [End]() Implements ILicenseOperations.End
         elEnd()
     End Sub
 End Class

@@ -23,7 +23,7 @@ public class eLManagerTests
     [InlineData("NetworkLicenseCheckOut")]
     [InlineData("CheckInExit")]
     [InlineData("GenerateHashCodeSetup")]
-    public void EachUsageShowsTheLicenceStatus(string usageName)
+    public void EachUsageShowsTheLicenseStatus(string usageName)
     {
         var usage = (CodeBase.eLManager.FormUsageEnum)System.Enum.Parse(typeof(CodeBase.eLManager.FormUsageEnum), usageName);
         using var form = Open(usage);
@@ -38,7 +38,7 @@ public class eLManagerTests
     public void AnEmptyOrMalformedCodeIsRefusedBeforeTheServerIsAsked(string code)
     {
         using var form = Open(CodeBase.eLManager.FormUsageEnum.Activate);
-        form.txtLicenceCode.Text = code;
+        form.txtLicenseCode.Text = code;
         form.btnActivate.PerformClick();
         Assert.Contains("Activation failed: Not a license code", form.txtStatus.Text);
         Assert.DoesNotContain("licence server", form.txtStatus.Text);
@@ -49,7 +49,7 @@ public class eLManagerTests
     public void AWellFormedCodeIsRefusedByTheServerAndTheWindowSaysSo()
     {
         using var form = Open(CodeBase.eLManager.FormUsageEnum.Activate);
-        form.txtLicenceCode.Text = "0123456789ABCDEF0123456789ABCDEF";
+        form.txtLicenseCode.Text = "0123456789ABCDEF0123456789ABCDEF";
         form.btnActivate.PerformClick();
         Assert.Contains("Activation failed: NSL: the licence server refuses the request", form.txtStatus.Text);
         Assert.NotEqual(DialogResult.OK, form.DialogResult);

@@ -6,7 +6,7 @@ namespace CodeBase;
 
 /// <summary>
 /// What the window shows and does in each usage. The licence work itself is elMod's, reached
-/// through ILicenceOperations; a refusal is written to the status box with the reason given.
+/// through ILicenseOperations; a refusal is written to the status box with the reason given.
 /// </summary>
 internal partial class eLManager
 {
@@ -22,45 +22,45 @@ internal partial class eLManager
     /// <summary>True when the user closed the window with Close (Cancel) instead of finishing.</summary>
     public bool CancelAndExit { get; set; }
 
-    /// <summary>Licence codes to offer; the first fills the licence code box.</summary>
+    /// <summary>License codes to offer; the first fills the licence code box.</summary>
     public List<string> Keys { get; set; }
 
     /// <summary>The licence work. Unless handed in, Load finds CodeBase's implementation.</summary>
-    internal ILicenceOperations Licence { get; set; }
+    internal ILicenseOperations License { get; set; }
 
-    private static ILicenceOperations FindLicence()
+    private static ILicenseOperations FindLicense()
     {
         Type type = Type.GetType("CodeBase.eLicenseOperations, CodeBase");
-        return type == null ? null : (ILicenceOperations)Activator.CreateInstance(type, true);
+        return type == null ? null : (ILicenseOperations)Activator.CreateInstance(type, true);
     }
 
     private void NSLExample_Load(object sender, EventArgs e)
     {
-        Licence ??= FindLicence();
-        if (Licence == null)
+        License ??= FindLicense();
+        if (License == null)
         {
             txtStatus.Text = "The licence library (CodeBase.exe) was not found beside this program.";
             btnActivate.Enabled = btnCheckOut.Enabled = btnCheckIn.Enabled = btnReturn.Enabled = btnLog.Enabled = false;
             return;
         }
         bool normal = FormUsage == FormUsageEnum.Normal;
-        lblLicenceCode.Visible = txtLicenceCode.Visible = btnActivate.Visible = normal || FormUsage == FormUsageEnum.Activate;
+        lblLicenseCode.Visible = txtLicenseCode.Visible = btnActivate.Visible = normal || FormUsage == FormUsageEnum.Activate;
         btnCheckOut.Visible = btnCheckIn.Visible = btnReturn.Visible = normal;
-        if (Keys.Count > 0) txtLicenceCode.Text = Keys[0];
+        if (Keys.Count > 0) txtLicenseCode.Text = Keys[0];
 
         string message = "";
         switch (FormUsage)
         {
             case FormUsageEnum.NetworkLicenseCheckOut:
-                NetworkLicenseCheckedOut = Licence.CheckOut(ref message);
+                NetworkLicenseCheckedOut = License.CheckOut(ref message);
                 Log(NetworkLicenseCheckedOut ? "Network license checked out" : "Check out failed: " + message);
                 break;
             case FormUsageEnum.CheckInExit:
-                Log(Licence.CheckIn(ref message) ? "Features checked in" : "Check in failed: " + message);
-                Log(Licence.ReturnLicence(ref message) ? "License returned" : "Return failed: " + message);
+                Log(License.CheckIn(ref message) ? "Features checked in" : "Check in failed: " + message);
+                Log(License.ReturnLicense(ref message) ? "License returned" : "Return failed: " + message);
                 break;
             case FormUsageEnum.GenerateHashCodeSetup:
-                Log("Computer ID: " + Licence.ComputerId());
+                Log("Computer ID: " + License.ComputerId());
                 break;
         }
         ShowStatus();
@@ -69,7 +69,7 @@ internal partial class eLManager
     private void elManager_FormClosing(object sender, FormClosingEventArgs e)
     {
         // As the program's own window (the standalone start), seats go back when it closes.
-        if (FormUsage == FormUsageEnum.Normal) Licence?.End();
+        if (FormUsage == FormUsageEnum.Normal) License?.End();
     }
 
     private void eLManager_ImeModeChanged(object sender, EventArgs e)
@@ -80,7 +80,7 @@ internal partial class eLManager
     private void btnActivate_Click(object sender, EventArgs e)
     {
         string message = "";
-        if (Licence.Activate(txtLicenceCode.Text.Trim(), ref message))
+        if (License.Activate(txtLicenseCode.Text.Trim(), ref message))
         {
             Log("License activated: " + message);
             if (FormUsage == FormUsageEnum.Activate)
@@ -100,7 +100,7 @@ internal partial class eLManager
     private void btnCheckOut_Click(object sender, EventArgs e)
     {
         string message = "";
-        NetworkLicenseCheckedOut = Licence.CheckOut(ref message);
+        NetworkLicenseCheckedOut = License.CheckOut(ref message);
         Log(NetworkLicenseCheckedOut ? "Network license checked out" : "Check out failed: " + message);
         ShowStatus();
     }
@@ -108,22 +108,22 @@ internal partial class eLManager
     private void btnCheckIn_Click(object sender, EventArgs e)
     {
         string message = "";
-        Log(Licence.CheckIn(ref message) ? "Features checked in" : "Check in failed: " + message);
+        Log(License.CheckIn(ref message) ? "Features checked in" : "Check in failed: " + message);
         ShowStatus();
     }
 
     private void btnReturn_Click(object sender, EventArgs e)
     {
         string message = "";
-        Log(Licence.ReturnLicence(ref message) ? "License returned" : "Return failed: " + message);
+        Log(License.ReturnLicense(ref message) ? "License returned" : "Return failed: " + message);
         ShowStatus();
     }
 
-    private void btnLog_Click(object sender, EventArgs e) => Licence.ShowLog(Logstring);
+    private void btnLog_Click(object sender, EventArgs e) => License.ShowLog(Logstring);
 
     private void btnClose_Click(object sender, EventArgs e) => CancelAndExit = true;
 
     private void Log(string line) => Logstring += DateTime.Now.ToString("HH:mm:ss") + "  " + line + "\r\n";
 
-    private void ShowStatus() => txtStatus.Text = Licence.Status() + "\r\n\r\n" + Logstring;
+    private void ShowStatus() => txtStatus.Text = License.Status() + "\r\n\r\n" + Logstring;
 }
