@@ -154,7 +154,7 @@ Module Browser
     ''' </summary>
     Private Function TrimNull(ByVal strValue As String) As String
         Dim intPos As Integer
-        intPos = InStr(strValue, Chr$(0))
+        intPos = InStr(strValue, Chr(0))
         Select Case intPos
             Case Is > 1
                 TrimNull = Left$(strValue, intPos - 1)

@@ -266,7 +266,7 @@ Public Class CPathObj '(early binding) Package=5B335C8D-BB59-454A-A5B4-A7EE27462
                     Else
                         POCount = POCount + 1
                         If POPos = -1 Then POPos = 0
-                        POPos = InStr(POPos + 1, FullPathString, ",")
+                        POPos = InStr(CInt(POPos + 1), FullPathString, ",")
                     End If
                 Next POStartPos
                 If POPos = 0 Then
@@ -279,7 +279,7 @@ Public Class CPathObj '(early binding) Package=5B335C8D-BB59-454A-A5B4-A7EE27462
                     End If
                     ' The entry ends before the next comma. For "a, b", entry 1 ends at 1. Entry 2
                     ' starts at 3, finds no comma, and runs to the end, giving "b" after Trim.
-                    POEndPos = InStr(POStartPos + 1, FullPathString, ",") - 1
+                    POEndPos = InStr(CInt(POStartPos + 1), FullPathString, ",") - 1
                     If POEndPos <= 0 Then POEndPos = Len(FullPathString)
                     POTempPath = Trim(Mid(FullPathString, POStartPos, POEndPos - POStartPos + 1))
                     ' next line added to expand relative paths

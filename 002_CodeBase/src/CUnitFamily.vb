@@ -151,7 +151,7 @@ Friend Class CUnitFamily
 
         Num = 0
         For I As Integer = 1 To mvarNumUnits
-            If mvarUnitType(I).Source = UnitSourceType.FileLoaded Then
+            If mvarUnitType(I).Source = unitsourceEnum.unitsourceUser Then
                 'if a custom unit then increase num
                 Num += 1
             Else

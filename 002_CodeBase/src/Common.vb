@@ -356,7 +356,7 @@ Module Common
                 GetDrive2 = ""
                 Exit Function
             Else
-                EndPos = InStr(EndPos + 1, LocalPath, "\")
+                EndPos = InStr(CInt(EndPos + 1), LocalPath, "\")
                 If EndPos = 0 Then EndPos = Len(LocalPath) + 1
                 GetDrive2 = Left$(LocalPath, EndPos - 1)
             End If
@@ -901,8 +901,8 @@ GetKeyError:      ' Cleanup After An Error Has Occured...
     Friend Sub Delay(ByVal DelayTime As Double)
         Dim oldtime As Double
         On Error Resume Next
-        oldtime = Timer
-        Do Until Timer - oldtime > DelayTime
+        oldtime = DateAndTime.Timer
+        Do Until DateAndTime.Timer - oldtime > DelayTime
             Application.DoEvents()
         Loop
     End Sub

@@ -60,7 +60,7 @@ Public Module CompData
         ' Holds indices 0 to 37, the same bound LoadUnitPrefDefaults loops over, so change both
         ' together.
         ReDim ParameterData.PreferredUnits(37)
-        ParameterData.UnitSystem = UnitSystemEnum.SI_Units
+        ParameterData.UnitSystem = unitsystemEnum.unitsystemMetric
 
         LoadUnitPrefDefaults()
         LoadOutputPrefDefaults()

@@ -11,7 +11,7 @@ Friend Class GraphPropertiesForm
 
     ''' <summary>
     ''' One axis selection. Index is both the position used in PropOutputParams and the value
-    ''' matched against inputmodeEnum. Units is empty for a property without units.
+    ''' matched against propertyEnum. Units is empty for a property without units.
     ''' </summary>
     Private Structure GraphProperty
         Friend Name As String
@@ -831,35 +831,35 @@ Friend Class GraphPropertiesForm
         'convert independentvalue, max, and increment to current independent units
         Select Case IndependentProperty.Index
 
-            Case inputmodeEnum.prPressure
+            Case propertyEnum.propertyPressure
                 rangeValue = ConvertPressure(rangeValue, rangeUnits, IndependentProperty.Units)
                 rangeIncrement = ConvertPressure(rangeIncrement, rangeUnits, IndependentProperty.Units)
 
-            Case inputmodeEnum.prTemperature
+            Case propertyEnum.propertyTemperature
                 rangeValue = ConvertTemperature(rangeValue, rangeUnits, IndependentProperty.Units, False)
                 ' The step is a difference, so it uses a delta conversion with no scale offset.
                 ' The start uses a full temperature conversion.
                 rangeIncrement *= Convert_To_DeltaRankine(rangeUnits) * Convert_From_DeltaRankine(IndependentProperty.Units)
 
-            Case inputmodeEnum.lbmft3
+            Case propertyEnum.propertyDensity
 
                 Dim convFactor As Double = Convert_To_lbm_ft3(rangeUnits) * Convert_From_lbm_ft3(IndependentProperty.Units)
                 rangeValue *= convFactor
                 rangeIncrement *= convFactor
 
-            Case inputmodeEnum.ft3lbm
+            Case propertyEnum.propertySpecificVolume
 
                 Dim convFactor As Double = Convert_To_ft3_lbm(rangeUnits) * Convert_From_ft3_lbm(IndependentProperty.Units)
                 rangeValue *= convFactor
                 rangeIncrement *= convFactor
 
-            Case inputmodeEnum.Btulbm, inputmodeEnum.EntropyCritical
+            Case propertyEnum.propertyEnthalpy, propertyEnum.propertyInternalEnergy
 
                 Dim convFactor As Double = Convert_To_Btu_p_lbm(rangeUnits) * Convert_From_Btu_p_lbm(IndependentProperty.Units)
                 rangeValue *= convFactor
                 rangeIncrement *= convFactor
 
-            Case inputmodeEnum.Btulbm_R
+            Case propertyEnum.propertyEntropy
 
                 Dim convFactor As Double = Convert_To_Btu_p_lbm_R(rangeUnits) * Convert_From_Btu_p_lbm_R(IndependentProperty.Units)
                 rangeValue *= convFactor
@@ -878,34 +878,34 @@ Friend Class GraphPropertiesForm
 
         Select Case dependentProperty.Index
 
-            Case inputmodeEnum.prPressure, inputmodeEnum.SurfaceTension, inputmodeEnum.WeberNumber
+            Case propertyEnum.propertyPressure, propertyEnum.propertyBulkModulus, propertyEnum.propertyVaporPressure
                 yValue = ConvertPressure(yValue, parameterUnits, dependentProperty.Units)
 
-            Case inputmodeEnum.prTemperature, inputmodeEnum.Customer
+            Case propertyEnum.propertyTemperature, propertyEnum.propertyTempSat
                 yValue = ConvertTemperature(yValue, parameterUnits, dependentProperty.Units, False)
 
-            Case inputmodeEnum.lbmft3
+            Case propertyEnum.propertyDensity
                 yValue *= (Convert_To_lbm_ft3(parameterUnits) * Convert_From_lbm_ft3(dependentProperty.Units))
 
-            Case inputmodeEnum.ft3lbm
+            Case propertyEnum.propertySpecificVolume
                 yValue *= (Convert_To_ft3_lbm(parameterUnits) * Convert_From_ft3_lbm(dependentProperty.Units))
 
-            Case inputmodeEnum.Btulbm, inputmodeEnum.EntropyCritical
+            Case propertyEnum.propertyEnthalpy, propertyEnum.propertyInternalEnergy
                 yValue *= (Convert_To_Btu_p_lbm(parameterUnits) * Convert_From_Btu_p_lbm(dependentProperty.Units))
 
-            Case inputmodeEnum.Btulbm_R, inputmodeEnum.Water_SpecificHeat, inputmodeEnum.Water_FreeEnergyOfFormation
+            Case propertyEnum.propertyEntropy, propertyEnum.propertyCp, propertyEnum.propertyCv
                 yValue *= (Convert_To_Btu_p_lbm_R(parameterUnits) * Convert_From_Btu_p_lbm_R(dependentProperty.Units))
 
-            Case inputmodeEnum.lbmp_secft
+            Case propertyEnum.propertyViscosity
                 yValue *= (Convert_To_lbm_p_sec_ft(parameterUnits) * Convert_From_lbm_p_sec_ft(dependentProperty.Units))
 
-            Case inputmodeEnum.BtuphrftR
+            Case propertyEnum.propertyThermalConductivity
                 yValue *= (Convert_To_Btu_p_hr_ft_R(parameterUnits) * Convert_From_Btu_p_hr_ft_R(dependentProperty.Units))
 
-            Case inputmodeEnum.ftsec
+            Case propertyEnum.propertySonicVelocity
                 yValue *= (Convert_to_FPS(parameterUnits) * Convert_From_FPS(dependentProperty.Units))
 
-            Case inputmodeEnum.Centistoke
+            Case propertyEnum.propertyKinematicViscosity
                 yValue *= (Convert_To_Centistoke(parameterUnits) * Convert_From_Centistoke(dependentProperty.Units))
 
         End Select

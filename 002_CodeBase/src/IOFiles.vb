@@ -2284,7 +2284,7 @@ UpdateControlAFTErr:
         buildNumString = UCase(buildNumString)
         ' The first line is trimmed and uppercased before comparison, so the header check ignores
         ' case and surrounding spaces.
-        If Left(buildNumString, 26) <> "AFT TORNEVIA VIEWER VERSION" Then
+        If Left(buildNumString, 27) <> "AFT TORNEVIA VIEWER VERSION" Then
             Cursor.Current = Cursors.Default
             Beep()
             MsgBox(Prompt:=("Input file is not an " & AFTAppName & " input file."),

@@ -95,7 +95,7 @@ Friend Class UnitChangeForm
 
         ' In row order the parameter fills a row, so its values run across the columns; otherwise
         ' they run down a column.
-        If CO = rowcolEnum.rowenum Then
+        If CO = rowcolEnum.rowcolColData Then
             I_Recs = Output.ColumnCount
         Else
             I_Recs = Output.RowCount
@@ -113,7 +113,7 @@ Friend Class UnitChangeForm
         ReDim Values(I_Recs)
 
         For Span = 1 To I_Recs - 1
-            If CO = rowcolEnum.rowenum Then
+            If CO = rowcolEnum.rowcolColData Then
                 ' Stepping CurrentCell moves the user's selection and can scroll the grid; both
                 ' are saved above and restored at the end.
                 Output.CurrentCell = Output.Item(Span, Output.CurrentCell.RowIndex)
@@ -132,7 +132,7 @@ Friend Class UnitChangeForm
 
         ' Values are written in a second pass because the number format depends on the range of
         ' every converted value.
-        If CO = rowcolEnum.rowenum Then
+        If CO = rowcolEnum.rowcolColData Then
             For Span = 1 To I_Recs - 1
                 Output.CurrentCell = Output.Item(Span, Output.CurrentCell.RowIndex)
                 Output.CurrentCell.Value = String.Format(FormatValues, Values(Span))
@@ -149,7 +149,7 @@ Friend Class UnitChangeForm
 
 
         ' Cell 0 of the row or column holds the header, rebuilt here with the new units.
-        If CO = rowcolEnum.rowenum Then
+        If CO = rowcolEnum.rowcolColData Then
             Output.CurrentCell = Output.Item(0, Output.CurrentCell.RowIndex)
         Else
             Output.CurrentCell = Output.Item(Output.CurrentCell.ColumnIndex, 0)
