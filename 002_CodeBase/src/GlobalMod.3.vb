@@ -15,17 +15,8 @@ Partial Module GlobalMod
         save_as = 3
     End Enum
 
-    'Root path types of BuildFilePath
-    Friend Enum PathDirs As Integer
-        Data = APP_DIR
-    End Enum
-
-    'Indexes of PathObj() set up in SetupGlobalPaths
-    Friend Enum PathObjEnum As Integer
-        TorneviaData = 4
-        Licenses = 6
-    End Enum
-    Friend Const gTorneviaPath As Integer = PathObjEnum.TorneviaData
+    'Index of the Tornevia data path object in PathObj() (see SetupGlobalPaths)
+    Friend Const gTorneviaPath As Integer = 4
 
     'Starting search index for CPathObj.FindPathToFile
     Friend Enum cFileTypes As Integer
