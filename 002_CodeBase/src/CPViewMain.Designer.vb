@@ -320,7 +320,6 @@ Partial Class CPViewMain
         Me.OPT_InputMode_Single.Text = "Single Point"
         Me.OPT_InputMode_Single.Location = New System.Drawing.Point(10, 20)
         Me.OPT_InputMode_Single.AutoSize = True
-        Me.OPT_InputMode_Single.Checked = True
         Me.OPT_InputMode_Single.Name = "OPT_InputMode_Single"
         Me.OPT_InputMode_Single.TabIndex = 14
         '

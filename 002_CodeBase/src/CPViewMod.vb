@@ -52,6 +52,12 @@ Friend Module CPViewMod
         ProjectName = "Untitled"
         ProjectPathName = "Untitled"
         RemoveFluid()
+        MainForm.CMB_Property2.BindStart()
+        MainForm.CMB_Property2.BindEnd()
+        LoadInputStateSelections(1, True)
+        LoadInputStateSelections(2, True)
+        LoadStateUnits(MainForm.CMB_Property1, MainForm.CMB_Property1Units)
+        LoadStateUnits(MainForm.CMB_Property2, MainForm.CMB_Property2Units)
         ClearInputProps(True)
         SetInputControls()
         SetWindowCaption()
@@ -389,7 +395,7 @@ Friend Module CPViewMod
             Dim TextOnly As Boolean = PropOutputParams(OutputData.ShownParameters(i).PropertyIndex).TextOnlyOutput
             For j As Integer = 1 To NumSets
                 Dim Text As String
-                If Values(j) <= GetSpecialOutputFlags(OutputType.Generic, True) Then
+                If Values(j) <= GetSpecialOutputFlags(OutputType.Generic) Then
                     Text = EMPTY_VALUE
                 ElseIf TextOnly Then
                     Text = CType(CInt(Values(j)), phaseEnum).ToString.Substring(5)

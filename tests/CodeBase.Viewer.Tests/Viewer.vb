@@ -1,0 +1,73 @@
+' The viewer keeps its state in modules and one main window, so its tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Starts the viewer as StartForm_Load does after its launch check (tests begin behind the check):
+''' paths, file names, units, output parameters and INI controls, then the main window CPViewMain.
+''' </summary>
+Friend Module Viewer
+
+    Friend ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "CodeBase.Viewer.Tests")
+    Private Started As Boolean
+
+    Friend Sub Start()
+        If Not Started Then
+            Started = True
+            If Directory.Exists(Folder) Then Directory.Delete(Folder, True)
+            Directory.CreateDirectory(Folder)
+            Environment.SetEnvironmentVariable("APPDATA", Folder)
+            EXE_Mode = True
+            EMPTY_VALUE = "None"
+            SetVersionInfo()
+            SetRegionalSettings()
+            SetupGlobalPaths()
+            SetInitialFileNames()
+            SetUpUnitArray()
+            SetUpOutputParamObjects()
+            Read_INI_INIControls()
+            MainForm = New CPViewMain
+            MainForm.Show()
+        End If
+        InitializeProjectObjects()
+        NewProject()
+        MainForm.InputMode = inputmodeEnum.inputmodeSingle
+        SetInputControls()
+    End Sub
+
+    ''' <summary>
+    ''' Puts a pure fluid in the tree as the fluid dialog does (key MixKey(0, 0) and the fluid's
+    ''' index) and lets the main window take it up.
+    ''' </summary>
+    Friend Sub SelectPureFluid(ByVal Name As String, ByVal IR As Integer)
+        RemoveFluid()
+        MainForm.TVW_ProjectFluids.Nodes.Add(MixKey(0, 0) & IR, Name)
+        MainForm.FluidChanged()
+    End Sub
+
+    ''' <summary>
+    ''' Chooses the two input properties and their values as a user does.
+    ''' </summary>
+    Friend Sub SetInputs(ByVal Mode As inputmodeEnum, ByVal Type1 As propertyEnum, ByVal Values1 As String(),
+                         ByVal Type2 As propertyEnum, ByVal Values2 As String())
+        With MainForm
+            .InputMode = Mode
+            .CMB_Property1.AFTListSetSelectedItem(CInt(Type1))
+            LoadInputStateSelections(2, False)
+            .CMB_Property2.AFTListSetSelectedItem(CInt(Type2))
+            LoadStateUnits(.CMB_Property1, .CMB_Property1Units)
+            LoadStateUnits(.CMB_Property2, .CMB_Property2Units)
+            SetInputControls()
+            For i As Integer = 0 To Values1.Length - 1
+                .ValueBoxes(1)(i).Text = Values1(i)
+            Next
+            For i As Integer = 0 To Values2.Length - 1
+                .ValueBoxes(2)(i).Text = Values2(i)
+            Next
+        End With
+    End Sub
+
+    Friend Function ReadLines(ByVal FileName As String) As String()
+        Return File.ReadAllLines(FileName).Select(Function(l) l.Trim()).ToArray()
+    End Function
+
+End Module

@@ -1,0 +1,216 @@
+Imports System.Reflection
+
+''' <summary>
+''' The viewer's jobs through its own classes, as StartForm and CPViewMain join them.
+''' </summary>
+Public Class ViewerTests
+
+    Private Shared Function DosPath(ByVal Name As String) As String
+        Return Path.Combine(Viewer.Folder, Name).Replace("/", "\")
+    End Function
+
+    <Fact>
+    Public Sub Start_BehindTheLaunchCheck_ShowsTheMainWindowWithANewProject()
+        Viewer.Start()
+
+        Assert.True(MainForm.Visible)
+        Assert.Equal(AFTAppName & " - [Untitled]", MainForm.Text)
+        Assert.True(File.Exists(INI_FileName))
+        Assert.StartsWith(Viewer.Folder.Replace("/", "\"), INI_FileName.Replace("/", "\"))
+        Assert.Equal(propertyEnum.propertyPressure, MainForm.Property1Type)
+        Assert.Equal(propertyEnum.propertyTemperature, MainForm.Property2Type)
+        Assert.Equal(ParameterData.PreferredUnits(UNIT_TYPE_PRESSURE), MainForm.Property1Units)
+        Assert.False(MainForm.BTN_Calculate.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub Fluid_InTheTree_GetsAnAliasAndJoinsTheRecentFluids()
+        Viewer.Start()
+        Viewer.SelectPureFluid("nitrogen", 2)
+        Viewer.SelectPureFluid("water", 1)
+
+        Assert.Equal(Fluid.FluidTypes.Pure, MainForm.FluidType)
+        Assert.Equal("water", CStr(MainForm.CMB_RecentFluids.Items(0)))
+        Assert.Equal("nitrogen", CStr(MainForm.CMB_RecentFluids.Items(1)))
+
+        TreeNodeClicked(MainForm.TVW_ProjectFluids.Nodes(0))
+        MainForm.TXT_Alias.Text = "H2O"
+        MainForm.BTN_SetAlias.PerformClick()
+        Assert.Equal("H2O", GetAliasName("water"))
+        Assert.Equal("H2O (water)", CStr(MainForm.CMB_RecentFluids.Items(0)))
+
+        'The INI file keeps the list for the next start
+        NumRecentFluids = 0
+        Read_INI_RecentFluids()
+        Assert.True(NumRecentFluids >= 2)
+        Assert.Equal("H2O (water)", CStr(MainForm.CMB_RecentFluids.Items(0)))
+    End Sub
+
+    <Fact>
+    Public Sub Project_SavedAsCpv_OpensWithItsFluidAndInputs()
+        Viewer.Start()
+        Viewer.SelectPureFluid("water", 1)
+        Viewer.SetInputs(inputmodeEnum.inputmodeTwoPoints, propertyEnum.propertyPressure, {"14.7", "100"},
+                         propertyEnum.propertyTemperature, {"300", "400"})
+        Dim Units1 As String = MainForm.Property1Units
+        ProjectPathName = DosPath("project.cpv")
+        ProjectName = "project"
+        SaveBuildFile()
+
+        Dim Lines() As String = Viewer.ReadLines(ProjectPathName)
+        Assert.Equal("AFT Tornevia Viewer " & GetAppVersionString(1) & " Input File", Lines(0))
+        Assert.Contains("[INPUT PREFERENCES]", Lines)
+        Assert.Contains("Prop Type= 1", Lines)
+        Assert.Contains("Property #1= 1,Pressure," & Units1 & ",1,14.7,100", Lines)
+        Assert.Contains("[UNIT PREFERENCES]", Lines)
+
+        NewProject()
+        Assert.Equal(0, MainForm.TVW_ProjectFluids.Nodes.Count)
+        ProjectPathName = DosPath("project.cpv")
+        ProjectName = "project"
+        Dim Failed As Boolean = False
+        OpenBuildFile(Failed)
+
+        Assert.False(Failed)
+        Assert.Equal("water", MainForm.TVW_ProjectFluids.Nodes(0).Text)
+        Assert.Equal(inputmodeEnum.inputmodeTwoPoints, MainForm.InputMode)
+        Assert.Equal(propertyEnum.propertyPressure, MainForm.Property1Type)
+        Assert.Equal(propertyEnum.propertyTemperature, MainForm.Property2Type)
+        Assert.Equal(Units1, MainForm.Property1Units)
+        Assert.Equal(400.0, MainForm.Property2Value2)
+        Assert.True(MainForm.TXT_Property2Value2.Visible)
+        Assert.Equal(AFTAppName & " - [project]", MainForm.Text)
+        Assert.Equal(ProjectPathName, LastFile(0))
+    End Sub
+
+    <Fact>
+    Public Sub Units_ConvertWithinTheirFamilies()
+        Viewer.Start()
+
+        Assert.Equal("Temperature Units", UnitFamily(UNIT_TYPE_TEMPERATURE).FamilyName)
+        Assert.Equal("Pressure Units", UnitFamily(UnitType.PressureUnit).FamilyName)
+        Assert.Equal("Temperature Differential Units", UnitFamily(UnitType.TempDiffUnit).FamilyName)
+        Assert.Equal(212.0, ConvertValue(100, UnitType.TemperatureUnit, "deg. C", "deg. F"), 6)
+        Assert.Equal(18.0, ConvertValue(10, UnitType.TempDiffUnit, "deg. C", "deg. F"), 6)
+        Assert.Equal(14.696, ConvertValue(1, UnitType.PressureUnit, "atm", "psia"), 3)
+        Assert.Equal(1000.0, ConvertValue(1, UnitType.DensityUnit, "gram/cm3", "kg/m3"), 3)
+        Assert.Equal(3.28084, GetConversionFactor(UNIT_LENGTH, "meters", "feet"), 5)
+        Assert.Equal("feet", GetDefaultUnits(UNIT_TYPE_LENGTH, UNIT_OPTION_ENG))
+        Assert.Equal("meters", GetDefaultUnits(UNIT_TYPE_LENGTH, UNIT_OPTION_METRIC))
+    End Sub
+
+    <Fact>
+    Public Sub Range_StepsFromTheFirstValueToTheSecond()
+        Viewer.Start()
+        Viewer.SelectPureFluid("water", 1)
+        Viewer.SetInputs(inputmodeEnum.inputmode2ndRange, propertyEnum.propertyPressure, {"100"},
+                         propertyEnum.propertyTemperature, {"300", "400", "25"})
+
+        Assert.Equal(propertyEnum.propertyTemperature, GetPropertyTypeForRange())
+        Assert.True(RangeCheck())
+        Assert.Equal(5, NumRangeCalcs())
+        Assert.True(CheckCalcButtonEnabled())
+
+        SetupGridHeaders(inputmodeEnum.inputmode2ndRange)
+        Assert.Equal("300", CStr(MainForm.GRD_Output.Item(0, 1).Value))
+        Assert.Equal("400", CStr(MainForm.GRD_Output.Item(0, 5).Value))
+
+        MainForm.TXT_Property2Value2.Text = "390"
+        Assert.Equal(4, NumRangeCalcs())
+    End Sub
+
+    ''' <summary>
+    ''' Fills the single-point grid with values of the shown parameters: pressure 14.696 and the
+    ''' rest flagged as not available.
+    ''' </summary>
+    Private Shared Function LoadSinglePointGrid() As Integer
+        Viewer.Start()
+        Viewer.SelectPureFluid("water", 1)
+        Dim PressureIndex As Integer = 0
+        For i As Integer = 1 To OutputData.ShownParameters.Length - 1
+            If OutputData.ShownParameters(i).PropertyIndex = propertyEnum.propertyPressure Then
+                PressureIndex = i
+                OutputData.ShownParameters(i).Units = "psia"
+            End If
+        Next
+        SetupGridHeaders(inputmodeEnum.inputmodeSingle)
+        For i As Integer = 1 To OutputData.ShownParameters.Length - 1
+            ResultsMatrix(i, 1) = If(i = PressureIndex, 14.696, GetSpecialOutputFlags(OutputType.Generic))
+        Next
+        LoadOutputGrid(inputmodeEnum.inputmodeSingle)
+        Return PressureIndex
+    End Function
+
+    <Fact>
+    Public Sub Output_IsExportedWithTheChosenDelimiterAndQuotes()
+        Dim PressureIndex As Integer = LoadSinglePointGrid()
+        Assert.Equal("Pressure  (psia)", CStr(MainForm.GRD_Output.Item(0, PressureIndex).Value))
+        Assert.Equal(14.696, CDbl(MainForm.GRD_Output.Item(1, PressureIndex).Value), 3)
+        Assert.Equal(EMPTY_VALUE, CStr(MainForm.GRD_Output.Item(1, If(PressureIndex = 1, 2, 1)).Value))
+
+        Dim FileName As String = Path.Combine(Viewer.Folder, "output.csv")
+        ExportOutput(FileName, ",", Chr(34))
+        Dim Lines() As String = File.ReadAllLines(FileName)
+        Assert.Equal(OutputData.ShownParameters.Length, Lines.Length)
+        Assert.StartsWith("""Pressure  (psia)"",""14.69", Lines(PressureIndex))
+
+        ExportOutput(FileName, vbTab, "")
+        Assert.StartsWith("Pressure  (psia)" & vbTab & "14.69", File.ReadAllLines(FileName)(PressureIndex))
+    End Sub
+
+    <Fact>
+    Public Sub OutputColumn_ChangesToOtherUnits()
+        Dim PressureIndex As Integer = LoadSinglePointGrid()
+        MainForm.GRD_Output.CurrentCell = MainForm.GRD_Output.Item(0, PressureIndex)
+
+        Dim UnitForm As New UnitChangeForm
+        UnitForm.OutputParameter = OutputData.ShownParameters(PressureIndex)
+        UnitForm.OutputParameterIndex = PressureIndex
+        UnitForm.Show()
+        UnitForm.LST_Units.SelectedIndex = UnitForm.LST_Units.Items.IndexOf("atm")
+        GetType(UnitChangeForm).GetMethod("BTN_OK_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(UnitForm, Nothing)
+
+        Assert.Equal("atm", OutputData.ShownParameters(PressureIndex).Units)
+        Assert.Equal(1.0, CDbl(MainForm.GRD_Output.Item(1, PressureIndex).Value), 3)
+        Assert.Equal("Pressure  (atm)", CStr(MainForm.GRD_Output.Item(0, PressureIndex).Value))
+    End Sub
+
+    <Fact>
+    Public Sub UnitPreferences_AreKeptInTheINIFile()
+        Viewer.Start()
+        ParameterData.PreferredUnits(UNIT_TYPE_PRESSURE) = "bar"
+        Write_INI_UnitPref()
+
+        LoadUnitPrefDefaults()
+        Assert.NotEqual("bar", ParameterData.PreferredUnits(UNIT_TYPE_PRESSURE))
+        Assert.True(Read_INI_UnitPref(0))
+        Assert.Equal("bar", ParameterData.PreferredUnits(UNIT_TYPE_PRESSURE))
+        Dim Units As String = Viewer.ReadLines(INI_FileName).First(Function(l) l.StartsWith("Preferred Units="))
+        Assert.Equal(38, Units.Split(","c).Length)
+    End Sub
+
+    <Fact>
+    Public Sub OutputControl_IsKeptInTheINIFile()
+        Viewer.Start()
+        OutputData.Digits = 4
+        OutputData.ShownParameters(1).PropertyIndex = propertyEnum.propertyEntropy
+        Dim Order() As Integer = OutputData.ShownParameters.Skip(1).Select(Function(p) p.PropertyIndex).ToArray()
+        Write_INI_OutputPref()
+
+        LoadOutputPrefDefaults()
+        Assert.Equal(6, OutputData.Digits)
+        Assert.True(Read_INI_OutputPref(0))
+        Assert.Equal(4, OutputData.Digits)
+        Assert.Equal(Order, OutputData.ShownParameters.Skip(1).Select(Function(p) p.PropertyIndex).ToArray())
+        LoadOutputPrefDefaults()
+        Write_INI_OutputPref()
+    End Sub
+
+    <Fact>
+    Public Sub DebugLog_TakesTheLine()
+        Viewer.Start()
+        WriteDebugLineToFile("viewer test line", 0)
+        Assert.Contains("viewer test line", File.ReadAllText(BuildFilePath("GeneralDebugFile.txt", APP_DIR, 0)))
+    End Sub
+
+End Class
