@@ -1008,7 +1008,7 @@ Friend Class CreateMixtureForm
             For i = 0 To .Items.Count - 1
                 If InStr(.Items(i).Text, NameSearch, CompareMethod.Text) > 0 Then
                     Ctr = Ctr + 1
-                    SearchForm.LST_Results.RENVEVIAListAdd(.Items(i).Text, SysPropGetIR(.Items(i).Name))
+                    SearchForm.LST_Results.AFTListAdd(.Items(i).Text, SysPropGetIR(.Items(i).Name))
                     Continue For
                 End If
 
@@ -1018,7 +1018,7 @@ Friend Class CreateMixtureForm
                 For j = 1 To .Columns.Count - 1
                     If InStr(.Items(i).SubItems(j).Text, NameSearch, CompareMethod.Text) > 0 Then
                         Ctr = Ctr + 1
-                        SearchForm.LST_Results.RENVEVIAListAdd(.Items(i).SubItems(j).Text & " (" & .Items(i).Text & ")", SysPropGetIR(.Items(i).Name))
+                        SearchForm.LST_Results.AFTListAdd(.Items(i).SubItems(j).Text & " (" & .Items(i).Text & ")", SysPropGetIR(.Items(i).Name))
                         Exit For
                     End If
                 Next j
@@ -1035,7 +1035,7 @@ Friend Class CreateMixtureForm
                 If SearchResult = System.Windows.Forms.DialogResult.OK Then
                     ' The selected value is the IR taken from the item key, so prefixing MixKey(0,
                     ' 0) rebuilds the same key.
-                    NewFluidKey = MixKey(0, 0) & .LST_Results.RENVEVIAListSelectedValue()
+                    NewFluidKey = MixKey(0, 0) & .LST_Results.AFTListSelectedValue()
                     LVW_AvailableFluids.SelectedIndices.Clear()
                     LVW_AvailableFluids.Items(NewFluidKey).Selected = True
                     LVW_AvailableFluids.Items(NewFluidKey).EnsureVisible()
