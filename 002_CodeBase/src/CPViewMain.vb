@@ -268,7 +268,40 @@ Friend Class CPViewMain
 
     Private Sub BTN_Graph_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BTN_Graph.Click, MNU_Tools_Graph.Click
         GraphForm = New GraphPropertiesForm
+        LoadGraphSelections(GraphForm)
         GraphForm.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' The graph plots the shown parameters (the first two preselected) against the property the
+    ''' range varies, each in the units of the output grid.
+    ''' </summary>
+    Friend Sub LoadGraphSelections(ByVal Graph As GraphPropertiesForm)
+        Dim RangeProperty As Integer = GetPropertyTypeForRange()
+        With Graph
+            .CMB_IndependentProperty.BindStart()
+            .CMB_IndependentProperty.AFTListAdd(PropOutputParams(RangeProperty).OutputCtrlName, RangeProperty)
+            .CMB_IndependentProperty.BindEnd()
+            .CMB_IndependentProperty.SelectedIndex = 0
+            LoadStateUnits(.CMB_IndependentProperty, .CMB_IndependentPropertyUnits)
+            .CMB_IndependentPropertyUnits.AFTListSetSelectedItem(If(IsLDBFluid(), Property1Units, Property2Units))
+
+            Dim Lists() As AFTComboBox = {.CMB_DependentProperty1, .CMB_DependentProperty2}
+            Dim UnitLists() As AFTComboBox = {.CMB_DependentProperty1Units, .CMB_DependentProperty2Units}
+            For k As Integer = 0 To 1
+                Lists(k).BindStart()
+                For i As Integer = 1 To OutputData.ShownParameters.Length - 1
+                    Dim Index As Integer = OutputData.ShownParameters(i).PropertyIndex
+                    If Not PropOutputParams(Index).TextOnlyOutput Then Lists(k).AFTListAdd(PropOutputParams(Index).OutputCtrlName, Index)
+                Next
+                Lists(k).BindEnd()
+                Lists(k).SelectedIndex = Math.Min(k, Lists(k).Items.Count - 1)
+                LoadStateUnits(Lists(k), UnitLists(k))
+                Dim Selected As Integer = Lists(k).AFTListSelectedValue
+                Dim Shown As Integer = Array.FindIndex(OutputData.ShownParameters, Function(p) p.PropertyIndex = Selected)
+                If Shown > 0 Then UnitLists(k).AFTListSetSelectedItem(OutputData.ShownParameters(Shown).Units)
+            Next
+        End With
     End Sub
 
     ''' <summary>

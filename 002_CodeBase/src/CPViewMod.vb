@@ -397,7 +397,7 @@ Friend Module CPViewMod
                 Dim Text As String
                 If Values(j) <= GetSpecialOutputFlags(OutputType.Generic) Then
                     Text = EMPTY_VALUE
-                ElseIf TextOnly Then
+                ElseIf TextOnly AndAlso [Enum].IsDefined(GetType(phaseEnum), CInt(Values(j))) Then
                     Text = CType(CInt(Values(j)), phaseEnum).ToString.Substring(5)
                 Else
                     Text = String.Format(NumberFormat, Values(j))
