@@ -207,6 +207,39 @@ Public Class ViewerTests
     End Sub
 
     <Fact>
+    Public Sub AboutAndSupport_ShowTheProgramAndItsMaker()
+        Viewer.Start()
+        Dim About As New AboutForm
+        About.Show()
+        Assert.StartsWith(AFTAppName & " ", About.LBL_AppTitle.Text)
+        Assert.Equal("About " & AFTAppName, About.Text)
+        About.Close()
+        Dim Support As New SupportForm
+        Support.Show()
+        Assert.Contains("support@", Support.LBL_AFT.Text)
+        Support.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Quit_WritesTheRecentFilesAndReleasesTheObjects()
+        Viewer.Start()
+        LastFile(0) = DosPath("quit.cpv")
+        File.WriteAllText(LastFile(0).Replace("\", "/"), "")
+        ModelSavedFlag = True
+
+        Assert.True(Quit(False, False))
+        Assert.Contains("1=" & DosPath("quit.cpv"), Viewer.ReadLines(INI_FileName))
+        Assert.Null(PropOutputParams)
+        Assert.Null(UnitFamily)
+
+        'The next test starts from a set-up program again
+        ReDim PropOutputParams(31)
+        SetupGlobalPaths()
+        SetUpUnitArray()
+        SetUpOutputParamObjects()
+    End Sub
+
+    <Fact>
     Public Sub DebugLog_TakesTheLine()
         Viewer.Start()
         WriteDebugLineToFile("viewer test line", 0)
