@@ -516,7 +516,7 @@ Friend Class InfoForm
             Case Else
                 strMessage = "An error occurred while saving the log."
 
-                ButtonNumber = MsgBox(strMessage, MsgBoxStyle.Critical, QuadaVio)
+                ButtonNumber = MsgBox(strMessage, MsgBoxStyle.Critical, AFTAppName)
 
         End Select
 
@@ -567,7 +567,7 @@ Trap_Copy:
 
         Cursor.Current = Cursors.Default
         ' A clipboard failure is reported in a message box rather than raised to the caller.
-        buttonNumber = MsgBox("The following error occurred transferring information data to the clipboard:" & vbCrLf & vbCrLf & Space(6) & Err.Description, MsgBoxStyle.Information, QuadaVio)
+        buttonNumber = MsgBox("The following error occurred transferring information data to the clipboard:" & vbCrLf & vbCrLf & Space(6) & Err.Description, MsgBoxStyle.Information, AFTAppName)
     End Sub
 
     Private Sub BTN_Close_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTN_Close.Click
