@@ -32,6 +32,7 @@ projects=(
   tests/HASPKeyFind.Tests/HASPKeyFind.Tests.csproj
   tests/CodeBase.Licence.Tests/CodeBase.Licence.Tests.vbproj
   tests/CodeBase.Grid.Tests/CodeBase.Grid.Tests.vbproj
+  tests/CodeBase.Fluid.Tests/CodeBase.Fluid.Tests.vbproj
   007_ParametricDataDotNetStandard/src/ParametricDataDotNetStandard.csproj
   005_Viewer/src/Viewer.csproj
   tests/ParametricData.Tests/ParametricData.Tests.csproj
@@ -43,6 +44,7 @@ mono_tests=(
   tests/HASPKeyFind.Tests/bin/Debug/net48/HASPKeyFind.Tests.dll
   tests/CodeBase.Licence.Tests/bin/Debug/net48/CodeBase.Licence.Tests.dll
   tests/CodeBase.Grid.Tests/bin/Debug/net48/CodeBase.Grid.Tests.dll
+  tests/CodeBase.Fluid.Tests/bin/Debug/net48/CodeBase.Fluid.Tests.dll
 )
 # test projects run with dotnet test.
 dotnet_tests=(
