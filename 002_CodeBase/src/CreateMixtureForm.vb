@@ -5,7 +5,7 @@ Imports System.Math
 ''' <summary>
 ''' Dialog with two modes. In pure mode the user picks one database fluid. In mixture mode the user
 ''' builds a mixture of 2 to 10 components in GRD_Composition, and the result is written as a node
-''' in MainForm.TVW_ProjectFluids.
+''' in the project fluid tree of the window that opened it (ProjectFluidsTree).
 ''' </summary>
 Friend Class CreateMixtureForm
     Friend Enum formusageEnum
@@ -20,6 +20,16 @@ Friend Class CreateMixtureForm
     Friend RowOnFocus As Integer
     Friend ColOnFocus As Integer
     Friend EditMode As Boolean
+    ''' <summary>The system-properties dialog that opened this form; Nothing when the viewer did.</summary>
+    Friend FORM_SystemProperties As SystemPropertiesForm_Fathom
+
+    ''' <summary>The project fluid tree the mixture is written to: the opener's.</summary>
+    Private ReadOnly Property ProjectFluidsTree() As TreeView
+        Get
+            If FORM_SystemProperties IsNot Nothing Then Return FORM_SystemProperties.TVW_ProjectFluids
+            Return MainForm.TVW_ProjectFluids
+        End Get
+    End Property
 
     Friend OriginalMixtureName As String
     Private mvarFormUsageType As Integer
@@ -274,7 +284,7 @@ Friend Class CreateMixtureForm
         TempMixFluid.CPMixtureNumber = 1
 
         With GRD_Composition
-            PFluidNode = MainForm.TVW_ProjectFluids.Nodes(0)
+            PFluidNode = ProjectFluidsTree.Nodes(0)
             For i = 1 To PFluidNode.Nodes.Count
                 NewNode = PFluidNode.Nodes(i - 1)
                 TempMixFluid.AddMixtureItem()
@@ -317,8 +327,8 @@ Friend Class CreateMixtureForm
         End If
 
         ' Setup form based on existing mixtures if any.
-        If MainForm.TVW_ProjectFluids.Nodes.Count > 0 AndAlso
-            MainForm.TVW_ProjectFluids.Nodes(0).Nodes.Count > 0 Then
+        If ProjectFluidsTree.Nodes.Count > 0 AndAlso
+            ProjectFluidsTree.Nodes(0).Nodes.Count > 0 Then
             SetupEditMixtures()
 
             Select Case MixtureBasis                ' Set mass or mole basis (percent & fraction.)
@@ -794,7 +804,7 @@ Friend Class CreateMixtureForm
                     Err.Number = 0
                     i = i + 1
                     MKey = MixKey(0, i)
-                    node = MainForm.TVW_ProjectFluids.Nodes.Add(LVW_AvailableFluids.SelectedItems(0).Name, LVW_AvailableFluids.SelectedItems(0).Text)
+                    node = ProjectFluidsTree.Nodes.Add(LVW_AvailableFluids.SelectedItems(0).Name, LVW_AvailableFluids.SelectedItems(0).Text)
                 Loop While Err.Number <> 0
 
             Case formusageEnum.formusageMixture
@@ -837,7 +847,7 @@ Friend Class CreateMixtureForm
                         Err.Number = 0
                         i = i + 1
                         MKey = MixKey(1, i)
-                        node = MainForm.TVW_ProjectFluids.Nodes.Add(MKey, .FluidName & " " & MixString(True))
+                        node = ProjectFluidsTree.Nodes.Add(MKey, .FluidName & " " & MixString(True))
                     Loop While Err.Number <> 0
 
                     Dim j As Integer

@@ -742,17 +742,15 @@ SkipDataOnCloseOKCall:
             ' set mole/mass labels accordingly
 
 
-            .GRD_Data.Row = 0
-            ' Row 0, column 2 is the fraction column header. An option other than 1 or 2 leaves
-            ' the header and label unchanged.
-            .GRD_Data.Col = 2
+            ' Row 0, column 2 of the composition grid is the fraction column header. An option
+            ' other than 1 or 2 leaves the header and label unchanged.
             Select Case GetOption(FRM_MixFractionBasis)
 
                 Case 1 'mass
-                    .GRD_Data.Text = "Mass" & vbCrLf & "Fraction (%)"
+                    .GRD_Composition.Item(2, 0).Value = "Mass Fraction (%)"
                     .LBL_Fraction.Text = "Mass &Fraction:"
                 Case 2 'Mole
-                    .GRD_Data.Text = "Mole" & vbCrLf & "Fraction (%)"
+                    .GRD_Composition.Item(2, 0).Value = "Mole Fraction (%)"
                     .LBL_Fraction.Text = "Mole &Fraction:"
             End Select
 
