@@ -10,12 +10,27 @@ Friend Class MDIForm
     Public costcalcMode As Integer
     Public PrimaryWindowActive As Integer
     Public Icon As Icon
-    Public CMDialogOpen As New OpenFileDialog
-    Public CMDialogSave As New SaveFileDialog
     Public PipeDrawMode As Integer
     Public HighlightShown As Boolean
     Public ActiveForm As Object
     Private mvarSectionAvailable As New Dictionary(Of Integer, Boolean)
+    Private mvarCMDialogOpen As OpenFileDialog
+    Private mvarCMDialogSave As SaveFileDialog
+
+    ''' <summary>The window's file dialogs, made when first asked for (they need a display).</summary>
+    Public ReadOnly Property CMDialogOpen() As OpenFileDialog
+        Get
+            If mvarCMDialogOpen Is Nothing Then mvarCMDialogOpen = New OpenFileDialog
+            Return mvarCMDialogOpen
+        End Get
+    End Property
+
+    Public ReadOnly Property CMDialogSave() As SaveFileDialog
+        Get
+            If mvarCMDialogSave Is Nothing Then mvarCMDialogSave = New SaveFileDialog
+            Return mvarCMDialogSave
+        End Get
+    End Property
 
     ''' <summary>Whether section (or window) Index of the model is complete.</summary>
     Default Public Property SectionMenuAvailable(ByVal Index As Integer) As Boolean

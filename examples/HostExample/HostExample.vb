@@ -1,0 +1,171 @@
+''' <summary>
+''' The host example: it does the part of the pipe-network program that hosts 003's dialogs, and
+''' no more. It builds a small model through the program's own classes (a system fluid; a weir
+''' junction J1 and a jet-pump junction J2 joined by two pipes, P1 from J2 to J1 and P2 from J1 to
+''' J2, both in group "Loop"), opens the dialog named on its command line the way the host calls
+''' it, and when the dialog closes with OK prints the model, so a run shows what the dialog wrote
+''' back. A dialog that is not in this build is reported as such.
+''' </summary>
+Module HostExample
+
+    Private ReadOnly Dialogs As String() = {"weir", "jetpump", "system", "pipefluid", "groupfluid", "groups", "startup", "diagnostics", "nfpa", "pumpexchange", "pumpgraph", "thermallink"}
+
+    Function Main(ByVal Args() As String) As Integer
+        BuildModel()
+        Dim Name As String = If(Args.Length > 0, Args(0).ToLowerInvariant(), "")
+        If Array.IndexOf(Dialogs, Name) < 0 Then
+            Console.WriteLine("usage: HostExample.exe " & String.Join("|", Dialogs))
+            PrintModel()
+            Return If(Name = "", 0, 2)
+        End If
+        Dim Result As DialogResult = OpenDialog(Name)
+        Console.WriteLine(Name & ": " & Result.ToString())
+        If Result = DialogResult.OK Then PrintModel()
+        Return 0
+    End Function
+
+    ''' <summary>The model: units, the system fluid, two pipes, a weir and a jet pump, a group.</summary>
+    Sub BuildModel()
+        SetRegionalSettings()
+        SetUpUnitArray()
+        ReDim ParameterData.PreferredUnits(37)
+        LoadUnitPrefDefaults()
+        With SystemData
+            .NumberOfProjectFluids = 1
+            ReDim .ProjectFluid(1)
+            .ProjectFluid(1) = New CFluid
+            .ProjectFluid(1).FluidName = "Water"
+            .Temperature = 70 : .TemperatureUnits = "deg. F"
+            .Pressure = 1 : .PressureUnits = "atm"
+        End With
+        ReDim PipeObj(2)
+        PipeObj(1) = NewPipe(1, 2, 1)
+        PipeObj(2) = NewPipe(2, 1, 2)
+        MaxPipeIndex = 2
+        ReDim JctObj(2)
+        JctObj(0) = New CJctCommon
+        JctObj(1) = NewJunction(1, ArrowAPI.GlobalDeclarationsJunctionTypeEnum.WEIR, "Weir")
+        With JctObj(1).JWeir
+            .WeirType = WeirTypeEnum.RectangularSharp
+            .NotchElevation = 5 : .NotchElevationUnits = "feet"
+            .NotchWidth = 2 : .NotchWidthUnits = "feet"
+            .SurfacePressure = 1 : .SurfacePressureUnits = "atm"
+        End With
+        JctObj(2) = NewJunction(2, ArrowAPI.GlobalDeclarationsJunctionTypeEnum.JET_PUMP, "Jet Pump")
+        With JctObj(2).JJetPump
+            .SupplyPressure = 50 : .SupplyPressureUnits = "psia"
+            .SupplyFlow = 100 : .SupplyFlowUnits = "gal/min"
+        End With
+        MaxJctIndex = 2
+        For i As Integer = 1 To MaxJctIndex
+            JctObj(i).SetConnectedPipes(True)
+        Next
+        With WkspGroups.AddGroup("Loop")
+            .PipeList.AddRange({1, 2})
+            .JctList.AddRange({1, 2})
+        End With
+    End Sub
+
+    Private Function NewPipe(ByVal Number As Integer, ByVal FromJct As Integer, ByVal ToJct As Integer) As CPipe
+        NewPipe = New CPipe With {.Number = Number, .Name = "Pipe " & Number, .UpstreamJctIndex = FromJct, .DownstreamJctIndex = ToJct,
+            .ID = 6, .IDUnits = "inches", .Length = 100, .LengthUnits = "feet", .FluidIndex = 1, .FluidName = "Water",
+            .FluidTemperature = 70, .FluidTemperatureUnits = "deg. F", .FluidPressure = 1, .FluidPressureUnits = "atm"}
+    End Function
+
+    Private Function NewJunction(ByVal Number As Integer, ByVal JctType As Integer, ByVal Name As String) As CJctCommon
+        NewJunction = New CJctCommon With {.JctIndex = Number}
+        NewJunction.InitializeJctType(JctType)
+        NewJunction.Number = Number
+        NewJunction.Name = Name
+        NewJunction.Elevation = 10
+        NewJunction.ElevationUnits = "feet"
+    End Function
+
+    ''' <summary>Opens the named dialog as the host does; Cancel when the dialog is not in this build.</summary>
+    Function OpenDialog(ByVal Name As String) As DialogResult
+        Select Case Name
+            Case "weir"
+                Return OpenJunction("WeirForm", 1)
+            Case "jetpump"
+                Return OpenJunction("JetPumpForm", 2)
+            Case "system"
+                Return ShowVia("SystemPropertiesForm_Fathom", "ShowSystemData")
+            Case "pipefluid"
+                Return ShowVia("SystemPropertiesForm_Fathom", "ShowPipeFluid", PipeObj(1))
+            Case "groupfluid"
+                Return ShowVia("SystemPropertiesForm_Fathom", "ShowGroupFluid", PipeObj(1))
+            Case "groups"
+                Return ShowVia("FluidGroupForm", Nothing)
+            Case "startup"
+                Return ShowVia("StartupControl", Nothing)
+            Case "diagnostics"
+                Return ShowVia("ModelDiagnostics", Nothing)
+            Case "nfpa"
+                Return ShowVia("NFPAGroupSelectForm", Nothing)
+            Case "pumpexchange"
+                Return ShowVia("AEXDataTransferForm", Nothing)
+            Case "pumpgraph"
+                Return ShowVia("PumpGraphForm", "ShowForm")
+            Case Else
+                Return ShowVia("ThermalLinkProgress_Form", Nothing)
+        End Select
+    End Function
+
+    ''' <summary>A junction editor, through the interface the host uses: junction index, usage, set-up, then modal.</summary>
+    Private Function OpenJunction(ByVal FormName As String, ByVal JctIndex As Integer) As DialogResult
+        Dim Editor As Form = NewDialog(FormName)
+        If Editor Is Nothing Then Return DialogResult.Cancel
+        Dim Common As JUNCTION.iCommonJunctionForm = TryCast(Editor, JUNCTION.iCommonJunctionForm)
+        If Common Is Nothing Then
+            Console.WriteLine(FormName & " is not complete in this build.")
+            Return DialogResult.Cancel
+        End If
+        Common.cCurrentJctIndex = JctIndex
+        Common.cFormUsage = specwinUsageEnum.specwinUsageNormal
+        Common.cSetupFormBeforeLoad()
+        Return Editor.ShowDialog()
+    End Function
+
+    ''' <summary>Creates the dialog and calls its Show method (the dialog's own modal call), or ShowDialog when none is named.</summary>
+    Private Function ShowVia(ByVal FormName As String, ByVal MethodName As String, ParamArray MethodArgs() As Object) As DialogResult
+        Dim Dialog As Form = NewDialog(FormName)
+        If Dialog Is Nothing Then Return DialogResult.Cancel
+        If MethodName Is Nothing Then Return Dialog.ShowDialog()
+        Dialog.GetType().GetMethod(MethodName, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).Invoke(Dialog, MethodArgs)
+        Return Dialog.DialogResult
+    End Function
+
+    Private Function NewDialog(ByVal FormName As String) As Form
+        Dim DialogType As Type = GetType(CJctCommon).Assembly.GetType("CodeBase." & FormName)
+        If DialogType Is Nothing Then
+            Console.WriteLine(FormName & " is not in this build.")
+            Return Nothing
+        End If
+        Return CType(Activator.CreateInstance(DialogType, True), Form)
+    End Function
+
+    ''' <summary>Prints the system fluid, the pipes, the junctions with their type data, and the groups.</summary>
+    Sub PrintModel()
+        With SystemData
+            Console.WriteLine("System fluid: " & .ProjectFluid(1).FluidName & " at " & .Temperature & " " & .TemperatureUnits & ", " & .Pressure & " " & .PressureUnits)
+        End With
+        For i As Integer = 1 To MaxPipeIndex
+            With PipeObj(i)
+                Console.WriteLine(.NumberAndName(True) & ": J" & JctObj(.UpstreamJctIndex).Number & " -> J" & JctObj(.DownstreamJctIndex).Number &
+                    ", fluid " & .FluidName & " at " & .FluidTemperature & " " & .FluidTemperatureUnits & ", " & .FluidPressure & " " & .FluidPressureUnits)
+            End With
+        Next
+        For i As Integer = 1 To MaxJctIndex
+            With JctObj(i)
+                Console.WriteLine(.NumberAndName(True) & ": " & JunctionTypeText(.JctType) & ", elevation " & .Elevation & " " & .ElevationUnits & ", pipes " & .NumberOfPipes)
+                Console.WriteLine("  data: " & .BuildData(False, False))
+            End With
+        Next
+        For i As Integer = 1 To WkspGroups.NumGroups
+            With WkspGroups(i)
+                Console.WriteLine("Group " & .GroupName & ": " & .NumPipes() & " pipes, fluid " & If(.Apply, .Fluidname, "none"))
+            End With
+        Next
+    End Sub
+
+End Module
