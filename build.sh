@@ -10,21 +10,47 @@ log=$(mktemp)
 
 # Projects built, in order (stand-ins first, then the parts, then the tests).
 projects=(
+  stubs/DevExpress.Utils/DevExpress.Utils.csproj
+  stubs/DevExpress.XtraEditors/DevExpress.XtraEditors.csproj
+  stubs/DevExpress.XtraCharts/DevExpress.XtraCharts.csproj
+  stubs/DevExpress.XtraTreeList/DevExpress.XtraTreeList.csproj
+  stubs/DevExpress.XtraNavBar/DevExpress.XtraNavBar.csproj
+  stubs/DevExpress.Spreadsheet/DevExpress.Spreadsheet.csproj
+  stubs/SciChart/SciChart.csproj
+  stubs/DevExpress.Xpf/DevExpress.Xpf.csproj
   stubs/AKSHASP/AKSHASP.csproj
+  stubs/Shafer/Shafer.csproj
+  stubs/CrypKeyCOM7Lib/CrypKeyCOM7Lib.csproj
+  stubs/C1.Win.C1FlexGrid/C1.Win.C1FlexGrid.csproj
+  stubs/C1.Win.C1FlexGrid.Classic/C1.Win.C1FlexGrid.Classic.csproj
   004_IQTransfer/src/IQTransfer.vbproj
+  001_CodeBase/src/eLManager.csproj
   002_CodeBase/src/CodeBase.vbproj
   tests/IQTransfer.Tests/IQTransfer.Tests.vbproj
+  tests/CodeBase.Controls.Tests/CodeBase.Controls.Tests.vbproj
   006_HASPKeyFind/src/HASPKeyFind.csproj
   tests/HASPKeyFind.Tests/HASPKeyFind.Tests.csproj
+  tests/CodeBase.Licence.Tests/CodeBase.Licence.Tests.vbproj
+  tests/CodeBase.Grid.Tests/CodeBase.Grid.Tests.vbproj
+  007_ParametricDataDotNetStandard/src/ParametricDataDotNetStandard.csproj
+  005_Viewer/src/Viewer.csproj
+  tests/ParametricData.Tests/ParametricData.Tests.csproj
 )
 # net48 test assemblies run under mono.
 mono_tests=(
   tests/IQTransfer.Tests/bin/Debug/net48/IQTransfer.Tests.dll
+  tests/CodeBase.Controls.Tests/bin/Debug/net48/CodeBase.Controls.Tests.dll
   tests/HASPKeyFind.Tests/bin/Debug/net48/HASPKeyFind.Tests.dll
+  tests/CodeBase.Licence.Tests/bin/Debug/net48/CodeBase.Licence.Tests.dll
+  tests/CodeBase.Grid.Tests/bin/Debug/net48/CodeBase.Grid.Tests.dll
 )
 # test projects run with dotnet test.
 dotnet_tests=(
+  tests/ParametricData.Tests/ParametricData.Tests.csproj
 )
+
+echo "== build stubs/native/libwinstubs.so"
+gcc -shared -fPIC -O2 -o stubs/native/libwinstubs.so stubs/native/winstubs.c || { echo "BUILD FAILED: stubs/native"; status=1; }
 
 for p in "${projects[@]}"; do
   echo "== build $p"

@@ -590,8 +590,6 @@ Module GlobalMod
 
     Friend DebugCheckTime As Boolean
 
-    Public Declare Function GetWindowLong Lib "user32" Alias "GetWindowLongA" (ByVal hWnd As Long, ByVal nIndex As Long) As Long
-    Public Declare Function GetClassName Lib "user32" Alias "GetClassNameA" (ByVal hWnd As Long, ByVal lpClassName As String, ByVal nMaxCount As Long) As Long
     Public Declare Function SetCurrentDirectory Lib "kernel32" Alias "SetCurrentDirectoryA" (ByVal lpPathName As String) As Long
     Friend Enum sepTypeEnum
         sepTypeComma = 0
@@ -669,7 +667,7 @@ Module GlobalMod
     'Variables used to store default directory information
     Friend AppRD As String      'the root directory for the application
     Friend SemRD As String
-    Friend AppKeyType As USBKeyMod.aftHASPKeyType
+    Friend AppKeyType As USBKeyMod.renveviaHASPKeyType
     Friend AppProtectionID As String
     Friend CheckTokenOnlyAtStart As Boolean 'weather or not we should only check the token when the program starts running
 

@@ -3,7 +3,6 @@ Option Explicit On
 
 Imports C1.Win.C1FlexGrid
 Imports C1.Win.C1FlexGrid.Classic
-Imports GlobalMod
 ''' <summary>
 ''' Weir junction type data for a CJctCommon parent, which is reached through
 ''' JctObj(ParentJctIndex). Inputs are stored in user units, each with its own units string, and a
@@ -2207,11 +2206,11 @@ Friend Class CJctWeir
 		JctTypeMDParamIsSelected = MDParamIndex(iMDParam) > 0
 	End Function
 
-	Friend Sub SelectJctTypeMDParamsInListBox(ByVal LocalList As AFTCheckedListBox)
+	Friend Sub SelectJctTypeMDParamsInListBox(ByVal LocalList As RENVEVIACheckedListBox)
 		Dim i As Integer
 		With LocalList
-			For i = 0 To .AFTList.Count - 1
-				.SetItemChecked(i, JctTypeMDParamIsSelected(LocalList.AFTList(i).Value))
+			For i = 0 To .RENVEVIAList.Count - 1
+				.SetItemChecked(i, JctTypeMDParamIsSelected(LocalList.RENVEVIAList(i).Value))
 			Next
 		End With
 	End Sub

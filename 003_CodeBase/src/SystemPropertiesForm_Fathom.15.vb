@@ -13,7 +13,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 			Case FluidTypeEnum.FluidTypeCustom
 				BTN_Add.Enabled = True
 			Case FluidTypeEnum.FluidTypeTornevia
-				If TorneviaStatus = TorneviaStatusEnum.TorneviaAvailable Then
+				If TorneviaStatus = TorneviaStatusEnum.torneviaLoaded Then
 					BTN_Add.Enabled = True
 				Else
 					BTN_Add.Enabled = False
@@ -21,10 +21,6 @@ Partial Friend Class SystemPropertiesForm_Fathom
 			Case FluidTypeEnum.FluidTypePureFluid
 				BTN_Add.Enabled = True
 		End Select
-	End Sub
-	
-	Private Sub LVW_AvailableFluids_ColumnClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles LVW_AvailableFluids.ColumnClick
-		
 	End Sub
 	
 	Private Sub LVW_AvailableFluids_DblClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles LVW_AvailableFluids.DoubleClick
