@@ -35,6 +35,10 @@ projects=(
   007_ParametricDataDotNetStandard/src/ParametricDataDotNetStandard.csproj
   005_Viewer/src/Viewer.csproj
   tests/ParametricData.Tests/ParametricData.Tests.csproj
+  # issue 7: these two build once CodeBase holds the model classes (they wait for GlobalMod,
+  # Common, CompData, ReadMod and Units to come into the build):
+  # examples/HostExample/HostExample.vbproj
+  # tests/CodeBase.Model.Tests/CodeBase.Model.Tests.vbproj
 )
 # net48 test assemblies run under mono.
 mono_tests=(
@@ -43,6 +47,7 @@ mono_tests=(
   tests/HASPKeyFind.Tests/bin/Debug/net48/HASPKeyFind.Tests.dll
   tests/CodeBase.Licence.Tests/bin/Debug/net48/CodeBase.Licence.Tests.dll
   tests/CodeBase.Grid.Tests/bin/Debug/net48/CodeBase.Grid.Tests.dll
+  # tests/CodeBase.Model.Tests/bin/Debug/net48/CodeBase.Model.Tests.dll   (issue 7, see above)
 )
 # test projects run with dotnet test.
 dotnet_tests=(
