@@ -452,13 +452,13 @@ Module Common
     ''' comma-separated text. AddFluidComma reverses this.
     ''' </summary>
     Public Function RemoveFluidComma(ByVal origFluid As String,
-                                     Optional replaceWithChar As String = Chr(21)) As String
+                                     Optional replaceWithChar As String = Chr(21), Optional trimResult As Boolean = True) As String
         Dim Work As String
         Dim BadChar As Char
         Dim CharPos As Integer
         Dim Position As Integer
 
-        Work = Trim(origFluid)
+        Work = If(trimResult, Trim(origFluid), origFluid)
         If Work.Length = 0 Then
             RemoveFluidComma = ""
             Exit Function
@@ -478,7 +478,7 @@ Module Common
             End If
         Loop While Not Position = 0
 
-        RemoveFluidComma = Trim(Work)
+        RemoveFluidComma = If(trimResult, Trim(Work), Work)
 
     End Function
 
@@ -486,13 +486,13 @@ Module Common
     ''' This is the inverse of RemoveFluidComma with the default placeholder. A name encoded with a
     ''' custom replaceWithChar is not restored here.
     ''' </summary>
-    Public Function AddFluidComma(ByVal origFluid As String) As String
+    Public Function AddFluidComma(ByVal origFluid As String, Optional trimResult As Boolean = True) As String
         Dim Work As String
         Dim BadChar As Char
         Dim CharPos As Integer
         Dim Position As Integer
 
-        Work = Trim(origFluid)
+        Work = If(trimResult, Trim(origFluid), origFluid)
         If Work.Length = 0 Then
             AddFluidComma = ""
             Exit Function
@@ -509,7 +509,7 @@ Module Common
             End If
         Loop While Not Position = 0
 
-        AddFluidComma = Trim(Work)
+        AddFluidComma = If(trimResult, Trim(Work), Work)
 
     End Function
 
@@ -1551,7 +1551,7 @@ ErrHandler:
     ''' <summary>
     ''' Empty or non-numeric text becomes 0, since False converts to 0.
     ''' </summary>
-    Friend Function CInteger(InString As String) As Integer
+    Friend Function CInteger(InString As String, Optional Unused As Boolean = False) As Integer
         If EXE_Mode Then : On Error Resume Next : End If
 
         Err.Number = False

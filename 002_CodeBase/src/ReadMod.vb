@@ -343,7 +343,7 @@ ErrorRead:
     ''' on errFlag 1.
     ''' </summary>
     Friend Sub GetStringData(ByVal wholeLine As String, ByRef iPos As Integer, _
-        ByVal separatorType As Integer, ByRef returnString As String, ByRef errFlag As Integer)
+        ByVal separatorType As Integer, ByRef returnString As String, ByRef errFlag As Integer, Optional ByVal trimField As Boolean = True)
         '(separatorType passed = 1 for line of data, 0 for colon line
         'ierrFlag 0 = no returns, 1= iPos problem, 2 other error, -1 End of line
         Dim i As Integer
@@ -374,7 +374,7 @@ ErrorRead:
             returnString = ""
             errFlag = -1
         End If
-        returnString = Trim$(returnString)
+        If trimField Then returnString = Trim$(returnString)
         Exit Sub
 
 ErrorRead:

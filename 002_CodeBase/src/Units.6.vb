@@ -61,7 +61,7 @@ Partial Module Units
 	'
 	'NOTE: Assumes consistency is checked for units passed.
 	'
-	Public Function ConvertPressure(ByVal Pressure As Double, ByVal PressureUnits As String, ByVal Convert_To_Units As String) As Double
+	Public Function ConvertPressure(ByVal Pressure As Double, ByVal PressureUnits As String, ByVal Convert_To_Units As String, Optional ByVal Unused As Double = -1) As Double
 		Dim Abs As Integer 'check for absolute pressures
 		Dim Fact_From As Double 'conversion factor from PressureUnits
 		Dim Fact_To As Double 'conversion factor to Convert_To_Units 
