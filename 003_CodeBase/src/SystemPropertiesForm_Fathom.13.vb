@@ -600,10 +600,10 @@ Partial Friend Class SystemPropertiesForm_Fathom
                         ' PulpType is used as an index into the list loaded on the line above, so
                         ' the loader must run first.
                         CMB_PulpModel.SelectedIndex = .PulpType
-                        TXT_Dryness.Text = ToSTR(.ViscosityConstants(1))
+                        TXT_Dryness.Text = ToSTR(.ViscosityConstant(1))
                         ' A negative second constant means the correction factor is automatic. A
                         ' value of zero or more is the user's factor.
-                        If .ViscosityConstants(2) < 0 Then
+                        If .ViscosityConstant(2) < 0 Then
                             ' The handler is called directly because setting Checked to its
                             ' current value does not raise CheckedChanged. This way the dependent
                             ' controls are set either way.
@@ -612,12 +612,12 @@ Partial Friend Class SystemPropertiesForm_Fathom
                         Else
                             Call OPT_CorrectionFactor_User_CheckedChanged(OPT_CorrectionFactor_User, New System.EventArgs())
                             OPT_CorrectionFactor_User.Checked = True
-                            TXT_Correction.Text = ToSTR(.ViscosityConstants(2))
+                            TXT_Correction.Text = ToSTR(.ViscosityConstant(2))
                         End If
                     Case VISC_MODEL_BECHINGHAM
                         Call LoadBHStockTextIntoCombo(CMB_PulpModel)
                         CMB_PulpModel.SelectedIndex = .PulpType
-                        TXT_Dryness.Text = ToSTR(.ViscosityConstants(1))
+                        TXT_Dryness.Text = ToSTR(.ViscosityConstant(1))
                     Case VISC_MODEL_ELLIS
                         Call ClearOptions(FRM_NSLConstantCalculation)
                         If .NSLDataUsed <> dNSLRheology_None Then
@@ -631,12 +631,12 @@ Partial Friend Class SystemPropertiesForm_Fathom
                         If UnitsExist(.ViscosityConstantUnits(NSL_POWER_COEFFICIENT)) Then
                             Status = CommonControls.Change_ComboBox_ListIndex(CMB_ViscModelUnits_K, .ViscosityConstantUnits(NSL_POWER_COEFFICIENT))
                             If Status Then
-                                TXT_ViscModelValue_K.Text = ToSTR(.ViscosityConstants(NSL_POWER_COEFFICIENT))
+                                TXT_ViscModelValue_K.Text = ToSTR(.ViscosityConstant(NSL_POWER_COEFFICIENT))
                             End If
                         End If
-                        If .ViscosityConstants(NSL_POWER_EXPONENT) > 0 Then
+                        If .ViscosityConstant(NSL_POWER_EXPONENT) > 0 Then
                             If Status Then
-                                TXT_ViscModelValue_n.Text = ToSTR(.ViscosityConstants(NSL_POWER_EXPONENT))
+                                TXT_ViscModelValue_n.Text = ToSTR(.ViscosityConstant(NSL_POWER_EXPONENT))
                             End If
                         End If
                         ' The rheological data and fitted constants are carried into the form's
@@ -657,7 +657,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                         If UnitsExist(.ViscosityConstantUnits(NSL_POWER_COEFFICIENT)) Then
                             Status = CommonControls.Change_ComboBox_ListIndex(CMB_ViscModelUnits_K, .ViscosityConstantUnits(NSL_POWER_COEFFICIENT))
                             If Status Then
-                                TXT_ViscModelValue_K.Text = ToSTR(.ViscosityConstants(NSL_POWER_COEFFICIENT))
+                                TXT_ViscModelValue_K.Text = ToSTR(.ViscosityConstant(NSL_POWER_COEFFICIENT))
                             End If
                         End If
                         ' Unlike Ellis, the power-law exponent has its own units combo and is
@@ -665,7 +665,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                         If UnitsExist(.ViscosityConstantUnits(NSL_POWER_EXPONENT)) Then
                             Status = CommonControls.Change_ComboBox_ListIndex(CMB_ViscModelUnits_n, .ViscosityConstantUnits(NSL_POWER_EXPONENT))
                             If Status Then
-                                TXT_ViscModelValue_n.Text = ToSTR(.ViscosityConstants(NSL_POWER_EXPONENT))
+                                TXT_ViscModelValue_n.Text = ToSTR(.ViscosityConstant(NSL_POWER_EXPONENT))
                             End If
                         End If
                         mvarLocalRheologicalData.CopyMeFrom(.NSLData)
