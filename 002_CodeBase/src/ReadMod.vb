@@ -19,7 +19,7 @@ Module ReadMod
     ''' and the line's surrounding spaces, and with allowPartialMatch any line containing the
     ''' heading also matches. A blank heading returns errFlag 3.
     ''' </summary>
-    Friend Sub FindHeading(ByVal fileNum As Integer, ByVal heading As String, ByRef errFlag As Integer, Optional ByVal allowPartialMatch As Boolean = False)
+    Friend Sub FindHeading(ByVal fileNum As Integer, ByVal heading As String, ByRef errFlag As Integer, Optional ByVal allowPartialMatch As Boolean = False, Optional ByVal Unused As Boolean = False)
         'fileNum = file Number
         'heading = heading to search for
         'errFlag 0=found, 1=not found, 2=error

@@ -485,11 +485,11 @@ Friend Class CRawDataManager
         Dim SetIndex As Integer
         Dim DelimiterType As Integer = 0
         
-        NEWFindHeading(FileNum, "[RAW DATA SETS]", iseterror, False, False)
+        FindHeading(FileNum, "[RAW DATA SETS]", iseterror, False, False)
 
         If iseterror <> 0 Then Exit Sub
 
-        NEWReadNumberOfItems(FileNum, "Number Raw Data Sets", NumWritten, iseterror, False)
+        ReadNumberOfItems(FileNum, "Number Raw Data Sets", NumWritten, iseterror, False)
         If iseterror <> 0 Then Exit Sub
         '
         '---------------------------------------------------------------------
@@ -535,7 +535,7 @@ Friend Class CRawDataManager
         Dim SetIndex As Integer
         Dim DelimiterType As Integer = 0
         
-        NEWFindHeading(FileNum, "[RAW DATA REFERENCES]", iseterror, False, False)
+        FindHeading(FileNum, "[RAW DATA REFERENCES]", iseterror, False, False)
         
         If iseterror <> 0 Then
             ' A file without a references heading falls back to SetRawDataRefForScenarios(0)

@@ -69,6 +69,10 @@ Partial Public Module CompData
     Friend GeneralPref As New CGeneralPreferences
     Friend WorkspacePref As New CWorkspacePreferences
     Friend CustomJctObj() As CCustomJct
+    ''' <summary>The user's own fluids (custom fluid library), 1 to NumCustomFluids.</summary>
+    Friend CustomFluidObj() As CFluid
+    Friend NumCustomFluids As Integer
+    Friend SolutionData As New CSolutionControl
     Friend NumCustomJcts As Integer
     ''' <summary>The solids of the model, 1-based (entry 0 is not used).</summary>
     Friend SolidsObj As New List(Of CSolids) From {Nothing}

@@ -1,9 +1,5 @@
-' Reading the pipe-network program's files: headings, item counts, lines and Double fields.
+' Reading the pipe-network program's files: item counts, lines and Double fields.
 Partial Module ReadMod
-
-    Friend Sub NEWFindHeading(ByVal FileNum As Integer, ByVal Heading As String, ByRef ErrFlag As Integer, ByVal AllowPartialMatch As Boolean, ByVal Unused As Boolean)
-        FindHeading(FileNum, Heading, ErrFlag, AllowPartialMatch)
-    End Sub
 
     ''' <summary>
     ''' Reads the next line, "Label= N", into Number. ErrFlag 0 when the line starts with Label,
@@ -16,10 +12,6 @@ Partial Module ReadMod
         Dim At As Integer = Line.IndexOf("=")
         If At < 0 OrElse Not Line.StartsWith(Label, StringComparison.OrdinalIgnoreCase) Then Exit Sub
         ErrFlag = If(Integer.TryParse(Line.Substring(At + 1).Trim, Number), 0, 2)
-    End Sub
-
-    Friend Sub NEWReadNumberOfItems(ByVal FileNum As Integer, ByVal Label As String, ByRef Number As Integer, ByRef ErrFlag As Integer, ByVal Unused As Boolean)
-        ReadNumberOfItems(FileNum, Label, Number, ErrFlag, Unused)
     End Sub
 
     Friend Function NewLineInput(ByVal FileNum As Integer) As String
