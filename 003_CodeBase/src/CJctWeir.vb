@@ -2750,11 +2750,11 @@ Friend Class CJctWeir
 	Public Sub ParseJctTypeRestartData(ByRef DataString As String, ByRef IPos As Long, ByRef SepType As Integer, ByRef ErrFlag As Integer)
 		If EXE_Mode Then On Error Resume Next
 		Dim tempData As Double
-		GetDoubleData(DataString, IPos, SepType, tempData, ErrFlag)
+		GetSingleData(DataString, IPos, SepType, tempData, ErrFlag)
 		LiquidUpHeightFt = tempData
-		GetDoubleData(DataString, IPos, SepType, tempData, ErrFlag)
+		GetSingleData(DataString, IPos, SepType, tempData, ErrFlag)
 		LiquidDownHeightFt = tempData
-		GetDoubleData(DataString, IPos, SepType, FlowRateOut, ErrFlag)
+		GetSingleData(DataString, IPos, SepType, FlowRateOut, ErrFlag)
 		GetSingleData(DataString, IPos, SepType, LastPressure, ErrFlag)
 		GetIntegerData(DataString, IPos, SepType, StartIndex, ErrFlag) ' StartIndex added to Restart data
 	End Sub

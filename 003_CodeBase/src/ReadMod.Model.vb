@@ -1,4 +1,4 @@
-' Reading the pipe-network program's files: item counts, lines and Double fields.
+' Reading the pipe-network program's files: item counts and lines.
 Partial Module ReadMod
 
     ''' <summary>
@@ -17,10 +17,5 @@ Partial Module ReadMod
     Friend Function NewLineInput(ByVal FileNum As Integer) As String
         Return If(EOF(FileNum), "", LineInput(FileNum))
     End Function
-
-    ''' <summary>Reads the next field of a data string as a Double (see GetSingleData).</summary>
-    Friend Sub GetDoubleData(ByVal DataString As String, ByRef IPos As Integer, ByVal SepType As Integer, ByRef Value As Double, ByRef ErrFlag As Integer)
-        GetSingleData(DataString, IPos, SepType, Value, ErrFlag)
-    End Sub
 
 End Module
