@@ -41,10 +41,32 @@ Partial Public Module CompData
     ' CJctCommon.CopyMeFrom command that copies the raw data file name only.
     Friend Const diCommand_RAW_DATA_FILE_NAME As Integer = 10
 
-    ''' <summary>The flow and pressure parameter types new junctions take.</summary>
+    ''' <summary>
+    ''' The parameter preferences of the pipe-network program: the flow and pressure parameter types
+    ''' new junctions take, what new pipes take (last or default material, size, type, elevation),
+    ''' highlighting, the unit system shown first and the unit filter with its industries.
+    ''' </summary>
     Partial Structure ParameterSpecs
         Dim FlowType As Integer
         Dim PressureType As Integer
+        Dim DefaultMaterial As String
+        Dim UseLastPipeAsDefault As Boolean
+        Dim LastMaterial As String
+        Dim LastSize As String
+        Dim LastType As String
+        Dim ElevationSpecified As Integer
+        Dim LastElevation As Single
+        Dim LastElevationUnits As String
+        Dim Highlight As Integer
+        Dim SIDefault As Boolean
+        Dim UnitFilter As Integer
+        Dim UnitIndustries As List(Of Integer)
+    End Structure
+
+    ''' <summary>Whether the model has output, and the group the NFPA report covers.</summary>
+    Partial Structure OutputStyle
+        Dim IsThereOutput As Boolean
+        Dim NFPAGroupName As String
     End Structure
 
     ''' <summary>The transient run's settings.</summary>

@@ -65,6 +65,16 @@ Partial Module GlobalMod
         fluidPropertyDensityTable
     End Enum
 
+    ''' <summary>Columns of a fluid's property raw data set (CFluid.InterpolatedColumn).</summary>
+    Friend Const fluidPropertyIndex_Density As Integer = 0
+    Friend Const fluidPropertyIndex_Viscosity As Integer = 1
+    Friend Const fluidPropertyIndex_SpecificHeat As Integer = 2
+    Friend Const fluidPropertyIndex_ThermalConductivity As Integer = 3
+    Friend Const fluidPropertyIndex_VaporPressure As Integer = 4
+    Friend Const fluidPropertyIndex_BulkModulus As Integer = 5
+    Friend Const fluidPropertyIndex_RigidityCoefficient As Integer = 6
+    Friend Const fluidPropertyIndex_YieldStress As Integer = 7
+
     ''' <summary>Gravitational acceleration, ft/s2, where the model has a variable gravity.</summary>
     Friend G As Single = 32.17404F
 
