@@ -75,6 +75,21 @@ Partial Module GlobalMod
     Friend Const fluidPropertyIndex_RigidityCoefficient As Integer = 6
     Friend Const fluidPropertyIndex_YieldStress As Integer = 7
 
+    ''' <summary>
+    ''' How a fluid property is given (CFluid's curve fit types): polynomial constants, a raw data
+    ''' set, the standard viscosity equation in kelvin, the standard vapour pressure equation.
+    ''' </summary>
+    Friend Const CodeBaseFluidPropertyOption As Integer = -3
+    Friend Const CodeBaseRawDataOption As Integer = 2
+    Friend Const CodeBaseStandardDataOption As Integer = -6
+    Friend Const CodeBaseStandardDataOptionTemp As Integer = -5
+    ''' <summary>Fluid type of a fluid from this code base's own fluid database (CFluid.FluidType 2).</summary>
+    Friend Const CodeBaseCPFluid As Integer = 2
+    ''' <summary>A fluid's independent variable (FLUID.FluidIndVarText): temperature, solids concentration (Newtonian, Bingham plastic).</summary>
+    Friend Const CodeBaseTIndependent As Integer = 0
+    Friend Const CodeBaseTPIndependent As Integer = 1
+    Friend Const CodeBaseTXTCIndependent As Integer = 2
+
     ''' <summary>Gravitational acceleration, ft/s2, where the model has a variable gravity.</summary>
     Friend G As Single = 32.17404F
 
