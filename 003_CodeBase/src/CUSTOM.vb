@@ -2,29 +2,30 @@
 ''' The custom fluid database: fluids the user defines (curve-fit standard fluids, Bayer liquors)
 ''' kept in text files, one file a database (DatabaseObj). A file holds a section heading, the
 ''' line "Number = n" and one line a fluid, the fluid's own data string (CFluid.BuildData), which
-''' CFluid.SetUpCustomData reads back. All the files' fluids are listed in CustomFluidObj.
+''' CFluid.SetUpCustomData reads back. All the files' fluids are listed in CustomFluidObj
+''' (1 to NumCustomFluids).
 ''' </summary>
 Friend Module CUSTOM
 
-    ' Curve-fit types of a fluid property (CFluid.*CurveFitType).
+    ' The fluid editor's names of the curve-fit types of a fluid property (CFluid.*CurveFitType).
     Friend Const CT_StandardFluid As Integer = 1
-    Friend Const CT_Interp_XY As Integer = 2
-    Friend Const CT_Polynomial As Integer = -3
-    Friend Const CT_VP_Math As Integer = -5
-    Friend Const CT_Viscosity_Math As Integer = -6
-    ' Fluid property indexes, as CFluid, GetFluidPropertyText and the raw data columns number them.
-    Friend Const PT_Density As Integer = 0
-    Friend Const PT_Viscosity As Integer = 1
-    Friend Const PT_SpecificHeat As Integer = 2
-    Friend Const PT_ThermalConductivity As Integer = 3
-    Friend Const PT_VaporPressure As Integer = 4
-    Friend Const PT_BulkModulus As Integer = 5
-    Friend Const PT_RigidityCoef As Integer = 6
-    Friend Const PT_YieldStress As Integer = 7
+    Friend Const CT_Interp_XY As Integer = GlobalMod.CodeBaseRawDataOption
+    Friend Const CT_Polynomial As Integer = GlobalMod.CodeBaseFluidPropertyOption
+    Friend Const CT_VP_Math As Integer = GlobalMod.CodeBaseStandardDataOptionTemp
+    Friend Const CT_Viscosity_Math As Integer = GlobalMod.CodeBaseStandardDataOption
+    ' Fluid property indexes, as CFluid and GetFluidPropertyText number them.
+    Friend Const PT_Density As Integer = GlobalMod.fluidPropertyIndex_Density
+    Friend Const PT_Viscosity As Integer = GlobalMod.fluidPropertyIndex_Viscosity
+    Friend Const PT_SpecificHeat As Integer = GlobalMod.fluidPropertyIndex_SpecificHeat
+    Friend Const PT_ThermalConductivity As Integer = GlobalMod.fluidPropertyIndex_ThermalConductivity
+    Friend Const PT_VaporPressure As Integer = GlobalMod.fluidPropertyIndex_VaporPressure
+    Friend Const PT_BulkModulus As Integer = GlobalMod.fluidPropertyIndex_BulkModulus
+    Friend Const PT_RigidityCoef As Integer = GlobalMod.fluidPropertyIndex_RigidityCoefficient
+    Friend Const PT_YieldStress As Integer = GlobalMod.fluidPropertyIndex_YieldStress
     ' Independent variable of a fluid's fits (CFluid.IndependentVariableType, FluidIndVarText).
-    Friend Const TempIndex As Integer = 0
-    Friend Const WPIndex As Integer = 1
-    Friend Const VpIndex As Integer = 2
+    Friend Const TempIndex As Integer = GlobalMod.CodeBaseTIndependent
+    Friend Const WPIndex As Integer = GlobalMod.CodeBaseTPIndependent
+    Friend Const VpIndex As Integer = GlobalMod.CodeBaseTXTCIndependent
     ' Added to a constant's index to give its letter: 0 is "a".
     Friend Const fchar_Offset As Integer = 97
 
@@ -66,7 +67,7 @@ Friend Module CUSTOM
             Fluid.DBSourceNum = DBNum
             Fluid.FluidReadOnly = IsReadOnly
             Fluid.SetUpCustomData(ErrFlag)
-            If ErrFlag = 0 Then CustomFluidObj.Add(Fluid)
+            If ErrFlag = 0 Then AddToList(Fluid)
         Next
         Return DBNum
     End Function
@@ -89,7 +90,7 @@ Friend Module CUSTOM
         Saved.DBSourceNum = UserDatabase()
         Saved.FluidReadOnly = False
         Fluid.DBSourceNum = Saved.DBSourceNum
-        CustomFluidObj.Add(Saved)
+        AddToList(Saved)
         WriteDatabase(Saved.DBSourceNum)
     End Sub
 
@@ -115,8 +116,18 @@ Friend Module CUSTOM
     Friend Sub DelCstmFluid(ByVal DBNum As Integer, ByVal FluidName As String)
         Dim Index As Integer = GetCustomFluidIndex(FluidName)
         If Index = 0 Then Exit Sub
-        CustomFluidObj.RemoveAt(Index)
+        For i As Integer = Index To NumCustomFluids - 1
+            CustomFluidObj(i) = CustomFluidObj(i + 1)
+        Next
+        NumCustomFluids -= 1
+        ReDim Preserve CustomFluidObj(NumCustomFluids)
         WriteDatabase(DBNum)
+    End Sub
+
+    Private Sub AddToList(ByVal Fluid As CFluid)
+        NumCustomFluids += 1
+        ReDim Preserve CustomFluidObj(NumCustomFluids)
+        CustomFluidObj(NumCustomFluids) = Fluid
     End Sub
 
     ''' <summary>The first database that can be written; one beside the program is added when there is none.</summary>
@@ -149,7 +160,10 @@ Friend Module CUSTOM
 
     ''' <summary>Writes the database file of DBNum with the listed fluids that belong to it.</summary>
     Private Sub WriteDatabase(ByVal DBNum As Integer)
-        Dim Fluids As List(Of CFluid) = CustomFluidObj.FindAll(Function(f) f IsNot Nothing AndAlso f.DBSourceNum = DBNum)
+        Dim Fluids As New List(Of CFluid)
+        For i As Integer = 1 To NumCustomFluids
+            If CustomFluidObj(i).DBSourceNum = DBNum Then Fluids.Add(CustomFluidObj(i))
+        Next
         Using Writer As New IO.StreamWriter(DatabaseObj(DBNum).FileName, False)
             Writer.WriteLine(DatabaseObj(DBNum).GetDBSectionHeader(1, False))
             Writer.WriteLine("Number = " & Fluids.Count)
@@ -174,14 +188,6 @@ Friend Class CDatabase
 End Class
 
 Partial Public Module CompData
-    ''' <summary>The custom fluids of all databases, 1-based (entry 0 is not used).</summary>
-    Friend CustomFluidObj As New List(Of CFluid) From {Nothing}
-    ''' <summary>The custom fluid databases, 1-based (entry 0 is not used).</summary>
+    ''' <summary>The custom fluid databases, 1-based (entry 0 is not used); their fluids are listed in CustomFluidObj.</summary>
     Friend DatabaseObj As New List(Of CDatabase) From {Nothing}
-
-    Friend ReadOnly Property NumCustomFluids() As Integer
-        Get
-            Return CustomFluidObj.Count - 1
-        End Get
-    End Property
 End Module

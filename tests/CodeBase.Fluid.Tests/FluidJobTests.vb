@@ -14,7 +14,8 @@ Public Class FluidJobTests
     End Sub
 
     Private Shared Sub ReopenDatabase(ByVal FileName As String)
-        CompData.CustomFluidObj.RemoveRange(1, CompData.CustomFluidObj.Count - 1)
+        CompData.NumCustomFluids = 0
+        ReDim CompData.CustomFluidObj(0)
         CompData.DatabaseObj.RemoveRange(1, CompData.DatabaseObj.Count - 1)
         CUSTOM.OpenCustomFluidDatabase(FileName, 0)
     End Sub
