@@ -185,6 +185,24 @@ Friend Class CJctCommon
         AddCheckBoxGridRow(Grid, "Design Factor", CStr(Parent.DesignFactor), 0, 5, "", False, "")
     End Sub
 
+    ''' <summary>Lists in the spec window's status list what the junction still lacks (its undefined properties).</summary>
+    Public Sub ShowSpecWindowStatus(ByVal StatusList As ListBox)
+        Dim Line As Integer = -2
+        Dim Text As String = ""
+        StatusList.Items.Clear()
+        With SpecificJunctionType
+            .GetPropertyDefinedString(Line, 0, True, Text)
+            .JctConnectionsOK(Me)
+            .JctPropertiesOK(Me, False)
+            Line = 0
+            Do
+                .GetPropertyDefinedString(Line, 0, True, Text)
+                If Line = 0 Then Exit Do
+                StatusList.Items.Add(Text)
+            Loop
+        End With
+    End Sub
+
     '--- design alerts
 
     Public ReadOnly Property NumDesignAlerts() As Integer

@@ -266,6 +266,46 @@ Friend Class CRawDataSet
         Next
     End Sub
 
+    ''' <summary>
+    ''' Shows the rows in a grid below its fixed rows: X in the column before the Y groups, which
+    ''' take the grid's last columns.
+    ''' </summary>
+    Public Sub LoadDataIntoGrid(ByVal Grid As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic)
+        Dim XCol As Integer = Grid.Cols - mvarNumYGroups - 1
+        If Grid.Rows < Grid.FixedRows + mvarX.Count + 1 Then Grid.Rows = Grid.FixedRows + mvarX.Count + 1
+        For Row As Integer = 0 To mvarX.Count - 1
+            Grid.set_TextMatrix(Grid.FixedRows + Row, XCol, ToSTR(mvarX(Row)))
+            For Group As Integer = 1 To mvarNumYGroups
+                Grid.set_TextMatrix(Grid.FixedRows + Row, XCol + Group, ToSTR(mvarY(Row)(Group)))
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Takes the rows from FirstRow on whose X is a number (laid out as LoadDataIntoGrid shows
+    ''' them); an empty Y reads as 0. With FindVaries set, YDataVaries tells for each group whether
+    ''' its values differ.
+    ''' </summary>
+    Public Sub TransferDataFromGrid(ByVal Grid As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic, ByVal FirstRow As Integer, ByVal Unused1 As Integer, ByVal FindVaries As Integer, ByVal Unused2 As Integer)
+        Dim XCol As Integer = Grid.Cols - mvarNumYGroups - 1
+        ClearAllXYData()
+        For Row As Integer = FirstRow To Grid.Rows - 1
+            If Not IsNumeric(Grid.get_TextMatrix(Row, XCol)) Then Continue For
+            mvarX.Add(CSng(Grid.get_TextMatrix(Row, XCol)))
+            Dim Values(mvarNumYGroups) As Single
+            For Group As Integer = 1 To mvarNumYGroups
+                Dim Text As String = Grid.get_TextMatrix(Row, XCol + Group)
+                If IsNumeric(Text) Then Values(Group) = CSng(Text)
+            Next
+            mvarY.Add(Values)
+        Next
+        If FindVaries = 0 Then Exit Sub
+        For Group As Integer = 1 To mvarNumYGroups
+            Dim g As Integer = Group
+            mvarYDataVaries(Group) = mvarY.Exists(Function(v) v(g) <> mvarY(0)(g))
+        Next
+    End Sub
+
     ''' <summary>True when the other set's units or values differ from this one's.</summary>
     Public Function HasDataChanged(ByVal OtherSet As CRawDataSet) As Boolean
         Return OtherSet.BuildDataSetData(False) <> BuildDataSetData(False)

@@ -158,6 +158,53 @@ Module JUNCTION
         ReadOnly Property cTXT_Notes() As TextBox
     End Interface
 
+    ''' <summary>
+    ''' Fills the combo (BindStart to BindEnd) with the junctions of type JctType other than the one
+    ''' numbered ExcludeNumber ("J2 (Name)"), each item holding its index in JctObj.
+    ''' </summary>
+    Friend Sub LoadJctsIntoCombo(ByVal Combo As AFTComboBox, ByVal JctType As Integer, ByVal Unused1 As Boolean, ByVal ExcludeNumber As Integer, ByVal Unused2 As Boolean, ByVal Unused3 As Boolean, ByVal Unused4 As Boolean, ByVal Unused5 As Boolean)
+        Combo.BindStart()
+        For i As Integer = 1 To MaxJctIndex
+            If JctObj(i) IsNot Nothing AndAlso JctObj(i).JctType = JctType AndAlso JctObj(i).Number <> ExcludeNumber Then
+                Combo.AFTListAdd(JctObj(i).NumberAndName(True), i)
+            End If
+        Next
+        Combo.BindEnd()
+    End Sub
+
+    ''' <summary>Fills the combo with the junction types by name, each item holding its type number.</summary>
+    Friend Sub LoadJctTypes(ByVal Combo As AFTComboBox, ByVal Unused As Boolean)
+        Combo.BindStart()
+        For Each JctType As Integer In [Enum].GetValues(GetType(ArrowAPI.GlobalDeclarationsJunctionTypeEnum)).Cast(Of Integer)().Distinct()
+            Combo.AFTListAdd(JunctionTypeText(JctType), JctType)
+        Next
+        Combo.BindEnd()
+    End Sub
+
+    ''' <summary>Fills the initial pressure units: pressure units (Kind 0) or, for a head, length units.</summary>
+    Friend Sub LoadInitialPressureUnits(ByVal Kind As Integer, ByVal Combo As AFTComboBox, ByVal Unused As Boolean)
+        If Kind = 0 Then
+            Load_Pressure_Units(Combo)
+        Else
+            Load_Length_Units(Combo)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Sets ErrorFlag when the junction number typed in the dialog is not a whole number above 0 or
+    ''' another junction of the model already has it.
+    ''' </summary>
+    Friend Sub ChkJctNum(ByVal Dialog As iCommonJunctionForm, ByRef ErrorFlag As Boolean)
+        Dim Number As Integer
+        If Not Integer.TryParse(Dialog.cTXT_JctNumber.Text.Trim, Number) OrElse Number < 1 Then
+            ErrorFlag = True
+            Exit Sub
+        End If
+        For i As Integer = 1 To MaxJctIndex
+            If i <> Dialog.cCurrentJctIndex AndAlso JctObj(i) IsNot Nothing AndAlso JctObj(i).Number = Number Then ErrorFlag = True
+        Next
+    End Sub
+
     ''' <summary>"Rectangular Sharp", "V Notch Sharp" or "Cipolletti": the weir type's name in words.</summary>
     Friend Function GetWeirTypeText(ByVal WeirType As WeirTypeEnum) As String
         Return NameInWords([Enum].GetName(GetType(WeirTypeEnum), WeirType))
