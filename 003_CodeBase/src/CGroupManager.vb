@@ -30,11 +30,12 @@ Friend Class CGroupManager
     End Function
 
     ''' <summary>Fills the list with the names of the groups of that type, each item holding its group index.</summary>
-    Public Sub FillGroupNameList(ByVal List As ListBox, ByVal Unused As Integer, ByVal GroupType As CGroup.grouptypeEnum)
-        List.Items.Clear()
+    Public Sub FillGroupNameList(ByVal List As AFTListBox, ByVal Unused As Integer, ByVal GroupType As CGroup.grouptypeEnum)
+        List.BindStart()
         For i As Integer = 1 To mvarGroups.Count
-            If Item(i).GroupType = GroupType Then List.Items.Add(New RENVEVIAListItem(Item(i).GroupName, i))
+            If Item(i).GroupType = GroupType Then List.AFTListAdd(Item(i).GroupName, i)
         Next
+        List.BindEnd()
     End Sub
 
     ''' <summary>Replaces all groups with copies of the other manager's groups.</summary>

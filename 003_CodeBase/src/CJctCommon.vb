@@ -52,6 +52,7 @@ Friend Class CJctCommon
     ''' </summary>
     Public Sub InitializeJctType(ByVal NewJctType As Integer)
         JctType = NewJctType
+        JctTypeName = JunctionTypeText(JctType)
         Select Case JctType
             Case ArrowAPI.GlobalDeclarationsJunctionTypeEnum.WEIR
                 JWeir = New CJctWeir
@@ -63,19 +64,21 @@ Friend Class CJctCommon
                 JVolBal = New CJctVolBal
                 JVolBal.InitializeJctType(JctTypeName, MaxNumPipes, SpecialCondition)
         End Select
-        SpecificJunctionType.ParentJctIndex = JctIndex
+        If SpecificJunctionType IsNot Nothing Then SpecificJunctionType.ParentJctIndex = JctIndex
     End Sub
 
-    ''' <summary>The type data object of this junction's type (JWeir, JJetPump or JVolBal).</summary>
+    ''' <summary>The type data object of this junction's type (JWeir, JJetPump or JVolBal), or Nothing for a type that has none here.</summary>
     Public ReadOnly Property SpecificJunctionType() As Object
         Get
             Select Case JctType
+                Case ArrowAPI.GlobalDeclarationsJunctionTypeEnum.WEIR
+                    Return JWeir
                 Case ArrowAPI.GlobalDeclarationsJunctionTypeEnum.JET_PUMP
                     Return JJetPump
                 Case ArrowAPI.GlobalDeclarationsJunctionTypeEnum.VOLUME_BALANCE
                     Return JVolBal
                 Case Else
-                    Return JWeir
+                    Return Nothing
             End Select
         End Get
     End Property
@@ -190,6 +193,7 @@ Friend Class CJctCommon
         Dim Line As Integer = -2
         Dim Text As String = ""
         StatusList.Items.Clear()
+        If SpecificJunctionType Is Nothing Then Exit Sub
         With SpecificJunctionType
             .GetPropertyDefinedString(Line, 0, True, Text)
             .JctConnectionsOK(Me)
@@ -348,6 +352,7 @@ Friend Class CJctCommon
     Public Sub ParseJctTypeData(ByVal DataString As String, ByVal CustomJctDataOnly As Boolean)
         Dim IPos As Integer = 2
         Dim ErrFlag As Integer
+        If SpecificJunctionType Is Nothing Then Exit Sub
         SpecificJunctionType.ParseJctTypeData(DataString, IPos, sepTypeEnum.sepTypeComma, CustomJctDataOnly, 0, ErrFlag)
     End Sub
 
