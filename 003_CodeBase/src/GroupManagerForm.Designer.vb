@@ -20,7 +20,7 @@ Partial Class GroupManagerForm
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.LBL_Groups = New System.Windows.Forms.Label()
-        Me.LST_Groups = New System.Windows.Forms.ListBox()
+        Me.LST_Groups = New CodeBase.AFTListBox()
         Me.LBL_Members = New System.Windows.Forms.Label()
         Me.LST_Members = New System.Windows.Forms.ListBox()
         Me.BTN_CreateGroup = New System.Windows.Forms.Button()
@@ -111,7 +111,7 @@ Partial Class GroupManagerForm
 
     End Sub
     Friend WithEvents LBL_Groups As System.Windows.Forms.Label
-    Friend WithEvents LST_Groups As System.Windows.Forms.ListBox
+    Friend WithEvents LST_Groups As CodeBase.AFTListBox
     Friend WithEvents LBL_Members As System.Windows.Forms.Label
     Friend WithEvents LST_Members As System.Windows.Forms.ListBox
     Friend WithEvents BTN_CreateGroup As System.Windows.Forms.Button

@@ -11,19 +11,15 @@ Friend Class GroupManagerForm
     ''' </summary>
     Friend Sub SetUpGroupManagerForm(ByVal Unused As Boolean, ByVal GroupIndex As Integer)
         WkspGroups.FillGroupNameList(LST_Groups, 0, CGroup.grouptypeEnum.grouptypeGeneral)
-        If LST_Groups.Items.Count > 0 Then
-            LST_Groups.SelectedIndex = 0
-            For i As Integer = 0 To LST_Groups.Items.Count - 1
-                If CType(LST_Groups.Items(i), RENVEVIAListItem).Value = GroupIndex Then LST_Groups.SelectedIndex = i
-            Next
-        End If
+        If LST_Groups.Items.Count > 0 Then LST_Groups.SelectedIndex = 0
+        If GroupIndex > 0 Then LST_Groups.AFTListSetSelectedItem(GroupIndex)
         ShowDialog()
     End Sub
 
     Private Sub LST_Groups_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles LST_Groups.SelectedIndexChanged
         LST_Members.Items.Clear()
         If LST_Groups.SelectedIndex < 0 Then Exit Sub
-        With WkspGroups(CType(LST_Groups.SelectedItem, RENVEVIAListItem).Value)
+        With WkspGroups(LST_Groups.AFTListSelectedValue())
             For Each Pipe As Integer In .PipeList
                 LST_Members.Items.Add(PipeObj(Pipe).NumberAndName())
             Next
