@@ -18,6 +18,71 @@ Partial Friend Class WeirForm
         UpdateTransGraph(1)
     End Sub
 
+    Private Sub BTN_ShowGraph_FirstTransient_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BTN_ShowGraph_FirstTransient.Click
+        UpdateTransGraph(0)
+    End Sub
+
+    ''' <summary>
+    ''' The edit buttons of the transient grids open the grid menu with its time offset item, which
+    ''' the area grids hide. The menu acts on the transient grid that is shown.
+    ''' </summary>
+    Private Sub BTN_EditTransGrid_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BTN_EditTransGrid_FirstTransient.Click, BTN_EditTransGrid_SecondTransient.Click
+        mAddTime.Visible = True
+        mEditGrid.Show(CType(sender, Control), 0, CType(sender, Button).Height)
+    End Sub
+
+    ''' <summary>
+    ''' Row 0 of the area and transient grids holds the units that the graph and the data transfer
+    ''' read, and column 0 the row numbers, so neither is edited.
+    ''' </summary>
+    Private Sub GRD_Data_BeforeEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles GRD_UpstreamArea.BeforeEdit, GRD_DownstreamArea.BeforeEdit, GRD_TransientData_FirstTransient.BeforeEdit, GRD_TransientData_SecondTransient.BeforeEdit
+        If e.Row < 1 Or e.Col < 1 Then
+            e.Cancel = True
+            Exit Sub
+        End If
+        RowOnFocus = e.Row
+        ColOnFocus = e.Col
+    End Sub
+
+    ''' <summary>
+    ''' Only real numbers go into the tables; an empty cell is allowed, and its row is left out when
+    ''' the table is read. Cancelling keeps the edit open on the cell.
+    ''' </summary>
+    Private Sub GRD_Data_ValidateEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.ValidateEditEventArgs) Handles GRD_UpstreamArea.ValidateEdit, GRD_DownstreamArea.ValidateEdit, GRD_TransientData_FirstTransient.ValidateEdit, GRD_TransientData_SecondTransient.ValidateEdit
+        Dim EditText As String = CType(sender, C1.Win.C1FlexGrid.Classic.C1FlexGridClassic).EditText
+        If Not String.IsNullOrEmpty(EditText) AndAlso Not IsNumeric(EditText) Then
+            ShowMessage("Only real numbers are allowed. Please enter a new value.", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Me, -1, MessageBoxDefaultButton.Button1, Nothing)
+            e.Cancel = True
+        End If
+    End Sub
+
+    Private Sub CHK_DefaultIconSize_CheckStateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CHK_DefaultIconSize.CheckStateChanged
+        LBL_IconSize.Enabled = CHK_DefaultIconSize.CheckState = CheckState.Unchecked
+        CMB_IconSize.Enabled = LBL_IconSize.Enabled
+        If LBL_IconSize.Enabled Then
+            Try
+                ' The workspace's junction icon size is preselected; on a failure the selection
+                ' stays as it is.
+                CMB_IconSize.SelectedIndex = GetWSJctIconSizeIndex(WorkspacePref.JunctionIconSize)
+            Catch ex As System.Exception
+            End Try
+        End If
+    End Sub
+
+    ''' <summary>The list of undefined items only displays them: a selection is cleared at once.</summary>
+    Private Sub LST_Undefined_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles LST_Undefined.SelectedIndexChanged
+        With LST_Undefined
+            If .AFTList.Count > 0 Then .SelectedIndex = -1
+        End With
+    End Sub
+
+    Private Sub TAB_Specs_SelectedPageChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TAB_Specs.SelectedPageChanged
+        ' The status list is rebuilt only when its tab is the one being shown.
+        If TAB_Status.IsSelected Then UpdateStatusList()
+        CheckOptionalDataOnTab()
+        CheckTransientOnTab()
+    End Sub
+
     Private Sub CMB_EventParameter_FirstEvent_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CMB_EventParameter_FirstEvent.SelectedIndexChanged
         With CMB_EventParameter_FirstEvent
             ' SelectedIndex is -1 while the combo is empty or being reloaded. Skipping that case
