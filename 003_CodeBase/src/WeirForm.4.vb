@@ -689,7 +689,7 @@ Partial Friend Class WeirForm
                         With FormJctObj.JWeir
                             ' Title example: a junction numbered 12 gives "Junction J12 Transient
                             ' Data".
-                            DisplayQuickGraphData(Me, .Item(Index), "", "", "Junction J" & ToSTR(FormJctObj.Number) & " Transient Data", 0, "", "", "", 1.0F, -1.0F, 100000.0F, -1.0F, -1.0F)
+                            DisplayQuickGraphData(Me, .TransientData(Index), "", "", "Junction J" & ToSTR(FormJctObj.Number) & " Transient Data", 0, "", "", "", 1.0F, -1.0F, 100000.0F, -1.0F, -1.0F)
                         End With
                     End If
                 End With
@@ -711,7 +711,7 @@ Partial Friend Class WeirForm
                         .YUnits(1) = GRD_TransientData_SecondTransient.TextMatrix(0, 2)
 
                         With FormJctObj.JWeir
-                            DisplayQuickGraphData(Me, .Item(Index), "", "", "Junction J" & ToSTR(FormJctObj.Number) & " Transient Data", 0, "", "", "", 1.0F, -1.0F, 100000.0F, -1.0F, -1.0F)
+                            DisplayQuickGraphData(Me, .TransientData(Index), "", "", "Junction J" & ToSTR(FormJctObj.Number) & " Transient Data", 0, "", "", "", 1.0F, -1.0F, 100000.0F, -1.0F, -1.0F)
                         End With
                     End If
 

@@ -140,8 +140,8 @@ Partial Friend Class WeirForm
                 For I = 0 To 1
                     Select Case I
                         Case 0
-                            ResetMaxGridRowsOnDataLoad(GRD_TransientData_FirstTransient, .TransData(I).NumDataPoints, 1, True)
-                            With .TransData(I)
+                            ResetMaxGridRowsOnDataLoad(GRD_TransientData_FirstTransient, .TransientData(I).NumDataPoints, 1, True)
+                            With .TransientData(I)
                                 'The first row of this table is reserved for Duration.
                                 For J = 1 To .NumDataPoints
                                     If ParameterData.PreferredUnits(24) = .XUnits Then
@@ -164,8 +164,8 @@ Partial Friend Class WeirForm
                             End With
                             SetCheckBox(CHK_RepeatTransient_FirstTransient, FormJctObj.JWeir.RepeatTransient(I))
                         Case 1
-                            ResetMaxGridRowsOnDataLoad(GRD_TransientData_SecondTransient, .TransData(I).NumDataPoints, 1, True)
-                            With .TransData(I)
+                            ResetMaxGridRowsOnDataLoad(GRD_TransientData_SecondTransient, .TransientData(I).NumDataPoints, 1, True)
+                            With .TransientData(I)
                                 'The first row of this table is reserved for Duration.
                                 For J = 1 To .NumDataPoints
                                     If ParameterData.PreferredUnits(24) = .XUnits Then
