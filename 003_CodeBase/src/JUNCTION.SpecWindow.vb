@@ -81,4 +81,181 @@ Partial Module JUNCTION
         Next
     End Sub
 
+    ''' <summary>The images of the editors' tab headers (data on the tab, notes, design alerts, optional data): blank placeholders.</summary>
+    Friend TabIcons As ImageList
+
+    Friend Sub SetTabIconImages()
+        If TabIcons IsNot Nothing Then Exit Sub
+        TabIcons = New ImageList
+        TabIcons.ImageSize = New Size(16, 16)
+        For I As Integer = 0 To 4
+            TabIcons.Images.Add(New Bitmap(16, 16))
+        Next
+    End Sub
+
+    ''' <summary>The workspace's junction icon size is kept as the index of the editors' icon size list.</summary>
+    Friend Function GetWSJctIconSizeIndex(ByVal IconSize As Integer) As Integer
+        Return IconSize
+    End Function
+
+    ''' <summary>Whether the editors highlight the required fields, as the host's highlight menu says.</summary>
+    Friend Function CheckHighlight() As Boolean
+        Return FORMMDI.HighlightShown
+    End Function
+
+    Friend Function GetHighlightColor() As Color
+        Return Color.Yellow
+    End Function
+
+    ''' <summary>Fills the custom junction list with "(None)" and the library's custom junctions of type JctType, each with its library index.</summary>
+    Friend Sub LoadCustomData(ByVal Combo As AFTComboBox, ByVal JctType As Integer)
+        With Combo
+            .BindStart()
+            .AFTListAdd("(None)", 0)
+            For I As Integer = 1 To NumCustomJcts
+                If CustomJctObj(I).JctType = JctType Then .AFTListAdd(CustomJctObj(I).CustomName, I)
+            Next
+            .BindEnd()
+        End With
+    End Sub
+
+    ''' <summary>Selects the editor's junction's custom junction in its list.</summary>
+    Friend Sub SetCustomCombo(ByVal Form As iCommonJunctionForm)
+        With Form.cCMB_CustomList
+            .SelectedIndex = .AFTListGetIndex(GetCustomCompIndex(Form.cFormJCTObj.CustomName))
+        End With
+    End Sub
+
+    ''' <summary>The library index of the custom junction named Name; 0 when there is none.</summary>
+    Friend Function GetCustomCompIndex(ByVal Name As String) As Integer
+        For I As Integer = 1 To NumCustomJcts
+            If CustomJctObj(I).CustomName = Name Then Return I
+        Next
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' Fills the same-as list with the model's other junctions of type JctType, each with its
+    ''' junction index.
+    ''' </summary>
+    Friend Sub LoadJctsIntoCombo(ByVal Combo As AFTComboBox, ByVal JctType As Integer, ByVal AnyType As Boolean, ByVal ExcludeNumber As Integer, ByVal Unused1 As Boolean, ByVal Unused2 As Boolean, ByVal WithName As Boolean, ByVal Unused3 As Boolean)
+        With Combo
+            .BindStart()
+            For I As Integer = 1 To MaxJctIndex
+                If JctObj(I) IsNot Nothing AndAlso (AnyType Or JctObj(I).JctType = JctType) AndAlso JctObj(I).Number <> ExcludeNumber Then
+                    .AFTListAdd(If(WithName, JctObj(I).NumberAndName(True, 1, False), "J" & CStr(JctObj(I).Number)), I)
+                End If
+            Next
+            .BindEnd()
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' The index of the junction after (or, for a negative index, before) junction Index in number
+    ''' order; SameType keeps to the junction's type. The junction itself when there is no other.
+    ''' </summary>
+    Friend Function FindNextJct(ByVal Index As Integer, ByVal SameType As Boolean) As Integer
+        Dim Current As Integer = Math.Abs(Index)
+        Dim Found As Integer = Current
+        For I As Integer = 1 To MaxJctIndex
+            If I = Current OrElse JctObj(I) Is Nothing Then Continue For
+            If SameType AndAlso JctObj(I).JctType <> JctObj(Current).JctType Then Continue For
+            If Index > 0 Then
+                If JctObj(I).Number > JctObj(Current).Number AndAlso (Found = Current OrElse JctObj(I).Number < JctObj(Found).Number) Then Found = I
+            ElseIf JctObj(I).Number < JctObj(Current).Number AndAlso (Found = Current OrElse JctObj(I).Number > JctObj(Found).Number) Then
+                Found = I
+            End If
+        Next
+        Return Found
+    End Function
+
+    ''' <summary>A new junction takes the elevation last entered, when the preference to do so (ElevationSpecified 2) is set.</summary>
+    Friend Sub SetLastElevationData(ByVal Combo As AFTComboBox, ByVal Text As TextBox)
+        If ParameterData.ElevationSpecified <> 2 Then Exit Sub
+        If Change_ComboBox_ListIndex(Combo, ParameterData.LastElevationUnits) Then Text.Text = CStr(ParameterData.LastElevation)
+    End Sub
+
+    ''' <summary>0 loads head (length) units, 1 pressure units.</summary>
+    Friend Sub LoadInitialPressureUnits(ByVal PressureType As Integer, ByVal Combo As AFTComboBox, ByVal Unused As Boolean)
+        If PressureType = 0 Then
+            Load_Length_Units(Combo)
+        Else
+            Load_Pressure_Units(Combo)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Refuses an empty or non-integer junction number, and one another junction of the model
+    ''' already has.
+    ''' </summary>
+    Friend Sub ChkJctNum(ByVal Form As iCommonJunctionForm, ByRef ErrorFlag As Boolean)
+        Dim Text As String = Trim(Form.cTXT_JctNumber.Text)
+        Dim Message As String = ""
+        If Not IsNumeric(Text) OrElse CDbl(Text) <> Int(CDbl(Text)) OrElse CDbl(Text) < 1 Then
+            Message = "The junction number must be a whole number greater than 0."
+        Else
+            For I As Integer = 1 To MaxJctIndex
+                If I <> Form.cCurrentJctIndex AndAlso JctObj(I) IsNot Nothing AndAlso JctObj(I).Number = CInt(Text) Then
+                    Message = "Junction number " & Text & " is already used. Please enter another number."
+                End If
+            Next
+        End If
+        If Message <> "" Then RefuseEntry(Form.cTXT_JctNumber, Message, ErrorFlag)
+    End Sub
+
+    ''' <summary>A pressure (or, when IsPressure is False, a head) must be a number; an absolute pressure cannot be negative. Empty is allowed.</summary>
+    Friend Sub CheckSpecWinPressure(ByVal Text As TextBox, ByVal Combo As AFTComboBox, ByVal Description As String, ByRef ErrorFlag As Boolean, ByVal IsPressure As Boolean)
+        If Len(Text.Text) = 0 Then Exit Sub
+        If Not IsNumeric(Text.Text) Then
+            RefuseEntry(Text, "Improper entry for " & Description & ".", ErrorFlag)
+        ElseIf IsPressure AndAlso ConvertPressure(CDbl(Text.Text), Combo.Text, "psia") < 0 Then
+            RefuseEntry(Text, "Negative absolute pressures are not physically possible." & vbCrLf & " Please enter a new pressure for the " & Description & ".", ErrorFlag)
+        End If
+    End Sub
+
+    ''' <summary>A temperature must be a number at or above absolute zero. Empty is allowed.</summary>
+    Friend Sub CheckSpecWinTemperature(ByVal Text As TextBox, ByVal Combo As AFTComboBox, ByRef ErrorFlag As Boolean)
+        If Len(Text.Text) = 0 Then Exit Sub
+        If Not IsNumeric(Text.Text) Then
+            RefuseEntry(Text, "Improper entry for temperature.", ErrorFlag)
+        ElseIf ConvertTemperature(CDbl(Text.Text), Combo.Text, "deg. R") < 0 Then
+            RefuseEntry(Text, "Temperatures below absolute zero are not physically possible.", ErrorFlag)
+        End If
+    End Sub
+
+    ' Tells why an entry is refused, puts the focus on it and sets ErrorFlag.
+    Private Sub RefuseEntry(ByVal Text As TextBox, ByVal Message As String, ByRef ErrorFlag As Boolean)
+        ShowMessage(Message, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Text.FindForm(), -1, MessageBoxDefaultButton.Button1, Nothing)
+        If Text.Enabled And Text.Visible Then Text.Focus()
+        ErrorFlag = True
+    End Sub
+
+    ''' <summary>After an editor's OK: the junction's pipes are joined again and the model counts as changed.</summary>
+    Friend Sub DoFinalJctSpecXfer(ByVal JctIndex As Integer)
+        JctObj(JctIndex).SetConnectedPipes(False)
+        ModelSavedFlag = False
+    End Sub
+
+    ''' <summary>Sizes a table for NumPoints rows of data, at least the preference's number of rows, after its FixedRows header rows.</summary>
+    Friend Sub ResetMaxGridRowsOnDataLoad(ByVal Grid As C1FlexGridClassic, ByVal NumPoints As Integer, ByVal FixedRows As Integer, ByVal Unused As Boolean)
+        Grid.Rows = Math.Max(NumPoints, GeneralPref.MaxDataPointsInTables) + FixedRows
+    End Sub
+
+    ''' <summary>Writes an error of a junction editor to the error log of the program's data folder.</summary>
+    Friend Sub LogError(ByVal ModuleName As String, ByVal ProcedureName As String, Optional ByVal Number As Integer = 0, Optional ByVal Description As String = "", Optional ByVal Source As String = "")
+        Try
+            IO.File.AppendAllText(IO.Path.Combine(IO.Path.GetTempPath(), "CodeBaseErrors.log"), $"{Now:u} {ModuleName}.{ProcedureName}: {Number} {Description} {Source}{vbCrLf}")
+        Catch ex As Exception
+        End Try
+    End Sub
+
+End Module
+
+Partial Module CompData
+    ''' <summary>With ElevationSpecified 2 a new junction takes the elevation last entered in an editor.</summary>
+    Partial Structure ParameterSpecs
+        Dim ElevationSpecified As Integer
+        Dim LastElevation As Single
+        Dim LastElevationUnits As String
+    End Structure
 End Module
