@@ -249,6 +249,40 @@ Partial Module JUNCTION
         End Try
     End Sub
 
+    ''' <summary>How a jet pump's supply flow is given.</summary>
+    Friend Enum SuppliedFlowTypeEnum As Integer
+        suppliedflowVolumetric = 0
+        suppliedflowMass = 1
+    End Enum
+
+    ''' <summary>How a jet pump's supply pressure is given.</summary>
+    Friend Enum SuppliedPressureTypeEnum As Integer
+        suppliedpressureHead = 0
+        suppliedpressurePressure = 1
+    End Enum
+
+    ''' <summary>
+    ''' Shows the points of Data (X against the Y values of group 1) in a graph window beside
+    ''' Owner. Empty axis titles take the data's units.
+    ''' </summary>
+    Friend Sub DisplayQuickGraphData(ByVal Owner As Form, ByVal Data As CRawDataSet, ByVal XTitle As String, ByVal YTitle As String, ByVal Title As String, ByVal Unused1 As Integer, ByVal Unused2 As String, ByVal Unused3 As String, ByVal Unused4 As String, ByVal Unused5 As Single, ByVal Unused6 As Single, ByVal Unused7 As Single, ByVal Unused8 As Single, ByVal Unused9 As Single)
+        Dim GraphForm As New QuickGraphForm
+        Dim Points As New DevExpress.XtraCharts.Series(Title, DevExpress.XtraCharts.ViewType.Line)
+        For Row As Integer = 1 To Data.NumDataPoints
+            Points.Points.Add(New DevExpress.XtraCharts.SeriesPoint(Data.XValue(Row), Data.YValue(Row, 1)))
+        Next
+        With GraphForm
+            .Text = Title
+            .LBL_Text_0.Text = Title
+            .GRA_Curve.SetDefaultStyle(True)
+            .GRA_Curve.Series.Clear()
+            .GRA_Curve.Series.Add(Points)
+            .GRA_Curve.AxisX.Title.Text = If(XTitle = "", Data.XUnits, XTitle)
+            .GRA_Curve.AxisY.Title.Text = If(YTitle = "", Data.YUnits(1), YTitle)
+            .Show(Owner)
+        End With
+    End Sub
+
 End Module
 
 Partial Module CompData
