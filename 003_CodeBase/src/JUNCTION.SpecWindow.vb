@@ -283,6 +283,41 @@ Partial Module JUNCTION
         End With
     End Sub
 
+    ''' <summary>Set when an editor changed what the workspace draws, so the host redraws it.</summary>
+    Friend GraphicsChange As Boolean
+
+    ''' <summary>Shows the numbers of the pipes joined to the editor's junction: upstream the pipe that ends at it, downstream the one that starts there; "None" where there is none.</summary>
+    Friend Sub SetPipeLabels(ByVal Form As iCommonJunctionForm, ByVal Unused As Boolean)
+        Form.cLBL_ConnectedPipe_Upstream.Text = "None"
+        Form.cLBL_ConnectedPipe_Downstream.Text = "None"
+        For I As Integer = 1 To MaxPipeIndex
+            If PipeObj(I) Is Nothing Then Continue For
+            If PipeObj(I).DownstreamJctIndex = Form.cCurrentJctIndex Then Form.cLBL_ConnectedPipe_Upstream.Text = CStr(PipeObj(I).Number)
+            If PipeObj(I).UpstreamJctIndex = Form.cCurrentJctIndex Then Form.cLBL_ConnectedPipe_Downstream.Text = CStr(PipeObj(I).Number)
+        Next
+    End Sub
+
+    ''' <summary>A change of the units under a custom junction's values ends the custom junction: the list goes back to "(None)".</summary>
+    Friend Sub ChkCustomVal(ByVal Combo As AFTComboBox)
+        If Combo.SelectedIndex > 0 Then Combo.SelectedIndex = 0
+    End Sub
+
+    ''' <summary>True when every field of DataString (fields parted by the separator of SepType) is empty.</summary>
+    Friend Function AreAllFieldsNull(ByVal DataString As String, ByVal SepType As Integer) As Boolean
+        For Each Field As String In DataString.Split(GetSepTypeCharacter(SepType))
+            If Trim(Field) <> "" Then Return False
+        Next
+        Return True
+    End Function
+
+    ''' <summary>Selects a junction (Index &gt; 0) or a pipe (Index &lt; 0) on the workspace; the others are deselected unless AddToSelection.</summary>
+    Friend Sub SelectObjectGraphics(ByVal Index As Integer, ByVal AddToSelection As Boolean)
+        For I As Integer = 1 To MaxJctIndex
+            If JctObj(I) IsNot Nothing AndAlso (Not AddToSelection Or I = Index) Then JctObj(I).Selected = (I = Index)
+        Next
+        GraphicsChange = True
+    End Sub
+
 End Module
 
 Partial Module CompData
@@ -292,4 +327,32 @@ Partial Module CompData
         Dim LastElevation As Single
         Dim LastElevationUnits As String
     End Structure
+
+    Friend Enum objtypesEnum As Integer
+        objtypeJct = 1
+        objtypePipe = 2
+    End Enum
+End Module
+
+Partial Module WORKMOD
+    Friend Enum PopUpConstants As Integer
+        popupSelectData = 0
+    End Enum
+
+    ''' <summary>The pop-up that shows an object's data while the right mouse button is held on its label.</summary>
+    Friend globalToolTip As New ToolTip
+
+    ''' <summary>Shows the number and name of pipe or junction Number just under Owner.</summary>
+    Friend Sub globalToolTipShow(ByVal ObjType As objtypesEnum, ByVal Number As Integer, ByVal Owner As Control, ByVal PopUp As PopUpConstants, ByVal Unused As Boolean)
+        Dim Text As String = ""
+        Dim Index As Integer
+        If ObjType = objtypesEnum.objtypePipe Then
+            Index = PipeIndexFromTag(Number)
+            If Index > 0 Then Text = "P" & CStr(PipeObj(Index).Number) & " " & PipeObj(Index).Name
+        Else
+            Index = JctIndexFromTag(Number)
+            If Index > 0 Then Text = JctObj(Index).NumberAndName(True, 1, False)
+        End If
+        If Text <> "" Then globalToolTip.Show(Text, Owner, 0, Owner.Height)
+    End Sub
 End Module
