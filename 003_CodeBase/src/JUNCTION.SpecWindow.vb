@@ -318,6 +318,63 @@ Partial Module JUNCTION
         GraphicsChange = True
     End Sub
 
+    ''' <summary>Pastes the clipboard's text (columns parted by tabs, rows by new lines) into a table from its current data cell on, adding rows as needed.</summary>
+    Friend Sub SpecWindowPasteMultipliers(ByVal Grid As C1FlexGridClassic)
+        If Not Clipboard.ContainsText() Then Exit Sub
+        Dim Lines() As String = Clipboard.GetText().Replace(vbCrLf, vbLf).TrimEnd(CChar(vbLf)).Split(CChar(vbLf))
+        Dim FirstRow As Integer = Math.Max(Grid.Row, 1)
+        Dim FirstCol As Integer = Math.Max(Grid.Col, 1)
+        If Grid.Rows < FirstRow + Lines.Length Then Grid.Rows = FirstRow + Lines.Length
+        For I As Integer = 0 To Lines.Length - 1
+            Dim Fields() As String = Lines(I).Split(CChar(vbTab))
+            For J As Integer = 0 To Math.Min(Fields.Length, Grid.Cols - FirstCol) - 1
+                Grid.TextMatrix(FirstRow + I, FirstCol + J) = Trim(Fields(J))
+            Next
+        Next
+    End Sub
+
+    ''' <summary>Copies a table's data rows (and with IncludeHeaders its units row) to the clipboard as tab-separated text.</summary>
+    Friend Sub SpecWindowCopyMultipliers(ByVal Grid As C1FlexGridClassic, ByVal IncludeHeaders As Boolean, ByVal NoRTF As Boolean)
+        Dim Text As New System.Text.StringBuilder
+        For Row As Integer = If(IncludeHeaders, 0, 1) To Grid.Rows - 1
+            Dim Fields As New List(Of String)
+            For Col As Integer = 1 To Grid.Cols - 1
+                Fields.Add(Grid.TextMatrix(Row, Col))
+            Next
+            If Fields.Exists(Function(Field) Field <> "") Then Text.AppendLine(String.Join(vbTab, Fields))
+        Next
+        If Text.Length > 0 Then Clipboard.SetText(Text.ToString())
+    End Sub
+
+    ''' <summary>Reads a text file picked by the user into a table: one row a line, values parted by tabs, commas or spaces.</summary>
+    Friend Sub SpecWindowImportMultipliers(ByVal Grid As C1FlexGridClassic, ByVal Mode As Integer)
+        With FORMMDI.CMDialogOpen
+            .Filter = "Text files (*.txt;*.csv)|*.txt;*.csv|All files (*.*)|*.*"
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
+            Dim Lines() As String = IO.File.ReadAllLines(.FileName)
+            Dim Row As Integer = 0
+            Grid.Clear(Global.C1.Win.C1FlexGrid.ClearFlags.Content, 1, 1, Grid.Rows - 1, Grid.Cols - 1)
+            For Each Line As String In Lines
+                Dim Fields() As String = Line.Split(New Char() {CChar(vbTab), ","c, " "c}, StringSplitOptions.RemoveEmptyEntries)
+                If Fields.Length = 0 Then Continue For
+                Row += 1
+                If Grid.Rows <= Row Then Grid.Rows = Row + 1
+                For Col As Integer = 1 To Math.Min(Fields.Length, Grid.Cols - 1)
+                    Grid.TextMatrix(Row, Col) = Fields(Col - 1)
+                Next
+            Next
+        End With
+    End Sub
+
+    ''' <summary>Adds a time offset the user enters to every time of a transient table (its first data column).</summary>
+    Friend Sub SpecWindowAddTimeOffset(ByVal Grid As C1FlexGridClassic, ByVal Owner As Form)
+        Dim Answer As String = InputBox("Time offset to add to all times (" & Grid.TextMatrix(0, 1) & "):", Owner.Text, "0")
+        If Not IsNumeric(Answer) Then Exit Sub
+        For Row As Integer = 1 To Grid.Rows - 1
+            If IsNumeric(Grid.TextMatrix(Row, 1)) Then Grid.TextMatrix(Row, 1) = CStr(CDbl(Grid.TextMatrix(Row, 1)) + CDbl(Answer))
+        Next
+    End Sub
+
 End Module
 
 Partial Module CompData
