@@ -375,6 +375,19 @@ Partial Module JUNCTION
         Next
     End Sub
 
+    ''' <summary>Lists the cost data applied to a junction; without a cost database none is.</summary>
+    Friend Sub FillJctCostInfo(ByVal List As AFTListBox, ByVal Jct As CJctCommon)
+        List.Items.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Marks the sizing tab with image 3 while the junction's cost counts (CostFlag above 0: in the
+    ''' cost report, or in the optimization as well).
+    ''' </summary>
+    Friend Sub CheckOptimizationOnTab(ByVal Tab As RENVEVIATabPage, ByVal OptimizeFlag As Integer, ByVal CostFlag As Integer, ByVal Unused As Integer)
+        Tab.ImageIndex = If(CostFlag > 0, 3, -1)
+    End Sub
+
 End Module
 
 Partial Module CompData
@@ -384,6 +397,8 @@ Partial Module CompData
         Dim LastElevation As Single
         Dim LastElevationUnits As String
     End Structure
+
+    Friend DesignAlertMgr As New CDesignAlertManager
 
     Friend Enum objtypesEnum As Integer
         objtypeJct = 1
@@ -397,7 +412,7 @@ Partial Module WORKMOD
     End Enum
 
     ''' <summary>The pop-up that shows an object's data while the right mouse button is held on its label.</summary>
-    Friend globalToolTip As New ToolTip
+    Friend globalToolTip As New PopUpToolTip
 
     ''' <summary>Shows the number and name of pipe or junction Number just under Owner.</summary>
     Friend Sub globalToolTipShow(ByVal ObjType As objtypesEnum, ByVal Number As Integer, ByVal Owner As Control, ByVal PopUp As PopUpConstants, ByVal Unused As Boolean)
@@ -410,6 +425,21 @@ Partial Module WORKMOD
             Index = JctIndexFromTag(Number)
             If Index > 0 Then Text = JctObj(Index).NumberAndName(True, 1, False)
         End If
-        If Text <> "" Then globalToolTip.Show(Text, Owner, 0, Owner.Height)
+        If Text <> "" Then globalToolTip.ShowBelow(Text, Owner)
     End Sub
 End Module
+
+''' <summary>The pop-up of object data: shown under a label, hidden again when the mouse button is released.</summary>
+Friend Class PopUpToolTip
+    Inherits ToolTip
+    Private LastOwner As Control
+
+    Friend Sub ShowBelow(ByVal Text As String, ByVal Owner As Control)
+        LastOwner = Owner
+        Show(Text, Owner, 0, Owner.Height)
+    End Sub
+
+    Friend Overloads Sub Hide()
+        If LastOwner IsNot Nothing Then Hide(LastOwner)
+    End Sub
+End Class
