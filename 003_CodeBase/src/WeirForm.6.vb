@@ -35,7 +35,7 @@ Partial Friend Class WeirForm
                 'Make sure that the parameters are initialized to default values if not defined in the dat file.
                 'This will be changed when the default response file is read.
 
-                CMB_WeirType.AFTListSetSelectedItem(.WeirType, True)
+                CMB_WeirType.AFTListSetSelectedItem(.WeirType)
 
                 ' Each value is written only when Change_ComboBox_ListIndex returns True.
                 ' Otherwise the text box keeps whatever it held before.
@@ -59,7 +59,7 @@ Partial Friend Class WeirForm
                     TXT_ChannelWidth.Text = CStr(.ChannelWidth)
                 End If
 
-                CMB_NumContractions.AFTListSetSelectedItem(.NumContractions, True)
+                CMB_NumContractions.AFTListSetSelectedItem(.NumContractions)
 
                 Changed = Change_ComboBox_ListIndex(CMB_UpstreamBottomElevation, .UpstreamBottomElevationUnits)
                 If Changed Then

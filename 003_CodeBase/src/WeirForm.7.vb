@@ -511,6 +511,8 @@ Partial Friend Class WeirForm
     Private Sub GRD_TransientData_FirstTransient_BeforeMouseDown(sender As Object, e As C1.Win.C1FlexGrid.BeforeMouseDownEventArgs) Handles GRD_TransientData_FirstTransient.BeforeMouseDown
         ' Right-click opens the edit menu. Cancel stops the grid from handling the click itself.
         If e.Button = Windows.Forms.MouseButtons.Right Then
+            ' The area grids' menus hide the time offset item, which the transient tables use.
+            mAddTime.Visible = True
             mEditGrid.Show(sender, e.X, e.Y)
             e.Cancel = 1
         End If
@@ -524,6 +526,7 @@ Partial Friend Class WeirForm
 
     Private Sub GRD_TransientData_SecondTransient_BeforeMouseDown(sender As Object, e As C1.Win.C1FlexGrid.BeforeMouseDownEventArgs) Handles GRD_TransientData_SecondTransient.BeforeMouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
+            mAddTime.Visible = True
             mEditGrid.Show(sender, e.X, e.Y)
             e.Cancel = 1
         End If
