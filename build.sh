@@ -39,6 +39,9 @@ projects=(
   # Common, CompData, ReadMod and Units to come into the build):
   # examples/HostExample/HostExample.vbproj
   # tests/CodeBase.Model.Tests/CodeBase.Model.Tests.vbproj
+  # issue 8: builds once WeirForm*, JetPumpForm* and their helpers are in CodeBase (they wait for
+  # the same base modules and the model classes):
+  # tests/CodeBase.Junction.Tests/CodeBase.Junction.Tests.vbproj
 )
 # net48 test assemblies run under mono.
 mono_tests=(
@@ -48,6 +51,7 @@ mono_tests=(
   tests/CodeBase.Licence.Tests/bin/Debug/net48/CodeBase.Licence.Tests.dll
   tests/CodeBase.Grid.Tests/bin/Debug/net48/CodeBase.Grid.Tests.dll
   # tests/CodeBase.Model.Tests/bin/Debug/net48/CodeBase.Model.Tests.dll   (issue 7, see above)
+  # tests/CodeBase.Junction.Tests/bin/Debug/net48/CodeBase.Junction.Tests.dll   (issue 8, see above)
 )
 # test projects run with dotnet test.
 dotnet_tests=(
