@@ -16,8 +16,9 @@ Partial Module JUNCTION
         End With
     End Sub
 
-    ''' <summary>Loads the data all junctions share into the editor: elevations, initial pressure and temperature, special condition, notes.</summary>
+    ''' <summary>Loads the data all junctions share into the editor: elevations (with their unit list), initial pressure and temperature, special condition, notes.</summary>
     Friend Sub LoadCommonJctData(ByVal Form As iCommonJunctionForm)
+        Load_Length_Units(Form.cCMB_ElevationUnits)
         With Form.cFormJCTObj
             If Change_ComboBox_ListIndex(Form.cCMB_ElevationUnits, .ElevationUnits) Then
                 Form.cTXT_Elevation.Text = CStr(.Elevation)
