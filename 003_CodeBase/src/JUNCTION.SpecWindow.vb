@@ -136,22 +136,6 @@ Partial Module JUNCTION
     End Function
 
     ''' <summary>
-    ''' Fills the same-as list with the model's other junctions of type JctType, each with its
-    ''' junction index.
-    ''' </summary>
-    Friend Sub LoadJctsIntoCombo(ByVal Combo As AFTComboBox, ByVal JctType As Integer, ByVal AnyType As Boolean, ByVal ExcludeNumber As Integer, ByVal Unused1 As Boolean, ByVal Unused2 As Boolean, ByVal WithName As Boolean, ByVal Unused3 As Boolean)
-        With Combo
-            .BindStart()
-            For I As Integer = 1 To MaxJctIndex
-                If JctObj(I) IsNot Nothing AndAlso (AnyType Or JctObj(I).JctType = JctType) AndAlso JctObj(I).Number <> ExcludeNumber Then
-                    .AFTListAdd(If(WithName, JctObj(I).NumberAndName(True, 1, False), "J" & CStr(JctObj(I).Number)), I)
-                End If
-            Next
-            .BindEnd()
-        End With
-    End Sub
-
-    ''' <summary>
     ''' The index of the junction after (or, for a negative index, before) junction Index in number
     ''' order; SameType keeps to the junction's type. The junction itself when there is no other.
     ''' </summary>
@@ -174,34 +158,6 @@ Partial Module JUNCTION
     Friend Sub SetLastElevationData(ByVal Combo As AFTComboBox, ByVal Text As TextBox)
         If ParameterData.ElevationSpecified <> 2 Then Exit Sub
         If Change_ComboBox_ListIndex(Combo, ParameterData.LastElevationUnits) Then Text.Text = CStr(ParameterData.LastElevation)
-    End Sub
-
-    ''' <summary>0 loads head (length) units, 1 pressure units.</summary>
-    Friend Sub LoadInitialPressureUnits(ByVal PressureType As Integer, ByVal Combo As AFTComboBox, ByVal Unused As Boolean)
-        If PressureType = 0 Then
-            Load_Length_Units(Combo)
-        Else
-            Load_Pressure_Units(Combo)
-        End If
-    End Sub
-
-    ''' <summary>
-    ''' Refuses an empty or non-integer junction number, and one another junction of the model
-    ''' already has.
-    ''' </summary>
-    Friend Sub ChkJctNum(ByVal Form As iCommonJunctionForm, ByRef ErrorFlag As Boolean)
-        Dim Text As String = Trim(Form.cTXT_JctNumber.Text)
-        Dim Message As String = ""
-        If Not IsNumeric(Text) OrElse CDbl(Text) <> Int(CDbl(Text)) OrElse CDbl(Text) < 1 Then
-            Message = "The junction number must be a whole number greater than 0."
-        Else
-            For I As Integer = 1 To MaxJctIndex
-                If I <> Form.cCurrentJctIndex AndAlso JctObj(I) IsNot Nothing AndAlso JctObj(I).Number = CInt(Text) Then
-                    Message = "Junction number " & Text & " is already used. Please enter another number."
-                End If
-            Next
-        End If
-        If Message <> "" Then RefuseEntry(Form.cTXT_JctNumber, Message, ErrorFlag)
     End Sub
 
     ''' <summary>A pressure (or, when IsPressure is False, a head) must be a number; an absolute pressure cannot be negative. Empty is allowed.</summary>
@@ -392,13 +348,6 @@ Partial Module JUNCTION
 End Module
 
 Partial Module CompData
-    ''' <summary>With ElevationSpecified 2 a new junction takes the elevation last entered in an editor.</summary>
-    Partial Structure ParameterSpecs
-        Dim ElevationSpecified As Integer
-        Dim LastElevation As Single
-        Dim LastElevationUnits As String
-    End Structure
-
     Friend DesignAlertMgr As New CDesignAlertManager
 
     Friend Enum objtypesEnum As Integer
