@@ -40,6 +40,9 @@ projects=(
   # Common, CompData, ReadMod and Units to come into the build):
   # examples/HostExample/HostExample.vbproj
   # tests/CodeBase.Model.Tests/CodeBase.Model.Tests.vbproj
+  # issue 8: builds once WeirForm*, JetPumpForm* and their helpers are in CodeBase (they wait for
+  # the same base modules and the model classes):
+  # tests/CodeBase.Junction.Tests/CodeBase.Junction.Tests.vbproj
 )
 # net48 test assemblies run under mono.
 mono_tests=(
@@ -50,6 +53,7 @@ mono_tests=(
   tests/CodeBase.Grid.Tests/bin/Debug/net48/CodeBase.Grid.Tests.dll
   tests/CodeBase.Fluid.Tests/bin/Debug/net48/CodeBase.Fluid.Tests.dll
   # tests/CodeBase.Model.Tests/bin/Debug/net48/CodeBase.Model.Tests.dll   (issue 7, see above)
+  # tests/CodeBase.Junction.Tests/bin/Debug/net48/CodeBase.Junction.Tests.dll   (issue 8, see above)
 )
 # test projects run with dotnet test.
 dotnet_tests=(
