@@ -810,7 +810,7 @@ Friend Class CJctWeir
 			If (COMPDATA.SystemData.VariableGExists = 0) Then
 				DensityToUse = .rho * COMPDATA.SystemData.Gravity * 0.0069444438888889
 			Else
-				DensityToUse = .rho * G * 0.0002158399718807119
+				DensityToUse = .rho * GlobalMod.G * 0.0002158399718807119
 			End If
 		End With
 		' Not on an Integer is bitwise, so only UseReferencePressure = -1 reaches the Else branch.
@@ -3062,11 +3062,11 @@ Friend Class CJctWeir
 					' This expression must stay identical to the one in UpdatePipeDepthData. A
 					' pipe above the liquid surface has a negative depth, and its pressure is
 					' clamped to 0.
-					mvarPipeHydroPressurePsid(1) = TankDensity * mvarPipeDepthFt(1) * G * 0.0069444438888889 / 32.17404
+					mvarPipeHydroPressurePsid(1) = TankDensity * mvarPipeDepthFt(1) * GlobalMod.G * 0.0069444438888889 / 32.17404
 					If (mvarPipeHydroPressurePsid(1) < 0.0) Then
 						mvarPipeHydroPressurePsid(1) = 0.0
 					End If
-					mvarPipeHydroPressurePsid(2) = TankDensity * mvarPipeDepthFt(2) * G * 0.0069444438888889 / 32.17404
+					mvarPipeHydroPressurePsid(2) = TankDensity * mvarPipeDepthFt(2) * GlobalMod.G * 0.0069444438888889 / 32.17404
 					If (mvarPipeHydroPressurePsid(2) < 0.0) Then
 						mvarPipeHydroPressurePsid(2) = 0.0
 					End If
@@ -3128,12 +3128,12 @@ Friend Class CJctWeir
 		' Uses the current liquid elevations with the pipe elevations from the last
 		' SetInitialElevationData, and clamps negative pressures to 0 in the same way.
 		mvarPipeDepthFt(1) = CDbl(Me.LiquidUpElevationFt - mvarPipeElevFt(1))
-		mvarPipeHydroPressurePsid(1) = TankDensity * mvarPipeDepthFt(1) * G * 0.0069444438888889 / 32.17404
+		mvarPipeHydroPressurePsid(1) = TankDensity * mvarPipeDepthFt(1) * GlobalMod.G * 0.0069444438888889 / 32.17404
 		If (mvarPipeHydroPressurePsid(1) < 0.0) Then
 			mvarPipeHydroPressurePsid(1) = 0.0
 		End If
 		mvarPipeDepthFt(2) = CDbl(Me.LiquidDownElevationFt - mvarPipeElevFt(2))
-		mvarPipeHydroPressurePsid(2) = TankDensity * mvarPipeDepthFt(2) * G * 0.0069444438888889 / 32.17404
+		mvarPipeHydroPressurePsid(2) = TankDensity * mvarPipeDepthFt(2) * GlobalMod.G * 0.0069444438888889 / 32.17404
 		If (mvarPipeHydroPressurePsid(2) < 0.0) Then
 			mvarPipeHydroPressurePsid(2) = 0.0
 		End If
