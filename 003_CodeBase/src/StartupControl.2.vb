@@ -222,7 +222,7 @@ Partial Friend Class StartupControl
 
                     ' When this returns False, the stored pressure is not shown, so a value is
                     ' never displayed against a unit other than the one it was saved with.
-                    If CommonControls.Change_ComboBox_ListIndex(Me.CMB_PressureUnits, RecentFluidList(selectedIndex).PressureUnits, False, False, False) Then
+                    If CompData.Change_ComboBox_ListIndex(Me.CMB_PressureUnits, RecentFluidList(selectedIndex).PressureUnits, False, False, False) Then
                         Me.TXT_Pressure.Text = RecentFluidList(selectedIndex).Pressure.ToString
                     Else
                         Me.TXT_Pressure.Text = ""
@@ -230,7 +230,7 @@ Partial Friend Class StartupControl
             End Select
 
             ' The same rule applies to temperature.
-            If CommonControls.Change_ComboBox_ListIndex(Me.CMB_TemperatureUnits, RecentFluidList(selectedIndex).TemperatureUnits, False, False, False) Then
+            If CompData.Change_ComboBox_ListIndex(Me.CMB_TemperatureUnits, RecentFluidList(selectedIndex).TemperatureUnits, False, False, False) Then
                 Me.TXT_Temperature.Text = RecentFluidList(selectedIndex).Temperature.ToString
             Else
                 Me.TXT_Temperature.Text = ""

@@ -117,9 +117,9 @@ Partial Friend Class SystemPropertiesForm_Fathom
             End Select
 
             'Initialize units parameters from SystemData file
-            Status = CommonControls.Change_ComboBox_ListIndex(CMB_DensityUnits, COMPDATA.SystemData.DensityUnits.Trim)
-            Status = CommonControls.Change_ComboBox_ListIndex(CMB_ViscosityUnits, COMPDATA.SystemData.ViscosityUnits.Trim)
-            Status = CommonControls.Change_ComboBox_ListIndex(CMB_VaporPressureUnits, COMPDATA.SystemData.VaporPressureUnits.Trim)
+            Status = CompData.Change_ComboBox_ListIndex(CMB_DensityUnits, COMPDATA.SystemData.DensityUnits.Trim)
+            Status = CompData.Change_ComboBox_ListIndex(CMB_ViscosityUnits, COMPDATA.SystemData.ViscosityUnits.Trim)
+            Status = CompData.Change_ComboBox_ListIndex(CMB_VaporPressureUnits, COMPDATA.SystemData.VaporPressureUnits.Trim)
 
             ' All database-specific loading depends on a non-empty name. When the name is empty,
             ' only the unspecified-fluid block further down sets the properties.
@@ -196,7 +196,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                             Select Case COMPDATA.SystemData.ProjectFluid(1).IndependentVariableType
                                 Case VAR_TEMPERATURE
                                     UpdateTemperatureRange()
-                                    Status = CommonControls.Change_ComboBox_ListIndex(CMB_TemperatureUnits, COMPDATA.SystemData.TemperatureUnits)
+                                    Status = CompData.Change_ComboBox_ListIndex(CMB_TemperatureUnits, COMPDATA.SystemData.TemperatureUnits)
                                     ' Temperature text and custom property transfer happen only
                                     ' when the saved units were found in the combo.
                                     If Status Then
@@ -206,7 +206,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
                                 Case VAR_PRESSURE
                                     UpdateTemperatureRange()
-                                    Status = CommonControls.Change_ComboBox_ListIndex(CMB_TemperatureUnits, COMPDATA.SystemData.TemperatureUnits)
+                                    Status = CompData.Change_ComboBox_ListIndex(CMB_TemperatureUnits, COMPDATA.SystemData.TemperatureUnits)
                                     If Status Then
                                         TXT_Temperature.Text = ToSTR(COMPDATA.SystemData.Temperature)
                                         Call TransferCustomPropertyData(CloseFormFlag)
@@ -214,7 +214,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
                                 Case VAR_NUMBERTYPES
                                     UpdateTemperatureRange()
-                                    Status = CommonControls.Change_ComboBox_ListIndex(CMB_TemperatureUnits, COMPDATA.SystemData.TemperatureUnits)
+                                    Status = CompData.Change_ComboBox_ListIndex(CMB_TemperatureUnits, COMPDATA.SystemData.TemperatureUnits)
                                     If Status Then
                                         TXT_Temperature.Text = ToSTR(COMPDATA.SystemData.Temperature)
                                         Call TransferCustomPropertyData(CloseFormFlag)
@@ -242,7 +242,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                             ' Pressure is not loaded for LDB fluids. The calculation check below
                             ' accepts an empty pressure for them.
                             If Not IsLDBFluid() Then
-                                Status = CommonControls.Change_ComboBox_ListIndex(CMB_PressureUnits, COMPDATA.SystemData.PressureUnits)
+                                Status = CompData.Change_ComboBox_ListIndex(CMB_PressureUnits, COMPDATA.SystemData.PressureUnits)
                                 If Status Then
                                     TXT_Pressure.Text = ToSTR(COMPDATA.SystemData.Pressure)
                                     ' The fluid's limits are copied before UpdateTemperatureRange
@@ -254,7 +254,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                                 End If
                             End If
 
-                            Status = CommonControls.Change_ComboBox_ListIndex(CMB_TemperatureUnits, COMPDATA.SystemData.TemperatureUnits)
+                            Status = CompData.Change_ComboBox_ListIndex(CMB_TemperatureUnits, COMPDATA.SystemData.TemperatureUnits)
                             If Status Then
                                 TXT_Temperature.Text = ToSTR(COMPDATA.SystemData.Temperature)
                             End If
@@ -298,7 +298,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
                         ArrangeControlStates()
 
-                        Status = CommonControls.Change_ComboBox_ListIndex(CMB_PressureUnits, COMPDATA.SystemData.PressureUnits)
+                        Status = CompData.Change_ComboBox_ListIndex(CMB_PressureUnits, COMPDATA.SystemData.PressureUnits)
                         If Status Then
                             TXT_Pressure.Text = ToSTR(COMPDATA.SystemData.Pressure)
                             ' Steam temperature limits are shown only after a pressure has been
@@ -306,7 +306,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                             Call ShowSteamCalcTempLimits()
                         End If
 
-                        Status = CommonControls.Change_ComboBox_ListIndex(CMB_TemperatureUnits, COMPDATA.SystemData.TemperatureUnits)
+                        Status = CompData.Change_ComboBox_ListIndex(CMB_TemperatureUnits, COMPDATA.SystemData.TemperatureUnits)
                         If Status Then
                             TXT_Temperature.Text = ToSTR(COMPDATA.SystemData.Temperature)
                         End If
@@ -381,21 +381,21 @@ Partial Friend Class SystemPropertiesForm_Fathom
                             ' types load a temperature and transfer Bayer data.
                             Select Case COMPDATA.SystemData.ProjectFluid(1).IndependentVariableType
                                 Case VAR_TEMPERATURE
-                                    Status = CommonControls.Change_ComboBox_ListIndex(CMB_TemperatureUnits, COMPDATA.SystemData.TemperatureUnits)
+                                    Status = CompData.Change_ComboBox_ListIndex(CMB_TemperatureUnits, COMPDATA.SystemData.TemperatureUnits)
                                     If Status Then
                                         TXT_Temperature.Text = ToSTR(COMPDATA.SystemData.Temperature)
                                         Call TransferBayerPropertyData(CloseFormFlag)
                                     End If
 
                                 Case VAR_PRESSURE
-                                    Status = CommonControls.Change_ComboBox_ListIndex(CMB_TemperatureUnits, COMPDATA.SystemData.TemperatureUnits)
+                                    Status = CompData.Change_ComboBox_ListIndex(CMB_TemperatureUnits, COMPDATA.SystemData.TemperatureUnits)
                                     If Status Then
                                         TXT_Temperature.Text = ToSTR(COMPDATA.SystemData.Temperature)
                                         Call TransferBayerPropertyData(CloseFormFlag)
                                     End If
 
                                 Case VAR_NUMBERTYPES
-                                    Status = CommonControls.Change_ComboBox_ListIndex(CMB_TemperatureUnits, COMPDATA.SystemData.TemperatureUnits)
+                                    Status = CompData.Change_ComboBox_ListIndex(CMB_TemperatureUnits, COMPDATA.SystemData.TemperatureUnits)
                                     If Status Then
                                         TXT_Temperature.Text = ToSTR(COMPDATA.SystemData.Temperature)
                                         Call TransferBayerPropertyData(CloseFormFlag)
@@ -413,14 +413,14 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
                         If TVW_ProjectFluids.Nodes.Count > 0 Then
                             ArrangeControlStates()
-                            Status = CommonControls.Change_ComboBox_ListIndex(CMB_PressureUnits, COMPDATA.SystemData.PressureUnits)
+                            Status = CompData.Change_ComboBox_ListIndex(CMB_PressureUnits, COMPDATA.SystemData.PressureUnits)
                             If Status Then
                                 TXT_Pressure.Text = ToSTR(COMPDATA.SystemData.Pressure)
                                 TempMaxTemperature = .MaxTemp
                                 TempMinTemperature = .MinTemp
                                 UpdateTemperatureRange()
                             End If
-                            Status = CommonControls.Change_ComboBox_ListIndex(CMB_TemperatureUnits, COMPDATA.SystemData.TemperatureUnits)
+                            Status = CompData.Change_ComboBox_ListIndex(CMB_TemperatureUnits, COMPDATA.SystemData.TemperatureUnits)
                             If Status Then
                                 TXT_Temperature.Text = ToSTR(COMPDATA.SystemData.Temperature)
                             End If
@@ -452,7 +452,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
             If .FluidType = FLUIDDBUNSPECIFIED Or
                     String.IsNullOrEmpty(.FluidName) Or
                     .FluidName = "None" Then
-                Status = CommonControls.Change_ComboBox_ListIndex(CMB_DensityUnits, COMPDATA.SystemData.DensityUnits.Trim)
+                Status = CompData.Change_ComboBox_ListIndex(CMB_DensityUnits, COMPDATA.SystemData.DensityUnits.Trim)
                 If Status Then
                     TXT_Density.Text = ToSTR(COMPDATA.SystemData.Density)
                     ' Selects the whole density text when the value is loaded.
@@ -462,7 +462,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                     If mvarFormUsageType <> FRMUSETYPEFUNC Then TXT_Density.Text = ""
                 End If
 
-                Status = CommonControls.Change_ComboBox_ListIndex(CMB_ViscosityUnits, COMPDATA.SystemData.ViscosityUnits.Trim)
+                Status = CompData.Change_ComboBox_ListIndex(CMB_ViscosityUnits, COMPDATA.SystemData.ViscosityUnits.Trim)
                 If Status Then
                     TXT_Viscosity.Text = ToSTR(COMPDATA.SystemData.Viscosity)
                 Else
@@ -470,7 +470,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                     If mvarFormUsageType <> FRMUSETYPEFUNC Then TXT_Viscosity.Text = ""
                 End If
 
-                Status = CommonControls.Change_ComboBox_ListIndex(CMB_VaporPressureUnits, COMPDATA.SystemData.VaporPressureUnits.Trim)
+                Status = CompData.Change_ComboBox_ListIndex(CMB_VaporPressureUnits, COMPDATA.SystemData.VaporPressureUnits.Trim)
                 If Status Then
                     TXT_VaporPressure.Text = ToSTR(COMPDATA.SystemData.VaporPressure)
                 Else
@@ -629,7 +629,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                         ' power-law model.
                         LocalNSLCurveType = VISC_MODEL_NSLPOWER
                         If UnitsExist(.ViscosityConstantUnits(NSL_POWER_COEFFICIENT)) Then
-                            Status = CommonControls.Change_ComboBox_ListIndex(CMB_ViscModelUnits_K, .ViscosityConstantUnits(NSL_POWER_COEFFICIENT))
+                            Status = CompData.Change_ComboBox_ListIndex(CMB_ViscModelUnits_K, .ViscosityConstantUnits(NSL_POWER_COEFFICIENT))
                             If Status Then
                                 TXT_ViscModelValue_K.Text = ToSTR(.ViscosityConstant(NSL_POWER_COEFFICIENT))
                             End If
@@ -655,7 +655,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                         End If
                         LocalNSLCurveType = VISC_MODEL_NSLPOWER
                         If UnitsExist(.ViscosityConstantUnits(NSL_POWER_COEFFICIENT)) Then
-                            Status = CommonControls.Change_ComboBox_ListIndex(CMB_ViscModelUnits_K, .ViscosityConstantUnits(NSL_POWER_COEFFICIENT))
+                            Status = CompData.Change_ComboBox_ListIndex(CMB_ViscModelUnits_K, .ViscosityConstantUnits(NSL_POWER_COEFFICIENT))
                             If Status Then
                                 TXT_ViscModelValue_K.Text = ToSTR(.ViscosityConstant(NSL_POWER_COEFFICIENT))
                             End If
@@ -663,7 +663,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                         ' Unlike Ellis, the power-law exponent has its own units combo and is
                         ' loaded only when those units exist.
                         If UnitsExist(.ViscosityConstantUnits(NSL_POWER_EXPONENT)) Then
-                            Status = CommonControls.Change_ComboBox_ListIndex(CMB_ViscModelUnits_n, .ViscosityConstantUnits(NSL_POWER_EXPONENT))
+                            Status = CompData.Change_ComboBox_ListIndex(CMB_ViscModelUnits_n, .ViscosityConstantUnits(NSL_POWER_EXPONENT))
                             If Status Then
                                 TXT_ViscModelValue_n.Text = ToSTR(.ViscosityConstant(NSL_POWER_EXPONENT))
                             End If
