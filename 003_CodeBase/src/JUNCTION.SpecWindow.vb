@@ -25,6 +25,13 @@ Partial Module JUNCTION
                 Form.cTXT_ElevationOut.Text = CStr(.ElevationOut)
             End If
             SetCheckBox(Form.cCHK_ElevationSame, Not .SecondElevationUsed)
+            ' An initial head is given in length units, any other initial pressure in pressure units;
+            ' checking the option loads its unit list.
+            If GetUnitIndex(0, .InitialPressureUnits) > 0 Then
+                Form.cOPT_InitialPressureHead.Checked = True
+            Else
+                Form.cOPT_InitialPressurePressure.Checked = True
+            End If
             If Change_ComboBox_ListIndex(Form.cCMB_InitialPressureUnits, .InitialPressureUnits) Then Form.cTXT_InitialPressure.Text = CStr(.InitialPressure)
             If Change_ComboBox_ListIndex(Form.cCMB_InitialTemperatureUnits, .InitialTemperatureUnits) Then Form.cTXT_InitialTemperature.Text = CStr(.InitialTemperature)
             If .SpecialCondition = specialconditionEnum.Specialconditiontypenone Then
@@ -160,22 +167,22 @@ Partial Module JUNCTION
         If Change_ComboBox_ListIndex(Combo, ParameterData.LastElevationUnits) Then Text.Text = CStr(ParameterData.LastElevation)
     End Sub
 
-    ''' <summary>A pressure (or, when IsPressure is False, a head) must be a number; an absolute pressure cannot be negative. Empty is allowed.</summary>
+    ''' <summary>A pressure (or, when IsPressure is False, a head) must be a number; a negative pressure entry must not be below absolute zero. Empty is allowed.</summary>
     Friend Sub CheckSpecWinPressure(ByVal Text As TextBox, ByVal Combo As AFTComboBox, ByVal Description As String, ByRef ErrorFlag As Boolean, ByVal IsPressure As Boolean)
         If Len(Text.Text) = 0 Then Exit Sub
         If Not IsNumeric(Text.Text) Then
             RefuseEntry(Text, "Improper entry for " & Description & ".", ErrorFlag)
-        ElseIf IsPressure AndAlso ConvertPressure(CDbl(Text.Text), Combo.Text, "psia") < 0 Then
+        ElseIf IsPressure AndAlso CDbl(Text.Text) < 0 AndAlso ConvertPressure(CDbl(Text.Text), Combo.Text, "psia") < 0 Then
             RefuseEntry(Text, "Negative absolute pressures are not physically possible." & vbCrLf & " Please enter a new pressure for the " & Description & ".", ErrorFlag)
         End If
     End Sub
 
-    ''' <summary>A temperature must be a number at or above absolute zero. Empty is allowed.</summary>
+    ''' <summary>A temperature must be a number; a negative entry must not be below absolute zero. Empty is allowed.</summary>
     Friend Sub CheckSpecWinTemperature(ByVal Text As TextBox, ByVal Combo As AFTComboBox, ByRef ErrorFlag As Boolean)
         If Len(Text.Text) = 0 Then Exit Sub
         If Not IsNumeric(Text.Text) Then
             RefuseEntry(Text, "Improper entry for temperature.", ErrorFlag)
-        ElseIf ConvertTemperature(CDbl(Text.Text), Combo.Text, "deg. R") < 0 Then
+        ElseIf CDbl(Text.Text) < 0 AndAlso ConvertTemperature(CDbl(Text.Text), Combo.Text, "deg. R") < 0 Then
             RefuseEntry(Text, "Temperatures below absolute zero are not physically possible.", ErrorFlag)
         End If
     End Sub
