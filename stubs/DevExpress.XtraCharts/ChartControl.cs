@@ -90,6 +90,20 @@ namespace DevExpress.XtraCharts
             return list;
         }
 
+        /// <summary>
+        /// MinorCount values between each two grid values: even steps on a linear axis, and on a log
+        /// axis even steps of the decade's first value (8 minor values give 2, 3 ... 9 times it).
+        /// </summary>
+        static List<double> MinorValues(Axis a, List<double> major)
+        {
+            var list = new List<double>();
+            int n = Math.Max(0, a.MinorCount);
+            for (int i = 0; i + 1 < major.Count; i++)
+                for (int k = 1; k <= n; k++)
+                    list.Add(a.Logarithmic ? major[i] * (1 + k * 9.0 / (n + 1)) : major[i] + k * (major[i + 1] - major[i]) / (n + 1));
+            return list;
+        }
+
         static string Label(double v) { return v.ToString("G6", CultureInfo.CurrentCulture); }
 
         /// <summary>Draws the whole chart into a graphics surface of the given size.</summary>
@@ -115,7 +129,13 @@ namespace DevExpress.XtraCharts
             using (var axisPen = new Pen(Color.DimGray))
             using (var text = new SolidBrush(ForeColor))
             {
-                foreach (var v in GridValues(ax, sx, plot.Width))
+                var majorX = GridValues(ax, sx, plot.Width);
+                foreach (var v in MinorValues(ax, majorX))
+                {
+                    float x = ToPixel(plot, v, sy.Item1, sx, sy).X;
+                    g.DrawLine(axisPen, x, plot.Bottom - (ax.Tickmarks.CrossAxis ? ax.Tickmarks.Length / 2 : 0), x, plot.Bottom + ax.Tickmarks.Length / 2);
+                }
+                foreach (var v in majorX)
                 {
                     float x = ToPixel(plot, v, sy.Item1, sx, sy).X;
                     g.DrawLine(grid, x, plot.Top, x, plot.Bottom);
@@ -124,7 +144,13 @@ namespace DevExpress.XtraCharts
                     var s = Label(v); var w = g.MeasureString(s, Font).Width;
                     g.DrawString(s, Font, text, x - w / 2, plot.Bottom + len + 1);
                 }
-                foreach (var v in GridValues(ay, sy, plot.Height))
+                var majorY = GridValues(ay, sy, plot.Height);
+                foreach (var v in MinorValues(ay, majorY))
+                {
+                    float y = ToPixel(plot, sx.Item1, v, sx, sy).Y;
+                    g.DrawLine(axisPen, plot.Left - ay.Tickmarks.Length / 2, y, plot.Left + (ay.Tickmarks.CrossAxis ? ay.Tickmarks.Length / 2 : 0), y);
+                }
+                foreach (var v in majorY)
                 {
                     float y = ToPixel(plot, sx.Item1, v, sx, sy).Y;
                     g.DrawLine(grid, plot.Left, y, plot.Right, y);
