@@ -2750,11 +2750,11 @@ Friend Class CJctWeir
 	Public Sub ParseJctTypeRestartData(ByRef DataString As String, ByRef IPos As Long, ByRef SepType As Integer, ByRef ErrFlag As Integer)
 		If EXE_Mode Then On Error Resume Next
 		Dim tempData As Double
-		GetDoubleData(DataString, IPos, SepType, tempData, ErrFlag)
+		GetSingleData(DataString, IPos, SepType, tempData, ErrFlag)
 		LiquidUpHeightFt = tempData
-		GetDoubleData(DataString, IPos, SepType, tempData, ErrFlag)
+		GetSingleData(DataString, IPos, SepType, tempData, ErrFlag)
 		LiquidDownHeightFt = tempData
-		GetDoubleData(DataString, IPos, SepType, FlowRateOut, ErrFlag)
+		GetSingleData(DataString, IPos, SepType, FlowRateOut, ErrFlag)
 		GetSingleData(DataString, IPos, SepType, LastPressure, ErrFlag)
 		GetIntegerData(DataString, IPos, SepType, StartIndex, ErrFlag) ' StartIndex added to Restart data
 	End Sub
@@ -3334,10 +3334,10 @@ Friend Class CJctWeir
 
 	''' <summary>
 	''' Replaces this junction's optimize flag and constraint list with a copy of those on the given
-	''' valve junction.
+	''' weir junction.
 	''' </summary>
-	Public Sub CopyOptimizationData(ByRef OtherValve As CJctValve)
-		Dim CopyValve As CJctValve
+	Public Sub CopyOptimizationData(ByRef OtherValve As CJctWeir)
+		Dim CopyValve As CJctWeir
 		Dim i, ConstraintCount As Integer
 		Dim tempString As String
 
