@@ -791,7 +791,7 @@ GetKeyError:      ' Cleanup After An Error Has Occured...
     ''' Joins a root chosen by rootPathType with a trimmed file name. Types 3, 6 and 7 and unknown
     ''' types leave the root empty, so the result becomes "\" plus the name.
     ''' </summary>
-    Function BuildFilePath(ByVal fileName As String, ByVal rootPathType As Integer, Optional ByVal pathType As Integer = 0) As String
+    Function BuildFilePath(ByVal fileName As String, Optional ByVal rootPathType As Integer = 1, Optional ByVal pathType As Integer = 0) As String
         BuildFilePath = "" ' Initialize function return value.
         Select Case rootPathType
             Case 1 ' Application path; this is a fully-specified path with trailing backslash.
@@ -1551,7 +1551,7 @@ ErrHandler:
     ''' <summary>
     ''' Empty or non-numeric text becomes 0, since False converts to 0.
     ''' </summary>
-    Friend Function CInteger(InString As String) As Integer
+    Friend Function CInteger(InString As String, Optional Unused As Boolean = False) As Integer
         If EXE_Mode Then : On Error Resume Next : End If
 
         Err.Number = False

@@ -779,7 +779,7 @@ Module elMod
     End Sub
 
     ''' <summary>
-    ''' With DebugTokens on, each line is also appended to Token.dbg in the data folder. The
+    ''' With DebugTokens on, each line is also appended to Token.dbg in the application folder. The
     ''' returned text always ends with CR LF.
     ''' </summary>
     Public Function AppendMessage(msg As String) As String
@@ -788,7 +788,7 @@ Module elMod
 
             nFF = FreeFile()
 
-            FileOpen(nFF, Common.BuildFilePath("Token.dbg", PathDirs.Data, 0), OpenMode.Append)
+            FileOpen(nFF, Common.BuildFilePath("Token.dbg", Common.FileType.Log, 0), OpenMode.Append)
             PrintLine(nFF, msg)
             FileClose(nFF)
         End If
@@ -1416,7 +1416,7 @@ Module elMod
 
                 nFF = FreeFile()
 
-                FileOpen(nFF, Common.BuildFilePath("Token.dbg", PathDirs.Data, 0), OpenMode.Append)
+                FileOpen(nFF, Common.BuildFilePath("Token.dbg", Common.FileType.Log, 0), OpenMode.Append)
                 PrintLine(nFF, "  Proxy Server Address = " & elProxyIP)
                 PrintLine(nFF, "  Proxy Server Port = " & elProxyPort)
                 PrintLine(nFF, "  Proxy Server UserName = " & elProxyUsername)

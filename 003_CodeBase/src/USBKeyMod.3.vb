@@ -42,7 +42,7 @@ Partial Module USBKeyMod
                 If CrefDat = "LASTKEY" Then Exit For
 
                 CheckSum = Common.CLong(CrefDat, False)
-                sChk1 = CodeBase.CommonNumbers.GetCRCValue(CrefDat)
+                sChk1 = CodeBase.Common.GetCRCValue(CrefDat)
                 CrefDat = CodeBase.ENCRYP.Crypt("D", CodeBase.ENCRYP.GetKey(2), EnCrypted(I))
 
                 sChk2 = Common.CLong(CrefDat, False)
@@ -93,7 +93,7 @@ Partial Module USBKeyMod
                 If CrefDat = "LASTKEY" Then Exit For
 
                 CheckSum = Common.CLong(CrefDat, False)
-                sChk1 = CodeBase.CommonNumbers.GetCRCValue(CrefDat)
+                sChk1 = CodeBase.Common.GetCRCValue(CrefDat)
                 CrefDat = CodeBase.ENCRYP.Crypt("D", CodeBase.ENCRYP.GetKey(2), EnCrypted(I))
 
                 sChk2 = Common.CLong(CrefDat, False)
@@ -190,7 +190,7 @@ Partial Module USBKeyMod
                 If CrefDat = "LASTKEY" Then Exit For
 
                 CheckSum = Common.CLong(CrefDat, False)
-                sChk1 = CodeBase.CommonNumbers.GetCRCValue(CrefDat)
+                sChk1 = CodeBase.Common.GetCRCValue(CrefDat)
                 CrefDat = CodeBase.ENCRYP.Crypt("D", CodeBase.ENCRYP.GetKey(2), EnCrypted(I))
 
                 sChk2 = Common.CLong(CrefDat, False)
@@ -427,7 +427,7 @@ Partial Module USBKeyMod
                 If CrefDat = "LASTKEY" Then Exit For
 
                 CheckSum = Common.CLong(CrefDat, False)
-                sChk1 = CodeBase.CommonNumbers.GetCRCValue(CrefDat)
+                sChk1 = CodeBase.Common.GetCRCValue(CrefDat)
                 CrefDat = CodeBase.ENCRYP.Crypt("D", CodeBase.ENCRYP.GetKey(2), EnCrypted(I))
 
                 sChk2 = Common.CLong(CrefDat, False)
@@ -615,7 +615,7 @@ Partial Module USBKeyMod
                 If CrefDat = "LASTKEY" Then Exit For
 
                 CheckSum = Common.CLong(CrefDat, False)
-                sChk1 = CodeBase.CommonNumbers.GetCRCValue(CrefDat)
+                sChk1 = CodeBase.Common.GetCRCValue(CrefDat)
                 CrefDat = CodeBase.ENCRYP.Crypt("D", CodeBase.ENCRYP.GetKey(2), EnCrypted(I))
 
                 sChk2 = Common.CLong(CrefDat, False)

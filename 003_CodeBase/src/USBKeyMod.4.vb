@@ -68,7 +68,7 @@ Partial Module USBKeyMod
 		' Example: version 5.2 gives "05.2", then "052". Taking the locale decimal symbol out
 		' keeps the three digits whatever the culture.
 		CodeVer = Format(COMMON.GetAppVersion(), "00.0")
-		CodeVer = ReplaceStringWithString(CodeVer, GetDecimalSymbol(), "")
+		CodeVer = Common.Replace(CodeVer, GetDecimalSymbol(), "")
 		
 		MemoryOffset = GetMemoryOffsetFromApp(FeatureNum)
 		
@@ -76,7 +76,7 @@ Partial Module USBKeyMod
 		' offsets count elements, not bytes.
 		For i = 0 To 2
 			file.FilePos = (MemoryOffset + i) * file.TypeSize(17)
-			bytData = CByte(AFTtoAsc(CodeVer.Substring(i, 1)))
+			bytData = CByte(AscB(CodeVer.Substring(i, 1)))
 			WriteStatus = file.WriteByte(bytData)
 			If (WriteStatus) Then
 				If DebugTokens Then PrintLine(FileNum, "Failed to write to memory location " & ToSTR(MemoryOffset + i) & ".")

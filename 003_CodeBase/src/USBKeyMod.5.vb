@@ -467,7 +467,7 @@ Partial Module USBKeyMod
                     AppVerStr = "10"
                     AppVerRun = 1
                 Case Else
-                    AppVerStr = Format(COMMON.GetAppNumber(""), "00")
+                    AppVerStr = Format(COMMON.GetAppNumber(), "00")
                     AppVerRun = COMMON.GetAppVersion("")
             End Select
             For VerByte = 1 To 3
@@ -628,7 +628,7 @@ Partial Module USBKeyMod
                 Select Case FeatureNum
                     Case renveviaHASPProdNumEnum.renveviaHASPProdNumFathom, renveviaHASPProdNumEnum.renveviaHASPProdNumArrow, renveviaHASPProdNumEnum.renveviaHASPProdNumImpulse, renveviaHASPProdNumEnum.renveviaHASPProdNumMercury, renveviaHASPProdNumEnum.renveviaHASPProdNumTitan, renveviaHASPProdNumEnum.renveviaHASPProdNumXStream
                         If COMMON.IsPrevAppRunning() Then
-                            COMMON.ShowMessage("Another instance of " & GlobalMod.AFTAppName & " is running. Only one can be run with a USB key.", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Nothing, -1, MessageBoxDefaultButton.Button1, Nothing)
+                            COMMON.ShowMessage("Another instance of " & GlobalMod.AFTAppName & " is running. Only one can be run with a USB key.", MsgBoxStyle.Exclamation, -1)
                             FeatureError = USBKeyMod.renveviaHASPErrorEnum.renveviaHASPErrorAlreadyRunning
                         End If
                 End Select
