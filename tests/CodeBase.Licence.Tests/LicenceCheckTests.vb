@@ -19,7 +19,7 @@ Public Class LicenceCheckTests
         Dim Msg As String = "", Status As CopyControl.cccheckEnum, ErrorCode, Users, Serial As Integer
         Dim KeyType As USBKeyMod.renveviaHASPKeyType
         LogIntoUSBKey(0, renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData, Msg, Status, ErrorCode, KeyType, Users, Serial, False)
-        Assert.NotEqual(CopyControl.cccheckEnum.cccheckTokenFound, Status)
+        Assert.Equal(CopyControl.cccheckEnum.cccheckNoToken, Status)
     End Sub
 
     <Fact>
