@@ -23,6 +23,7 @@ projects=(
   stubs/CrypKeyCOM7Lib/CrypKeyCOM7Lib.csproj
   stubs/C1.Win.C1FlexGrid/C1.Win.C1FlexGrid.csproj
   stubs/C1.Win.C1FlexGrid.Classic/C1.Win.C1FlexGrid.Classic.csproj
+  stubs/ArrowAPIService/ArrowAPIService.csproj
   004_IQTransfer/src/IQTransfer.vbproj
   001_CodeBase/src/eLManager.csproj
   002_CodeBase/src/CodeBase.vbproj
@@ -33,6 +34,7 @@ projects=(
   tests/CodeBase.Licence.Tests/CodeBase.Licence.Tests.vbproj
   tests/CodeBase.Grid.Tests/CodeBase.Grid.Tests.vbproj
   tests/CodeBase.Fluid.Tests/CodeBase.Fluid.Tests.vbproj
+  tests/CodeBase.Dialogs.Tests/CodeBase.Dialogs.Tests.vbproj
   007_ParametricDataDotNetStandard/src/ParametricDataDotNetStandard.csproj
   005_Viewer/src/Viewer.csproj
   tests/ParametricData.Tests/ParametricData.Tests.csproj
@@ -52,6 +54,7 @@ mono_tests=(
   tests/CodeBase.Licence.Tests/bin/Debug/net48/CodeBase.Licence.Tests.dll
   tests/CodeBase.Grid.Tests/bin/Debug/net48/CodeBase.Grid.Tests.dll
   tests/CodeBase.Fluid.Tests/bin/Debug/net48/CodeBase.Fluid.Tests.dll
+  tests/CodeBase.Dialogs.Tests/bin/Debug/net48/CodeBase.Dialogs.Tests.dll
   # tests/CodeBase.Model.Tests/bin/Debug/net48/CodeBase.Model.Tests.dll   (issue 7, see above)
   # tests/CodeBase.Junction.Tests/bin/Debug/net48/CodeBase.Junction.Tests.dll   (issue 8, see above)
 )

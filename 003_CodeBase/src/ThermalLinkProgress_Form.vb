@@ -120,7 +120,7 @@ Partial Class ThermalLinkProgress_Form
         Dim RENVEVIAApis As New AFTAPI.AFTAPIService()
         Dim ArrowAPIs As New AFTAPIClient()
         RENVEVIAApis.AFTAPICancelRun()
-        RENVEVIAApis.AFTAPICancelRun()
+        ArrowAPIs.AFTAPICancelRun()
         Me.Close()
     End Sub
     Private Sub BTN_ViewOutput_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles BTN_ViewOutput.Click
