@@ -216,7 +216,7 @@ Public Class ModelDiagnostics
     Private Sub RunTests()
 
         'General Solution Control
-        Dim SolutionDataDefaults As SolutionInfo
+        Dim SolutionDataDefaults As CSolutionControl
         ' Defaults are loaded into a local copy, and each "modified" test compares the live
         ' SolutionData field by field against it.
         LoadSolutionCtrlPrefDefaults(SolutionDataDefaults)
@@ -659,21 +659,21 @@ Public Class ModelDiagnostics
         Return (((SolutionData.FlowType <> ToleranceTypeEnum.Absolute) AndAlso (SolutionData.FlowRelaxation < 10.1 * SolutionData.RelFlow)) OrElse ((SolutionData.PressureType <> ToleranceTypeEnum.Absolute) AndAlso (SolutionData.PressureRelaxation < 10.1 * SolutionData.RelPressure)))
     End Function
 
-    Private Function DIAG_Gen_PressureTolerance(ByVal SolutionDataDefaults As SolutionInfo) As Boolean
+    Private Function DIAG_Gen_PressureTolerance(ByVal SolutionDataDefaults As CSolutionControl) As Boolean
         Return (SolutionDataDefaults.PressureType <> SolutionData.PressureType OrElse SolutionDataDefaults.RelPressure <> SolutionData.RelPressure)
     End Function
 
-    Private Function DIAG_Gen_FlowTolerance(ByVal SolutionDataDefaults As SolutionInfo) As Boolean
+    Private Function DIAG_Gen_FlowTolerance(ByVal SolutionDataDefaults As CSolutionControl) As Boolean
         Return (SolutionDataDefaults.FlowType <> SolutionData.FlowType OrElse SolutionDataDefaults.RelFlow <> SolutionData.RelFlow)
     End Function
 
-    Private Function DIAG_Gen_TemperatureTolerance(ByVal SolutionDataDefaults As SolutionInfo) As Boolean
+    Private Function DIAG_Gen_TemperatureTolerance(ByVal SolutionDataDefaults As CSolutionControl) As Boolean
         ' This is flagged only when heat transfer is modeled, so an altered temperature tolerance
         ' in a model without heat transfer passes.
         Return (IsHeatTransferModeled() AndAlso (SolutionDataDefaults.TemperatureEnthalpyType <> SolutionData.TemperatureEnthalpyType OrElse SolutionDataDefaults.RelTemperatureEnthalpy <> SolutionData.RelTemperatureEnthalpy))
     End Function
 
-    Private Function DIAG_Gen_ConcentrationTolerance(ByVal SolutionDataDefaults As SolutionInfo) As Boolean
+    Private Function DIAG_Gen_ConcentrationTolerance(ByVal SolutionDataDefaults As CSolutionControl) As Boolean
         Return (SolutionDataDefaults.ConcentrationType <> SolutionData.ConcentrationType OrElse SolutionDataDefaults.RelConcentration <> SolutionData.RelConcentration)
     End Function
 
@@ -681,7 +681,7 @@ Public Class ModelDiagnostics
         Return (SolutionData.RelaxationType <> RelaxationTypeEnum.Automatic)
     End Function
 
-    Private Function DIAG_Gen_IterationLimitsModified(ByVal SolutionDataDefaults As SolutionInfo) As Boolean
+    Private Function DIAG_Gen_IterationLimitsModified(ByVal SolutionDataDefaults As CSolutionControl) As Boolean
         Return (SolutionDataDefaults.MaxIterations <> SolutionData.MaxIterations OrElse
                 SolutionDataDefaults.MaxIterBetweenFlowChangeLowering <> SolutionData.MaxIterBetweenFlowChangeLowering)
     End Function
@@ -700,7 +700,7 @@ Public Class ModelDiagnostics
         Return (SolutionData.MaxMinTemperatureLimitUnits <> "None")
     End Function
 
-    Private Function DIAG_Gen_AdvancedParametersModified(ByVal SolutionDataDefaults As SolutionInfo) As Boolean
+    Private Function DIAG_Gen_AdvancedParametersModified(ByVal SolutionDataDefaults As CSolutionControl) As Boolean
         Dim ReturnValue As Boolean = False
         If SolutionDataDefaults.FlowBalance <> SolutionData.FlowBalance OrElse SolutionDataDefaults.EnergyBalance <> SolutionData.EnergyBalance Then
             ReturnValue = True
@@ -709,7 +709,7 @@ Public Class ModelDiagnostics
         Return ReturnValue
     End Function
 
-    Private Function DIAG_Gen_HeatTransferSectioningModified(ByVal SolutionDataDefaults As SolutionInfo) As Boolean
+    Private Function DIAG_Gen_HeatTransferSectioningModified(ByVal SolutionDataDefaults As CSolutionControl) As Boolean
         Return (SolutionDataDefaults.NumHEXThermSections <> SolutionData.NumHEXThermSections OrElse
                 SolutionDataDefaults.NumPipeThermSections <> SolutionData.NumPipeThermSections)
     End Function
