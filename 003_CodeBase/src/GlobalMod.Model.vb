@@ -90,6 +90,23 @@ Partial Module GlobalMod
     Friend Const CodeBaseTPIndependent As Integer = 1
     Friend Const CodeBaseTXTCIndependent As Integer = 2
 
+    ''' <summary>
+    ''' Bound types of Common.CheckParameterMagnitude, under the names the dialogs use: 0 makes the
+    ''' bound inclusive, 1 exclusive, 2 turns it off.
+    ''' </summary>
+    Friend Enum magnitudeValueTypeEnum As Integer
+        GreaterThanOrEqualTo = 0
+        notLessThan = 0
+        notMoreThan = 0
+        magnitudeValueGreaterThanOrEqualToTypeEnum = 0
+        magnitudeValueLessThanOrEqualToTypeEnum = 0
+        GreaterThan = 1
+        magvaluetypeIsGreaterThan = 1
+        MUST_BE_GREATER_THAN = 1
+        magvaluetypeCannotBeNegative = 2
+        AND_THIS_VALUE = 2
+    End Enum
+
     ''' <summary>Gravitational acceleration, ft/s2, where the model has a variable gravity.</summary>
     Friend G As Single = 32.17404F
 
