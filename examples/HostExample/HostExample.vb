@@ -8,7 +8,7 @@
 ''' </summary>
 Module HostExample
 
-    Private ReadOnly Dialogs As String() = {"weir", "jetpump", "system", "pipefluid", "groupfluid", "groups", "startup", "diagnostics", "nfpa", "pumpexchange", "pumpgraph", "thermallink"}
+    Private ReadOnly Dialogs As String() = {"weir", "jetpump", "system", "pipefluid", "groupfluid", "groups", "startup", "diagnostics", "nfpa", "pumpexchange", "pumpgraph", "iqwait", "thermallink"}
 
     Function Main(ByVal Args() As String) As Integer
         BuildModel()
@@ -106,6 +106,8 @@ Module HostExample
                 Return ShowVia("AEXDataTransferForm", Nothing)
             Case "pumpgraph"
                 Return ShowVia("PumpGraphForm", "ShowForm")
+            Case "iqwait"
+                Return ShowVia("IntelliquipWait", Nothing)
             Case Else
                 Return ShowVia("ThermalLinkProgress_Form", Nothing)
         End Select
