@@ -597,7 +597,8 @@ Module Common
     ''' The first two characters of AppVersion form the application number, or 0 is used when the
     ''' version does not parse to a positive value.
     ''' </summary>
-    Friend Function GetAppNumber() As Integer
+    Friend Function GetAppNumber(Optional ByVal CheckString As Object = "") As Integer
+        If Len(CheckString) > 0 Then Return CInt(Left(CheckString, 2))
         If CSingle(AppVersion) > 0 Then
             GetAppNumber = CInt(Left(AppVersion, 2))
         Else
@@ -791,7 +792,12 @@ GetKeyError:      ' Cleanup After An Error Has Occured...
     ''' Joins a root chosen by rootPathType with a trimmed file name. Types 3, 6 and 7 and unknown
     ''' types leave the root empty, so the result becomes "\" plus the name.
     ''' </summary>
-    Function BuildFilePath(ByVal fileName As String, ByVal rootPathType As Integer, Optional ByVal pathType As Integer = 0) As String
+    ''' <summary>The root path types of BuildFilePath that have a name.</summary>
+    Friend Enum FileType As Integer
+        Log = 5
+    End Enum
+
+    Function BuildFilePath(ByVal fileName As String, Optional ByVal rootPathType As Integer = APP_DIR, Optional ByVal pathType As Integer = 0) As String
         BuildFilePath = "" ' Initialize function return value.
         Select Case rootPathType
             Case 1 ' Application path; this is a fully-specified path with trailing backslash.
@@ -1530,6 +1536,16 @@ ErrHandler:
         Next i
     End Sub
 
+    ''' <summary>Sorts AString's elements 0 to Size in place.</summary>
+    Friend Sub Sort_String_Array(ByVal AString() As String, ByVal Size As Integer)
+        Array.Sort(AString, 0, Size + 1, StringComparer.Ordinal)
+    End Sub
+
+    ''' <summary>The whole number nearest to Value.</summary>
+    Friend Function NearInteger(ByVal Value As Object, Optional ByVal Unused As Boolean = False) As Integer
+        Return CInt(Math.Round(CDbl(Value)))
+    End Function
+
     Friend Function GetPosOfNthCharacter(InString As String, CharToFind As String, NumToFind As Integer) As Integer
         Dim i As Integer
         Dim Position As Integer
@@ -1579,6 +1595,22 @@ ErrHandler:
             MsgBox(msg, IconType, AFTAppName)
         End If
     End Sub
+
+    ''' <summary>The message box with the standard caption, its buttons, icon and default button, over Owner.</summary>
+    Friend Function ShowMessage(ByVal msg As String, ByVal Buttons As MessageBoxButtons, ByVal Icon As MessageBoxIcon, Optional ByVal Owner As IWin32Window = Nothing, Optional ByVal HelpContextID As Integer = -1, Optional ByVal DefaultButton As MessageBoxDefaultButton = MessageBoxDefaultButton.Button1, Optional ByVal HelpKeyword As String = Nothing) As DialogResult
+        Cursor.Current = Cursors.Default
+        Return MessageBox.Show(Owner, msg, AFTAppName, Buttons, Icon, DefaultButton)
+    End Function
+
+    ''' <summary>Shows an exception's message (and Extra, where given) with the standard caption.</summary>
+    Friend Sub ShowMessage(ByVal ex As Exception, ByVal Owner As IWin32Window, ByVal Extra As String)
+        ShowMessage(Trim(ex.Message & " " & Extra), MessageBoxButtons.OK, MessageBoxIcon.Error, Owner)
+    End Sub
+
+    ''' <summary>OrigString with every FindString replaced by ReplaceWith (an empty ReplaceWith removes it).</summary>
+    Friend Function ReplaceStringWithString(ByVal OrigString As String, ByVal FindString As String, ByVal ReplaceWith As String) As String
+        Return OrigString.Replace(FindString, ReplaceWith)
+    End Function
 
 #End Region
 

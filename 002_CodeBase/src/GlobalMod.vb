@@ -295,7 +295,7 @@ Module GlobalMod
     ''' caller. If FileNum is 0, a file is opened in Append mode, written once and closed. Any other
     ''' FileNum must already be open for output, and it is left open for the caller.
     ''' </summary>
-    Friend Sub WriteDebugLineToFile(ByRef DebugLine As String, ByVal FileNum As Integer, Optional ByRef FileName As String = "", Optional ByRef PathType As Integer = APP_DIR, Optional WriteToLogFile As Integer = 0)
+    Friend Sub WriteDebugLineToFile(ByRef DebugLine As String, ByVal FileNum As Integer, Optional ByRef FileName As String = "", Optional ByRef PathType As Integer = APP_DIR, Optional WriteToLogFile As Integer = 0, Optional Unused As Boolean = False)
         'This routine writes a debug line to the specified file
         '  if FileNum is 0, then a message is written to the "General" debug file
         '  in this case, the user-specified FileName is used if it is present.

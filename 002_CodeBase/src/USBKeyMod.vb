@@ -3,6 +3,12 @@ Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Partial Friend Module USBKeyMod
 
+    ''' <summary>The key's data files: the protection file (65520) and the user-count file (65522).</summary>
+    Friend Enum HASPAppFileOpsIDs As Integer
+        PlantProtectionFileID = 65520
+        CurrencyScaleFileID = 65522
+    End Enum
+
     ''' <summary>
     ''' These values are the feature numbers passed to FromProgNumFeature. They also set each
     ''' feature's user-count slot, at (value-1)*4 in file 65522, so changing a value moves both.

@@ -97,6 +97,7 @@ Partial Module Units
         WeightflowStiffness = -2 'not a family of this program
         Pressure = UNIT_TYPE_PRESSURE
         Temperature = UNIT_TYPE_TEMPERATURE
+        Density = UNIT_TYPE_DENSITY
     End Enum
 
     Friend Enum TUnitState

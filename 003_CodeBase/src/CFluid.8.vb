@@ -193,8 +193,8 @@ Partial Friend Class CFluid
 
                         Dim ans1 As Boolean
 
-                        ans1 = IsUnitsInFamily(UNIT_FAMILY.Density, mvarRawDataSet.YUnits(3))
-                        Dim ans2 As Boolean = IsUnitsInFamily(UNIT_FAMILY.Density, mvarRawDataSet.YUnits(4))
+                        ans1 = IsUnitsInFamily(UnitFamilies.Density, mvarRawDataSet.YUnits(3))
+                        Dim ans2 As Boolean = IsUnitsInFamily(UnitFamilies.Density, mvarRawDataSet.YUnits(4))
 
                         If ans1 And ans2 Then
                             IsI4FluidFormat = True

@@ -358,8 +358,8 @@ Partial Module CompData
     Friend DesignAlertMgr As New CDesignAlertManager
 
     Friend Enum objtypesEnum As Integer
-        objtypeJct = 1
-        objtypePipe = 2
+        objtypeJct = OT_JUNCTION
+        objtypePipe = OT_PIPE
     End Enum
 End Module
 

@@ -4,10 +4,6 @@
 ''' </summary>
 Friend Module SortMod
 
-    Friend Enum objtypesEnum As Integer
-        objtypeJct = OT_JUNCTION
-    End Enum
-
     Friend Enum sortsetEnum As Integer
         sortsetJctType
     End Enum

@@ -22,20 +22,6 @@ Imports MatrixWrapper
 Partial Friend Class SystemPropertiesForm_Fathom
     Inherits System.Windows.Forms.Form
 
-    Private Enum formmodeEnum As Integer
-        formmodeNormal = 0
-        formmodeSimpleSlurry = 1
-        formmodeAdvancedSlurry = 2
-    End Enum
-    ''' <summary>
-    ''' Values start at 1, so an unset mvarFormUsageType (0) matches no usage and
-    ''' TransferATKFInfo then writes nothing.
-    ''' </summary>
-    Private Enum formusageEnum As Integer
-        formusageSystemProperties = 1
-        formusagePipeProperties = 2
-        formusageGroupProperties = 3
-    End Enum
 
 #Region "UserDefault_Bar_Click"
 

@@ -37,6 +37,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
     ''' reset on their own if the same instance is shown again.
     ''' </summary>
     Private CloseFormFlag As Boolean
+    Private dp As Boolean 'set once the form is disposed
 
     ''' <summary>
     ''' Both object references start as Nothing and stay that way until the form is given a fluid or
@@ -79,6 +80,21 @@ Partial Friend Class SystemPropertiesForm_Fathom
     Private mvarFormUsageType As Integer
 
     Private FormDisplayMode As formmodeEnum
+
+    Private Enum formmodeEnum As Integer
+        formmodeNormal = 0
+        formmodeSimpleSlurry = 1
+        formmodeAdvancedSlurry = 2
+    End Enum
+    ''' <summary>
+    ''' Values start at 1, so an unset mvarFormUsageType (0) matches no usage and
+    ''' TransferATKFInfo then writes nothing.
+    ''' </summary>
+    Private Enum formusageEnum As Integer
+        formusageSystemProperties = 1
+        formusagePipeProperties = 2
+        formusageGroupProperties = 3
+    End Enum
 
     ''' <summary>
     ''' Single precision here matches the other stored limits. A range check against a Double

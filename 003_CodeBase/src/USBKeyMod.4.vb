@@ -76,7 +76,7 @@ Partial Module USBKeyMod
 		' offsets count elements, not bytes.
 		For i = 0 To 2
 			file.FilePos = (MemoryOffset + i) * file.TypeSize(17)
-			bytData = CByte(AFTtoAsc(CodeVer.Substring(i, 1)))
+			bytData = CByte(AscB(CodeVer.Substring(i, 1)))
 			WriteStatus = file.WriteByte(bytData)
 			If (WriteStatus) Then
 				If DebugTokens Then PrintLine(FileNum, "Failed to write to memory location " & ToSTR(MemoryOffset + i) & ".")

@@ -110,7 +110,7 @@ Partial Module USBKeyMod
                     ' A leading "0" in the first byte is dropped, and the first two bytes form the
                     ' part before the dot. Bytes "0","3","7" give "3.7", and "1","2","4" give
                     ' "12.4".
-                    If c = 1 And Result.Integer = CommonStrings.AFTtoAsc("0") Then
+                    If c = 1 And Result.Integer = AscB("0") Then
                     Else
                         AppVersionString = AppVersionString & Convert.ToChar(Result.Long)
                     End If

@@ -1,17 +1,14 @@
 ''' <summary>
-''' Stand-in for the pipe-network program's solver module (host program): the solver is absent, so
-''' it never reports an error.
+''' Stand-in for the pipe-network program's solver module (host program): the solver is absent; the
+''' error kept is the one the fluid property calculations report (a steam table failure).
 ''' </summary>
 Friend Module SolveMod
 
     Friend Enum SolverErrorEnum As Integer
         NO_ERRORS = 0
+        STMCALC_ERROR
     End Enum
 
-    Friend ReadOnly Property SolverError As SolverErrorEnum
-        Get
-            Return SolverErrorEnum.NO_ERRORS
-        End Get
-    End Property
+    Friend SolverError As SolverErrorEnum
 
 End Module
