@@ -38,10 +38,8 @@ projects=(
   007_ParametricDataDotNetStandard/src/ParametricDataDotNetStandard.csproj
   005_Viewer/src/Viewer.csproj
   tests/ParametricData.Tests/ParametricData.Tests.csproj
-  # issue 7: these two build once CodeBase holds the model classes (they wait for GlobalMod,
-  # Common, CompData, ReadMod and Units to come into the build):
-  # examples/HostExample/HostExample.vbproj
-  # tests/CodeBase.Model.Tests/CodeBase.Model.Tests.vbproj
+  examples/HostExample/HostExample.vbproj
+  tests/CodeBase.Model.Tests/CodeBase.Model.Tests.vbproj
   # issue 8: builds once WeirForm*, JetPumpForm* and their helpers are in CodeBase (they wait for
   # the same base modules and the model classes):
   # tests/CodeBase.Junction.Tests/CodeBase.Junction.Tests.vbproj
@@ -55,7 +53,7 @@ mono_tests=(
   tests/CodeBase.Grid.Tests/bin/Debug/net48/CodeBase.Grid.Tests.dll
   tests/CodeBase.Fluid.Tests/bin/Debug/net48/CodeBase.Fluid.Tests.dll
   tests/CodeBase.Dialogs.Tests/bin/Debug/net48/CodeBase.Dialogs.Tests.dll
-  # tests/CodeBase.Model.Tests/bin/Debug/net48/CodeBase.Model.Tests.dll   (issue 7, see above)
+  tests/CodeBase.Model.Tests/bin/Debug/net48/CodeBase.Model.Tests.dll
   # tests/CodeBase.Junction.Tests/bin/Debug/net48/CodeBase.Junction.Tests.dll   (issue 8, see above)
 )
 # test projects run with dotnet test.
