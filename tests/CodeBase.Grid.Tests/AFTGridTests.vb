@@ -14,8 +14,8 @@ Public Class AFTGridTests
         End Sub
         Sub ClickCell(row As Integer, col As Integer)
             Dim x = ColWidth(col) \ 2, y = RowHeight(row) \ 2
-            For c = 0 To col - 1 : x += ColWidth(c) : Next
-            For r = 0 To row - 1 : y += RowHeight(r) : Next
+            For c As Integer = 0 To col - 1 : x += ColWidth(c) : Next
+            For r As Integer = 0 To row - 1 : y += RowHeight(r) : Next
             OnMouseDown(New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
         End Sub
     End Class
