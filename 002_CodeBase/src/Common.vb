@@ -597,8 +597,7 @@ Module Common
     ''' The first two characters of AppVersion form the application number, or 0 is used when the
     ''' version does not parse to a positive value.
     ''' </summary>
-    Friend Function GetAppNumber(Optional ByVal CheckString As Object = "") As Integer
-        If Len(CheckString) > 0 Then Return CInt(Left(CheckString, 2))
+    Friend Function GetAppNumber() As Integer
         If CSingle(AppVersion) > 0 Then
             GetAppNumber = CInt(Left(AppVersion, 2))
         Else
@@ -792,12 +791,7 @@ GetKeyError:      ' Cleanup After An Error Has Occured...
     ''' Joins a root chosen by rootPathType with a trimmed file name. Types 3, 6 and 7 and unknown
     ''' types leave the root empty, so the result becomes "\" plus the name.
     ''' </summary>
-    ''' <summary>The root path types of BuildFilePath that have a name.</summary>
-    Friend Enum FileType As Integer
-        Log = 5
-    End Enum
-
-    Function BuildFilePath(ByVal fileName As String, Optional ByVal rootPathType As Integer = APP_DIR, Optional ByVal pathType As Integer = 0) As String
+    Function BuildFilePath(ByVal fileName As String, Optional ByVal rootPathType As Integer = 1, Optional ByVal pathType As Integer = 0) As String
         BuildFilePath = "" ' Initialize function return value.
         Select Case rootPathType
             Case 1 ' Application path; this is a fully-specified path with trailing backslash.
