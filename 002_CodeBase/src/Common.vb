@@ -541,7 +541,7 @@ Module Common
     ''' turns that bound off. CloseFormFlag is set to False only on rejection, and on success it is
     ''' left unchanged.
     ''' </summary>
-    Friend Sub CheckParameterMagnitude(TXT_Parameter As Control, Description As String, MinValue As Double, MinValueType As Integer, MaxValue As Double, MaxValueType As Integer, ByRef CloseFormFlag As Boolean)
+    Friend Sub CheckParameterMagnitude(TXT_Parameter As Control, Description As String, MinValue As Double, MinValueType As Integer, MaxValue As Double, MaxValueType As Integer, ByRef CloseFormFlag As Boolean, Optional Unused As Boolean = False)
         On Error Resume Next
         Dim message As String
         Dim Temp As Single
@@ -759,7 +759,7 @@ GetKeyError:      ' Cleanup After An Error Has Occured...
         RightX = Right$(InString, Len(InString) - Cutoff)
     End Function
 
-    Friend Sub EnableControlsInContainer(SourceForm As Form, SourceContainer As GroupBox, ActionFlag As Boolean)
+    Friend Sub EnableControlsInContainer(SourceForm As Form, SourceContainer As GroupBox, ActionFlag As Boolean, Optional Unused1 As Boolean = False, Optional Unused2 As Boolean = False)
         Dim Ctrl As Integer
         On Error Resume Next
         For Ctrl = 0 To SourceForm.Controls.Count - 1
@@ -1671,6 +1671,14 @@ ErrHandler:
             Next i
         End With
         Find_ListBox_ItemData_ListIndex = -1
+    End Function
+
+    ''' <summary>The index of the item whose value is ListItemData in a checked list, or -1.</summary>
+    Public Function Find_ListBox_ItemData_ListIndex(LocalList As RENVEVIACheckedListBox, ListItemData As Long) As Integer
+        For i As Integer = 0 To LocalList.RENVEVIAList.Count - 1
+            If LocalList.RENVEVIAList.Item(i).Value = ListItemData Then Return i
+        Next
+        Return -1
     End Function
 
     ''' <summary>

@@ -187,7 +187,7 @@ Public Module CompData
     End Sub
 
     'the Change_ComboBox_ListIndex function was copied from Utility.bas.
-    Friend Function Change_ComboBox_ListIndex(ByVal Combo As System.Windows.Forms.ComboBox, ByVal ComboBox_Text As String) As Boolean
+    Friend Function Change_ComboBox_ListIndex(ByVal Combo As System.Windows.Forms.ComboBox, ByVal ComboBox_Text As String, Optional Unused1 As Boolean = False, Optional Unused2 As Boolean = False, Optional Unused3 As Boolean = False) As Boolean
 
         Dim ListIndex As Integer
         'Finds proper List index given Combobox.Text and changes the Combobox list index if different.

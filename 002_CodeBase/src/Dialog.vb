@@ -34,5 +34,9 @@ Module Dialog
 
 #End Region 'SaveOutputPDFFile
 
+    ''' <summary>Opens the help file at the topic with HelpContextID.</summary>
+    Friend Sub Get_Help(ByVal HelpContextID As Integer)
+        If IO.File.Exists(HelpFilePath) Then Help.ShowHelp(Nothing, HelpFilePath, HelpNavigator.TopicId, CStr(HelpContextID))
+    End Sub
 
 End Module

@@ -61,12 +61,4 @@ Friend Module ThermalLinkMod
         Return If(MinInclusive, Number >= Low, Number > Low) AndAlso If(MaxInclusive, Number <= High, Number < High)
     End Function
 
-    ''' <summary>Disposes the form's controls, their own controls first.</summary>
-    Friend Sub DisposeControls(ByVal Parent As Control)
-        For Each Child As Control In Parent.Controls.Cast(Of Control).ToArray()
-            DisposeControls(Child)
-            Child.Dispose()
-        Next
-    End Sub
-
 End Module
