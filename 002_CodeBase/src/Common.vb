@@ -1808,7 +1808,7 @@ ErrHandler:
     ''' Turning State off only greys the box and makes it read-only. It is disabled too only when
     ''' SetEnable is set.
     ''' </summary>
-    Friend Sub EnableTextBox(Text1 As TextBox, State As Boolean, Optional SetEnable As Boolean = False)
+    Friend Sub EnableTextBox(Text1 As TextBox, State As Boolean, Optional SetEnable As Boolean = False, Optional Unused As Boolean = False)
         With Text1
             If State Then
                 .Enabled = State
