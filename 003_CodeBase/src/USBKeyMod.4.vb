@@ -68,7 +68,7 @@ Partial Module USBKeyMod
 		' Example: version 5.2 gives "05.2", then "052". Taking the locale decimal symbol out
 		' keeps the three digits whatever the culture.
 		CodeVer = Format(COMMON.GetAppVersion(), "00.0")
-		CodeVer = Common.Replace(CodeVer, GetDecimalSymbol(), "")
+		CodeVer = ReplaceStringWithString(CodeVer, GetDecimalSymbol(), "")
 		
 		MemoryOffset = GetMemoryOffsetFromApp(FeatureNum)
 		
