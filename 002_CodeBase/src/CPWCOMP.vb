@@ -1411,7 +1411,7 @@ L0:
         If TR = 1 And JPH = 1 Then TR = 0.99
         If TR = 1 And JPH = 2 Then TR = 1.01
         LMA = LMAS(1) + LMAS(2) / (LMAS(3) * Math.Pow(TR, LMAS(4)) + LMAS(5))
-        LMB = LMBS(1) / (Math.Pow((LMBS(2) - Math.Pow(TR, LMBS(3))), LMBS(4)) + LMBS(5))
+        LMB = LMBS(1) / Math.Pow((LMBS(2) - Math.Pow(TR, LMBS(3))), LMBS(4)) + LMBS(5)
         LMC = 0.0#
         For i = 1 To 8
             LMC = LMC + LMCS(i) * Math.Pow(TR, (i - 1))
