@@ -18,6 +18,9 @@ Partial Module GlobalMod
     'Index of the Tornevia data path object in PathObj() (see SetupGlobalPaths)
     Friend Const gTorneviaPath As Integer = 4
 
+    'Complexity level of the version (Version.IsJctTypeValidForApp, the fluid dialogs); 0 unless set
+    Public ComplexityLevel As Integer
+
     'Starting search index for CPathObj.FindPathToFile
     Friend Enum cFileTypes As Integer
         cBinaryFileType = 1

@@ -608,8 +608,8 @@ Partial Friend Module FLUID
 
         Cursor.Current = Cursors.WaitCursor
 
-        CPConstantsFilename = PathObj(9).CurrentPath + "\CP0.DTR".Trim
-        CPFluidInfoFilename = PathObj(9).CurrentPath + "\CP18.DTR".Trim
+        CPConstantsFilename = PathObj(gTorneviaPath).CurrentPath + "\CP0.DTR".Trim
+        CPFluidInfoFilename = PathObj(gTorneviaPath).CurrentPath + "\CP18.DTR".Trim
 
         If GeneralDebugFlag = gendebugEnum.gendebugCPLoad Then WriteDebugLineToFile("In LoadTorneviaFluidsFromDisk", 0, "", 1, 0, False)
 
