@@ -1,6 +1,6 @@
 #!/usr/bin/env bash
 # Builds every part that is in the build and runs every test: bash build.sh
-# net48 tests run under mono with xunit's console runner (with one Xvfb display, for
+# net48 tests run under mono with xunit's console runner (under xvfb-run where it is there, for
 # WinForms); netstandard/net tests run with dotnet test. Ends with the line "N passed, N failed".
 set -u
 cd "$(dirname "$0")"
@@ -70,15 +70,10 @@ for p in "${projects[@]}"; do
 done
 
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
-# One X server for all the WinForms tests (a display number of its own choosing), unless one is set.
-if [ -z "${DISPLAY:-}" ] && command -v Xvfb >/dev/null; then
-  dfile=$(mktemp); Xvfb -displayfd 3 -screen 0 1280x1024x24 3>"$dfile" 2>/dev/null & xpid=$!
-  for _ in $(seq 50); do [ -s "$dfile" ] && break; sleep 0.1; done
-  export DISPLAY=":$(cat "$dfile")"; rm -f "$dfile"; trap 'kill $xpid 2>/dev/null' EXIT
-fi
+xvfb=""; command -v xvfb-run >/dev/null && xvfb="xvfb-run -a"
 for t in "${mono_tests[@]}"; do
   echo "== test $t"
-  mono "$runner" "$t" -noshadow 2>&1 | tee "$log"
+  $xvfb mono "$runner" "$t" -noshadow 2>&1 | tee "$log"
   line=$(grep -E "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+" "$log" | tail -1)
   if [ -z "$line" ]; then echo "TESTS DID NOT RUN: $t"; status=1; failed=$((failed + 1)); continue; fi
   total=$(sed -E 's/.*Total: ([0-9]+).*/\1/' <<<"$line"); err=$(sed -E 's/.*Errors: ([0-9]+).*/\1/' <<<"$line")
