@@ -40,8 +40,9 @@ projects=(
   tests/ParametricData.Tests/ParametricData.Tests.csproj
   examples/HostExample/HostExample.vbproj
   tests/CodeBase.Model.Tests/CodeBase.Model.Tests.vbproj
-  # issue 8: builds once WeirForm*, JetPumpForm* and their helpers are in CodeBase (they wait for
-  # the same base modules and the model classes):
+  # issue 7/8: builds now (WeirForm*, JetPumpForm* are in CodeBase); 4 of its 5 tests pass. The jet
+  # pump OK test waits on CJctCommon.GetSaveStateAndCheckForClearOutput_JunctionPropertyChanges,
+  # whose MODEL_CLEAR_OUTPUTS for an edited supply flow the jet pump editor takes as a refused close:
   # tests/CodeBase.Junction.Tests/CodeBase.Junction.Tests.vbproj
 )
 # net48 test assemblies run under mono.

@@ -15,6 +15,17 @@ Partial Module CommonControls
         Form.ShowInTaskbar = False
     End Sub
 
+    ''' <summary>Binds every list control of the form (AFTComboBox, AFTListBox, ...) to its empty list, so the items added later show at once.</summary>
+    Friend Sub InitListControls(ByVal Parent As Control)
+        For Each Child As Control In Parent.Controls
+            If TypeOf Child Is AFTListControl Then
+                CType(Child, AFTListControl).BindStart()
+                CType(Child, AFTListControl).BindEnd()
+            End If
+            InitListControls(Child)
+        Next
+    End Sub
+
     ''' <summary>Disposes the form's controls, their own controls first.</summary>
     Friend Sub DisposeControls(ByVal Parent As Control)
         For Each Child As Control In Parent.Controls.Cast(Of Control).ToArray()

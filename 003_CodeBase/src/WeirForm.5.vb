@@ -245,7 +245,7 @@ Partial Friend Class WeirForm
         CheckSpecWinPressure(Me.TXT_InitialPressure, Me.CMB_InitialPressureUnits, "Initial pressure", ErrorFlag, Me.OPT_InitialPressure_Pressure.Checked)
         CheckSpecWinTemperature(Me.TXT_InitialTemperature, Me.CMB_InitialTemperatureUnits, ErrorFlag)
         'Surface pressure'
-        ChkSpecWinPress(Me.TXT_SurfacePressure, Me.CMB_SurfacePressureUnits, "Surface pressure", ErrorFlag, True)
+        CheckSpecWinPressure(Me.TXT_SurfacePressure, Me.CMB_SurfacePressureUnits, "Surface pressure", ErrorFlag, True)
         ' Each dimension must be 0 or greater.
         Call CheckParameterMagnitude(Me.TXT_NotchWidth, "Notch Width", 0.0#, magnitudeValueTypeEnum.GreaterThanOrEqualTo, 1.0#, magnitudeValueTypeEnum.GreaterThan, ErrorFlag, False)
         Call CheckParameterMagnitude(Me.TXT_ChannelWidth, "Channel Width", 0.0#, magnitudeValueTypeEnum.GreaterThanOrEqualTo, 1.0#, magnitudeValueTypeEnum.GreaterThan, ErrorFlag, False)

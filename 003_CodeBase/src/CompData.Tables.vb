@@ -1,0 +1,16 @@
+' The preferred-units parameters that the editors' tables name, and the table size command.
+Partial Module CompData
+
+    ''' <summary>Indexes into ParameterData.PreferredUnits (the unit families).</summary>
+    Friend Enum ParameterEnum As Integer
+        TimeLarge = UNIT_TYPE_TIME
+    End Enum
+
+    ''' <summary>Asks for the largest number of data points the table takes and sizes it to that many rows.</summary>
+    Friend Sub ChangeMaxAllowedDataPoints(ByVal Grid As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic, ByVal Owner As Form)
+        Dim Answer As String = InputBox("Maximum number of data points:", Owner.Text, CStr(Grid.Rows - Grid.FixedRows))
+        If Not IsNumeric(Answer) OrElse CInt(Answer) < 1 Then Exit Sub
+        Grid.Rows = CInt(Answer) + Grid.FixedRows
+    End Sub
+
+End Module
