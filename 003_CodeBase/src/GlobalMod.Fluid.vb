@@ -1,11 +1,8 @@
-' Settings of the pipe-network program that the fluid code and the version checks read.
+' Settings of the pipe-network program that the fluid code reads.
 Partial Module GlobalMod
 
     ''' <summary>The user's choice of the old Jalbelia property library for Bayer liquors.</summary>
     Friend UseOldJalbeliaProps As Boolean
-
-    ''' <summary>The product's model complexity level; 100 and above refuses some junction types.</summary>
-    Friend ComplexityLevel As Integer
 
 End Module
 
