@@ -71,7 +71,7 @@ for p in "${projects[@]}"; do
 done
 
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
-xvfb=""; command -v xvfb-run >/dev/null && xvfb="xvfb-run -a"
+xvfb=""; command -v xvfb-run >/dev/null && xvfb="xvfb-run -a -n $((200 + RANDOM % 500))"
 for t in "${mono_tests[@]}"; do
   echo "== test $t"
   $xvfb mono "$runner" "$t" -noshadow 2>&1 | tee "$log"
