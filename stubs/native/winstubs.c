@@ -77,7 +77,8 @@ static void home_dir(char *out, size_t n)
 
 static char *read_file(const char *path)
 {
-    FILE *f = fopen(path, "rb");
+    struct stat st;
+    FILE *f = stat(path, &st) == 0 && S_ISREG(st.st_mode) ? fopen(path, "rb") : NULL;
     if (!f) return NULL;
     fseek(f, 0, SEEK_END);
     long len = ftell(f);
