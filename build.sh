@@ -40,10 +40,8 @@ projects=(
   tests/ParametricData.Tests/ParametricData.Tests.csproj
   examples/HostExample/HostExample.vbproj
   tests/CodeBase.Model.Tests/CodeBase.Model.Tests.vbproj
-  # issue 7/8: builds now (WeirForm*, JetPumpForm* are in CodeBase); 4 of its 5 tests pass. The jet
-  # pump OK test waits on CJctCommon.GetSaveStateAndCheckForClearOutput_JunctionPropertyChanges,
-  # whose MODEL_CLEAR_OUTPUTS for an edited supply flow the jet pump editor takes as a refused close:
-  # tests/CodeBase.Junction.Tests/CodeBase.Junction.Tests.vbproj
+  tests/CodeBase.Junction.Tests/CodeBase.Junction.Tests.vbproj
+  tests/eLManager.Tests/eLManager.Tests.csproj
 )
 # net48 test assemblies run under mono.
 mono_tests=(
@@ -55,7 +53,8 @@ mono_tests=(
   tests/CodeBase.Fluid.Tests/bin/Debug/net48/CodeBase.Fluid.Tests.dll
   tests/CodeBase.Dialogs.Tests/bin/Debug/net48/CodeBase.Dialogs.Tests.dll
   tests/CodeBase.Model.Tests/bin/Debug/net48/CodeBase.Model.Tests.dll
-  # tests/CodeBase.Junction.Tests/bin/Debug/net48/CodeBase.Junction.Tests.dll   (issue 8, see above)
+  tests/CodeBase.Junction.Tests/bin/Debug/net48/CodeBase.Junction.Tests.dll
+  tests/eLManager.Tests/bin/Debug/net48/eLManager.Tests.dll
 )
 # test projects run with dotnet test.
 dotnet_tests=(

@@ -358,12 +358,14 @@ Friend Class CJctCommon
 
     ''' <summary>
     ''' Called as a junction dialog closes: compares the junction's data with the strings built as
-    ''' it opened. A change to output-dependent data marks the model to have its output cleared, any
-    ''' other change marks it not saved; no change leaves the model's saved state as it is.
+    ''' it opened. A change to output-dependent data while the model has output marks that output
+    ''' to be cleared; any other change marks the model not saved with its output (if any) kept; no
+    ''' change leaves the model's saved state as it is.
     ''' </summary>
     Public Function GetSaveStateAndCheckForClearOutput_JunctionPropertyChanges(ByVal OutputDependentStringOnEntry As String, ByVal FullStringOnEntry As String) As ModelSaveFlagEnum
-        If BuildData(False, True) <> OutputDependentStringOnEntry Then Return ModelSaveFlagEnum.MODEL_CLEAR_OUTPUTS
-        If BuildData(False, False) <> FullStringOnEntry Then Return ModelSaveFlagEnum.ModelNotSaved
+        Dim OutputDependentChange As Boolean = BuildData(False, True) <> OutputDependentStringOnEntry
+        If OutputDependentChange AndAlso OutputData.IsThereOutput Then Return ModelSaveFlagEnum.MODEL_CLEAR_OUTPUTS
+        If OutputDependentChange OrElse BuildData(False, False) <> FullStringOnEntry Then Return ModelSaveFlagEnum.modelNotSavedDoNotEraseOutput
         Return ModelSavedFlag
     End Function
 
