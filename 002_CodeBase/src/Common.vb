@@ -541,7 +541,7 @@ Module Common
     ''' turns that bound off. CloseFormFlag is set to False only on rejection, and on success it is
     ''' left unchanged.
     ''' </summary>
-    Friend Sub CheckParameterMagnitude(TXT_Parameter As Control, Description As String, MinValue As Double, MinValueType As Integer, MaxValue As Double, MaxValueType As Integer, ByRef CloseFormFlag As Boolean, Optional Unused As Boolean = False)
+    Friend Sub CheckParameterMagnitude(TXT_Parameter As Control, Description As String, MinValue As Double, MinValueType As Integer, MaxValue As Double, MaxValueType As Integer, ByRef CloseFormFlag As Boolean)
         On Error Resume Next
         Dim message As String
         Dim Temp As Single
@@ -587,6 +587,16 @@ Module Common
             End With
             CloseFormFlag = False
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The form 003's dialogs call: the same check, with ErrorFlag set to True on rejection (and
+    ''' left unchanged on success). The last argument is not used.
+    ''' </summary>
+    Friend Sub CheckParameterMagnitude(TXT_Parameter As Control, Description As String, MinValue As Double, MinValueType As Integer, MaxValue As Double, MaxValueType As Integer, ByRef ErrorFlag As Boolean, Unused As Boolean)
+        Dim Accepted As Boolean = True
+        CheckParameterMagnitude(TXT_Parameter, Description, MinValue, MinValueType, MaxValue, MaxValueType, Accepted)
+        If Not Accepted Then ErrorFlag = True
     End Sub
 
 #End Region

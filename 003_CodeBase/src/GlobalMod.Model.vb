@@ -92,7 +92,8 @@ Partial Module GlobalMod
 
     ''' <summary>
     ''' Bound types of Common.CheckParameterMagnitude, under the names the dialogs use: 0 makes the
-    ''' bound inclusive, 1 exclusive, 2 turns it off.
+    ''' bound inclusive, 1 exclusive, 2 turns it off. GreaterThan is the weir editor's upper-bound
+    ''' type for dimensions that "must be 0 or greater" (WeirForm DataOnCloseOK): no upper bound.
     ''' </summary>
     Friend Enum magnitudeValueTypeEnum As Integer
         GreaterThanOrEqualTo = 0
@@ -100,7 +101,7 @@ Partial Module GlobalMod
         notMoreThan = 0
         magnitudeValueGreaterThanOrEqualToTypeEnum = 0
         magnitudeValueLessThanOrEqualToTypeEnum = 0
-        GreaterThan = 1
+        GreaterThan = 2
         magvaluetypeIsGreaterThan = 1
         MUST_BE_GREATER_THAN = 1
         magvaluetypeCannotBeNegative = 2

@@ -61,6 +61,17 @@ Public Class JunctionEditorTests
         Next
     End Sub
 
+    ' The refusal's message box is closed as soon as it shows.
+    Private Shared Function MessageBoxCloser() As Timer
+        MessageBoxCloser = New Timer With {.Interval = 100}
+        AddHandler MessageBoxCloser.Tick, Sub()
+                                              For Each Open As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                                  If Open.GetType().Name.Contains("MessageBox") Then Open.Close()
+                                              Next
+                                          End Sub
+        MessageBoxCloser.Start()
+    End Function
+
     ' The grid's own editing steps, as a user's typing and moving off the cell run them.
     Private Shared Function GridStep(ByVal Grid As C1FlexGridClassic, ByVal Name As String, ParamArray Args() As Object) As Boolean
         Return CBool(GetType(C1FlexGridClassic).GetMethod(Name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Grid, Args))
@@ -68,9 +79,10 @@ Public Class JunctionEditorTests
 
     <Fact>
     Public Sub WeirEditor_OK_WritesTheEditedWeirTypeCrestAreaTableAndTransientTable()
-        Using Editor As WeirForm = OpenEditor(Of WeirForm)(1)
+        Using Editor As WeirForm = OpenEditor(Of WeirForm)(1), Closer As Timer = MessageBoxCloser()
             Editor.CMB_WeirType.SelectedIndex = Editor.CMB_WeirType.AFTListGetIndex(WeirTypeEnum.VNotchSharp)
             Editor.TXT_NotchElevation.Text = "7"
+            Editor.TXT_ChannelWidth.Text = "12"
             Editor.OPT_UpstreamArea_Variable.Checked = True
             FillTable(Editor.GRD_UpstreamArea, {0, 10}, {5, 20})
             FillTable(Editor.GRD_TransientData_FirstTransient, {0, 1}, {10, 2})
@@ -80,6 +92,7 @@ Public Class JunctionEditorTests
         With JctObj(1).JWeir
             Assert.Equal(WeirTypeEnum.VNotchSharp, .WeirType)
             Assert.Equal(7.0F, .NotchElevation)
+            Assert.Equal(12.0F, .ChannelWidth)
             Assert.Equal(1, .UseUpstreamAreaData)
             Assert.Equal(2, .UpstreamAreaData.NumDataPoints)
             Assert.Equal(20.0F, .UpstreamAreaData.YValue(2, 1))
@@ -90,14 +103,7 @@ Public Class JunctionEditorTests
 
     <Fact>
     Public Sub WeirEditor_AreaGridRefusesNonNumericText_AndTakesANumber()
-        Using Editor As WeirForm = OpenEditor(Of WeirForm)(1), Closer As New Timer With {.Interval = 100}
-            ' The refusal's message box is closed as soon as it shows.
-            AddHandler Closer.Tick, Sub()
-                                        For Each Open As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                            If Open.GetType().Name.Contains("MessageBox") Then Open.Close()
-                                        Next
-                                    End Sub
-            Closer.Start()
+        Using Editor As WeirForm = OpenEditor(Of WeirForm)(1), Closer As Timer = MessageBoxCloser()
             Editor.OPT_UpstreamArea_Variable.Checked = True
             Dim Grid As C1FlexGridClassic = Editor.GRD_UpstreamArea
             Assert.True(GridStep(Grid, "StartEditing", 1, 2, "abc"))
@@ -146,5 +152,16 @@ Public Class JunctionEditorTests
             Assert.Equal(250.0F, .SupplyFlow)
             Assert.Equal(75.0F, .SupplyPressure)
         End With
+    End Sub
+
+    ' A supply flow that is not above zero is refused: OK keeps the editor open, the model unchanged.
+    <Fact>
+    Public Sub JetPumpEditor_OK_RefusesASupplyFlowOfZero()
+        Using Editor As JetPumpForm = OpenEditor(Of JetPumpForm)(2), Closer As Timer = MessageBoxCloser()
+            Editor.TXT_SupplyFlow.Text = "0"
+            Editor.BTN_OK.PerformClick()
+            Assert.NotEqual(DialogResult.OK, Editor.DialogResult)
+        End Using
+        Assert.Equal(100.0F, JctObj(2).JJetPump.SupplyFlow)
     End Sub
 End Class
