@@ -145,7 +145,9 @@ for names, cls, sat, tlo, tf in FLUIDS:
     # the heats of formation (records 9, 10) are not read by any calculation.
     tab['CP8D'] += [max(tlo, 273.15)] + [0.0] * 9
 
-write('CP0.DTR', 'h', cp0)
+# FLUID.LoadTorneviaFluidsFromDisk reads the status word of 826 fluid slots: the slots past the
+# fluids here are empty (status 0).
+write('CP0.DTR', 'h', cp0 + [0] * 6 * (826 - len(FLUIDS)))
 write('CP1.DTR', 'f', cp1)
 for n, v in tab.items():
     write(n + '.DTR', 'f', v)
