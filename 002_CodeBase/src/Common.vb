@@ -541,7 +541,7 @@ Module Common
     ''' turns that bound off. CloseFormFlag is set to False only on rejection, and on success it is
     ''' left unchanged.
     ''' </summary>
-    Friend Sub CheckParameterMagnitude(TXT_Parameter As Control, Description As String, MinValue As Double, MinValueType As Integer, MaxValue As Double, MaxValueType As Integer, ByRef CloseFormFlag As Boolean)
+    Friend Sub CheckParameterMagnitude(TXT_Parameter As Control, Description As String, MinValue As Double, MinValueType As Integer, MaxValue As Double, MaxValueType As Integer, ByRef CloseFormFlag As Boolean, Optional Unused As Boolean = False)
         On Error Resume Next
         Dim message As String
         Dim Temp As Single
@@ -759,7 +759,7 @@ GetKeyError:      ' Cleanup After An Error Has Occured...
         RightX = Right$(InString, Len(InString) - Cutoff)
     End Function
 
-    Friend Sub EnableControlsInContainer(SourceForm As Form, SourceContainer As GroupBox, ActionFlag As Boolean)
+    Friend Sub EnableControlsInContainer(SourceForm As Form, SourceContainer As GroupBox, ActionFlag As Boolean, Optional Unused1 As Boolean = False, Optional Unused2 As Boolean = False)
         Dim Ctrl As Integer
         On Error Resume Next
         For Ctrl = 0 To SourceForm.Controls.Count - 1
@@ -791,7 +791,7 @@ GetKeyError:      ' Cleanup After An Error Has Occured...
     ''' Joins a root chosen by rootPathType with a trimmed file name. Types 3, 6 and 7 and unknown
     ''' types leave the root empty, so the result becomes "\" plus the name.
     ''' </summary>
-    Function BuildFilePath(ByVal fileName As String, ByVal rootPathType As Integer, Optional ByVal pathType As Integer = 0) As String
+    Function BuildFilePath(ByVal fileName As String, Optional ByVal rootPathType As Integer = 1, Optional ByVal pathType As Integer = 0) As String
         BuildFilePath = "" ' Initialize function return value.
         Select Case rootPathType
             Case 1 ' Application path; this is a fully-specified path with trailing backslash.
@@ -1530,6 +1530,16 @@ ErrHandler:
         Next i
     End Sub
 
+    ''' <summary>Sorts AString's elements 0 to Size in place.</summary>
+    Friend Sub Sort_String_Array(ByVal AString() As String, ByVal Size As Integer)
+        Array.Sort(AString, 0, Size + 1, StringComparer.Ordinal)
+    End Sub
+
+    ''' <summary>The whole number nearest to Value.</summary>
+    Friend Function NearInteger(ByVal Value As Object, Optional ByVal Unused As Boolean = False) As Integer
+        Return CInt(Math.Round(CDbl(Value)))
+    End Function
+
     Friend Function GetPosOfNthCharacter(InString As String, CharToFind As String, NumToFind As Integer) As Integer
         Dim i As Integer
         Dim Position As Integer
@@ -1579,6 +1589,22 @@ ErrHandler:
             MsgBox(msg, IconType, AFTAppName)
         End If
     End Sub
+
+    ''' <summary>The message box with the standard caption, its buttons, icon and default button, over Owner.</summary>
+    Friend Function ShowMessage(ByVal msg As String, ByVal Buttons As MessageBoxButtons, ByVal Icon As MessageBoxIcon, Optional ByVal Owner As IWin32Window = Nothing, Optional ByVal HelpContextID As Integer = -1, Optional ByVal DefaultButton As MessageBoxDefaultButton = MessageBoxDefaultButton.Button1, Optional ByVal HelpKeyword As String = Nothing) As DialogResult
+        Cursor.Current = Cursors.Default
+        Return MessageBox.Show(Owner, msg, AFTAppName, Buttons, Icon, DefaultButton)
+    End Function
+
+    ''' <summary>Shows an exception's message (and Extra, where given) with the standard caption.</summary>
+    Friend Sub ShowMessage(ByVal ex As Exception, ByVal Owner As IWin32Window, ByVal Extra As String)
+        ShowMessage(Trim(ex.Message & " " & Extra), MessageBoxButtons.OK, MessageBoxIcon.Error, Owner)
+    End Sub
+
+    ''' <summary>OrigString with every FindString replaced by ReplaceWith (an empty ReplaceWith removes it).</summary>
+    Friend Function ReplaceStringWithString(ByVal OrigString As String, ByVal FindString As String, ByVal ReplaceWith As String) As String
+        Return OrigString.Replace(FindString, ReplaceWith)
+    End Function
 
 #End Region
 
@@ -1645,6 +1671,14 @@ ErrHandler:
             Next i
         End With
         Find_ListBox_ItemData_ListIndex = -1
+    End Function
+
+    ''' <summary>The index of the item whose value is ListItemData in a checked list, or -1.</summary>
+    Public Function Find_ListBox_ItemData_ListIndex(LocalList As RENVEVIACheckedListBox, ListItemData As Long) As Integer
+        For i As Integer = 0 To LocalList.RENVEVIAList.Count - 1
+            If LocalList.RENVEVIAList.Item(i).Value = ListItemData Then Return i
+        Next
+        Return -1
     End Function
 
     ''' <summary>
@@ -1774,7 +1808,7 @@ ErrHandler:
     ''' Turning State off only greys the box and makes it read-only. It is disabled too only when
     ''' SetEnable is set.
     ''' </summary>
-    Friend Sub EnableTextBox(Text1 As TextBox, State As Boolean, Optional SetEnable As Boolean = False)
+    Friend Sub EnableTextBox(Text1 As TextBox, State As Boolean, Optional SetEnable As Boolean = False, Optional Unused As Boolean = False)
         With Text1
             If State Then
                 .Enabled = State
