@@ -1380,6 +1380,14 @@ ErrHandler:
         GetOption = -1
     End Function
 
+    ''' <summary>The Tag of the checked option button directly in Container, or NoneChecked.</summary>
+    Friend Function GetOption(ByVal Container As Control, Optional ByVal NoneChecked As Integer = -1) As Integer
+        For Each c As Control In Container.Controls
+            If TypeOf c Is RadioButton AndAlso CType(c, RadioButton).Checked Then Return CInt(Val(c.Tag))
+        Next
+        Return NoneChecked
+    End Function
+
     Friend Sub ShowFormCenterOwner(OwnerForm As Form, ThisForm As Form)
         Dim x As Double
         Dim Y As Double

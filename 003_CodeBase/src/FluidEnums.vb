@@ -39,6 +39,23 @@ Friend Enum FluidTypeEnum
     fluidtypeRefPropvapor = 7
     fluidtypeTorneviaMixture = 8
     fluidtypeThermalMixture = 9
+    ' the same numbers under the names of the system properties dialog
+    Fluid_Database = 0
+    Unspecified_Fluid = 1
+    FluidTypeCustom = 1
+    Tornevia_Database = 2
+    FluidTypeTornevia = 2
+    FluidTypeMulti = 3
+    ASME_Stream_Tables = 4
+    FluidTypeLDB = 5
+    Refprop_Database = 6
+    FluidTypePureFluid = 6
+    FluidTypeRefProp = 6
+    Refprop_Mixture = 7
+    FluidTypeMixture = 7
+    Tornevia_Mixture = 8
+    Ideal_Gas = 10
+    ASPEN_OneBPFlash = 11
 End Enum
 
 ''' <summary>SystemData.DatabaseSource: the fluid database the project's properties come from.</summary>

@@ -83,11 +83,11 @@ Partial Friend Class SystemPropertiesForm_Fathom
         'set OPT_SlurryCalcMethod accordingly
         If WORKMOD.IsSettlingSlurryMode Then
             Select Case COMPDATA.SystemData.SlurryCalcMethod
-                Case GlobalMod.slurrycalcEnum.slurrycalcMinimal
+                Case slurrycalcEnum.slurrycalcMinimal
                     OPT_SlurryCalcMethod_Minimal.Checked = True
-                Case GlobalMod.slurrycalcEnum.slurrycalcSimplified
+                Case slurrycalcEnum.slurrycalcSimplified
                     OPT_SlurryCalcMethod_Simplified.Checked = True
-                Case GlobalMod.slurrycalcEnum.slurrycalcDetailed
+                Case slurrycalcEnum.slurrycalcDetailed
                     OPT_SlurryCalcMethod_Detailed.Checked = True
             End Select
 
@@ -96,9 +96,9 @@ Partial Friend Class SystemPropertiesForm_Fathom
             If mvarFormUsageType = FRMUSETYPEFUNC Then
                 'Disable slurry calc. method options that the system is not using
                 'since the calc. method(s) will not be changed in functional mode
-                If COMPDATA.SystemData.SlurryCalcMethod <> GlobalMod.slurrycalcEnum.slurrycalcMinimal Then OPT_SlurryCalcMethod_Minimal.Enabled = False
-                If COMPDATA.SystemData.SlurryCalcMethod <> GlobalMod.slurrycalcEnum.slurrycalcSimplified Then OPT_SlurryCalcMethod_Simplified.Enabled = False
-                If COMPDATA.SystemData.SlurryCalcMethod <> GlobalMod.slurrycalcEnum.slurrycalcDetailed Then OPT_SlurryCalcMethod_Detailed.Enabled = False
+                If COMPDATA.SystemData.SlurryCalcMethod <> slurrycalcEnum.slurrycalcMinimal Then OPT_SlurryCalcMethod_Minimal.Enabled = False
+                If COMPDATA.SystemData.SlurryCalcMethod <> slurrycalcEnum.slurrycalcSimplified Then OPT_SlurryCalcMethod_Simplified.Enabled = False
+                If COMPDATA.SystemData.SlurryCalcMethod <> slurrycalcEnum.slurrycalcDetailed Then OPT_SlurryCalcMethod_Detailed.Enabled = False
             End If
         End If
 

@@ -389,7 +389,7 @@ Partial Class SystemPropertiesForm_Fathom
 
         With CurrentFluidObj
 
-            .FluidType = CFluid.fluidtypeEnum.fluidtypeLiquidLib
+            .FluidType = FluidTypeEnum.fluidtypeStandard
             .FluidName = "Water at 1 atm"
             .FluidNameAlias = "Water slurry"
 
@@ -429,7 +429,7 @@ Partial Class SystemPropertiesForm_Fathom
         With CurrentFluidObj
 
             .FluidName = TVW_ProjectFluids.Nodes(0).Text
-            .FluidType = CFluid.fluidtypeEnum.fluidtypeUserSpecifiedLiquor
+            .FluidType = FluidTypeEnum.fluidtypeUser
             .FluidNameAlias = .FluidName
             .DBSourceNum = 0
             .FluidReadOnly = False
@@ -456,7 +456,7 @@ Partial Class SystemPropertiesForm_Fathom
     Private Sub SetHTOption()
         ' This relies on the enum order: fluid types at or below fluidtypeLiquidLib with
         ' heat-transfer model 0 get no heat-transfer options.
-        If (HTModel(CurrentFluidObj) = 0 And GetFluidTypeFromForm() <= CFluid.fluidtypeEnum.fluidtypeLiquidLib) Then
+        If (HTModel(CurrentFluidObj) = 0 And GetFluidTypeFromForm() <= FluidTypeEnum.fluidtypeStandard) Then
             OPT_PropertyVariation_HT.Enabled = False
             OPT_PropertyVariation_HTMultFluid.Enabled = False
         ElseIf ((GetOption(FRM_TorneviaPhase, -1) = 1) And (OPT_Database_Tornevia.Checked Or OPT_Database_ASMESteam.Checked)) Then
