@@ -269,7 +269,7 @@ Module Common
 
     End Function
 
-    Friend Sub ChkSpecWinPress(TXT_Pressure As TextBox, CMB_PressureUnits As ComboBox, Description As String, CloseFormFlag As Boolean)
+    Friend Sub ChkSpecWinPress(TXT_Pressure As TextBox, CMB_PressureUnits As ComboBox, Description As String, CloseFormFlag As Boolean, Optional Unused As Boolean = False)
         Dim message As Object
         Dim ConvertedPressure As Double
         Dim Pressure As Double
@@ -1816,7 +1816,7 @@ ErrHandler:
     ''' Turning State off only greys the box and makes it read-only. It is disabled too only when
     ''' SetEnable is set.
     ''' </summary>
-    Friend Sub EnableTextBox(Text1 As TextBox, State As Boolean, Optional SetEnable As Boolean = False, Optional Unused As Boolean = False)
+    Friend Sub EnableTextBox(Text1 As TextBox, Optional State As Boolean = True, Optional SetEnable As Boolean = False, Optional Unused As Boolean = False)
         With Text1
             If State Then
                 .Enabled = State

@@ -41,8 +41,8 @@ Partial Module GlobalMod
     Friend Const VISC_MODEL_COMBINED As Integer = 6
 
     ''' <summary>Indices into CViscosityModel.ViscosityConstant of the NSL power law.</summary>
-    Friend Const NSL_POWER_COEFFICIENT As Integer = 0
-    Friend Const NSL_POWER_EXPONENT As Integer = 1
+    Friend Const NSL_POWER_COEFFICIENT As Integer = 1
+    Friend Const NSL_POWER_EXPONENT As Integer = 2
 
     ''' <summary>CViscosityModel.NSLDataUsed with no rheological data.</summary>
     Friend Const dNSLRheology_None As Integer = 0
@@ -75,6 +75,81 @@ Partial Module GlobalMod
         If ImageIndex >= 0 Then AddNodeToTreeView.ImageIndex = ImageIndex
     End Function
 
+    ''' <summary>Bit BitNumber (1 is the lowest) of Value: 1 or 0.</summary>
+    Friend Function GetBit(ByVal BitNumber As Integer, ByVal Value As Integer) As Integer
+        Return (Value >> (BitNumber - 1)) And 1
+    End Function
+
+    ''' <summary>Sets bit BitNumber (1 is the lowest) of Value to BitValue (1 or 0).</summary>
+    Friend Sub PutBit(ByVal BitValue As Integer, ByVal BitNumber As Integer, ByRef Value As Integer)
+        Dim Mask As Integer = 1 << (BitNumber - 1)
+        If BitValue <> 0 Then Value = Value Or Mask Else Value = Value And Not Mask
+    End Sub
+
+    ''' <summary>Like EnableTextBox: State off greys the list, and disables it too when SetEnable is set.</summary>
+    Friend Sub EnableComboBox(ByVal Combo As ComboBox, ByVal State As Boolean, Optional ByVal SetEnable As Boolean = False)
+        If State Or SetEnable Then Combo.Enabled = State
+        Combo.BackColor = If(State, SystemColors.Window, SystemColors.Control)
+    End Sub
+
+    Private Const SystemDataPreferencesSection As String = "System Data Preferences"
+
+    ''' <summary>Writes the laminar and non-Newtonian correction settings of SystemData to the INI file as the user's defaults.</summary>
+    Friend Sub Write_INI_SystemDataPreferences()
+        With SystemData
+            WritePrivateProfileString(SystemDataPreferencesSection, "KCorrectForNonnewtonian", CStr(.KCorrectForNonnewtonian), INI_FileName)
+            WritePrivateProfileString(SystemDataPreferencesSection, "KCorrectForNonnewtonianMethod", CStr(.KCorrectForNonnewtonianMethod), INI_FileName)
+            WritePrivateProfileString(SystemDataPreferencesSection, "KCorrectForNonnewtonianJctsUsed", CStr(.KCorrectForNonnewtonianJctsUsed), INI_FileName)
+            WritePrivateProfileString(SystemDataPreferencesSection, "UseATKFInTurbulent", CStr(CInt(.UseATKFInTurbulent)), INI_FileName)
+            WritePrivateProfileString(SystemDataPreferencesSection, "ATKFMethod", CStr(.ATKFMethod), INI_FileName)
+        End With
+    End Sub
+
+    ''' <summary>Reads the user's default settings back into Data; a key not in the INI file keeps its value.</summary>
+    Friend Sub Read_INI_SystemDataPreferences(ByVal Data As CompData.SystemProperties)
+        With Data
+            .KCorrectForNonnewtonian = CInt(ReadSystemDataPreference("KCorrectForNonnewtonian", .KCorrectForNonnewtonian))
+            .KCorrectForNonnewtonianMethod = CInt(ReadSystemDataPreference("KCorrectForNonnewtonianMethod", .KCorrectForNonnewtonianMethod))
+            .KCorrectForNonnewtonianJctsUsed = CInt(ReadSystemDataPreference("KCorrectForNonnewtonianJctsUsed", .KCorrectForNonnewtonianJctsUsed))
+            .UseATKFInTurbulent = CInt(ReadSystemDataPreference("UseATKFInTurbulent", CInt(.UseATKFInTurbulent))) <> 0
+            .ATKFMethod = CInt(ReadSystemDataPreference("ATKFMethod", .ATKFMethod))
+        End With
+    End Sub
+
+    Private Function ReadSystemDataPreference(ByVal Key As String, ByVal CurrentValue As Integer) As String
+        Dim Value As New System.Text.StringBuilder(64)
+        GetPrivateProfileString(SystemDataPreferencesSection, Key, CStr(CurrentValue), Value, Value.Capacity, INI_FileName)
+        Return Value.ToString()
+    End Function
+
+    ''' <summary>Fills the pulp stock list of the Duffy pulp model (CViscosityModel.PulpType is the index).</summary>
+    Friend Sub LoadDuffyStockText(ByVal Combo As ComboBox)
+        LoadStockText(Combo, {"Unbleached Kraft", "Bleached Kraft", "Sulfite", "Groundwood", "Recycled Fiber"})
+    End Sub
+
+    ''' <summary>Fills the pulp stock list of the Burke-Humphries (Bingham) pulp model.</summary>
+    Friend Sub LoadBHStockTextIntoCombo(ByVal Combo As ComboBox)
+        LoadStockText(Combo, {"Softwood Kraft", "Hardwood Kraft", "Mechanical Pulp", "Recycled Fiber"})
+    End Sub
+
+    Private Sub LoadStockText(ByVal Combo As ComboBox, ByVal Stocks() As String)
+        Combo.DataSource = Nothing
+        Combo.Items.Clear()
+        Combo.Items.AddRange(Stocks)
+    End Sub
+
+    ''' <summary>Shows only the selected page of a tab control: the others are disabled.</summary>
+    Friend Sub DisableTabs(ByVal Tab As RENVEVIATab)
+        For Each Page As DevExpress.XtraTab.XtraTabPage In Tab.TabPages
+            Page.Enabled = Page Is Tab.SelectedTabPage
+        Next
+    End Sub
+
+    ''' <summary>Kinds of property variation that fix the properties (FRM_Constant's option Tags).</summary>
+    Friend Const CONSTANT_ALL As Integer = 0
+    Friend Const CONSTANT_NONE As Integer = 1
+    Friend Const CONSTANT_MASSENERGY As Integer = 2
+
     Friend Enum slrSlurryTypeEnum
         slurrytypeNotSet
         slurrytypeSimple
@@ -99,6 +174,55 @@ Partial Module GlobalMod
 End Module
 
 ''' <summary>The database the dialog's option buttons choose (GetFluidTypeFromForm), in CFluid.FluidType numbers.</summary>
+Partial Public Module CompData
+
+    ''' <summary>By default the non-Newtonian correction applies to every junction type of the list (types 1 to 29).</summary>
+    Friend Function GetNonNewtonianJctApplyDefault() As Integer
+        Return (1 << 29) - 1
+    End Function
+
+    Partial Friend Structure SystemProperties
+        ''' <summary>The sub-zero density of the ambient pressure in lbm/ft3, set when the dialog's data are accepted.</summary>
+        Public AmbientPressSubZeroDenity_Lbm_p_ft3 As Single
+    End Structure
+
+End Module
+
+''' <summary>Unit families of GetConversionFactor (the numbers of LoadUnitsInControl).</summary>
+Friend Enum UnitsTypeEnum
+    UnitsTypeViscosity = 19
+End Enum
+
+''' <summary>The viscosity model a fluid's own measured data give (a Bingham plastic).</summary>
+Friend Enum ViscosityKeys
+    ViscosityModelMeasured = viscModelConsts.viscBingham
+End Enum
+
+Partial Friend Class CViscosityModel
+    Friend Function GetViscText(ByVal Key As Integer) As String
+        If Key = ViscosityKeys.ViscosityModelMeasured Then Return "Bingham Plastic (measured)"
+        Return ViscModelText(Key)
+    End Function
+End Class
+
+Partial Module PIPEMod
+
+    Friend ReadOnly ViscModelText() As String = {"Newtonian", "Power Law", "Bingham Plastic", "Wilson-Addie-Clift", "SRC Two Layer"}
+
+    ''' <summary>Lists the viscosity models (the value of each is its viscModelConsts number); AllModels adds the settling slurry models.</summary>
+    Friend Sub Load_ViscModel_Text(ByVal Combo As AFTComboBox, ByVal AllModels As Boolean)
+        Dim Model As Integer
+        With Combo
+            .BindStart()
+            For Model = viscModelConsts.viscNewtonian To If(AllModels, viscModelConsts.viscSRC2Layer, viscModelConsts.viscBingham)
+                .AFTListAdd(ViscModelText(Model), Model)
+            Next
+            .BindEnd()
+        End With
+    End Sub
+
+End Module
+
 Friend Enum WorkingFluidType
     fluidAFTStandard = 0
     fluidNone = 1
@@ -186,6 +310,29 @@ Friend Enum GUIPROPDATAGRIDS
     dtSolidsData
 End Enum
 
+''' <summary>Whether a fluid's table data holds heat transfer properties (SystemData.HeatXferAvailable).</summary>
+Friend Enum TableCurve
+    HT_NotApplicable = 0
+    HT_Applicable = 1
+End Enum
+
+''' <summary>What a fluid is made of (CFluid.FluidType of a mixture, a slurry or a Bayer liquor).</summary>
+Friend Enum fcFluidType
+    ftMixture = 8
+    ftSlurry = 9
+    ftBayerLiquor = 5
+End Enum
+
+''' <summary>Where the NSL scale-up data of a fluid come from (CFluid.NSLScaleDataUsed).</summary>
+Friend Enum ScaleUpDataUsed
+    dataNotUsed = 0
+    datafromRheological = 1
+End Enum
+
+Friend Enum FormUsage
+    eFluidModel = 4
+End Enum
+
 Friend Enum BoolState
     boolFalse
     boolTrue
@@ -202,5 +349,14 @@ Partial Friend Class CFluid
         densitysourceDatabaseDensity = 0
         densitysourceUserSpecifiedDensity = 1
         densitysourceTorneviaDensity = 2
+    End Enum
+End Class
+
+''' <summary>The independent variable of a custom fluid's property data (CFluid.IndependentVariableType).</summary>
+Friend Class clsIndepPropForm
+    Friend Enum independentVariableEnum
+        Temperature = 0
+        Concentration = 1
+        Composition = 2
     End Enum
 End Class

@@ -197,7 +197,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                 'reselect the custon fluid
 
                 TXT_Temperature.Text = ToSTR(SavedFluidTemp)
-                CMB_TemperatureUnits.SelectedIndex = Find_ComboBox_ListIndex(CMB_TemperatureUnits, SavedFluidTempUnits, , alreadySelectedFlag)
+                CMB_TemperatureUnits.SelectedIndex = Find_ComboBox_ListIndex(CMB_TemperatureUnits, SavedFluidTempUnits, False, alreadySelectedFlag)
 
                 ' The leave handler is called directly so the restored temperature is handled as
                 ' if the user had left the box.

@@ -40,7 +40,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
         'Check the pressure range
         If (OPT_ConstantAmbientPressure.Checked = True) Or (OPT_SubZeroDensity.Checked = True) Then
-            JUNCTION.ChkSpecWinPress(TXT_AmbientPressure, CMB_AmbientPressureUnits, "Ambient Pressure", Cancel, True)
+            ChkSpecWinPress(TXT_AmbientPressure, CMB_AmbientPressureUnits, "Ambient Pressure", Cancel, True)
         End If
 
         'Check the density value
@@ -54,7 +54,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
         Common.CheckParameterMagnitude(TXT_Laminar, "Laminar Reynolds Number", 0.0!, 1, Common.CSingle(TXT_Turbulent.Text, False, False), 1, Cancel, False)
         Common.CheckParameterMagnitude(TXT_Turbulent, "Turbulent Reynolds Number", 0.0!, 1, 1.0!, 2, Cancel, False)
         Common.CheckParameterMagnitude(TXT_Viscosity, "Viscosity", 0.0!, 1, 0.0!, 2, Cancel, False)
-        JUNCTION.ChkSpecWinPress(TXT_VaporPressure, CMB_VaporPressureUnits, "Vapor Pressure", Cancel, True)
+        ChkSpecWinPress(TXT_VaporPressure, CMB_VaporPressureUnits, "Vapor Pressure", Cancel, True)
 
         Select Case CMB_ViscModel.SelectedIndex
             Case 1

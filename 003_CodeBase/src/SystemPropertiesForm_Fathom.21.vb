@@ -533,7 +533,7 @@ ExitPoint:
 
 		Call Load_ViscModel_Text(CMB_ViscModel, False)
 
-        CMB_ViscModel.AFTListSetSelectedItem(NonNewtModel, True)
+        CMB_ViscModel.AFTListSetSelectedItem(NonNewtModel)
         DoNotChangeSelection = False
 
         ' The K panel shows for usage type 1 only, and only when the model is not Newtonian,

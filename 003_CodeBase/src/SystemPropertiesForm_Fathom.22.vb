@@ -34,7 +34,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
         DoNotChangeSelection = True
         LocalViscModel = CMB_ViscModel.AFTListSelectedValue
         PIPEMod.Load_ViscModel_Text(CMB_ViscModel, False)
-        CMB_ViscModel.AFTListSetSelectedItem(LocalViscModel, True)
+        CMB_ViscModel.AFTListSetSelectedItem(LocalViscModel)
         DoNotChangeSelection = False
 
         ' The non-Newtonian K frame shows only in usage type 1, and only for models other than
@@ -338,17 +338,17 @@ Partial Friend Class SystemPropertiesForm_Fathom
     End Sub
     Private Sub LVW_AvailableFluids_ColumnClick(sender As Object, e As ColumnClickEventArgs) Handles LVW_AvailableFluids.ColumnClick
         'toggle the sorting variable and the column
-        If e.Column = lvwColumnSorter.SortColumn Then
+        If e.Column = lvwColumnSorter.Column Then
             ' Reverse the current sort direction for this column.
-            If (lvwColumnSorter.Order = SortOrder.Ascending) Then
-                lvwColumnSorter.Order = SortOrder.Descending
+            If (lvwColumnSorter.SortOrder = SortOrder.Ascending) Then
+                lvwColumnSorter.SortOrder = SortOrder.Descending
             Else
-                lvwColumnSorter.Order = SortOrder.Ascending
+                lvwColumnSorter.SortOrder = SortOrder.Ascending
             End If
         Else
             ' Set the column number that is to be sorted; default to ascending.
-            lvwColumnSorter.SortColumn = e.Column
-            lvwColumnSorter.Order = SortOrder.Ascending
+            lvwColumnSorter.Column = e.Column
+            lvwColumnSorter.SortOrder = SortOrder.Ascending
         End If
 
         ' Perform the sort with these new sort options.

@@ -24,9 +24,9 @@ Partial Class SystemPropertiesForm_Fathom
         SetFormStyles(Me, 0)
 
         Dim smode As slurrymodeEnum
-        With COMPDATA
+        With COMPDATA.ScenarioMgr
             'Modify the form for read-only if necessary
-            If .ScenarioMgr.ActiveScenario.ReadOnlyScenarioFlag > 0 Then
+            If .ActiveScenario.ReadOnlyScenarioFlag > 0 Then
                 ' Read-only scenarios hide OK and relabel Cancel, leaving Close as the only way
                 ' out.
                 With Me.BTN_OK
@@ -61,7 +61,7 @@ Partial Class SystemPropertiesForm_Fathom
             ' button stays visible but disabled.
             If ComplexityLevel >= 100 Then
                 Me.BTN_SameAsParent.Visible = False
-            ElseIf .ScenarioMgr.CurrentNumber = 1 Then
+            ElseIf .CurrentNumber = 1 Then
                 Me.BTN_SameAsParent.Enabled = False
             End If
         End With

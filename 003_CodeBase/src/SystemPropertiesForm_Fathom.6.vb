@@ -368,8 +368,8 @@ Partial Class SystemPropertiesForm_Fathom
 
         ' Sort column and order must be set before Sort so the list is ordered by the first
         ' column, ascending.
-        lvwColumnSorter.SortColumn = 0
-        lvwColumnSorter.Order = SortOrder.Ascending
+        lvwColumnSorter.Column = 0
+        lvwColumnSorter.SortOrder = SortOrder.Ascending
 
         LVW_AvailableFluids.Sort()
         ' Reset to "None" so size units from a previous solid are not carried into this session.

@@ -191,7 +191,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                         ' Grams per liter has a single unit, which is added and selected directly.
                         .AFTListAdd("gram/liter", 0)
                         .BindEnd()
-                        .AFTListSetSelectedItem("gram/liter", True)
+                        .AFTListSetSelectedItem("gram/liter")
                     End With
                 Case CFluid.conctypeEnum.conctypeSolidsRatio
                     ' Solids ratio gets an empty unit list and a disabled combo, so no unit is
