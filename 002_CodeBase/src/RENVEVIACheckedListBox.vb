@@ -378,7 +378,7 @@ End Class
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <ComponentModel.Bindable(True)> Friend Property Value() As Integer
+    <ComponentModel.Bindable(True)> Public Property Value() As Integer
         Get
             Return mValue
         End Get
@@ -392,7 +392,7 @@ End Class
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <ComponentModel.Bindable(True)> Friend Property Name() As String
+    <ComponentModel.Bindable(True)> Public Property Name() As String
         Get
             ' A Nothing name reads as "", so display and name lookups never see Nothing. ToString
             ' below returns the raw field instead.

@@ -26,6 +26,7 @@ Module HostExample
 
     ''' <summary>The model: units, the system fluid, two pipes, a weir and a jet pump, a group.</summary>
     Sub BuildModel()
+        SetVersionInfo()
         SetRegionalSettings()
         SetUpUnitArray()
         ReDim ParameterData.PreferredUnits(37)
@@ -37,6 +38,11 @@ Module HostExample
             .ProjectFluid(1).FluidName = "Water"
             .Temperature = 70 : .TemperatureUnits = "deg. F"
             .Pressure = 1 : .PressureUnits = "atm"
+            .DensityUnits = "lbm/ft3" : .ViscosityUnits = "centipoise" : .VaporPressureUnits = "psia" : .BulkModulusUnits = "psia"
+            .AmbientPressure = 1 : .AmbientPressureUnits = "atm" : .AmbientPressSubZeroDensityUnits = "lbm/ft3"
+            .STPTemperature = 60 : .STPTemperatureUnits = "deg. F" : .STPPressure = 1 : .STPPressureUnits = "atm"
+            .Gravity = 1 : .ReTransLam = 2300 : .ReTransTurb = 4000
+            .ViscosityData = New CViscosityModel
         End With
         ReDim PipeObj(2)
         PipeObj(1) = NewPipe(1, 2, 1)
