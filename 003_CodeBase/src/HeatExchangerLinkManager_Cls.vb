@@ -189,7 +189,7 @@ Public Class HeatExchangerLinkManager_Cls
                 ' An open API form in Arrow stops the run before anything is read or locked.
                 If ArrowAPI.AFTAPIFormIsOpen() Then
                     Msg = "Please close form in Arrow and run again."
-                    ShowMessage(Msg, 0, MessageBoxIcon.Exclamation)
+                    ShowMessage(Msg, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     ' Returning here still passes through Finally, which unlocks both models even
                     ' though neither has been locked yet.
                     Exit Sub
@@ -204,7 +204,7 @@ Public Class HeatExchangerLinkManager_Cls
                 ' report.
                 If Not ArrowAPI.AFTAPIModelIsDefined() Then
                     Msg = "Arrow model is not fully defined."
-                    ShowMessage(Msg, 0, MessageBoxIcon.Exclamation)
+                    ShowMessage(Msg, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
                 End If
             Catch ex As Exception
@@ -231,7 +231,7 @@ Public Class HeatExchangerLinkManager_Cls
                 Next
             Catch ex As Exception
                 Msg = "Could not retrieve Fathom's Heat Exchangers"
-                ShowMessage(Msg, 0, MessageBoxIcon.Exclamation)
+                ShowMessage(Msg, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
             End Try
             Dim ArrowJunctionXML As String
@@ -249,7 +249,7 @@ Public Class HeatExchangerLinkManager_Cls
                 Next
             Catch ex As Exception
                 Msg = "Could not retrieve Arrow's Heat Exchangers"
-                ShowMessage(Msg, 0, MessageBoxIcon.Exclamation)
+                ShowMessage(Msg, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
             End Try
 
@@ -265,12 +265,12 @@ Public Class HeatExchangerLinkManager_Cls
                     ' with a message. Nothing is locked yet at this point.
                     If Not FathomJctList.ContainsKey(FathomHeatExchangers(i)) Then
                         Msg = "Fathom heat exchanger " & HeatExchangerLinkObj(i).FathomJctName & " does not exist. Please check thermal links and rerun."
-                        ShowMessage(Msg, 0, MessageBoxIcon.Exclamation)
+                        ShowMessage(Msg, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Exit Sub
                     End If
                     If Not ArrowJctList.ContainsKey(ArrowHeatExchangers(i)) Then
                         Msg = "Arrow heat exchanger " & HeatExchangerLinkObj(i).ArrowJctName & " does not exist. Please check thermal links and rerun."
-                        ShowMessage(Msg, 0, MessageBoxIcon.Exclamation)
+                        ShowMessage(Msg, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Exit Sub
                     End If
                 End With
@@ -293,7 +293,7 @@ Public Class HeatExchangerLinkManager_Cls
                         Else
                             FathomConstantHeatRate(i) = False
                             Msg = "Fathom heat exchanger " & HeatExchangerLinkObj(i).FathomJctName & " is not a valid Thermal Model. Thermal Model must allow Secondary Fluid Data input or be Specified Heat Rate In Constant."
-                            ShowMessage(Msg, 0, MessageBoxIcon.Exclamation)
+                            ShowMessage(Msg, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             Exit Sub
 
                         End If
@@ -310,7 +310,7 @@ Public Class HeatExchangerLinkManager_Cls
                     'Check that it is a valid Arrow Thermal Mode
                     If ArrowThermalModel < 1 OrElse ArrowThermalModel > 6 Then
                         Msg = "Arrow heat exchanger " & HeatExchangerLinkObj(i).ArrowJctName & " is not a valid Thermal Model. Thermal Model must allow Secondary Fluid Data input."
-                        ShowMessage(Msg, 0, MessageBoxIcon.Exclamation)
+                        ShowMessage(Msg, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Exit Sub
                     End If
                 Catch ex As Exception
@@ -320,7 +320,7 @@ Public Class HeatExchangerLinkManager_Cls
                 'Both Thermal Models must be the same, unless the Fathom model is set to "specified heat rate in constant"
                 If (FathomThermalModel <> ArrowThermalModel) AndAlso Not FathomConstantHeatRate(i) Then
                     Msg = "Fathom heat exchanger " & HeatExchangerLinkObj(i).FathomJctName & " is linked to Arrow heat exchanger " & HeatExchangerLinkObj(i).ArrowJctName & ", but has a different Thermal Model other than Specified Heat Rate In Constant."
-                    ShowMessage(Msg, 0, MessageBoxIcon.Exclamation)
+                    ShowMessage(Msg, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
                 Else
                     If Not FathomConstantHeatRate(i) Then
@@ -332,7 +332,7 @@ Public Class HeatExchangerLinkManager_Cls
                             'If the calculation mode is set to Vary With Flow, then it is not OK.
                             If FathomOverallUCalcMode(i) = HeatExchanger.OverallUMode.VaryWithFlow Then
                                 Msg = "Fathom heat exchanger " & HeatExchangerLinkObj(i).FathomJctName & " has its Overall Heat Transfer Coefficient set Variable Vs Flow. This option cannot be used with Thermal Linking."
-                                ShowMessage(Msg, 0, MessageBoxIcon.Exclamation)
+                                ShowMessage(Msg, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                 Exit Sub
                             End If
                         Catch ex As Exception
@@ -348,7 +348,7 @@ Public Class HeatExchangerLinkManager_Cls
                         'If the calculation mode is set to Vary With Flow, then it is not OK.
                         If ArrowOverallUCalcMode(i) = HeatExchanger.OverallUMode.VaryWithFlow Then
                             Msg = "Arrow heat exchanger " & HeatExchangerLinkObj(i).ArrowJctName & " has its Overall Heat Transfer Coefficient set Variable Vs Flow. This option cannot be used with Thermal Linking."
-                            ShowMessage(Msg, 0, MessageBoxIcon.Exclamation)
+                            ShowMessage(Msg, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             Exit Sub
                         End If
                     Catch ex As Exception
@@ -363,7 +363,7 @@ Public Class HeatExchangerLinkManager_Cls
                         ' coefficient without asking for them again.
                         If FathomOverallUCalcMode(i) <> ArrowOverallUCalcMode(i) Then
                             Msg = "Fathom heat exchanger " & HeatExchangerLinkObj(i).FathomJctName & " is linked to Arrow heat exchanger " & HeatExchangerLinkObj(i).ArrowJctName & ", but has a different Overall Heat Transfer Coefficient calculation mode."
-                            ShowMessage(Msg, 0, MessageBoxIcon.Exclamation)
+                            ShowMessage(Msg, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             Exit Sub
                         ElseIf FathomOverallUCalcMode(i) = HeatExchanger.OverallUMode.Estimated Then
                             Try
@@ -994,7 +994,7 @@ Public Class HeatExchangerLinkManager_Cls
         Catch ex As Exception
             If ShowErrors Then
                 Dim Msg As String = "Could not retrieve Arrow's Heat Exchangers"
-                ShowMessage(Msg, 0, MessageBoxIcon.Exclamation)
+                ShowMessage(Msg, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
             Return JctList
         End Try

@@ -109,7 +109,8 @@ Module HostExample
             Case "iqwait"
                 Return ShowVia("IntelliquipWait", Nothing)
             Case Else
-                Return ShowVia("ThermalLinkProgress_Form", Nothing)
+                ComponentData.SolutionUtilitiesData.HeatExchangerLinkManager.Run()
+                Return DialogResult.OK
         End Select
     End Function
 
