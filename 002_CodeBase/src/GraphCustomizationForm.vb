@@ -249,7 +249,7 @@ Friend Class GraphCustomizationForm
         comboBox.SelectedIndex = 0
 
         '' Adjust comboBox DropDownList width so that longest item is fully displayed:
-        Dim g As Graphics = Me.CreateGraphics
+        Dim g As System.Drawing.Graphics = Me.CreateGraphics
         ' Widens the drop-down to the longest label plus two W's of margin.
         comboBox.DropDownWidth = g.MeasureString("Star (10-pointed)WW", comboBox.Font).Width
 

@@ -1778,7 +1778,7 @@ Friend Class GraphPropertiesForm
         Dim PrimaryEnd As Point
         Dim TopOrigin As Point
         Dim SecondaryEnd As Point
-        Dim FormGraphics As Graphics
+        Dim FormGraphics As System.Drawing.Graphics
 
         'Refresh the panel to redraw everything else.
         PanelRef = PNL_Parameters

@@ -5,6 +5,18 @@
 Friend Class CJctPump
 
     Public PressureUnits As String = "None"
+    ''' <summary>0: the pump's curves (configurations); 1: a fixed design flow or head (DesignFlowHead).</summary>
+    Public PumpType As Integer
+    Public DesignFlowHead As Double
+    Public DesignFlowHeadUnits As String = "None"
+    ''' <summary>What the curves give: flow (0 volumetric, 1 mass), pressure (0 head, 1 pressure), power (0 efficiency, 1 power).</summary>
+    Public FlowType As Integer
+    Public FlowUnits As String = "None"
+    Public PressureType As Integer
+    Public PowerType As Integer
+    Public PowerUnits As String = "None"
+    ''' <summary>The configuration in use (from 1).</summary>
+    Public CurrentConfig As Integer = 1
     Private mvarPumpConfig As New List(Of CPumpConfiguration)
 
     Public ReadOnly Property NumConfigs() As Integer
@@ -23,6 +35,14 @@ Friend Class CJctPump
         mvarPumpConfig.Add(New CPumpConfiguration)
         Return mvarPumpConfig(mvarPumpConfig.Count - 1)
     End Function
+
+    Public Sub AddPumpConfig()
+        AddConfig()
+    End Sub
+
+    Public Sub ClearConfigs()
+        mvarPumpConfig.Clear()
+    End Sub
 
     ''' <summary>
     ''' Copies the other pump junction's configurations; a negative ConfigIndex copies only

@@ -169,7 +169,7 @@ Friend Class PumpGraphForm
     Dim OperatingPumpText As String 
     ' The operating pump comes from the global junction list by LocalPumpIndex, not from
     ' FormJctObj.
-    OperatingPumpText = "Operating Pump: " & GlobalMod.JctObj.Item(JunctionIndex).NumberAndName(True, 1, False)
+    OperatingPumpText = "Operating Pump: " & GlobalMod.JctObj(JunctionIndex).NumberAndName(True, 1, False)
     ' Both lines are kept only if they total 80 characters or fewer. Otherwise only the custom
     ' pump line remains, cut to 80 characters if it is longer.
     If strValue.Length + OperatingPumpText.Length <= 80 Then

@@ -73,8 +73,8 @@ namespace DevExpress.XtraCharts
         internal Tuple<double, double> DataExtent()
         {
             double lo = double.MaxValue, hi = double.MinValue;
-            if (kind != 2)
-                foreach (var s in chart.Series)
+            foreach (var s in chart.Series)
+                if (kind == 0 || OnThisAxis(s))
                     foreach (var p in s.Points)
                     {
                         double v = kind == 0 ? p.Argument : (p.Values.Length > 0 ? p.Values[0] : double.NaN);
@@ -82,6 +82,13 @@ namespace DevExpress.XtraCharts
                         lo = Math.Min(lo, v); hi = Math.Max(hi, v);
                     }
             return lo > hi ? Tuple.Create(1.0, 10.0) : Tuple.Create(lo, hi);
+        }
+
+        /// <summary>Whether the series' values are on this value axis (a series without an axis of its own is on the primary one).</summary>
+        internal bool OnThisAxis(Series s)
+        {
+            var own = (s.View as PointSeriesView)?.AxisY;
+            return own == this || (own == null && kind == 1);
         }
 
         /// <summary>Maps a data value to a fraction 0..1 of the axis length.</summary>

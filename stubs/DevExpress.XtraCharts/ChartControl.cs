@@ -65,9 +65,9 @@ namespace DevExpress.XtraCharts
 
         static bool AxisTitleShown(Axis a) { return a.Title.Visibility == DefaultBoolean.True && !string.IsNullOrEmpty(a.Title.Text); }
 
-        PointF ToPixel(Rectangle plot, double x, double y, Tuple<double, double> sx, Tuple<double, double> sy)
+        PointF ToPixel(Rectangle plot, double x, double y, Tuple<double, double> sx, Tuple<double, double> sy, Axis ay = null)
         {
-            double fx = Diagram.AxisX.Fraction(x, sx), fy = Diagram.AxisY.Fraction(y, sy);
+            double fx = Diagram.AxisX.Fraction(x, sx), fy = (ay ?? Diagram.AxisY).Fraction(y, sy);
             return new PointF((float)(plot.Left + fx * plot.Width), (float)(plot.Bottom - fy * plot.Height));
         }
 
@@ -192,9 +192,11 @@ namespace DevExpress.XtraCharts
         void DrawSeries(Graphics g, int index, Rectangle plot, Tuple<double, double> sx, Tuple<double, double> sy)
         {
             var s = Series[index]; var view = (PointSeriesView)s.View; var color = SeriesColor(index);
+            var ay = view.AxisY ?? Diagram.AxisY;
+            sy = ay.WholeRange.Shown();
             var pts = new List<PointF>();
             foreach (var p in s.Points)
-                pts.Add(p.Values.Length > 0 ? ToPixel(plot, p.Argument, p.Values[0], sx, sy) : new PointF(float.NaN, float.NaN));
+                pts.Add(p.Values.Length > 0 ? ToPixel(plot, p.Argument, p.Values[0], sx, sy, ay) : new PointF(float.NaN, float.NaN));
             if (view.ShowsLine && view is LineSeriesView line)
                 using (var pen = new Pen(color, Math.Max(1, line.LineStyle.Thickness)))
                 {

@@ -83,6 +83,8 @@ namespace DevExpress.XtraCharts
     public class PointSeriesView : SeriesViewBase
     {
         public MarkerOptions PointMarkerOptions { get; } = new MarkerOptions();
+        /// <summary>The value axis of the series: the diagram's AxisY when not set, or its SecondaryAxisY.</summary>
+        public Axis AxisY { get; set; }
         internal virtual bool ShowsMarkers { get { return true; } }
         internal virtual bool ShowsLine { get { return false; } }
     }

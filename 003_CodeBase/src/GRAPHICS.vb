@@ -1,0 +1,48 @@
+Imports DevExpress.XtraCharts
+
+''' <summary>
+''' Curves on the program's graph: a curve fit (polynomial constants from 0) or raw data points
+''' as a line series, on the secondary Y axis where asked.
+''' </summary>
+Friend Module GRAPHICS
+
+    ''' <summary>
+    ''' Adds the curve y = Consts(0) + Consts(1) x + ... at NumPts points from MinX to MaxX (to
+    ''' RunoutFlow where that is set and smaller, or where MaxX is not set).
+    ''' </summary>
+    Friend Sub DrawCurveOnGraph(ByVal Graph As RENVEVIAGraph, ByVal CurveType As curvefittypeEnums, ByVal NumConsts As Integer, ByVal Consts() As Single,
+                                ByVal MaxX As Single, ByVal MinX As Single, ByVal NumPts As Integer, ByVal SecondaryAxis As Boolean, ByVal RunoutFlow As Single, ByVal Name As String)
+        If RunoutFlow > 0 AndAlso (MaxX <= MinX OrElse RunoutFlow < MaxX) Then MaxX = RunoutFlow
+        Dim Curve As New Series(Name, ViewType.Line)
+        For i As Integer = 0 To NumPts - 1
+            Dim X As Double = MinX + (MaxX - MinX) * i / Math.Max(1, NumPts - 1)
+            Dim Y As Double = 0
+            For k As Integer = NumConsts - 1 To 0 Step -1
+                Y = Y * X + Consts(k)
+            Next
+            Curve.Points.Add(New SeriesPoint(X, New Double() {Y}))
+        Next
+        AddCurve(Graph, Curve, SecondaryAxis)
+    End Sub
+
+    ''' <summary>Adds the raw data points of DataType (1 performance, 2 NPSH, 3 efficiency) as a line, in order of flow.</summary>
+    Friend Sub DrawXYDataOnGraph(ByVal Graph As RENVEVIAGraph, ByVal RawData As CRawDataSet, ByVal DataType As Integer, ByVal SecondaryAxis As Boolean, ByVal XFactor As Single, ByVal YFactor As Single, ByVal Name As String)
+        Dim Curve As New Series(Name, ViewType.Line)
+        Dim Points As New SortedList(Of Double, Double)
+        For i As Integer = 1 To RawData.NumDataPoints
+            Points(RawData.XValue(i) * XFactor) = RawData.YValue(i, DataType) * YFactor
+        Next
+        For Each Pair As KeyValuePair(Of Double, Double) In Points
+            Curve.Points.Add(New SeriesPoint(Pair.Key, New Double() {Pair.Value}))
+        Next
+        AddCurve(Graph, Curve, SecondaryAxis)
+    End Sub
+
+    Private Sub AddCurve(ByVal Graph As RENVEVIAGraph, ByVal Curve As Series, ByVal SecondaryAxis As Boolean)
+        If SecondaryAxis Then
+            CType(Curve.View, LineSeriesView).AxisY = Graph.AxisY2
+        End If
+        Graph.Series.Add(Curve)
+    End Sub
+
+End Module
