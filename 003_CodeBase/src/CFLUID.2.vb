@@ -283,6 +283,9 @@ Partial Friend Class CFluid
         End Get
     End Property
 
+    ' The physical properties a fluid holds, indexes 0 to 9 (density, viscosity, ...).
+    Friend Const NumFluidPhysProp As Integer = 10
+
     ''' <summary>
     ''' Indexes 0, 1 and 4 are used for every IndependentVariableType, and 5, 8 and 9 never are. Any
     ''' index outside 0 to 9 returns False. As the default property, fluid(i) reads this.

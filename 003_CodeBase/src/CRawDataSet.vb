@@ -186,10 +186,10 @@ Friend Class CRawDataSet
     End Function
 
     ''' <summary>
-    ''' The table as text lines: a header line of the column names and units when WithHeader is
+    ''' The table as text, lines joined by CRLF: a header line of the column names and units when WithHeader is
     ''' set, then one line a row, the fields joined by the separator of SepType.
     ''' </summary>
-    Public Function DataList(ByRef NumCols As Integer, ByVal WithHeader As Boolean, ByVal SepType As sepTypeEnum, ByVal WithUnits As Boolean, ByVal Unused1 As Boolean, ByVal Unused2 As Boolean) As String()
+    Public Function DataList(ByRef NumCols As Integer, ByVal WithHeader As Boolean, ByVal SepType As sepTypeEnum, ByVal WithUnits As Boolean, ByVal Unused1 As Boolean, ByVal Unused2 As Boolean) As String
         Dim Sep As String = GetSepTypeCharacter(SepType)
         Dim Lines As New List(Of String)
         NumCols = mvarNumYGroups + 1
@@ -209,7 +209,7 @@ Friend Class CRawDataSet
             Next
             Lines.Add(String.Join(Sep, Fields))
         Next
-        Return Lines.ToArray()
+        Return String.Join(vbCrLf, Lines)
     End Function
 
     ''' <summary>

@@ -729,7 +729,7 @@ skip: 'The fluid was not deleted
             For PropIndex = 0 To CFluid.NumFluidPhysProp - 1 ' = 0 To 9 ' Density, Viscosity, etc.
                 ' Indexes 8 and 9 are never offered for graphing, whatever data the fluid has.
                 If CurrentFluidObj.PhysicalPropertyIsPolynomial(PropIndex) And _
-                CurrentFluidObj.Item(PropIndex) And PropIndex <> 8 And PropIndex <> 9 Then
+                CurrentFluidObj.PhysicalPropertyIsUsed(PropIndex) And PropIndex <> 8 And PropIndex <> 9 Then
                     .AFTListAdd(GetFluidPropertyText(PropIndex, False), PropIndex)
                 End If
             Next PropIndex
