@@ -4,9 +4,6 @@ Partial Module GlobalMod
     ''' <summary>The user's choice of the old Jalbelia property library for Bayer liquors.</summary>
     Friend UseOldJalbeliaProps As Boolean
 
-    ''' <summary>The product's model complexity level; 100 and above refuses some junction types.</summary>
-    Friend ComplexityLevel As Integer
-
 End Module
 
 ''' <summary>The solid property groups the system properties dialog refreshes (SolidsPropertyAll: all of them).</summary>
