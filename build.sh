@@ -42,6 +42,7 @@ projects=(
   tests/CodeBase.Model.Tests/CodeBase.Model.Tests.vbproj
   tests/CodeBase.Junction.Tests/CodeBase.Junction.Tests.vbproj
   tests/eLManager.Tests/eLManager.Tests.csproj
+  tests/CodeBase.Viewer.Tests/CodeBase.Viewer.Tests.vbproj
 )
 # net48 test assemblies run under mono.
 mono_tests=(
@@ -55,6 +56,7 @@ mono_tests=(
   tests/CodeBase.Model.Tests/bin/Debug/net48/CodeBase.Model.Tests.dll
   tests/CodeBase.Junction.Tests/bin/Debug/net48/CodeBase.Junction.Tests.dll
   tests/eLManager.Tests/bin/Debug/net48/eLManager.Tests.dll
+  tests/CodeBase.Viewer.Tests/bin/Debug/net48/CodeBase.Viewer.Tests.dll
 )
 # test projects run with dotnet test.
 dotnet_tests=(
