@@ -21,6 +21,7 @@ Friend Module Viewer
             SetVersionInfo()
             SetRegionalSettings()
             SetupGlobalPaths()
+            PathObj(gTorneviaPath).CurrentPath = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Tornevia Data")
             SetInitialFileNames()
             SetUpUnitArray()
             SetUpOutputParamObjects()
@@ -65,6 +66,46 @@ Friend Module Viewer
             Next
         End With
     End Sub
+
+    ''' <summary>
+    ''' Calculate as CPViewWork.CalculateOutput runs it after its licence and Tornevia checks (tests
+    ''' begin behind them): aliases, grid headers, the engine for the input mode, then the grid.
+    ''' </summary>
+    Friend Sub Calculate()
+        Dim Work As Type = GetType(CPViewMain).Assembly.GetType("CodeBase.CPViewWork")
+        Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+        TransferAliasToFluidObject()
+        With MainForm
+            SetupGridHeaders(.InputMode)
+            Dim Args() As Object
+            Dim Name As String = "CalculateOutput_SinglePoint"
+            If .InputMode = inputmodeEnum.inputmodeTwoPoints Then
+                Name = "CalculateOutput_TwoPoints"
+                Args = {.FluidType, .Property1Type, .Property1Value1, .Property1Value2, .Property1Units,
+                        .Property2Type, .Property2Value1, .Property2Value2, .Property2Units, False}
+            Else
+                If .InputMode = inputmodeEnum.inputmode2ndRange Then Name = "CalculateOutput_Range"
+                Args = {.FluidType, .Property1Type, .Property1Value1, .Property1Units,
+                        .Property2Type, .Property2Value1, .Property2Units, False}
+            End If
+            Work.GetMethod(Name, Flags).Invoke(Nothing, Args)
+            Assert.False(CBool(Args(Args.Length - 1)))
+            LoadOutputGrid(.InputMode)
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' The grid row of a shown output parameter, in the given units.
+    ''' </summary>
+    Friend Function OutputRow(ByVal Parameter As propertyEnum, ByVal Units As String) As Integer
+        For i As Integer = 1 To OutputData.ShownParameters.Length - 1
+            If OutputData.ShownParameters(i).PropertyIndex = Parameter Then
+                OutputData.ShownParameters(i).Units = Units
+                Return i
+            End If
+        Next
+        Return -1
+    End Function
 
     Friend Function ReadLines(ByVal FileName As String) As String()
         Return File.ReadAllLines(FileName).Select(Function(l) l.Trim()).ToArray()

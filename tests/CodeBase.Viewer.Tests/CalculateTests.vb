@@ -1,0 +1,54 @@
+''' <summary>
+''' Calculate: a fluid and two properties give the engine's values in the output grid; the steam
+''' table values (IAPWS) they are checked against are public facts.
+''' </summary>
+Public Class CalculateTests
+
+    ' Mono may run the engine's (CPWCOMP's) type initializer when it compiles a test that calls into
+    ' it, so the start that sets its data path runs here, before a test is compiled.
+    Public Sub New()
+        Viewer.Start()
+        Viewer.SelectPureFluid("water", 1)
+    End Sub
+
+    <Fact>
+    Public Sub Calculate_WaterAtOnePoint_FillsTheGridWithItsProperties()
+        Dim Density As Integer = Viewer.OutputRow(propertyEnum.propertyDensity, "kg/m3")
+        Dim SatPressure As Integer = Viewer.OutputRow(propertyEnum.propertyVaporPressure, "MPa")
+        Dim Superheat As Integer = Viewer.OutputRow(propertyEnum.propertyTSuperSub, "deg. C")
+        Viewer.SetInputs(inputmodeEnum.inputmodeSingle, propertyEnum.propertyPressure, {"1"},
+                         propertyEnum.propertyTemperature, {"300"})
+        MainForm.CMB_Property1Units.Text = "MPa"
+        MainForm.CMB_Property2Units.Text = "deg. C"
+        Viewer.Calculate()
+
+        With MainForm.GRD_Output
+            Assert.Equal("Vapor", CStr(.Item(1, 1).Value))
+            Assert.Equal(3.876, CDbl(.Item(1, Density).Value), 1)        'steam at 1 MPa, 300 C
+            Assert.Equal(8.588, CDbl(.Item(1, SatPressure).Value), 1)    'saturation at 300 C
+            Assert.Equal(300 - 179.88, CDbl(.Item(1, Superheat).Value), 0) 'saturation at 1 MPa
+        End With
+    End Sub
+
+    <Fact>
+    Public Sub Calculate_WaterOverATemperatureRange_FillsOneLinePerStep()
+        Dim Density As Integer = Viewer.OutputRow(propertyEnum.propertyDensity, "kg/m3")
+        Dim SatPressure As Integer = Viewer.OutputRow(propertyEnum.propertyVaporPressure, "MPa")
+        Viewer.SetInputs(inputmodeEnum.inputmode2ndRange, propertyEnum.propertyPressure, {"1"},
+                         propertyEnum.propertyTemperature, {"200", "300", "25"})
+        MainForm.CMB_Property1Units.Text = "MPa"
+        MainForm.CMB_Property2Units.Text = "deg. C"
+        Viewer.Calculate()
+
+        With MainForm.GRD_Output
+            Assert.Equal(6, .RowCount)
+            Assert.Equal({"200", "225", "250", "275", "300"}, Enumerable.Range(1, 5).Select(Function(i) CStr(.Item(0, i).Value)))
+            Assert.Equal(4.297, CDbl(.Item(Density, 3).Value), 1)        'steam at 1 MPa, 250 C
+            Assert.Equal(3.976, CDbl(.Item(SatPressure, 3).Value), 1)    'saturation at 250 C
+            For i As Integer = 2 To 5
+                Assert.True(CDbl(.Item(Density, i).Value) < CDbl(.Item(Density, i - 1).Value))
+            Next
+        End With
+    End Sub
+
+End Class
