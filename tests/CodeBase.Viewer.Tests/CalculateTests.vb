@@ -51,4 +51,26 @@ Public Class CalculateTests
         End With
     End Sub
 
+    <Fact>
+    Public Sub Calculate_WaterAirMixture_FillsTheGridWithTheMixtureProperties()
+        'The mixture as the mixture dialog puts it in the tree: a parent and its components, each
+        'with its fraction in the tag, on a mole basis (2, as the dialog sets it)
+        RemoveFluid()
+        MixtureBasis = 2
+        Dim Mixture As TreeNode = MainForm.TVW_ProjectFluids.Nodes.Add(MixKey(1, 1), "water-air")
+        Mixture.Nodes.Add(MixKey(2, 1) & "1", "water (50%)").Tag = 0.5
+        Mixture.Nodes.Add(MixKey(2, 1) & "2", "air (50%)").Tag = 0.5
+        MainForm.FluidChanged()
+        Assert.Equal(Fluid.FluidTypes.Mixture, MainForm.FluidType)
+
+        Dim Density As Integer = Viewer.OutputRow(propertyEnum.propertyDensity, "kg/m3")
+        Viewer.SetInputs(inputmodeEnum.inputmodeSingle, propertyEnum.propertyPressure, {"0.101325"},
+                         propertyEnum.propertyTemperature, {"200"})
+        MainForm.CMB_Property1Units.Text = "MPa"
+        MainForm.CMB_Property2Units.Text = "deg. C"
+        Viewer.Calculate()
+        'A gas of molar mass (18.015 + 28.96) / 2 at 1 atm and 200 C: 0.6052 kg/m3 as an ideal gas
+        Assert.InRange(CDbl(MainForm.GRD_Output.Item(1, Density).Value), 0.6, 0.611)
+    End Sub
+
 End Class
