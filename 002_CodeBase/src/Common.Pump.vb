@@ -46,3 +46,23 @@ Partial Module Common
     End Function
 
 End Module
+
+Partial Module Common
+
+    ''' <summary>The host's save dialog (FORMMDI.CMDialogSave) with this title, filter and initial name.</summary>
+    Friend Function DisplaySaveFileDialog(ByVal Title As String, ByVal Filter As String, ByVal DefaultExt As String, ByVal InitName As String, ByVal Owner As IWin32Window, ByVal HelpTopic As Object, ByVal OverwritePrompt As Boolean) As DialogResult
+        With FORMMDI.CMDialogSave
+            .Title = Title : .Filter = Filter : .DefaultExt = DefaultExt : .FileName = InitName : .OverwritePrompt = OverwritePrompt
+            Return .ShowDialog(Owner)
+        End With
+    End Function
+
+    ''' <summary>The host's open dialog (FORMMDI.CMDialogOpen) with this title, filter and initial name.</summary>
+    Friend Function DisplayOpenFileDialog(ByVal Title As String, ByVal Filter As String, ByVal DefaultExt As String, ByVal InitName As String, ByVal Owner As IWin32Window, ByVal HelpTopic As Object) As DialogResult
+        With FORMMDI.CMDialogOpen
+            .Title = Title : .Filter = Filter : .DefaultExt = DefaultExt : .FileName = InitName
+            Return .ShowDialog(Owner)
+        End With
+    End Function
+
+End Module

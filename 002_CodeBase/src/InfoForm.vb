@@ -268,6 +268,13 @@ Friend Class InfoForm
         GetQuestionBoxHeight = (NumLinesInLabel(Me, LBL_Question) * CreateGraphics().MeasureString("A", Font).Height)
     End Function
 
+    ''' <summary>ShowDataWithArray for the lines of DataString from 1 to NumLines (element 0 unused, as the 003 dialogs fill it).</summary>
+    Friend Sub ShowDataWithArray(ByVal Unused1 As Integer, ByVal Unused2 As Integer, ByVal DataString() As String, ByVal NumLines As Integer, ByVal ClearList As Boolean, ByVal ShowFormNow As Boolean)
+        Dim Lines(NumLines - 1) As String
+        Array.Copy(DataString, 1, Lines, 0, NumLines)
+        ShowDataWithArray(Lines, NumLines, ClearList, ShowFormNow)
+    End Sub
+
     '******************************************************************************
     '   Name:           ShowDataWithArray
     ' Inputs:

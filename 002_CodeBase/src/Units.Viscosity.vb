@@ -13,3 +13,12 @@ Partial Module Units
     End Function
 
 End Module
+
+Partial Module Units
+
+    ''' <summary>Enables unit Index of the family (see the two-argument form); Selected is not used.</summary>
+    Friend Sub EnableUnits(ByVal FamilyType As Integer, ByVal Index As Integer, ByVal Selected As Boolean)
+        EnableUnits(FamilyType, Index)
+    End Sub
+
+End Module

@@ -22,4 +22,15 @@ Friend Module OutputVars
                                  ByVal AllPipes As Boolean, ByVal Steady As Boolean, ByVal TimeIndex As Integer, ByVal Transient As Boolean, ByVal Version As Integer)
     End Sub
 
+    ''' <summary>Pump summary result OutputVar of the NumPumps pumps PumpJcts (from 1) into Values (from 1); with no solver output they stay 0.</summary>
+    Friend Sub GetPumpSumOutputVars(ByVal NumPumps As Integer, ByVal PumpJcts() As Integer, ByRef Values() As Double, ByVal OutputVar As pumpsumOutputEnum, ByVal Units As String,
+                                    ByVal Unused As Integer, ByRef HasLabel As Boolean, ByVal Steady As Boolean, ByVal TimeIndex As Integer, ByVal Transient As Boolean)
+    End Sub
+
+    ''' <summary>A result of a scenario's output file; no scenario has one, so it is the generic no-output flag.</summary>
+    Friend Function GetSpecificDataFromTransFile(ByVal Scenario As Integer, ByVal ObjType As TransObjTypeEnum, ByVal ObjNumber As Integer, ByVal Parameter As Integer,
+                                                 ByVal Time As Double, ByVal Station As Integer, ByVal ObjIndex As Integer) As Single
+        Return CSng(GetSpecialOutputFlags(0))
+    End Function
+
 End Module
