@@ -18,13 +18,14 @@ Partial Module Common
         Trace.WriteLine(Now.ToString("s") & " " & New StackTrace().GetFrame(1).GetMethod().Name)
     End Sub
 
-    ''' <summary>Opens Path (a program, document or web address) with Args as the shell would; waits when Wait. False when it cannot start.</summary>
+    ''' <summary>Opens Path (a program, document or web address) with Args as the shell would; waits when Wait. False, noted in the trace log, when it cannot start.</summary>
     Friend Function LaunchApp(ByVal Path As String, ByVal WindowStyle As Integer, ByVal Wait As Boolean, ByVal Args As String) As Boolean
         Try
             Dim Launched As Process = Process.Start(New ProcessStartInfo(Path, Args) With {.UseShellExecute = True, .WindowStyle = CType(WindowStyle, ProcessWindowStyle)})
             If Wait AndAlso Launched IsNot Nothing Then Launched.WaitForExit()
             Return True
         Catch ex As Exception
+            Trace.WriteLine("LaunchApp " & Path & ": " & ex.Message)
             Return False
         End Try
     End Function
