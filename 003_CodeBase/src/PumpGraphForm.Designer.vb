@@ -99,6 +99,7 @@ Partial Class PumpGraphForm
         '
         Me.GRA_Curve.BackColor = System.Drawing.SystemColors.Window
         Me.GRA_Curve.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.GRA_Curve.Titles.Add(New DevExpress.XtraCharts.ChartTitle())
         Me.GRA_Curve.Font = New System.Drawing.Font("Arial", 8.0!)
         Me.GRA_Curve.Location = New System.Drawing.Point(12, 50)
         Me.GRA_Curve.Name = "GRA_Curve"

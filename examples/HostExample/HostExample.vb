@@ -103,9 +103,14 @@ Module HostExample
             Case "nfpa"
                 Return ShowVia("NFPAGroupSelectForm", Nothing)
             Case "pumpexchange"
+                AddPump()
                 Return ShowVia("AEXDataTransferForm", Nothing)
             Case "pumpgraph"
-                Return ShowVia("PumpGraphForm", "ShowForm")
+                AddPump()
+                Dim Graph As New PumpGraphForm With {.FormJctObj = JctObj(3), .LocalCustomJctObj = New CCustomJct, .LocalPumpIndex = 3,
+                    .OperatingFlow = 600, .OperatingHead = 118}
+                Graph.ShowForm()
+                Return Graph.DialogResult
             Case "iqwait"
                 Return ShowVia("IntelliquipWait", Nothing)
             Case Else
@@ -113,6 +118,22 @@ Module HostExample
                 Return DialogResult.OK
         End Select
     End Function
+
+    ''' <summary>A pump junction J3 for the pump dialogs: head, NPSHR and efficiency curve fits in gal/min, feet and percent.</summary>
+    Private Sub AddPump()
+        ReDim Preserve JctObj(3)
+        JctObj(3) = NewJunction(3, ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP, "Pump")
+        With JctObj(3).JPump
+            .FlowUnits = "gal/min" : .PressureUnits = "feet" : .PowerUnits = "Percent"
+            With .AddConfig()
+                .CurveFitConstant(0) = 150 : .CurveFitConstant(2) = -0.00009
+                .NPSHCurveFitConstant(0) = 5 : .NPSHCurveFitConstant(2) = 0.00002
+                .EffCurveFitConstant(1) = 0.2 : .EffCurveFitConstant(2) = -0.00016
+                .RunoutFlow = 1200 : .MaxGraphX = 1200
+            End With
+        End With
+        MaxJctIndex = 3
+    End Sub
 
     ''' <summary>A junction editor, through the interface the host uses: junction index, usage, set-up, then modal.</summary>
     Private Function OpenJunction(ByVal FormName As String, ByVal JctIndex As Integer) As DialogResult

@@ -11,8 +11,10 @@ using DevExpress.Utils;
 
 namespace DevExpress.XtraCharts
 {
-    public class ChartControl : Control
+    public class ChartControl : Control, System.ComponentModel.ISupportInitialize
     {
+        public void BeginInit() { }
+        public void EndInit() { }
         static readonly Color[] Palette = { Color.RoyalBlue, Color.Firebrick, Color.ForestGreen, Color.DarkOrange, Color.Purple, Color.Teal, Color.SaddleBrown, Color.DeepPink };
         BorderStyle borderStyle = BorderStyle.None;
         Point? crosshair;

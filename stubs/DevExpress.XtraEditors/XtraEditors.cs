@@ -56,8 +56,10 @@ namespace DevExpress.XtraTab
     /// Shows one page at a time under a row of headers, one for each page whose TabVisible is true;
     /// a click on a header selects its page and raises SelectedPageChanged.
     /// </summary>
-    public class XtraTabControl : Control
+    public class XtraTabControl : Control, System.ComponentModel.ISupportInitialize
     {
+        public void BeginInit() { }
+        public void EndInit() { }
         XtraTabPage selected;
         DefaultBoolean showTabHeader = DefaultBoolean.True;
         TabHeaderLocation headerLocation = TabHeaderLocation.Top;
