@@ -38,6 +38,11 @@ Friend Module GRAPHICS
         AddCurve(Graph, Curve, SecondaryAxis)
     End Sub
 
+    ''' <summary>Clears the output windows (the host's, WorkspaceHost.ClearOutputWindows).</summary>
+    Friend Sub ClearOutputWindows(ByVal Steady As Boolean, ByVal Transient As Boolean, ByVal Graphs As Boolean, ByVal Cancelled As Boolean, ByVal Ask As Boolean)
+        WorkspaceHost.ClearOutputWindows(Steady, Transient, Graphs, Cancelled, Ask)
+    End Sub
+
     Private Sub AddCurve(ByVal Graph As RENVEVIAGraph, ByVal Curve As Series, ByVal SecondaryAxis As Boolean)
         If SecondaryAxis Then
             CType(Curve.View, LineSeriesView).AxisY = Graph.AxisY2
