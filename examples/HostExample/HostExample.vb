@@ -8,7 +8,7 @@
 ''' </summary>
 Module HostExample
 
-    Private ReadOnly Dialogs As String() = {"weir", "jetpump", "system", "pipefluid", "groupfluid", "groups", "startup", "diagnostics", "nfpa", "pumpexchange", "pumpgraph", "iqwait", "thermallink"}
+    Private ReadOnly Dialogs As String() = {"weir", "jetpump", "system", "pipefluid", "groupfluid", "groups", "startup", "diagnostics", "nfpa", "pumpexchange", "pumpgraph", "applypump", "iqwait", "thermallink"}
 
     Function Main(ByVal Args() As String) As Integer
         BuildModel()
@@ -117,6 +117,17 @@ Module HostExample
                     .OperatingFlow = 600, .OperatingHead = 118}
                 Graph.ShowForm()
                 Return Graph.DialogResult
+            Case "applypump"
+                AddPump()
+                OpenCustomFluidDatabase(IO.Path.Combine(IO.Path.GetTempPath(), "UserDatabase.dat"), 0)
+                Dim Suggest As New PumpSuggestForm
+                Suggest.Suggestions.Add(New CCustomJct With {.CustomName = "Suggested 4x3-10", .JctType = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP})
+                Suggest.ValidRowTempIndex.Add(1)
+                Suggest.GRD_Pumps.Rows = 2 : Suggest.GRD_Pumps.Cols = 2
+                Suggest.GRD_Pumps.set_TextMatrix(1, 1, "Suggested 4x3-10")
+                Dim Apply As New ApplySuggestedPumpDataForm
+                Apply.ShowApplyForm(Suggest)
+                Return Apply.ShowDialog()
             Case "iqwait"
                 Return ShowVia("IntelliquipWait", Nothing)
             Case Else
