@@ -40,11 +40,12 @@ Friend Enum FluidTypeEnum
     fluidtypeTorneviaMixture = 8
     fluidtypeThermalMixture = 9
     ' the same numbers under the names of the system properties dialog
-    Fluid_Database = 0
-    Unspecified_Fluid = 1
+    Unspecified_Fluid = 0
+    Fluid_Database = 1
     FluidTypeCustom = 1
     Tornevia_Database = 2
     FluidTypeTornevia = 2
+    Tornevia_Mixture = 3
     FluidTypeMulti = 3
     ASME_Stream_Tables = 4
     FluidTypeLDB = 5
@@ -53,7 +54,6 @@ Friend Enum FluidTypeEnum
     FluidTypeRefProp = 6
     Refprop_Mixture = 7
     FluidTypeMixture = 7
-    Tornevia_Mixture = 8
     Ideal_Gas = 10
     ASPEN_OneBPFlash = 11
 End Enum

@@ -7,8 +7,8 @@ Partial Module GlobalMod
     Friend Const NOCOMPARISON As Integer = 2
 
     ''' <summary>CFluid.FluidType of each database of the dialog (the numbers of FluidTypeEnum).</summary>
-    Friend Const FLUIDDBAFTSTANDARD As Integer = 0
-    Friend Const FLUIDDBUNSPECIFIED As Integer = 1
+    Friend Const FLUIDDBAFTSTANDARD As Integer = 1
+    Friend Const FLUIDDBUNSPECIFIED As Integer = 0
     Friend Const FLUIDDBTORNEVIA As Integer = 2
     Friend Const FLUIDDBTORNEVIAPUNIT As Integer = 3
     Friend Const FLUIDDBASMESTEAM As Integer = 4
@@ -224,20 +224,20 @@ Partial Module PIPEMod
 End Module
 
 Friend Enum WorkingFluidType
-    fluidAFTStandard = 0
-    fluidNone = 1
+    fluidNone = 0
+    fluidAFTStandard = 1
     fluidTornevia = 2
+    fluidTorneviaOrASP = 3
     fluidAFTSteam = 4
     fluidAFTBayerLiquor = 5
     fluidPure = 6
     fluidMixture = 7
-    fluidTorneviaOrASP = 8
 End Enum
 
 ''' <summary>The database of a fluid list.</summary>
 Friend Enum FluidDatabaseType
-    eDatabaseType_Custom = 0
-    eDatabaseType_UserSpecified = 1
+    eDatabaseType_UserSpecified = 0
+    eDatabaseType_Custom = 1
     eDatabaseType_Tornevia = 2
     eDatabaseType_BuiltInTornevia = 3
     eDatabaseType_BayerLiquor = 5
@@ -318,7 +318,7 @@ End Enum
 
 ''' <summary>What a fluid is made of (CFluid.FluidType of a mixture, a slurry or a Bayer liquor).</summary>
 Friend Enum fcFluidType
-    ftMixture = 8
+    ftMixture = 3
     ftSlurry = 9
     ftBayerLiquor = 5
 End Enum
@@ -346,8 +346,8 @@ End Enum
 Partial Friend Class CFluid
     ''' <summary>Where a fluid's density comes from, in the numbers of the dialog's database choice.</summary>
     Friend Enum DENSITYSOURCEEnum
-        densitysourceDatabaseDensity = 0
-        densitysourceUserSpecifiedDensity = 1
+        densitysourceUserSpecifiedDensity = 0
+        densitysourceDatabaseDensity = 1
         densitysourceTorneviaDensity = 2
     End Enum
 End Class

@@ -389,7 +389,7 @@ Partial Class SystemPropertiesForm_Fathom
 
         With CurrentFluidObj
 
-            .FluidType = FluidTypeEnum.fluidtypeStandard
+            .FluidType = FluidTypeEnum.Fluid_Database
             .FluidName = "Water at 1 atm"
             .FluidNameAlias = "Water slurry"
 
@@ -429,7 +429,7 @@ Partial Class SystemPropertiesForm_Fathom
         With CurrentFluidObj
 
             .FluidName = TVW_ProjectFluids.Nodes(0).Text
-            .FluidType = FluidTypeEnum.fluidtypeUser
+            .FluidType = FluidTypeEnum.Unspecified_Fluid
             .FluidNameAlias = .FluidName
             .DBSourceNum = 0
             .FluidReadOnly = False
@@ -456,7 +456,7 @@ Partial Class SystemPropertiesForm_Fathom
     Private Sub SetHTOption()
         ' This relies on the enum order: fluid types at or below fluidtypeLiquidLib with
         ' heat-transfer model 0 get no heat-transfer options.
-        If (HTModel(CurrentFluidObj) = 0 And GetFluidTypeFromForm() <= FluidTypeEnum.fluidtypeStandard) Then
+        If (HTModel(CurrentFluidObj) = 0 And GetFluidTypeFromForm() <= FluidTypeEnum.Fluid_Database) Then
             OPT_PropertyVariation_HT.Enabled = False
             OPT_PropertyVariation_HTMultFluid.Enabled = False
         ElseIf ((GetOption(FRM_TorneviaPhase, -1) = 1) And (OPT_Database_Tornevia.Checked Or OPT_Database_ASMESteam.Checked)) Then

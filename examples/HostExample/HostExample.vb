@@ -35,7 +35,7 @@ Module HostExample
             .NumberOfProjectFluids = 1
             ReDim .ProjectFluid(1)
             .ProjectFluid(1) = New CFluid
-            .ProjectFluid(1).FluidName = "Water"
+            .ProjectFluid(1).FluidName = "Water" : .ProjectFluid(1).FluidType = FLUIDDBUNSPECIFIED
             .Temperature = 70 : .TemperatureUnits = "deg. F"
             .Pressure = 1 : .PressureUnits = "atm"
             .DensityUnits = "lbm/ft3" : .ViscosityUnits = "centipoise" : .VaporPressureUnits = "psia" : .BulkModulusUnits = "psia"
