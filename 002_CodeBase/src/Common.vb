@@ -1843,11 +1843,12 @@ ErrHandler:
         End With
     End Sub
 
+    ''' <summary>Unchecks the option buttons of opts: an array of them, or a frame that holds them.</summary>
     Friend Sub ClearOptions(ByVal opts)
         On Error Resume Next
 
-        For Each option1 As RadioButton In opts
-            option1.Checked = False
+        For Each option1 In If(TypeOf opts Is Control, CType(opts, Control).Controls, opts)
+            If TypeOf option1 Is RadioButton Then option1.Checked = False
         Next
     End Sub
 
