@@ -1,5 +1,8 @@
 Imports CodeBase
 
+' The checks and parts share the program's module state (AFTAppName, INI_FileName): one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The parts behind the checks: the INI file through the native stand-in, the key-memory checksum,
 ''' the bypass-file cipher and checksum, and the single-instance mutex.
