@@ -198,46 +198,6 @@ Friend Class CurveFitConfigurationForm
         Next
     End Sub
 
-    ''' <summary>
-    ''' Least-squares polynomial a0 + a1 x + ... of the given order through the points, from the
-    ''' normal equations; Nothing when there are fewer points than constants or they fix no curve.
-    ''' </summary>
-    Private Shared Function FitPolynomial(ByVal X As List(Of Double), ByVal Y As List(Of Double), ByVal Order As Integer) As Double()
-        Dim N As Integer = Order + 1
-        If X.Count < N Then Return Nothing
-        Dim A(N - 1, N), Result(N - 1) As Double
-        For i As Integer = 0 To X.Count - 1
-            For r As Integer = 0 To N - 1
-                For c As Integer = 0 To N - 1
-                    A(r, c) += X(i) ^ (r + c)
-                Next
-                A(r, N) += Y(i) * X(i) ^ r
-            Next
-        Next
-        ' Gaussian elimination with partial pivoting.
-        For p As Integer = 0 To N - 1
-            Dim Best As Integer = p
-            For r As Integer = p + 1 To N - 1
-                If Math.Abs(A(r, p)) > Math.Abs(A(Best, p)) Then Best = r
-            Next
-            If A(Best, p) = 0 Then Return Nothing
-            For c As Integer = 0 To N
-                Dim Swap As Double = A(p, c) : A(p, c) = A(Best, c) : A(Best, c) = Swap
-            Next
-            For r As Integer = 0 To N - 1
-                If r = p Then Continue For
-                Dim Factor As Double = A(r, p) / A(p, p)
-                For c As Integer = p To N
-                    A(r, c) -= Factor * A(p, c)
-                Next
-            Next
-        Next
-        For r As Integer = 0 To N - 1
-            Result(r) = A(r, N) / A(r, r)
-        Next
-        Return Result
-    End Function
-
     ''' <summary>A fluid needs a name and, like every fit, enough points for its order.</summary>
     Private Sub BTN_OK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BTN_OK.Click
         Dim X As New List(Of Double), Y As New List(Of Double)

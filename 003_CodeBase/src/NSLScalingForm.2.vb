@@ -289,24 +289,24 @@ Partial Friend Class NSLScalingForm
                             ' text matches none of the four cases, the cell gets no list.
                             Select Case GetFlowTypeFromText(.TextMatrix(1, CInt(eCol.meausredflow)))
                                 Case Fluid.eParameter.v_pipe
-                                    .ComboList = GetGridComboUnitString(UnitsGroup.velgas)
+                                    .ComboList = GetAllUnitString(UnitsGroup.velgas)
                                 Case Fluid.eParameter.v_mass
-                                    .ComboList = GetGridComboUnitString(UnitsGroup.masflo)
+                                    .ComboList = GetAllUnitString(UnitsGroup.masflo)
                                 Case Fluid.eParameter.q_liq
-                                    .ComboList = GetGridComboUnitString(UnitsGroup.volFlow)
+                                    .ComboList = GetAllUnitString(UnitsGroup.volFlow)
                                 Case Fluid.eParameter.q_stp
-                                    .ComboList = GetGridComboUnitString(UnitsGroup.gasFlow)
+                                    .ComboList = GetAllUnitString(UnitsGroup.gasFlow)
                             End Select
 
                         Case CInt(eCol.pressuredrop)
 
                             Select Case GetPressureTypeFromText(.TextMatrix(1, CInt(eCol.pressuredrop)))
                                 Case Fluid.eParameter.p_ft
-                                    .ComboList = GetGridComboUnitString(UnitsGroup.flodph)
+                                    .ComboList = GetAllUnitString(UnitsGroup.flodph)
                                 Case Fluid.eParameter.p_per_l
-                                    .ComboList = GetGridComboUnitString(UnitsGroup.pressureperlength)
+                                    .ComboList = GetAllUnitString(UnitsGroup.pressureperlength)
                                 Case Fluid.eParameter.p_friction
-                                    .ComboList = GetGridComboUnitString(UnitsGroup.pressure)
+                                    .ComboList = GetAllUnitString(UnitsGroup.pressure)
 
                             End Select
                     End Select

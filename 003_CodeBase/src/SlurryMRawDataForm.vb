@@ -187,7 +187,7 @@ Partial Friend Class SlurryMRawDataForm
                         eventArgs.Cancel = True
                     ElseIf eventArgs.Col = SlurryMColumns.colVelocity Then
                         ' *** Units
-                        .ComboList = UNITS.GetGridComboUnitString(3) ' Velocity
+                        .ComboList = UNITS.GetAllUnitString(3) ' Velocity
 
                     End If
                     If eventArgs.Cancel = True Then
@@ -237,8 +237,8 @@ Partial Friend Class SlurryMRawDataForm
             Dim sb As New StringBuilder
             sb.AppendLine("The following error occurred while opening file:")
             sb.AppendLine()
-            sb.Append(" "c, 6).AppendLine(WORKMOD.CMDialogErrorCheck(Err.Number))
-            Call COMMON.ShowMessage(sb, MessageBoxButtons.OK, MessageBoxIcon.Error, Me, -1, MessageBoxDefaultButton.Button1, Nothing)
+            sb.Append(" "c, 6).AppendLine(CMDialogErrorCheck(Err.Number))
+            Call COMMON.ShowMessage(sb.ToString(), MessageBoxButtons.OK, MessageBoxIcon.Error, Me, -1, MessageBoxDefaultButton.Button1, Nothing)
             Exit Sub
         End If
         If EXE_Mode Then On Error Resume Next
@@ -437,7 +437,7 @@ locExitRoutine:
                 ' holds log10 of velocity and RawAvgVelocity holds log10 of the head term.
                 ' Example: points (1, 10) and (10, 1) give -(1 - 0)/(0 - 1) = 1.
                 SolidM = -(RawAvgVelocity(1) - RawAvgVelocity(LogYColumnIndex)) / (AvgVelocity(1) - AvgVelocity(LogYColumnIndex))
-                GRA_Curve.Titles(0).Text = "M = " & CommonNumbers.FormattedNumber(SolidM, SolidM, SolidM, 3)
+                GRA_Curve.Titles(0).Text = "M = " & FormattedNumber(SolidM, SolidM, SolidM, 3)
                 GRA_Curve.Titles(0).Font = New Font("Arial", 16, FontStyle.Bold)
                 GRA_Curve.Titles(0).Visible = True
                 Dim ADataIndex As Integer = GRA_Curve.Series.Add(ADataSer)
