@@ -22,6 +22,7 @@ Public Class FluidJobTests
 
     <Fact>
     Public Sub CustomFluidIsFittedSavedRenamedAndDeleted()
+        Common.SetRegionalSettings()
         Dim FileName As String = Path.Combine(Path.GetTempPath(), "FluidJobTests.dat")
         File.Delete(FileName)
         ReopenDatabase(FileName)
