@@ -415,15 +415,15 @@ Friend Class AFTListBox
     ''' <summary>
     ''' Unlike the combo box version, each non-matching item before the match selects Items(0) along
     ''' the way. The selection ends on the match, or on Items(0) if there is none; an empty list
-    ''' changes nothing.
+    ''' changes nothing. With SelectFirstIfNotFound False an unmatched name leaves the selection.
     ''' </summary>
-    Friend Sub AFTListSetSelectedItem(ByVal name As String)
+    Friend Sub AFTListSetSelectedItem(ByVal name As String, Optional ByVal SelectFirstIfNotFound As Boolean = True)
         Dim i As Integer
         For i = 0 To Items.Count - 1
             If ToUpperAFT(name).Trim = ToUpperAFT(CType(Items(i), RENVEVIAListItem).Name).Trim Then
                 Me.SelectedItem = Items(i)
                 Exit Sub
-            Else
+            ElseIf SelectFirstIfNotFound Then
                 Me.SelectedItem = Items(0)
             End If
         Next

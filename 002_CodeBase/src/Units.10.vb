@@ -30,6 +30,11 @@ Partial Module Units
         unitsystemMetric = 2
     End Enum
 
+    Friend Enum unitcommonlevelEnum
+        unitcommonlevelComplete = 0
+        unitcommonlevelCommon = 1
+    End Enum
+
 #End Region
 
 #Region "Surface Tension Conversions"

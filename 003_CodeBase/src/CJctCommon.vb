@@ -45,6 +45,8 @@ Friend Class CJctCommon
     Public JWeir As New CJctWeir
     Public JJetPump As New CJctJetPump
     Public JVolBal As New CJctVolBal
+    Public JTeeWye As New CJctTeeWye
+    Public JCheckValve As New CJctCheckValve
 
     ''' <summary>
     ''' Sets the junction type and starts its type data afresh; the type reports its name, pipe

@@ -7,6 +7,7 @@ Friend Class CJctPump
     Public PressureUnits As String = "None"
     ''' <summary>0: the pump's curves (configurations); 1: a fixed design flow or head (DesignFlowHead).</summary>
     Public PumpType As Integer
+    Public CloseVelocity As Single
     Public DesignFlowHead As Double
     Public DesignFlowHeadUnits As String = "None"
     ''' <summary>What the curves give: flow (0 volumetric, 1 mass), pressure (0 head, 1 pressure), power (0 efficiency, 1 power).</summary>

@@ -23,7 +23,7 @@ Friend Class CPipe
     Public WavespeedUnits As String = "None"
     Public ReferencePressure As Single
     Public SupportsPartiallyFull As Boolean
-    Public DesignFactor As Single = 1
+    Private mvarDesignFactor As Single = 1
     Public DesignFactorLosses As Single = 1
     Public DesignFactorHeatTransfer As Single = 1
     Public PipeEquivLengthTableQuantities() As Single = New Single() {}
@@ -49,7 +49,18 @@ Friend Class CPipe
     Public rho As Single
     Public mu As Single
 
-    Public ReadOnly Property IDFeet() As Single
+    ''' <summary>The design factor on the pipe's input (no solver here changes it).</summary>
+    Public Property DesignFactor(Optional ByVal Change As diaChangeEnum = diaChangeEnum.diaInput) As Single
+        Get
+            Return mvarDesignFactor
+        End Get
+        Set(ByVal value As Single)
+            mvarDesignFactor = value
+        End Set
+    End Property
+
+    ''' <summary>The inner diameter in feet; with no solver here the solver's reduced diameter is the input.</summary>
+    Public ReadOnly Property IDFeet(Optional ByVal Change As diaChangeEnum = diaChangeEnum.diaInput) As Single
         Get
             Return CSng(ID * Convert_To_Feet(IDUnits))
         End Get
@@ -75,3 +86,9 @@ Friend Class CPipe
     End Sub
 
 End Class
+
+''' <summary>Which diameter (or design factor) of a pipe is read: as input, or as the solver reduced it.</summary>
+Friend Enum diaChangeEnum As Integer
+    diaInput = 0
+    diaSolverReduced = 1
+End Enum

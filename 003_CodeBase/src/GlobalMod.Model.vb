@@ -50,6 +50,9 @@ Partial Module GlobalMod
 
     Friend Enum JunctiontypeEnum As Integer
         JunctiontypeWeir = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.WEIR
+        ELBOW = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.ELBOW
+        TEE_AND_WYE = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.TEE_AND_WYE
+        VALVE = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.VALVE
     End Enum
 
     Friend Enum fluidPropertyTypeEnum As Integer

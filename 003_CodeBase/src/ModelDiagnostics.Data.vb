@@ -93,6 +93,17 @@ Friend Module ModelCheckMod
         Simple = 0
     End Enum
 
+    Friend Enum ViscosityModelEnum As Integer
+        Newtonian = 0
+    End Enum
+
+    ''' <summary>The junction types (CJctCommon.JctType) the junction checks look at.</summary>
+    Friend Enum JctTypeEnum As Integer
+        Tee = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.TEE_AND_WYE
+        CheckValve = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.CHECK_VALVE
+        PumpCV = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP
+    End Enum
+
     Friend Sub LoadSolutionCtrlPrefDefaults(ByRef SolutionDefaults As CSolutionControl)
         SolutionDefaults = New CSolutionControl
     End Sub
@@ -120,3 +131,13 @@ Friend Module ModelCheckMod
     End Function
 
 End Module
+
+''' <summary>A tee or wye junction's data: how its loss is modelled (TeeLossTypeEnum).</summary>
+Friend Class CJctTeeWye
+    Public LossType As Integer
+End Class
+
+''' <summary>A check valve junction's data: the forward velocity at which it closes.</summary>
+Friend Class CJctCheckValve
+    Public CloseVelocity As Single
+End Class

@@ -16,7 +16,7 @@ Partial Friend Class NFPAGroupSelectForm
     Private Sub NFPAGroupSelectForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Common.SetFonts(Me)
-        CommonControls.SetFormStyles(Me, CFonts.FontSizeEnum.FontSizeNormal)
+        CommonControls.SetFormStyles(Me, 0)
         COMPDATA.WkspGroups.FillGroupNameList(AFTLST_NFPAGroupSelect, 0, CGroup.grouptypeEnum.grouptypeGeneral)
 
         If Not Common.EmptyString(COMPDATA.OutputData.NFPAGroupName) Then

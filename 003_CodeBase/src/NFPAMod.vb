@@ -148,15 +148,15 @@ Module NFPAMod
             ' first AddRow, because captions and every unit string are read when pages and rows
             ' are built.
             Select Case COMPDATA.ParameterData.UnitSystem
-                Case UnitSystemEnum.UnitsBoth
+                Case UNITS.unitsystemEnum.unitsystemBoth
                     If Not COMPDATA.ParameterData.SIDefault Then
                         UnitsToUse = "US"
                     Else
                         UnitsToUse = "SI"
                     End If
-                Case UnitSystemEnum.UnitsUS
+                Case UNITS.unitsystemEnum.unitsystemEnglish
                     UnitsToUse = "US"
-                Case UnitSystemEnum.UnitsSI
+                Case UNITS.unitsystemEnum.unitsystemMetric
                     UnitsToUse = "SI"
             End Select
 
@@ -866,7 +866,7 @@ Module NFPAMod
         Dim ID As Single
         If GetPipeIDUnits() = "mm" Then
             'Diameter is in inches, elbow data is in feet
-            ID = UNITS.Convert_To_Feet("mm") * 12
+            ID = PipeDiameter * UNITS.Convert_To_Feet("mm") * 12
         Else
             ID = PipeDiameter
         End If

@@ -22,4 +22,24 @@ Friend Module OutputVars
                                  ByVal AllPipes As Boolean, ByVal Steady As Boolean, ByVal TimeIndex As Integer, ByVal Transient As Boolean, ByVal Version As Integer)
     End Sub
 
+    ''' <summary>A pipe's friction pressure drop in psi; with no solver output it is 0.</summary>
+    Friend Function DP_PipeFriction(ByVal PipeIndex As Integer) As Single
+        Return 0
+    End Function
+
+    ''' <summary>A pipe's pressure change from elevation in psi; with no solver output it is 0.</summary>
+    Friend Function DP_PipeHydro(ByVal PipeIndex As Integer) As Single
+        Return 0
+    End Function
+
+    ''' <summary>A junction's pressure loss in psi; with no solver output it is 0.</summary>
+    Friend Function DP_Jct(ByVal JctIndex As Integer) As Single
+        Return 0
+    End Function
+
+    ''' <summary>A junction's pressure change from elevation in psi; with no solver output it is 0.</summary>
+    Friend Function DP_JctHydro(ByVal JctIndex As Integer) As Single
+        Return 0
+    End Function
+
 End Module
