@@ -101,18 +101,21 @@ Friend Class CJctCommon
         End Get
     End Property
 
-    ''' <summary>Number of connected pipe i, or 0 when no pipe is connected there.</summary>
+    ''' <summary>
+    ''' Number of connected pipe i: positive for a pipe flowing in (upstream), negative for one
+    ''' flowing out (downstream), 0 when no pipe is connected there.
+    ''' </summary>
     Public Property PipeNumber(ByVal i As Integer) As Integer
         Get
             Dim Index As Integer = PipeIndex(i)
             If Index < 1 OrElse PipeObj Is Nothing OrElse Index > PipeObj.GetUpperBound(0) OrElse PipeObj(Index) Is Nothing Then Return 0
-            Return PipeObj(Index).Number
+            Return If(PipeObj(Index).UpstreamJctIndex = JctIndex, -PipeObj(Index).Number, PipeObj(Index).Number)
         End Get
         Set(value As Integer)
             Do While mvarPipeIndex.Count < i
                 mvarPipeIndex.Add(0)
             Loop
-            mvarPipeIndex(i - 1) = PipeIndexFromNumber(value)
+            mvarPipeIndex(i - 1) = PipeIndexFromNumber(Math.Abs(value))
         End Set
     End Property
 

@@ -125,6 +125,7 @@ Friend Module ModelCheckMod
         For JctIndex As Integer = 1 To MaxJctIndex
             Dim Specific As Object = JctObj(JctIndex).SpecificJunctionType
             If Specific Is Nothing Then Return False
+            Specific.GetPropertyDefinedString(-2, 0, False, "") ' resets the definition list the checks append to
             If Not Specific.JctConnectionsOK(JctObj(JctIndex)) OrElse Not Specific.JctPropertiesOK(JctObj(JctIndex), AllowExtendedResults) Then Return False
         Next
         Return True

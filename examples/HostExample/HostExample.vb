@@ -61,6 +61,7 @@ Module HostExample
         With JctObj(2).JJetPump
             .SupplyPressure = 50 : .SupplyPressureUnits = "psia"
             .SupplyFlow = 100 : .SupplyFlowUnits = "gal/min"
+            .PRatioZeroFlowRatio = 0.3 : .PRatioMaxFlowRatio = 0.05 : .MaxFlowRatio = 1.5
         End With
         MaxJctIndex = 2
         For i As Integer = 1 To MaxJctIndex
@@ -73,7 +74,7 @@ Module HostExample
     End Sub
 
     Private Function NewPipe(ByVal Number As Integer, ByVal FromJct As Integer, ByVal ToJct As Integer) As CPipe
-        NewPipe = New CPipe With {.Number = Number, .Name = "Pipe " & Number, .UpstreamJctIndex = FromJct, .DownstreamJctIndex = ToJct,
+        NewPipe = New CPipe With {.Defined = True, .Number = Number, .Name = "Pipe " & Number, .UpstreamJctIndex = FromJct, .DownstreamJctIndex = ToJct,
             .ID = 6, .IDUnits = "inches", .Length = 100, .LengthUnits = "feet", .FluidIndex = 1, .FluidName = "Water",
             .FluidTemperature = 70, .FluidTemperatureUnits = "deg. F", .FluidPressure = 1, .FluidPressureUnits = "atm"}
     End Function

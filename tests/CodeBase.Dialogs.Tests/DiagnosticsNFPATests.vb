@@ -1,0 +1,57 @@
+Imports CodeBase
+
+Public Class DiagnosticsNFPATests
+
+    ' A small model: a weir J1 and a jet pump J2 joined by P1 (J2 -> J1) and P2 (J1 -> J2), group "Loop".
+    Private Shared Sub BuildModel()
+        SetUpUnitArray()
+        ReDim ParameterData.PreferredUnits(37)
+        LoadUnitPrefDefaults()
+        SystemData = New SystemProperties With {.ViscosityData = New CViscosityModel, .ReTransLam = 2300, .ReTransTurb = 4000}
+        ReDim PipeObj(2)
+        For i As Integer = 1 To 2
+            PipeObj(i) = New CPipe With {.Defined = True, .Number = i, .Name = "Pipe " & i, .UpstreamJctIndex = 3 - i, .DownstreamJctIndex = i,
+                .ID = 6, .IDUnits = "inches", .Length = 100, .LengthUnits = "feet", .Wavespeed = 4000, .WavespeedUnits = "feet/sec"}
+        Next
+        MaxPipeIndex = 2
+        ReDim JctObj(2)
+        JctObj(0) = New CJctCommon
+        For i As Integer = 1 To 2
+            JctObj(i) = New CJctCommon With {.JctIndex = i}
+            JctObj(i).InitializeJctType(If(i = 1, ArrowAPI.GlobalDeclarationsJunctionTypeEnum.WEIR, ArrowAPI.GlobalDeclarationsJunctionTypeEnum.JET_PUMP))
+            JctObj(i).Number = i
+            JctObj(i).Name = "J" & i
+        Next
+        With JctObj(2).JJetPump
+            .SupplyPressure = 50 : .SupplyPressureUnits = "psia" : .SupplyFlow = 100 : .SupplyFlowUnits = "gal/min"
+            .PRatioZeroFlowRatio = 0.3 : .PRatioMaxFlowRatio = 0.05 : .MaxFlowRatio = 1.5
+        End With
+        JctObj(1).JWeir.SurfacePressure = 1 : JctObj(1).JWeir.SurfacePressureUnits = "atm"
+        MaxJctIndex = 2
+        For i As Integer = 1 To MaxJctIndex
+            JctObj(i).SetConnectedPipes(True)
+        Next
+    End Sub
+
+    ' The checks run in the background when the window is shown; a short pipe and a changed
+    ' transition Reynolds number are flagged, the rest of the small model is not.
+    <Fact>
+    Public Sub Diagnostics_RunOnTheModel_FlagOnlyWhatDiffersFromTheDefaults()
+        BuildModel()
+        Assert.True(CheckAllDefined(False))
+        PipeObj(2).Length = 0.2
+        SystemData.ReTransTurb = 5000
+        Using Dialog As New ModelDiagnostics
+            Dialog.Show()
+            Dim Until = Date.Now.AddSeconds(30)
+            While Dialog.ProgressPanel1.Visible AndAlso Date.Now < Until
+                Application.DoEvents()
+            End While
+            Dim Flagged = Dialog.DiagnosticGridList.SelectMany(Function(n) n.Value).Where(Function(f) f.DiagnosticResult).ToList()
+            Assert.Contains(Flagged, Function(f) f.AttachedObjects IsNot Nothing AndAlso f.AttachedObjects.Any(Function(o) o.Contains("Pipe 2")) AndAlso f.DiagnosticTest.Contains("dimensions"))
+            Assert.DoesNotContain(Flagged, Function(f) f.AttachedObjects IsNot Nothing AndAlso f.AttachedObjects.Any(Function(o) o.Contains("Pipe 1")) AndAlso f.DiagnosticTest.Contains("dimensions"))
+            Assert.Contains(Flagged, Function(f) f.DiagnosticTest.Contains("Reynolds"))
+        End Using
+    End Sub
+
+End Class
