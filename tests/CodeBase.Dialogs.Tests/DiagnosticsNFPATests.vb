@@ -4,6 +4,7 @@ Public Class DiagnosticsNFPATests
 
     ' A small model: a weir J1 and a jet pump J2 joined by P1 (J2 -> J1) and P2 (J1 -> J2), group "Loop".
     Private Shared Sub BuildModel()
+        SetRegionalSettings()
         SetUpUnitArray()
         ReDim ParameterData.PreferredUnits(37)
         LoadUnitPrefDefaults()
@@ -52,6 +53,29 @@ Public Class DiagnosticsNFPATests
             Assert.DoesNotContain(Flagged, Function(f) f.AttachedObjects IsNot Nothing AndAlso f.AttachedObjects.Any(Function(o) o.Contains("Pipe 1")) AndAlso f.DiagnosticTest.Contains("dimensions"))
             Assert.Contains(Flagged, Function(f) f.DiagnosticTest.Contains("Reynolds"))
         End Using
+    End Sub
+
+    ' The NFPA sheet of a group running from J1 to a spray J2 through P2 with two standard elbows:
+    ' a row for the pipe, its elbows as equivalent length (L/D 30 on a 6 in bore: 15 ft each).
+    <Fact>
+    Public Sub NFPA_OutputOfAGroupToASpray_WritesThePipeRowWithItsFittings()
+        BuildModel()
+        JctObj(2).JctType = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.SPRAY
+        PipeObj(2).PipeEquivLengthTableQuantities = New Single() {0, 0, 2, 0, 0, 0, 0, 0}
+        SteadyPipeOutput(New KeyValuePair(Of Integer, Integer)(2, PipeOutputParameters.OUT_PIPE_Q_AVG)) = 150
+        With WkspGroups.AddGroup("Sprinkler")
+            .PipeList.Add(2)
+            .JctList.AddRange({1, 2})
+        End With
+        OutputData.NFPAGroupName = "Sprinkler"
+        ResetNFPAOutput()
+        Assert.True(OutputNFPAData())
+        Dim Texts As New List(Of String)
+        For Each Cell As DevExpress.Spreadsheet.Cell In NFPASpreadSheetControl.ActiveWorksheet.Range("A1:Z40")
+            If Cell.Value IsNot Nothing Then Texts.Add(Cell.Value.ToString())
+        Next
+        Assert.Contains(Texts, Function(t) t.Replace(vbCrLf, " ").Contains("2E=30"))
+        Assert.Contains(Texts, Function(t) t = "J2 (J2)" OrElse t.Contains("J2"))
     End Sub
 
 End Class

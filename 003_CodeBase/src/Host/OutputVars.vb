@@ -17,9 +17,14 @@ Friend Module OutputVars
         OUT_JCT_EQIV_LEN
     End Enum
 
-    ''' <summary>Output value OutputID of the pipes; with no solver output they stay 0.</summary>
+    ''' <summary>The steady results the host's solver would keep, by pipe index and output parameter; none here.</summary>
+    Friend ReadOnly SteadyPipeOutput As New Dictionary(Of KeyValuePair(Of Integer, Integer), Double)
+
+    ''' <summary>Output value OutputID of the pipes, as kept; with no solver output they stay 0.</summary>
     Friend Sub GetPipeOutputVars(ByRef Values() As Double, ByVal OutputID As Integer, ByVal Units As String, ByVal PipeIndex As Integer,
                                  ByVal AllPipes As Boolean, ByVal Steady As Boolean, ByVal TimeIndex As Integer, ByVal Transient As Boolean, ByVal Version As Integer)
+        Dim Value As Double
+        If SteadyPipeOutput.TryGetValue(New KeyValuePair(Of Integer, Integer)(PipeIndex, OutputID), Value) Then Values(PipeIndex) = Value
     End Sub
 
     ''' <summary>A pipe's friction pressure drop in psi; with no solver output it is 0.</summary>
