@@ -18,13 +18,14 @@ Partial Module Common
         Trace.WriteLine(Now.ToString("s") & " " & New StackTrace().GetFrame(1).GetMethod().Name)
     End Sub
 
-    ''' <summary>Opens Path (a program, document or web address) with Args as the shell would; waits when Wait. False when it cannot start.</summary>
+    ''' <summary>Opens Path (a program, document or web address) with Args as the shell would; waits when Wait. False, noted in the trace log, when it cannot start.</summary>
     Friend Function LaunchApp(ByVal Path As String, ByVal WindowStyle As Integer, ByVal Wait As Boolean, ByVal Args As String) As Boolean
         Try
             Dim Launched As Process = Process.Start(New ProcessStartInfo(Path, Args) With {.UseShellExecute = True, .WindowStyle = CType(WindowStyle, ProcessWindowStyle)})
             If Wait AndAlso Launched IsNot Nothing Then Launched.WaitForExit()
             Return True
         Catch ex As Exception
+            Trace.WriteLine("LaunchApp " & Path & ": " & ex.Message)
             Return False
         End Try
     End Function
@@ -43,6 +44,26 @@ Partial Module Common
     ''' <summary>The list index of ComboBox_Text in Combo (see the two-argument form).</summary>
     Public Function Find_ComboBox_ListIndex(Combo As ComboBox, ComboBox_Text As String, ByVal Flag1 As Boolean, ByVal Flag2 As Boolean) As Integer
         Return Find_ComboBox_ListIndex(Combo, ComboBox_Text)
+    End Function
+
+End Module
+
+Partial Module Common
+
+    ''' <summary>The host's save dialog (FORMMDI.CMDialogSave) with this title, filter and initial name.</summary>
+    Friend Function DisplaySaveFileDialog(ByVal Title As String, ByVal Filter As String, ByVal DefaultExt As String, ByVal InitName As String, ByVal Owner As IWin32Window, ByVal HelpTopic As Object, ByVal OverwritePrompt As Boolean) As DialogResult
+        With FORMMDI.CMDialogSave
+            .Title = Title : .Filter = Filter : .DefaultExt = DefaultExt : .FileName = InitName : .OverwritePrompt = OverwritePrompt
+            Return .ShowDialog(Owner)
+        End With
+    End Function
+
+    ''' <summary>The host's open dialog (FORMMDI.CMDialogOpen) with this title, filter and initial name.</summary>
+    Friend Function DisplayOpenFileDialog(ByVal Title As String, ByVal Filter As String, ByVal DefaultExt As String, ByVal InitName As String, ByVal Owner As IWin32Window, ByVal HelpTopic As Object) As DialogResult
+        With FORMMDI.CMDialogOpen
+            .Title = Title : .Filter = Filter : .DefaultExt = DefaultExt : .FileName = InitName
+            Return .ShowDialog(Owner)
+        End With
     End Function
 
 End Module

@@ -541,7 +541,7 @@ Module Common
     ''' turns that bound off. CloseFormFlag is set to False only on rejection, and on success it is
     ''' left unchanged.
     ''' </summary>
-    Friend Sub CheckParameterMagnitude(TXT_Parameter As Control, Description As String, MinValue As Double, MinValueType As Integer, MaxValue As Double, MaxValueType As Integer, ByRef CloseFormFlag As Boolean, Optional Unused As Boolean = False)
+    Friend Sub CheckParameterMagnitude(TXT_Parameter As Control, Description As String, MinValue As Double, MinValueType As Integer, MaxValue As Double, MaxValueType As Integer, ByRef CloseFormFlag As Boolean)
         On Error Resume Next
         Dim message As String
         Dim Temp As Single
@@ -587,6 +587,16 @@ Module Common
             End With
             CloseFormFlag = False
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The form 003's dialogs call: the same check, with ErrorFlag set to True on rejection (and
+    ''' left unchanged on success). The last argument is not used.
+    ''' </summary>
+    Friend Sub CheckParameterMagnitude(TXT_Parameter As Control, Description As String, MinValue As Double, MinValueType As Integer, MaxValue As Double, MaxValueType As Integer, ByRef ErrorFlag As Boolean, Unused As Boolean)
+        Dim Accepted As Boolean = True
+        CheckParameterMagnitude(TXT_Parameter, Description, MinValue, MinValueType, MaxValue, MaxValueType, Accepted)
+        If Not Accepted Then ErrorFlag = True
     End Sub
 
 #End Region
@@ -1833,11 +1843,12 @@ ErrHandler:
         End With
     End Sub
 
+    ''' <summary>Unchecks the option buttons of opts: an array of them, or a frame that holds them.</summary>
     Friend Sub ClearOptions(ByVal opts)
         On Error Resume Next
 
-        For Each option1 As RadioButton In opts
-            option1.Checked = False
+        For Each option1 In If(TypeOf opts Is Control, CType(opts, Control).Controls, opts)
+            If TypeOf option1 Is RadioButton Then option1.Checked = False
         Next
     End Sub
 

@@ -8,7 +8,7 @@
 ''' </summary>
 Module HostExample
 
-    Private ReadOnly Dialogs As String() = {"weir", "jetpump", "system", "pipefluid", "groupfluid", "groups", "startup", "diagnostics", "nfpa", "pumpexchange", "pumpgraph", "iqwait", "thermallink"}
+    Private ReadOnly Dialogs As String() = {"weir", "jetpump", "system", "pipefluid", "groupfluid", "groups", "startup", "diagnostics", "nfpa", "pumpexchange", "pumpgraph", "applypump", "iqwait", "thermallink"}
 
     Function Main(ByVal Args() As String) As Integer
         BuildModel()
@@ -35,7 +35,7 @@ Module HostExample
             .NumberOfProjectFluids = 1
             ReDim .ProjectFluid(1)
             .ProjectFluid(1) = New CFluid
-            .ProjectFluid(1).FluidName = "Water"
+            .ProjectFluid(1).FluidName = "Water" : .ProjectFluid(1).FluidType = FLUIDDBUNSPECIFIED
             .Temperature = 70 : .TemperatureUnits = "deg. F"
             .Pressure = 1 : .PressureUnits = "atm"
             .DensityUnits = "lbm/ft3" : .ViscosityUnits = "centipoise" : .VaporPressureUnits = "psia" : .BulkModulusUnits = "psia"
@@ -110,9 +110,25 @@ Module HostExample
             Case "nfpa"
                 Return ShowVia("NFPAGroupSelectForm", Nothing)
             Case "pumpexchange"
+                AddPump()
                 Return ShowVia("AEXDataTransferForm", Nothing)
             Case "pumpgraph"
-                Return ShowVia("PumpGraphForm", "ShowForm")
+                AddPump()
+                Dim Graph As New PumpGraphForm With {.FormJctObj = JctObj(3), .LocalCustomJctObj = New CCustomJct, .LocalPumpIndex = 3,
+                    .OperatingFlow = 600, .OperatingHead = 118}
+                Graph.ShowForm()
+                Return Graph.DialogResult
+            Case "applypump"
+                AddPump()
+                OpenCustomFluidDatabase(IO.Path.Combine(IO.Path.GetTempPath(), "UserDatabase.dat"), 0)
+                Dim Suggest As New PumpSuggestForm
+                Suggest.Suggestions.Add(New CCustomJct With {.CustomName = "Suggested 4x3-10", .JctType = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP})
+                Suggest.ValidRowTempIndex.Add(1)
+                Suggest.GRD_Pumps.Rows = 2 : Suggest.GRD_Pumps.Cols = 2
+                Suggest.GRD_Pumps.set_TextMatrix(1, 1, "Suggested 4x3-10")
+                Dim Apply As New ApplySuggestedPumpDataForm
+                Apply.ShowApplyForm(Suggest)
+                Return Apply.ShowDialog()
             Case "iqwait"
                 Return ShowVia("IntelliquipWait", Nothing)
             Case Else
@@ -120,6 +136,22 @@ Module HostExample
                 Return DialogResult.OK
         End Select
     End Function
+
+    ''' <summary>A pump junction J3 for the pump dialogs: head, NPSHR and efficiency curve fits in gal/min, feet and percent.</summary>
+    Private Sub AddPump()
+        ReDim Preserve JctObj(3)
+        JctObj(3) = NewJunction(3, ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP, "Pump")
+        With JctObj(3).JPump
+            .FlowUnits = "gal/min" : .PressureUnits = "feet" : .PowerUnits = "Percent"
+            With .AddConfig()
+                .CurveFitConstant(0) = 150 : .CurveFitConstant(2) = -0.00009
+                .NPSHCurveFitConstant(0) = 5 : .NPSHCurveFitConstant(2) = 0.00002
+                .EffCurveFitConstant(1) = 0.2 : .EffCurveFitConstant(2) = -0.00016
+                .RunoutFlow = 1200 : .MaxGraphX = 1200
+            End With
+        End With
+        MaxJctIndex = 3
+    End Sub
 
     ''' <summary>A junction editor, through the interface the host uses: junction index, usage, set-up, then modal.</summary>
     Private Function OpenJunction(ByVal FormName As String, ByVal JctIndex As Integer) As DialogResult
