@@ -1,5 +1,8 @@
 Imports CodeBase
 
+' The tests share the program's model (module state), so they run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class DiagnosticsNFPATests
 
     ' A small model: a weir J1 and a jet pump J2 joined by P1 (J2 -> J1) and P2 (J1 -> J2), group "Loop".
