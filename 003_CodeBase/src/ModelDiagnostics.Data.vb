@@ -93,6 +93,17 @@ Friend Module ModelCheckMod
         Simple = 0
     End Enum
 
+    Friend Enum ViscosityModelEnum As Integer
+        Newtonian = 0
+    End Enum
+
+    ''' <summary>The junction types (CJctCommon.JctType) the junction checks look at.</summary>
+    Friend Enum JctTypeEnum As Integer
+        Tee = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.TEE_AND_WYE
+        CheckValve = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.CHECK_VALVE
+        PumpCV = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP
+    End Enum
+
     Friend Sub LoadSolutionCtrlPrefDefaults(ByRef SolutionDefaults As CSolutionControl)
         SolutionDefaults = New CSolutionControl
     End Sub
@@ -114,9 +125,20 @@ Friend Module ModelCheckMod
         For JctIndex As Integer = 1 To MaxJctIndex
             Dim Specific As Object = JctObj(JctIndex).SpecificJunctionType
             If Specific Is Nothing Then Return False
+            Specific.GetPropertyDefinedString(-2, 0, False, "") ' resets the definition list the checks append to
             If Not Specific.JctConnectionsOK(JctObj(JctIndex)) OrElse Not Specific.JctPropertiesOK(JctObj(JctIndex), AllowExtendedResults) Then Return False
         Next
         Return True
     End Function
 
 End Module
+
+''' <summary>A tee or wye junction's data: how its loss is modelled (TeeLossTypeEnum).</summary>
+Friend Class CJctTeeWye
+    Public LossType As Integer
+End Class
+
+''' <summary>A check valve junction's data: the forward velocity at which it closes.</summary>
+Friend Class CJctCheckValve
+    Public CloseVelocity As Single
+End Class

@@ -17,10 +17,35 @@ Friend Module OutputVars
         OUT_JCT_EQIV_LEN
     End Enum
 
-    ''' <summary>Output value OutputID of the pipes; with no solver output they stay 0.</summary>
+    ''' <summary>The steady results the host's solver would keep, by pipe index and output parameter; none here.</summary>
+    Friend ReadOnly SteadyPipeOutput As New Dictionary(Of KeyValuePair(Of Integer, Integer), Double)
+
+    ''' <summary>Output value OutputID of the pipes, as kept; with no solver output they stay 0.</summary>
     Friend Sub GetPipeOutputVars(ByRef Values() As Double, ByVal OutputID As Integer, ByVal Units As String, ByVal PipeIndex As Integer,
                                  ByVal AllPipes As Boolean, ByVal Steady As Boolean, ByVal TimeIndex As Integer, ByVal Transient As Boolean, ByVal Version As Integer)
+        Dim Value As Double
+        If SteadyPipeOutput.TryGetValue(New KeyValuePair(Of Integer, Integer)(PipeIndex, OutputID), Value) Then Values(PipeIndex) = Value
     End Sub
+
+    ''' <summary>A pipe's friction pressure drop in psi; with no solver output it is 0.</summary>
+    Friend Function DP_PipeFriction(ByVal PipeIndex As Integer) As Single
+        Return 0
+    End Function
+
+    ''' <summary>A pipe's pressure change from elevation in psi; with no solver output it is 0.</summary>
+    Friend Function DP_PipeHydro(ByVal PipeIndex As Integer) As Single
+        Return 0
+    End Function
+
+    ''' <summary>A junction's pressure loss in psi; with no solver output it is 0.</summary>
+    Friend Function DP_Jct(ByVal JctIndex As Integer) As Single
+        Return 0
+    End Function
+
+    ''' <summary>A junction's pressure change from elevation in psi; with no solver output it is 0.</summary>
+    Friend Function DP_JctHydro(ByVal JctIndex As Integer) As Single
+        Return 0
+    End Function
 
     ''' <summary>Pump summary result OutputVar of the NumPumps pumps PumpJcts (from 1) into Values (from 1); with no solver output they stay 0.</summary>
     Friend Sub GetPumpSumOutputVars(ByVal NumPumps As Integer, ByVal PumpJcts() As Integer, ByRef Values() As Double, ByVal OutputVar As pumpsumOutputEnum, ByVal Units As String,
