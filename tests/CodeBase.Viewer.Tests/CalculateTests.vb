@@ -52,6 +52,23 @@ Public Class CalculateTests
     End Sub
 
     <Fact>
+    Public Sub Calculate_WaterAtTwoPoints_FillsBothPointsAndTheirDifference()
+        Dim Density As Integer = Viewer.OutputRow(propertyEnum.propertyDensity, "kg/m3")
+        Viewer.SetInputs(inputmodeEnum.inputmodeTwoPoints, propertyEnum.propertyPressure, {"1", "1"},
+                         propertyEnum.propertyTemperature, {"250", "300"})
+        MainForm.CMB_Property1Units.Text = "MPa"
+        MainForm.CMB_Property2Units.Text = "deg. C"
+        Viewer.Calculate()
+
+        With MainForm.GRD_Output
+            Assert.Equal({"Point 1", "Point 2", "Difference"}, Enumerable.Range(1, 3).Select(Function(i) CStr(.Item(0, i).Value)))
+            Assert.Equal(4.297, CDbl(.Item(Density, 1).Value), 1)        'steam at 1 MPa, 250 C
+            Assert.Equal(3.876, CDbl(.Item(Density, 2).Value), 1)        'steam at 1 MPa, 300 C
+            Assert.Equal(CDbl(.Item(Density, 2).Value) - CDbl(.Item(Density, 1).Value), CDbl(.Item(Density, 3).Value), 3)
+        End With
+    End Sub
+
+    <Fact>
     Public Sub Calculate_WaterAirMixture_FillsTheGridWithTheMixtureProperties()
         'The mixture as the mixture dialog puts it in the tree: a parent and its components, each
         'with its fraction in the tag, on a mole basis (2, as the dialog sets it)
