@@ -172,7 +172,8 @@ Friend Class CPViewMain
 
     Private Sub ShowFluidForm(ByVal Mixture As Boolean)
         Dim FluidForm As New CreateMixtureForm
-        If Mixture Then FluidForm.ShowMixtureData() Else FluidForm.ShowPureData()
+        'Its load sets up the composition grid, then takes up a mixture (the tag "mixture")
+        If Mixture Then FluidForm.Tag = "mixture" Else FluidForm.ShowPureData()
         If FluidForm.ShowDialog() = DialogResult.OK Then FluidChanged()
     End Sub
 

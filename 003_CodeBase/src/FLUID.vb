@@ -94,7 +94,7 @@ Partial Friend Module FLUID
             For i = 0 To .Items.Count - 1
 
                 ' With several matches, FluidAlias ends up holding the text of the last one.
-                If SysPropGetIR(.Items.Item(i).Tag) = FluidIR Then
+                If SysPropGetIR(.Items.Item(i).Name) = FluidIR Then
                     FluidAlias = .Items.Item(i).Text.Trim()
                     FoundCount += 1
                 End If

@@ -107,6 +107,26 @@ Friend Module Viewer
         Return -1
     End Function
 
+    ''' <summary>
+    ''' Answers the next file dialog as a user does: types the file name and clicks Open or Save.
+    ''' </summary>
+    Friend Function FileDialogAnswer(ByVal FileName As String) As Timer
+        Dim Answer As New Timer With {.Interval = 100}
+        Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        AddHandler Answer.Tick, Sub()
+                                    For Each Open As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                        Dim Owner As Reflection.FieldInfo = Open.GetType().GetField("owner", Flags)
+                                        Dim Dialog As FileDialog = If(Owner Is Nothing, Nothing, TryCast(Owner.GetValue(Open), FileDialog))
+                                        If Dialog Is Nothing Then Continue For
+                                        Answer.Stop()
+                                        CType(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(Dialog), ComboBox).Text = FileName
+                                        CType(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(Dialog), Button).PerformClick()
+                                    Next
+                                End Sub
+        Answer.Start()
+        Return Answer
+    End Function
+
     Friend Function ReadLines(ByVal FileName As String) As String()
         Return File.ReadAllLines(FileName).Select(Function(l) l.Trim()).ToArray()
     End Function

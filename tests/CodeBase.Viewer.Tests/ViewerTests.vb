@@ -83,6 +83,62 @@ Public Class ViewerTests
         Assert.Equal(ProjectPathName, LastFile(0))
     End Sub
 
+    ''' <summary>
+    ''' Opens the mixture dialog as the main window's Create Mixture button does.
+    ''' </summary>
+    Private Shared Function OpenMixtureForm() As CreateMixtureForm
+        OpenMixtureForm = New CreateMixtureForm With {.Tag = "mixture"}
+        OpenMixtureForm.Show()
+        'It lists the database's fluids once the Tornevia data licence is granted; the stand-ins
+        'refuse it, so the test lists them as the dialog does behind that check
+        If NumTorneviaFluids = 0 Then LoadTorneviaFluidsFromDisk()
+        For i As Integer = 1 To NumTorneviaFluids
+            If Not String.IsNullOrWhiteSpace(TorneviaFluid(i).Name) Then
+                OpenMixtureForm.LVW_AvailableFluids.Items.Add(New ListViewItem(TorneviaFluid(i).Name) With {.Name = MixKey(0, 0) & i})
+            End If
+        Next
+    End Function
+
+    Private Shared Sub AddComponent(ByVal Form As CreateMixtureForm, ByVal IR As Integer, ByVal Percent As String)
+        Form.LVW_AvailableFluids.SelectedItems.Clear()
+        Form.LVW_AvailableFluids.Items(MixKey(0, 0) & IR).Selected = True
+        Form.TXT_Fraction.Text = Percent
+        Form.BTN_AddToMixture.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub Mixture_ExportedAsCpt_ImportsIntoTheTree()
+        Viewer.Start()
+        RemoveFluid()
+        Dim FileName As String = Path.Combine(Viewer.Folder, "wet air.cpt")
+        Dim Builder As CreateMixtureForm = OpenMixtureForm()
+        Builder.TXT_NewMixtureName.Text = "wet air"
+        AddComponent(Builder, 1, "40")
+        AddComponent(Builder, 2, "60")
+        Assert.True(Builder.BTN_ExportMixture.Enabled)
+        Using Answer As Timer = Viewer.FileDialogAnswer(FileName)
+            Builder.BTN_ExportMixture.PerformClick()
+        End Using
+        Builder.Close()
+        'One line: name, basis, number of components, then each one's name, index and fraction
+        Assert.Equal({"wet air,Mass,2,WATER,1,0.4,AIR,2,0.6"}, File.ReadAllLines(FileName))
+
+        Dim Importer As CreateMixtureForm = OpenMixtureForm()
+        Using Answer As Timer = Viewer.FileDialogAnswer(FileName)
+            Importer.BTN_ImportMixture.PerformClick()
+        End Using
+        Importer.BTN_OK.PerformClick()
+        MainForm.FluidChanged()
+
+        Assert.Equal(Fluid.FluidTypes.Mixture, MainForm.FluidType)
+        Assert.Equal(1, MixtureBasis)
+        With MainForm.TVW_ProjectFluids.Nodes(0)
+            Assert.StartsWith("wet air", .Text)
+            Assert.Equal({"WATER (40%)", "AIR (60%)"}, .Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+            Assert.Equal(0.6, CDbl(.Nodes(1).Tag), 5)
+        End With
+    End Sub
+
     <Fact>
     Public Sub Units_ConvertWithinTheirFamilies()
         Viewer.Start()
