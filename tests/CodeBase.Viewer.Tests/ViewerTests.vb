@@ -262,6 +262,56 @@ Public Class ViewerTests
         Write_INI_OutputPref()
     End Sub
 
+    ''' <summary>
+    ''' Saves a preferences dialog's settings to a .dat file through its Save button, then loads
+    ''' them into a new dialog through its Load button and takes them with OK.
+    ''' </summary>
+    Private Shared Sub SaveAndLoadPreferences(Of T As {Form, New})(ByVal FileName As String, ByVal SaveButton As String,
+                                                                 ByVal LoadButton As String, ByVal ResetDefaults As Action)
+        Dim Click As Func(Of Form, String, Button) = Function(f, Name) CType(f.Controls.Find(Name, True)(0), Button)
+        Dim Saving As New T
+        Saving.Show()
+        Using Answer As Timer = Viewer.FileDialogAnswer(FileName)
+            Click(Saving, SaveButton).PerformClick()
+        End Using
+        Saving.Close()
+        ResetDefaults()
+        Dim Loading As New T
+        Loading.Show()
+        Using Answer As Timer = Viewer.FileDialogAnswer(FileName)
+            Click(Loading, LoadButton).PerformClick()
+        End Using
+        Click(Loading, "BTN_OK").PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub UnitPreferences_SavedAsDat_LoadBack()
+        Viewer.Start()
+        ParameterData.PreferredUnits(UNIT_TYPE_PRESSURE) = "bar"
+        Dim FileName As String = Path.Combine(Viewer.Folder, "units.dat")
+        SaveAndLoadPreferences(Of UnitPreferenceForm)(FileName, "BTN_SavePrefs", "BTN_LoadPrefs", AddressOf LoadUnitPrefDefaults)
+
+        Assert.Equal("bar", ParameterData.PreferredUnits(UNIT_TYPE_PRESSURE))
+        Assert.Equal("bar", MainForm.Property1Units)
+        Dim Lines() As String = Viewer.ReadLines(FileName)
+        Assert.Equal("[Unit Preferences]", Lines(2))
+        Assert.Equal(38, Lines.First(Function(l) l.StartsWith("Preferred Units=")).Split(","c).Length)
+        LoadUnitPrefDefaults()
+    End Sub
+
+    <Fact>
+    Public Sub OutputControl_SavedAsDat_LoadsBack()
+        Viewer.Start()
+        RemoveFluid()
+        OutputData.Digits = 4
+        Dim FileName As String = Path.Combine(Viewer.Folder, "output.dat")
+        SaveAndLoadPreferences(Of OutputPreferenceForm)(FileName, "BTN_SaveFormat", "BTN_LoadFormat", AddressOf LoadOutputPrefDefaults)
+
+        Assert.Equal(4, OutputData.Digits)
+        Assert.Equal("[Output Preferences]", Viewer.ReadLines(FileName)(2))
+        LoadOutputPrefDefaults()
+    End Sub
+
     <Fact>
     Public Sub AboutAndSupport_ShowTheProgramAndItsMaker()
         Viewer.Start()
