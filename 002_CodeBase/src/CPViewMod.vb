@@ -409,8 +409,17 @@ Friend Module CPViewMod
 
     Friend Sub SizeOutputGrid()
         With MainForm.GRD_Output
+            'Wrapped headers put their units on a second line
+            .DefaultCellStyle.WrapMode = DataGridViewTriState.True
             .AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
             .AutoResizeRows(DataGridViewAutoSizeRowsMode.AllCells)
+            'Mono sizes a row to its text without the cell's margins, which cuts off a wrapped
+            'header's second line
+            For Each Row As DataGridViewRow In .Rows
+                For Each Cell As DataGridViewCell In Row.Cells
+                    If InStr(CStr(Cell.Value), vbNewLine) > 0 Then Row.Height = Math.Max(Row.Height, TextRenderer.MeasureText(CStr(Cell.Value), .Font).Height + 6)
+                Next
+            Next
         End With
     End Sub
 

@@ -42,6 +42,10 @@ Public Class CalculateTests
 
         With MainForm.GRD_Output
             Assert.Equal(6, .RowCount)
+            'The headers show their units on a second line
+            Assert.Equal("Density" & vbNewLine & "(kg/m3)", CStr(.Item(Density, 0).Value))
+            Assert.True(.Rows(0).Height > TextRenderer.MeasureText(CStr(.Item(Density, 0).Value), .Font).Height)
+            Assert.Equal(DataGridViewTriState.True, .Item(Density, 0).InheritedStyle.WrapMode)
             Assert.Equal({"200", "225", "250", "275", "300"}, Enumerable.Range(1, 5).Select(Function(i) CStr(.Item(0, i).Value)))
             Assert.Equal(4.297, CDbl(.Item(Density, 3).Value), 1)        'steam at 1 MPa, 250 C
             Assert.Equal(3.976, CDbl(.Item(SatPressure, 3).Value), 1)    'saturation at 250 C

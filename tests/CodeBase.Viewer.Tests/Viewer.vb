@@ -91,6 +91,7 @@ Friend Module Viewer
             Work.GetMethod(Name, Flags).Invoke(Nothing, Args)
             Assert.False(CBool(Args(Args.Length - 1)))
             LoadOutputGrid(.InputMode)
+            SizeOutputGrid()
         End With
     End Sub
 
