@@ -54,7 +54,7 @@ Partial Module Common
     Friend Function DisplaySaveFileDialog(ByVal Title As String, ByVal Filter As String, ByVal DefaultExt As String, ByVal InitName As String, ByVal Owner As IWin32Window, ByVal HelpTopic As Object, ByVal OverwritePrompt As Boolean) As DialogResult
         With FORMMDI.CMDialogSave
             .Title = Title : .Filter = Filter : .DefaultExt = DefaultExt : .FileName = InitName : .OverwritePrompt = OverwritePrompt
-            Return .ShowDialog(Owner)
+            Return AnswerFileDialog(FORMMDI.CMDialogSave, Owner)
         End With
     End Function
 
@@ -62,8 +62,16 @@ Partial Module Common
     Friend Function DisplayOpenFileDialog(ByVal Title As String, ByVal Filter As String, ByVal DefaultExt As String, ByVal InitName As String, ByVal Owner As IWin32Window, ByVal HelpTopic As Object) As DialogResult
         With FORMMDI.CMDialogOpen
             .Title = Title : .Filter = Filter : .DefaultExt = DefaultExt : .FileName = InitName
-            Return .ShowDialog(Owner)
+            Return AnswerFileDialog(FORMMDI.CMDialogOpen, Owner)
         End With
+    End Function
+
+    ''' <summary>Shows the host's file dialog, or takes the host's FileDialogAnswer as the user's choice when one is set.</summary>
+    Private Function AnswerFileDialog(ByVal Dialog As FileDialog, ByVal Owner As IWin32Window) As DialogResult
+        If FORMMDI.FileDialogAnswer Is Nothing Then Return Dialog.ShowDialog(Owner)
+        Dialog.FileName = FORMMDI.FileDialogAnswer
+        FORMMDI.FileDialogAnswer = Nothing
+        Return DialogResult.OK
     End Function
 
 End Module

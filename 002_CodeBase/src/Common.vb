@@ -1998,8 +1998,8 @@ ErrHandler:
         Dim x As Double
         Dim Y As Double
         ' Center form on screen.
-        x = My.Computer.Screen.Bounds.Width / 2 - Form.Width
-        Y = My.Computer.Screen.Bounds.Height / 2 - Form.Height
+        x = My.Computer.Screen.Bounds.Width / 2 - Form.Width / 2
+        Y = My.Computer.Screen.Bounds.Height / 2 - Form.Height / 2
         Form.SetDesktopLocation(x, Y)
     End Sub
 

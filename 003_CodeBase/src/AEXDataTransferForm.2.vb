@@ -99,7 +99,7 @@ Partial Friend Class AEXDataTransferForm
 			Err.Number = ErrNum
 			COMMON.ShowMessage(DataString, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Me, -1, MessageBoxDefaultButton.Button1, Nothing)
 		Else
-			xmlDoc = New System.Xml.XmlDocument()
+			xmlDoc = New DatasheetDocument()
 			' External DTDs and entities are not fetched while the datasheet loads.
 			xmlDoc.XmlResolver = Nothing
 			' Whitespace is kept as it was in the file, so a document written back keeps its

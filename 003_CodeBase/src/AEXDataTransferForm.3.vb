@@ -58,7 +58,7 @@ Partial Friend Class AEXDataTransferForm
 				ItemTagNo = "Unspecified"
 				DataColor = System.Drawing.Color.Red
 			Else
-				ItemTagNo = xmlNode.NodeType
+				ItemTagNo = xmlNode.InnerText
 				DataColor = System.Drawing.Color.Blue
 			End If
             LBL_ItemTagNumberData.Text = ItemTagNo
@@ -69,7 +69,7 @@ Partial Friend Class AEXDataTransferForm
                 ProjectNo = "Unspecified"
                 DataColor = System.Drawing.Color.Red
             Else
-                ProjectNo = xmlNode.NodeType
+                ProjectNo = xmlNode.InnerText
                 DataColor = System.Drawing.Color.Blue
             End If
             LBL_ProjectNumberData.Text = ProjectNo
@@ -80,7 +80,7 @@ Partial Friend Class AEXDataTransferForm
                 FluidName = "Unspecified"
                 DataColor = System.Drawing.Color.Red
             Else
-                FluidName = xmlElement.NodeType
+                FluidName = xmlElement.InnerText
                 DataColor = System.Drawing.Color.Blue
             End If
             LBL_FluidNameData.Text = FluidName
@@ -130,7 +130,7 @@ Partial Friend Class AEXDataTransferForm
                     temp = DBNull.Value
                     LastValue = True
                 Else
-                    temp = GlobalMod.ToUpperAFT(xmlElement.NodeType)
+                    temp = GlobalMod.ToUpperAFT(xmlElement.InnerText)
                 End If
                 If temp = "RATED" Then
                     xmlElement = xmlDoc.GetElementsByTagName("uo:materialStream/mtrl:materialProperty/mtrl:property/mtrl:t").Item(RatedConditionIndex)
@@ -138,7 +138,7 @@ Partial Friend Class AEXDataTransferForm
                     Else
                         ' RatedTempVal is the key for the next loop. If this node is missing, it
                         ' keeps its earlier value.
-                        RatedTempVal = xmlElement.NodeType
+                        RatedTempVal = xmlElement.InnerText
                     End If
                     DataAvail = True
                 Else
@@ -167,7 +167,7 @@ Partial Friend Class AEXDataTransferForm
                     LBL_VaporPressureData.ForeColor = DataColor
                     LBL_ViscosityData.ForeColor = DataColor
                 Else
-                    TempVal = xmlElement.NodeType
+                    TempVal = xmlElement.InnerText
                 End If
                 If TempVal = RatedTempVal Then
                     xmlElement = xmlDoc.GetElementsByTagName("uo:materialStream/mtrl:materialProperty/mtrl:property/mtrl:specificGravity").Item(RatedPropertyIndex)
@@ -176,19 +176,19 @@ Partial Friend Class AEXDataTransferForm
                         DensityUnits = ""
                         DataColor = System.Drawing.Color.Red
                     Else
-                        SpecificGravity = CInt(xmlElement.NodeType)
+                        SpecificGravity = CDbl(xmlElement.InnerText)
                         DensityUnits = "S.G. water"
                         DataColor = System.Drawing.Color.Blue
                     End If
                     LBL_SpecificGravityData.Text = Format(SpecificGravity, "#0.0000") & " " & DensityUnits
                     LBL_SpecificGravityData.ForeColor = DataColor
 
-                    xmlElement = xmlDoc.GetElementsByTagName("uo:materialStream/mtrl:materialProperty/mtrl:property/mtrl:vaporP ").Item(RatedPropertyIndex)
+                    xmlElement = xmlDoc.GetElementsByTagName("uo:materialStream/mtrl:materialProperty/mtrl:property/mtrl:vaporP").Item(RatedPropertyIndex)
                     If xmlElement Is Nothing Then
                         VaporPressure = "Unspecified"
                         DataColor = System.Drawing.Color.Red
                     Else
-                        VaporPressure = CInt(xmlElement.NodeType)
+                        VaporPressure = CDbl(xmlElement.InnerText)
                         VaporPressureUnits = xmlElement.GetAttribute("symbol")
                         If IsDBNull(VaporPressureUnits) Then
                             VaporPressureUnits = DefaultPressureUnits
@@ -215,7 +215,7 @@ Partial Friend Class AEXDataTransferForm
                         Viscosity = "Unspecified"
                         DataColor = System.Drawing.Color.Red
                     Else
-                        Viscosity = CInt(xmlElement.NodeType)
+                        Viscosity = CDbl(xmlElement.InnerText)
                         ViscosityUnits = xmlElement.GetAttribute("symbol")
                         If IsDBNull(ViscosityUnits) Then
                             ViscosityUnits = DefaultViscosityUnits
@@ -283,7 +283,7 @@ Partial Friend Class AEXDataTransferForm
                     LBL_RatedCapacityData.Text = "Unspecified"
                     LBL_RatedCapacityData.ForeColor = DataColor
                 Else
-                    temp = GlobalMod.ToUpperAFT(xmlElement.NodeType)
+                    temp = GlobalMod.ToUpperAFT(xmlElement.InnerText)
 
                 End If
                 If temp = "RATED" Then
@@ -295,7 +295,7 @@ Partial Friend Class AEXDataTransferForm
                         LastValue = True
                         DataColor = System.Drawing.Color.Red
                     Else
-                        RatedCapacity = CInt(xmlElement.NodeType)
+                        RatedCapacity = CDbl(xmlElement.InnerText)
                         RatedCapacityUnits = xmlElement.GetAttribute("symbol")
                         If IsDBNull(RatedCapacityUnits) Then
                             RatedCapacityUnits = DefaultVolumetricFlowUnits
@@ -336,17 +336,17 @@ Partial Friend Class AEXDataTransferForm
                 RatedHeadCurveFlowUnits = "m3/hr"
                 RatedHeadCurveHeadUnits = "meters"
             Else
-                RatedCurveDataString = xmlElement.NodeType
+                RatedCurveDataString = xmlElement.InnerText
                 'Now parse the string for head curve coefficients
                 NumberofHeadCurveCoefficients = 0
                 Comma1 = -1
                 Comma2 = -1
-                i = 0
+                i = 1
                 text_len = GlobalMod.ToSTR(RatedCurveDataString.Length)
                 ' Coefficients are separated by the space character only. Tabs or line breaks stay
                 ' inside a token and reach CDbl with it.
                 While (i <= text_len)
-                    b = RatedCurveDataString.Substring(i, 1)
+                    b = Mid(RatedCurveDataString, i, 1)
                     If b <> " " Then
                         Comma1 = i
                         ' The count rises before the store, so the first coefficient lands in
@@ -356,8 +356,8 @@ Partial Friend Class AEXDataTransferForm
                         i = i + 1
                         DataAvail = True
                         Do While DataAvail = True
-                            b = RatedCurveDataString.Substring(i, 1)
-                            If b = " " Or i = text_len Then
+                            b = Mid(RatedCurveDataString, i, 1)
+                            If b = " " Or i >= text_len Then
                                 If i = text_len Then
                                     i = i + 1
                                 End If
@@ -366,7 +366,7 @@ Partial Friend Class AEXDataTransferForm
                                 ' coefficients already parsed.
                                 ReDim Preserve RatedHeadCurveCoeff(NumberofHeadCurveCoefficients)
                                 ' The token runs from Comma1 up to, but not including, Comma2.
-                                RatedHeadCurveCoeff(NumberofHeadCurveCoefficients) = CDbl(RatedCurveDataString.Substring(Comma1, Comma2 - Comma1))
+                                RatedHeadCurveCoeff(NumberofHeadCurveCoefficients) = CDbl(Mid(RatedCurveDataString, Comma1, Comma2 - Comma1))
                                 DataAvail = False
                                 i = i + 1
                             Else
@@ -408,15 +408,15 @@ Partial Friend Class AEXDataTransferForm
 
                 RatedEffCurveEffUnits = "Percent"
             Else
-                RatedCurveDataString = xmlElement.NodeType
+                RatedCurveDataString = xmlElement.InnerText
                 'Now parse the string for Eff curve coefficients
                 NumberofEffCurveCoefficients = 0
                 Comma1 = -1
                 Comma2 = -1
-                i = 0
+                i = 1
                 text_len = GlobalMod.ToSTR(RatedCurveDataString.Length)
                 While (i <= text_len)
-                    b = RatedCurveDataString.Substring(i, 1)
+                    b = Mid(RatedCurveDataString, i, 1)
                     If b <> " " Then
                         Comma1 = i
                         NumberofEffCurveCoefficients = NumberofEffCurveCoefficients + 1
@@ -424,14 +424,14 @@ Partial Friend Class AEXDataTransferForm
                         i = i + 1
                         DataAvail = True
                         Do While DataAvail = True
-                            b = RatedCurveDataString.Substring(i, 1)
-                            If b = " " Or i = text_len Then
+                            b = Mid(RatedCurveDataString, i, 1)
+                            If b = " " Or i >= text_len Then
                                 If i = text_len Then
                                     i = i + 1
                                 End If
                                 Comma2 = i
                                 ReDim Preserve RatedEffCurveCoeff(NumberofEffCurveCoefficients)
-                                RatedEffCurveCoeff(NumberofEffCurveCoefficients) = CDbl(RatedCurveDataString.Substring(Comma1, Comma2 - Comma1))
+                                RatedEffCurveCoeff(NumberofEffCurveCoefficients) = CDbl(Mid(RatedCurveDataString, Comma1, Comma2 - Comma1))
                                 DataAvail = False
                                 i = i + 1
                             Else
@@ -471,15 +471,15 @@ Partial Friend Class AEXDataTransferForm
                 RatedNPSHCurveFlowUnits = "m3/hr"
                 RatedNPSHCurveNPSHUnits = "meters"
             Else
-                RatedCurveDataString = xmlElement.NodeType
+                RatedCurveDataString = xmlElement.InnerText
                 'Now parse the string for NPSH curve coefficients
                 NumberofNPSHCurveCoefficients = 0
                 Comma1 = -1
                 Comma2 = -1
-                i = 0
+                i = 1
                 text_len = GlobalMod.ToSTR(RatedCurveDataString.Length)
                 While (i <= text_len)
-                    b = RatedCurveDataString.Substring(i, 1)
+                    b = Mid(RatedCurveDataString, i, 1)
                     If b <> " " Then
                         Comma1 = i
                         NumberofNPSHCurveCoefficients = NumberofNPSHCurveCoefficients + 1
@@ -487,14 +487,14 @@ Partial Friend Class AEXDataTransferForm
                         i = i + 1
                         DataAvail = True
                         Do While DataAvail = True
-                            b = RatedCurveDataString.Substring(i, 1)
-                            If b = " " Or i = text_len Then
+                            b = Mid(RatedCurveDataString, i, 1)
+                            If b = " " Or i >= text_len Then
                                 If i = text_len Then
                                     i = i + 1
                                 End If
                                 Comma2 = i
                                 ReDim Preserve RatedNPSHCurveCoeff(NumberofNPSHCurveCoefficients)
-                                RatedNPSHCurveCoeff(NumberofNPSHCurveCoefficients) = CDbl(RatedCurveDataString.Substring(Comma1, Comma2 - Comma1))
+                                RatedNPSHCurveCoeff(NumberofNPSHCurveCoefficients) = CDbl(Mid(RatedCurveDataString, Comma1, Comma2 - Comma1))
                                 DataAvail = False
                                 i = i + 1
                             Else

@@ -163,9 +163,9 @@ Partial Friend Class AEXDataTransferForm
 				If OPT_AnalysisCase_Rated.Checked Then
 					'.. setup something for the design pump curve.
 					JctObj(iPump).JPump.PumpType = 1
-					If RatedCapacity <> "Unspecified" Then
-						' RatedCapacity is a string, and CDbl parses it with the current culture.
-						' This is reached only when the string is not "Unspecified".
+					If CStr(RatedCapacity) <> "Unspecified" Then
+						' RatedCapacity holds the number read, or the text "Unspecified" when the
+						' datasheet gave none.
 						JctObj(iPump).JPump.DesignFlowHead = CDbl(RatedCapacity)
 						JctObj(iPump).JPump.DesignFlowHeadUnits = RatedCapacityUnits
 					Else
@@ -219,8 +219,8 @@ Partial Friend Class AEXDataTransferForm
 #End Region
             Case AEXPumpTransferEnum.EXPORT_PUMP_AEX
 #Region "Export Pump to .aex"
-				' The unit-symbol edits below run only when the datasheet save returns True. The
-				' document is then saved a second time at the end of this block.
+				' The unit-symbol edits below run only when a file name was chosen for the datasheet.
+				' The document is saved under that name at the end of this block.
 				success = SaveDatasheetFile()
 
 				If success Then
@@ -241,7 +241,7 @@ Partial Friend Class AEXDataTransferForm
 								unitName = System.DBNull.Value
 								errorCheck = True
 							Else
-								unitName = GlobalMod.ToUpperAFT(CStr(xmlElement.NodeType))
+								unitName = GlobalMod.ToUpperAFT(CStr(xmlElement.InnerText))
 							End If
 							If unitName = "RATED" Then
 								xmlElement2 = xmlElement.ParentNode
@@ -341,7 +341,7 @@ Partial Friend Class AEXDataTransferForm
 								unitName = System.DBNull.Value
 								errorCheck = True
 							Else
-								unitName = GlobalMod.ToUpperAFT(CStr(xmlElement.NodeType))
+								unitName = GlobalMod.ToUpperAFT(CStr(xmlElement.InnerText))
 							End If
 							If unitName = "RATED" Then
 								xmlElement2 = xmlElement.ParentNode
@@ -429,7 +429,7 @@ Partial Friend Class AEXDataTransferForm
 								unitName = System.DBNull.Value
 								errorCheck = True
 							Else
-								unitName = GlobalMod.ToUpperAFT(CStr(xmlElement.NodeType))
+								unitName = GlobalMod.ToUpperAFT(CStr(xmlElement.InnerText))
 							End If
 							If unitName = "RATED" Then
 								xmlElement2 = xmlElement.ParentNode
@@ -593,7 +593,7 @@ Partial Friend Class AEXDataTransferForm
 								unitName = System.DBNull.Value
 								errorCheck = True
 							Else
-								unitName = GlobalMod.ToUpperAFT(CStr(xmlElement.NodeType))
+								unitName = GlobalMod.ToUpperAFT(CStr(xmlElement.InnerText))
 							End If
 							If unitName = "MAXIMUM" Then
 								xmlElement2 = xmlElement.ParentNode
@@ -657,9 +657,9 @@ Partial Friend Class AEXDataTransferForm
 							ErrorIndex = ErrorIndex + 1
 						Loop
 					End If
-					' This save overwrites the file named in the shared open dialog, writing the
-					' document with the unit symbols added above.
-					xmlDoc.Save(FORMMDI.CMDialogOpen.FileName)
+					' The document, with the unit symbols added above, is written to the file named in
+					' the save dialog.
+					xmlDoc.Save(FORMMDI.CMDialogSave.FileName)
 				End If
 #End Region
         End Select

@@ -73,7 +73,7 @@ Partial Friend Class AEXDataTransferForm
     ''' These XML references are shared across the dialog's methods and are Nothing until a document
     ''' is loaded or built. Each method leaves them pointing at whatever node it last used.
     ''' </summary>
-    Private xmlDoc As XmlDocument
+    Private xmlDoc As DatasheetDocument
     Private xmlNode As XmlNode
     Private xmlElement As XmlElement
     Private xmlElement2 As XmlElement

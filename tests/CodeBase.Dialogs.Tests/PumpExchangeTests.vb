@@ -64,4 +64,97 @@ Public Class PumpExchangeTests
         Assert.EndsWith("&hz=60", Address)
     End Sub
 
+    ' A pump datasheet as the exchange format lays it out: the fluid at the rated condition, the
+    ' rated flow, and the head, efficiency and NPSH curve coefficients.
+    Private Const Datasheet As String = "<?xml version=""1.0"" encoding=""utf-8""?>
+<dx:dataSheet xmlns:dx=""urn:dx"" xmlns:proj=""urn:proj"" xmlns:eq=""urn:eq"" xmlns:eqRot=""urn:eqRot"" xmlns:uo=""urn:uo"" xmlns:objb=""urn:objb"" xmlns:mtrl=""urn:mtrl"" xmlns:etl=""urn:etl"">
+  <dx:dataSheetHeader><proj:project><proj:id>PRJ-1042</proj:id></proj:project></dx:dataSheetHeader>
+  <uo:materialStream>
+    <objb:name>Cooling water</objb:name>
+    <mtrl:materialProperty unitSet=""Metric"">
+      <mtrl:property>
+        <mtrl:context><etl:propertyType>Rated</etl:propertyType><mtrl:fixedProperty><mtrl:t>25</mtrl:t></mtrl:fixedProperty></mtrl:context>
+        <mtrl:t>25</mtrl:t>
+        <mtrl:specificGravity>0.997</mtrl:specificGravity>
+        <mtrl:vaporP symbol=""bar"" basis=""absolute"">0.0317</mtrl:vaporP>
+        <mtrl:viscosity symbol=""cP"">0.89</mtrl:viscosity>
+      </mtrl:property>
+    </mtrl:materialProperty>
+  </uo:materialStream>
+  <eqRot:centrifugalPump unitSet=""Metric"">
+    <eq:id><eq:tag>P-101A</eq:tag></eq:id>
+    <eqRot:operatingCondition><eqRot:condition><eqRot:volumetricFlow symbol=""m3/s"">0.038</eqRot:volumetricFlow><etl:propertyType>Rated</etl:propertyType></eqRot:condition></eqRot:operatingCondition>
+    <eqRot:performance><eqRot:performanceCurve>
+      <eqRot:ratedHeadCoefList>45.7 0 -0.0021</eqRot:ratedHeadCoefList>
+      <eqRot:ratedEfficiencyCoefList>0 0.88 -0.0034</eqRot:ratedEfficiencyCoefList>
+      <eqRot:ratedNPSHCoefList>1.5 0 0.00035</eqRot:ratedNPSHCoefList>
+    </eqRot:performanceCurve></eqRot:performance>
+  </eqRot:centrifugalPump>
+</dx:dataSheet>"
+
+    ' The model the dialog works on: the system fluid and a pump junction J3 without curves.
+    Private Shared Sub NewPumpModel()
+        SetUpUnits()
+        SystemData.NumberOfProjectFluids = 1
+        ReDim SystemData.ProjectFluid(1)
+        SystemData.ProjectFluid(1) = New CFluid With {.FluidName = "Water"}
+        SystemData.ViscosityData = New CViscosityModel
+        ReDim PipeObj(0) : PipeObj(0) = New CPipe
+        MaxPipeIndex = 0
+        ReDim JctObj(3)
+        For i = 0 To 3
+            JctObj(i) = New CJctCommon With {.JctIndex = i}
+        Next
+        JctObj(3).InitializeJctType(ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP)
+        JctObj(3).Number = 3 : JctObj(3).Name = "Pump"
+        MaxJctIndex = 3
+    End Sub
+
+    ' The datasheet loaded through the dialog's button (the host's open dialog answered with File),
+    ' then its rated or verification case applied to the selected pump by OK.
+    Private Shared Sub Import(File As String, Verification As Boolean)
+        Using Dialog As New AEXDataTransferForm
+            Dialog.ShowImportPump()
+            FORMMDI.FileDialogAnswer = File
+            Dialog.BTN_ImportPumpData.PerformClick()
+            If Verification Then Dialog.OPT_AnalysisCase_Verification.Checked = True
+            Dialog.BTN_OK.PerformClick()
+        End Using
+    End Sub
+
+    Private Shared Function PumpData() As String
+        With JctObj(3).JPump
+            Dim Curves = Enumerable.Range(0, 3).Select(Function(k) .PumpConfig(1).CurveFitConstant(k) & "/" & .PumpConfig(1).EffCurveFitConstant(k) & "/" & .PumpConfig(1)(k))
+            Return JctObj(3).Name & ";" & .DesignFlowHead & " " & .DesignFlowHeadUnits & ";" & .FlowUnits & ";" & .PressureUnits & ";" & .PowerUnits & ";" & .NumConfigs & ";" & String.Join(";", Curves) &
+                ";" & SystemData.Density & " " & SystemData.DensityUnits & ";" & SystemData.Viscosity & " " & SystemData.ViscosityUnits & ";" & SystemData.VaporPressure & " " & SystemData.VaporPressureUnits
+        End With
+    End Function
+
+    ' Export writes the loaded datasheet, with the model's rated results (none here: no solver),
+    ' to the file named in the save dialog; importing that file gives the pump the same data, in
+    ' the rated and the verification case, as the datasheet it came from.
+    <Fact>
+    Public Sub DatasheetExportedThenImportedGivesThePumpTheSameData()
+        Dim Folder = Path.Combine(Path.GetTempPath(), "aex" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Folder)
+        Dim Original = Path.Combine(Folder, "pump.xml"), Exported = Path.Combine(Folder, "exported.xml")
+        File.WriteAllText(Original, Datasheet)
+        NewPumpModel()
+        Import(Original, False)
+        Import(Original, True)
+        Dim Imported = PumpData()
+        Assert.Equal("P-101A;0.038 m3/sec;m3/hr;meters;Percent;1;45.7/0/1.5;0/0.88/0;-0.0021/-0.0034/0.00035;0.997 S.G. water;0.89 centipoise;0.0317 bar", Imported)
+        Using Dialog As New AEXDataTransferForm
+            Dialog.ShowExportPump()
+            FORMMDI.FileDialogAnswer = Original
+            Dialog.BTN_ImportPumpData.PerformClick()
+            FORMMDI.FileDialogAnswer = Exported
+            Dialog.BTN_OK.PerformClick()
+        End Using
+        NewPumpModel()
+        Import(Exported, False)
+        Import(Exported, True)
+        Assert.Equal(Imported, PumpData())
+    End Sub
+
 End Class

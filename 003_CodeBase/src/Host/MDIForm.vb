@@ -16,6 +16,8 @@ Friend Class MDIForm
     Private mvarSectionAvailable As New Dictionary(Of Integer, Boolean)
     Private mvarCMDialogOpen As OpenFileDialog
     Private mvarCMDialogSave As SaveFileDialog
+    ''' <summary>A file name that answers the next file dialog in the user's place (a test's own call sets it); Nothing shows the dialog.</summary>
+    Public FileDialogAnswer As String
 
     ''' <summary>The window's file dialogs, made when first asked for (they need a display).</summary>
     Public ReadOnly Property CMDialogOpen() As OpenFileDialog
