@@ -226,9 +226,10 @@ Friend Class AFTComboBox
     End Function
 
     ''' <summary>
-    ''' An unmatched name selects the first item, and an empty list leaves the selection as it is.
+    ''' An unmatched name selects the first item (unless SelectFirstIfNotFound is False), and an
+    ''' empty list leaves the selection as it is.
     ''' </summary>
-    Friend Sub AFTListSetSelectedItem(ByVal name As String)
+    Friend Sub AFTListSetSelectedItem(ByVal name As String, Optional ByVal SelectFirstIfNotFound As Boolean = True)
         Dim i As Integer
         For i = 0 To Items.Count - 1
             If ToUpperAFT(name).Trim = ToUpperAFT(CType(Items(i), RENVEVIAListItem).Name).Trim Then
@@ -236,7 +237,7 @@ Friend Class AFTComboBox
                 Return
             End If
         Next
-        If Items.Count > 0 Then Me.SelectedItem = Items(0)
+        If SelectFirstIfNotFound AndAlso Items.Count > 0 Then Me.SelectedItem = Items(0)
     End Sub
     Friend Sub AFTListSetSelectedItem(ByVal value As Integer)
         Dim i As Integer

@@ -769,7 +769,7 @@ GetKeyError:      ' Cleanup After An Error Has Occured...
         RightX = Right$(InString, Len(InString) - Cutoff)
     End Function
 
-    Friend Sub EnableControlsInContainer(SourceForm As Form, SourceContainer As GroupBox, ActionFlag As Boolean, Optional Unused1 As Boolean = False, Optional Unused2 As Boolean = False)
+    Friend Sub EnableControlsInContainer(SourceForm As Form, SourceContainer As Control, ActionFlag As Boolean, Optional Unused1 As Boolean = False, Optional Unused2 As Boolean = False)
         Dim Ctrl As Integer
         On Error Resume Next
         For Ctrl = 0 To SourceForm.Controls.Count - 1
@@ -1612,6 +1612,10 @@ ErrHandler:
     Friend Function ShowMessage(ByVal msg As String, ByVal Buttons As MessageBoxButtons, ByVal Icon As MessageBoxIcon, Optional ByVal Owner As IWin32Window = Nothing, Optional ByVal HelpContextID As Integer = -1, Optional ByVal DefaultButton As MessageBoxDefaultButton = MessageBoxDefaultButton.Button1, Optional ByVal HelpKeyword As String = Nothing) As DialogResult
         Cursor.Current = Cursors.Default
         Return MessageBox.Show(Owner, msg, AFTAppName, Buttons, Icon, DefaultButton)
+    End Function
+
+    Friend Function ShowMessage(ByVal msg As System.Text.StringBuilder, ByVal Buttons As MessageBoxButtons, ByVal Icon As MessageBoxIcon, Optional ByVal Owner As IWin32Window = Nothing, Optional ByVal HelpContextID As Integer = -1, Optional ByVal DefaultButton As MessageBoxDefaultButton = MessageBoxDefaultButton.Button1, Optional ByVal HelpKeyword As String = Nothing) As DialogResult
+        Return ShowMessage(msg.ToString, Buttons, Icon, Owner, HelpContextID, DefaultButton, HelpKeyword)
     End Function
 
     ''' <summary>Shows an exception's message (and Extra, where given) with the standard caption.</summary>

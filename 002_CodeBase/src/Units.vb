@@ -367,6 +367,7 @@ Partial Module Units
                 Exit For
             End If
         Next
+        If TmpIdx = -1 AndAlso Array.IndexOf(TimeInverseUnits, Trim(CheckUnitName)) >= 0 Then TmpIdx = UNIT_TYPE_TIME_INVERSE
 
         Return TmpIdx
 

@@ -165,7 +165,7 @@ Friend Class CRawDataSet
 
     ''' <summary>
     ''' Fills the solver copies: X and each Y group converted to the base units of their unit
-    ''' family. A family of -1 is looked up from the units name; units of no family stay as given.
+    ''' family (a head gradient to ft/ft). A family of -1 is looked up from the units name; units of no family stay as given.
     ''' </summary>
     Public Sub SetupArraysInSolverUnits(Optional ByVal XFamily As Integer = -1, Optional ByVal YFamily As Integer = -1, Optional ByVal Unused As Integer = -1)
         Dim n As Integer = mvarX.Count
@@ -182,6 +182,8 @@ Friend Class CRawDataSet
     Private Function ToSolverUnits(ByVal Value As Single, ByVal Family As Integer, ByVal FromUnits As String) As Single
         If Family < 0 Then Family = GetUnitFamilyIndexFromUnitName(FromUnits)
         If Family < 0 Then Return Value
+        ' The solver takes a head gradient as a plain ratio (ft/ft), not in its family's base unit.
+        If Family = UNIT_TYPE_HEAD_GRADIENT Then Return CSng(Value * Convert_To_FtPerFt(FromUnits))
         Return CSng(ConvertValue(Value, Family, FromUnits, UnitFamily(Family).BaseUnit))
     End Function
 

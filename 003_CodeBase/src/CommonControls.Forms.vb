@@ -34,4 +34,8 @@ Partial Module CommonControls
         Next
     End Sub
 
+    Friend Function IsCheckBoxChecked(ByVal Box As CheckBox) As Boolean
+        Return Box.Checked
+    End Function
+
 End Module

@@ -1,9 +1,20 @@
 ' The preferred-units parameters that the editors' tables name, and the table size command.
 Partial Module CompData
 
-    ''' <summary>Indexes into ParameterData.PreferredUnits (the unit families).</summary>
+    ''' <summary>
+    ''' The tables' parameters: TimeLarge indexes ParameterData.PreferredUnits (its unit family); the
+    ''' flow and pressure parameters are the codes FlowParameterText and PressureParameterText name
+    ''' (volumetric and mass flow, head and pressure as the pump curves use them).
+    ''' </summary>
     Friend Enum ParameterEnum As Integer
         TimeLarge = UNIT_TYPE_TIME
+        VolumetricFlowrate = 0
+        MassFlowRate = 1
+        FlowVelocity = 2
+        ReducedVelocity = 3
+        Head_Gradient = 2
+        Pressure_Gradient = 3
+        Pressure_Absolute = 4
     End Enum
 
     ''' <summary>Asks for the largest number of data points the table takes and sizes it to that many rows.</summary>

@@ -38,9 +38,26 @@ Friend Module GRAPHICS
         AddCurve(Graph, Curve, SecondaryAxis)
     End Sub
 
-    ''' <summary>Clears the output windows (the host's, WorkspaceHost.ClearOutputWindows).</summary>
-    Friend Sub ClearOutputWindows(ByVal Steady As Boolean, ByVal Transient As Boolean, ByVal Graphs As Boolean, ByVal Cancelled As Boolean, ByVal Ask As Boolean)
-        WorkspaceHost.ClearOutputWindows(Steady, Transient, Graphs, Cancelled, Ask)
+    ''' <summary>
+    ''' Clears the host's output windows (a stand-in: the pipe-network program's output windows are
+    ''' absent, so there is nothing to clear and Cancelled stays as it is; the user is never asked).
+    ''' </summary>
+    Friend Sub ClearOutputWindows(ByVal Steady As Boolean, ByVal Transient As Boolean, ByVal Graphs As Boolean, ByRef Cancelled As Boolean, ByVal Ask As Boolean)
+    End Sub
+
+    ''' <summary>
+    ''' Puts the graph's data on the clipboard as text: for each series its name, then a line of
+    ''' X and Y, tab separated, for each point.
+    ''' </summary>
+    Friend Sub CopyGraphData(ByVal Graph As RENVEVIAGraph, ByVal Unused As Object)
+        Dim Text As New System.Text.StringBuilder
+        For Each Curve As Series In Graph.Series
+            Text.AppendLine(Curve.Name)
+            For Each Point As SeriesPoint In Curve.Points
+                Text.Append(Point.Argument).Append(vbTab).AppendLine(CStr(Point.Values(0)))
+            Next
+        Next
+        If Text.Length > 0 Then My.Computer.Clipboard.SetText(Text.ToString)
     End Sub
 
     Private Sub AddCurve(ByVal Graph As RENVEVIAGraph, ByVal Curve As Series, ByVal SecondaryAxis As Boolean)

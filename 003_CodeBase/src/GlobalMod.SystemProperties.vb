@@ -48,8 +48,8 @@ Partial Module GlobalMod
     Friend Const dNSLRheology_None As Integer = 0
     Friend Const WARNING_UNDEFINED_LONG As Integer = -999999
 
-    ''' <summary>Header rows of a raw data grid (title and units).</summary>
-    Friend Const RAWDATA_HEADER_ROWS As Integer = 1
+    ''' <summary>The last header row of a raw data grid (title, parameter, units): its units row.</summary>
+    Friend Const RAWDATA_HEADER_ROWS As Integer = 2
 
     ''' <summary>SystemData.FractionUnitsType (the Tag of the mixture fraction basis buttons).</summary>
     Friend Const FRACTIONTYPE_MOLE As Integer = 0

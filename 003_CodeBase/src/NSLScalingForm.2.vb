@@ -75,7 +75,7 @@ Partial Friend Class NSLScalingForm
             ' A row counts as valid when both flow and pressure drop hold text. The text is not
             ' checked as numeric here.
             For LocalRowIndex = 3 To .Rows - 1
-                If String.IsNullOrEmpty(.TextMatrix(LocalRowIndex, eCol.meausredflow)) = True Or String.IsNullOrEmpty(.TextMatrix(LocalRowIndex, eCol.pressuredrop)) = True Then
+                If String.IsNullOrEmpty(.TextMatrix(LocalRowIndex, DataColumns.colFlow)) = True Or String.IsNullOrEmpty(.TextMatrix(LocalRowIndex, DataColumns.colPressureHead)) = True Then
                     Continue For
                 End If
                 Incr(NumValidRows)
@@ -253,13 +253,13 @@ Partial Friend Class NSLScalingForm
             CancelEdit = False
 
             'these cells are never editable
-            If e.Col = CInt(eCol.num) Or e.Row = 0 Then
+            If e.Col = CInt(DataColumns.colFixed) Or e.Row = 0 Then
                 CancelEdit = True
                 Return
             End If
 
             'first line cells
-            If e.Col = CInt(eCol.flowregime) And (e.Row = 1 Or e.Row = 2) Then
+            If e.Col = CInt(DataColumns.colFlowRegime) And (e.Row = 1 Or e.Row = 2) Then
                 CancelEdit = True
                 Return
             End If
@@ -268,13 +268,13 @@ Partial Friend Class NSLScalingForm
             Select Case e.Row
                 Case 1
                     Select Case e.Col
-                        Case CInt(eCol.meausredflow)
+                        Case CInt(DataColumns.colFlow)
                             ' Row 1 picks which quantity the column holds, and row 2 below offers
                             ' units for that choice.
-                            .ComboList = FlowParameterText(Fluid.eParameter.v_mass, 2) & "|" & FlowParameterText(Fluid.eParameter.v_pipe, 2) & "|" & FlowParameterText(Fluid.eParameter.q_liq, 2) & "|" & FlowParameterText(Fluid.eParameter.q_stp, 2)
+                            .ComboList = FlowParameterText(ParameterEnum.MassFlowRate, 2) & "|" & FlowParameterText(ParameterEnum.FlowVelocity, 2) & "|" & FlowParameterText(ParameterEnum.VolumetricFlowrate, 2) & "|" & FlowParameterText(ParameterEnum.ReducedVelocity, 2)
 
-                        Case CInt(eCol.pressuredrop)
-                            .ComboList = PressureParameterText(Fluid.eParameter.p_ft, 2, 2, False) & "|" & PressureParameterText(Fluid.eParameter.p_friction, 2, 2, False) & "|" & PressureParameterText(Fluid.eParameter.p_per_l, 2, 2, False)
+                        Case CInt(DataColumns.colPressureHead)
+                            .ComboList = PressureParameterText(ParameterEnum.Head_Gradient, 2, 2, False) & "|" & PressureParameterText(ParameterEnum.Pressure_Absolute, 2, 2, False) & "|" & PressureParameterText(ParameterEnum.Pressure_Gradient, 2, 2, False)
 
                     End Select
 
@@ -284,29 +284,29 @@ Partial Friend Class NSLScalingForm
 
                 Case 2
                     Select Case e.Col
-                        Case CInt(eCol.meausredflow)
+                        Case CInt(DataColumns.colFlow)
                             ' The unit list follows the parameter text chosen in row 1. If that
                             ' text matches none of the four cases, the cell gets no list.
-                            Select Case GetFlowTypeFromText(.TextMatrix(1, CInt(eCol.meausredflow)))
-                                Case Fluid.eParameter.v_pipe
-                                    .ComboList = GetAllUnitString(UnitsGroup.velgas)
-                                Case Fluid.eParameter.v_mass
-                                    .ComboList = GetAllUnitString(UnitsGroup.masflo)
-                                Case Fluid.eParameter.q_liq
-                                    .ComboList = GetAllUnitString(UnitsGroup.volFlow)
-                                Case Fluid.eParameter.q_stp
-                                    .ComboList = GetAllUnitString(UnitsGroup.gasFlow)
+                            Select Case GetFlowTypeFromText(.TextMatrix(1, CInt(DataColumns.colFlow)))
+                                Case ParameterEnum.FlowVelocity
+                                    .ComboList = GetAllUnitString(UNIT_TYPE_VELOCITY)
+                                Case ParameterEnum.MassFlowRate
+                                    .ComboList = GetAllUnitString(UNIT_TYPE_FLOW_RATE_MASS)
+                                Case ParameterEnum.VolumetricFlowrate
+                                    .ComboList = GetAllUnitString(UNIT_TYPE_FLOW_RATE_VOL)
+                                Case ParameterEnum.ReducedVelocity
+                                    .ComboList = Join(TimeInverseUnits, "|")
                             End Select
 
-                        Case CInt(eCol.pressuredrop)
+                        Case CInt(DataColumns.colPressureHead)
 
-                            Select Case GetPressureTypeFromText(.TextMatrix(1, CInt(eCol.pressuredrop)))
-                                Case Fluid.eParameter.p_ft
-                                    .ComboList = GetAllUnitString(UnitsGroup.flodph)
-                                Case Fluid.eParameter.p_per_l
-                                    .ComboList = GetAllUnitString(UnitsGroup.pressureperlength)
-                                Case Fluid.eParameter.p_friction
-                                    .ComboList = GetAllUnitString(UnitsGroup.pressure)
+                            Select Case GetPressureTypeFromText(.TextMatrix(1, CInt(DataColumns.colPressureHead)))
+                                Case ParameterEnum.Head_Gradient
+                                    .ComboList = GetAllUnitString(UNIT_TYPE_HEAD_GRADIENT)
+                                Case ParameterEnum.Pressure_Gradient
+                                    .ComboList = GetAllUnitString(UNIT_TYPE_DP_DL)
+                                Case ParameterEnum.Pressure_Absolute
+                                    .ComboList = GetAllUnitString(UNIT_TYPE_PRES_ABS)
 
                             End Select
                     End Select
@@ -316,7 +316,7 @@ Partial Friend Class NSLScalingForm
                     End If
 
                 Case Else
-                    If e.Col = CInt(eCol.flowregime) Then
+                    If e.Col = CInt(DataColumns.colFlowRegime) Then
                         ' In data rows only the regime column gets a fixed list. Flow and pressure
                         ' drop are typed freely.
                         .ComboList = "Laminar|Turbulent"
@@ -468,7 +468,7 @@ Partial Friend Class NSLScalingForm
         With GRD_Data
             ' Clears flow and pressure drop text from the first data row down. Header rows 0 to 2
             ' keep their parameter and unit choices.
-            .Cell(CellPropertySettings.flexcpText, 3, eCol.meausredflow, .Rows - 1, eCol.pressuredrop) = ""
+            .Cell(CellPropertySettings.flexcpText, 3, DataColumns.colFlow, .Rows - 1, DataColumns.colPressureHead) = ""
         End With
 
         ' Calls the handler directly so every data row goes back to Laminar and the stale graph is

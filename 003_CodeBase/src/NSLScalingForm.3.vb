@@ -37,15 +37,15 @@ Partial Friend Class NSLScalingForm
             .Cols = 4
             .FrozenRows = 2
             .RowHeight(0) = 45
-            .ColWidth(DataColumns.colDataRowHeader) = 60
-            .FixedAlignment(DataColumns.colDataRowHeader) = AlignmentSettings.flexAlignCenterBottom
-            .ColAlignment(DataColumns.colDataRowHeader) = AlignmentSettings.flexAlignCenterBottom
-            .TextMatrix(DataRows.rowParameterName, DataColumns.colDataRowHeader) = "Parameter"
-            .TextMatrix(DataRows.rowParameterUnits, DataColumns.colDataRowHeader) = "Units"
+            .ColWidth(DataColumns.colFixed) = 60
+            .FixedAlignment(DataColumns.colFixed) = AlignmentSettings.flexAlignCenterBottom
+            .ColAlignment(DataColumns.colFixed) = AlignmentSettings.flexAlignCenterBottom
+            .TextMatrix(DataRows.rowParameter, DataColumns.colFixed) = "Parameter"
+            .TextMatrix(DataRows.rowParameterUnits, DataColumns.colFixed) = "Units"
             ' Data rows start at row 3 and are numbered from 1. For example, row 3 shows "1" and
             ' row 4 shows "2".
             For I = 3 To .Rows - 1
-                .TextMatrix(I, DataColumns.colDataRowHeader) = I - 2
+                .TextMatrix(I, DataColumns.colFixed) = I - 2
             Next I
             .FixedAlignment(DataColumns.colFlow) = AlignmentSettings.flexAlignCenterBottom
             .ColAlignment(DataColumns.colFlow) = AlignmentSettings.flexAlignRightBottom
@@ -55,9 +55,9 @@ Partial Friend Class NSLScalingForm
 
             'FLOW & PRESSURE HEAD COLUMNS
             For I = DataColumns.colFlow To DataColumns.colPressureHead
-                .Cell(CellPropertySettings.flexcpData, DataRows.rowParameterName, I) = 1
+                .Cell(CellPropertySettings.flexcpData, DataRows.rowParameter, I) = 1
                 .Cell(CellPropertySettings.flexcpData, DataRows.rowParameterUnits, I) = 1
-                .Cell(CellPropertySettings.flexcpAlignment, DataRows.rowParameterName, I) = AlignmentSettings.flexAlignLeftCenter
+                .Cell(CellPropertySettings.flexcpAlignment, DataRows.rowParameter, I) = AlignmentSettings.flexAlignLeftCenter
                 .Cell(CellPropertySettings.flexcpAlignment, DataRows.rowParameterUnits, I) = AlignmentSettings.flexAlignLeftCenter
                 .FixedAlignment(I) = AlignmentSettings.flexAlignCenterBottom
                 .ColAlignment(I) = AlignmentSettings.flexAlignRightBottom
@@ -65,24 +65,24 @@ Partial Friend Class NSLScalingForm
             Next I
 
             'Flow Regime
-            .ColWidth(DataColumns.colRegime) = 94
-            .FixedAlignment(DataColumns.colRegime) = AlignmentSettings.flexAlignCenterBottom
-            .ColAlignment(DataColumns.colRegime) = AlignmentSettings.flexAlignRightBottom
+            .ColWidth(DataColumns.colFlowRegime) = 94
+            .FixedAlignment(DataColumns.colFlowRegime) = AlignmentSettings.flexAlignCenterBottom
+            .ColAlignment(DataColumns.colFlowRegime) = AlignmentSettings.flexAlignRightBottom
 
             'Headers
             Dim UseHeaderDefault As Boolean = False
             Dim UseUnitHeaderDefault As Boolean = False
-            .Cell(CellPropertySettings.flexcpText, DataRows.rowParameterName, DataColumns.colFlow) = _
+            .Cell(CellPropertySettings.flexcpText, DataRows.rowParameter, DataColumns.colFlow) = _
               FlowParameterText(ParameterEnum.FlowVelocity, 2)
-            .Cell(CellPropertySettings.flexcpText, DataRows.rowParameterUnits, DataColumns.colFlow) = ParameterData.PreferredUnits(UnitsEnum.Velocity)
+            .Cell(CellPropertySettings.flexcpText, DataRows.rowParameterUnits, DataColumns.colFlow) = ParameterData.PreferredUnits(UNIT_TYPE_VELOCITY)
 
             .TextMatrix(0, DataColumns.colFlow) = "Flow" & vbCrLf & _
                             FlowParameterText(ParameterEnum.FlowVelocity, 1) & vbCrLf & _
                             AddParen(GRD_Data.Cell(CellPropertySettings.flexcpText, DataRows.rowParameterUnits, DataColumns.colFlow), False)
 
-            .Cell(CellPropertySettings.flexcpText, DataRows.rowParameterName, DataColumns.colPressureHead) = _
+            .Cell(CellPropertySettings.flexcpText, DataRows.rowParameter, DataColumns.colPressureHead) = _
               PressureParameterText(ParameterEnum.Head_Gradient, 2, 2, False)
-            .Cell(CellPropertySettings.flexcpText, DataRows.rowParameterUnits, DataColumns.colPressureHead) = ParameterData.PreferredUnits(UnitsEnum.Head_Gradient)
+            .Cell(CellPropertySettings.flexcpText, DataRows.rowParameterUnits, DataColumns.colPressureHead) = ParameterData.PreferredUnits(UNIT_TYPE_HEAD_GRADIENT)
 
 
             .TextMatrix(0, DataColumns.colPressureHead) = "Pressure" & vbCrLf & _
@@ -91,15 +91,15 @@ Partial Friend Class NSLScalingForm
                                                    DataColumns.colPressureHead), False)
 
             'Flow Regime Defaults
-            .Cell(CellPropertySettings.flexcpText, 0, DataColumns.colRegime) = "Flow" & vbCrLf & "Regime" & vbCrLf
-            .Cell(CellPropertySettings.flexcpBackColor, DataRows.rowParameterName, DataColumns.colRegime) = SystemColors.ButtonFace
-            .Cell(CellPropertySettings.flexcpBackColor, DataRows.rowParameterUnits, DataColumns.colRegime) = SystemColors.ButtonFace
+            .Cell(CellPropertySettings.flexcpText, 0, DataColumns.colFlowRegime) = "Flow" & vbCrLf & "Regime" & vbCrLf
+            .Cell(CellPropertySettings.flexcpBackColor, DataRows.rowParameter, DataColumns.colFlowRegime) = SystemColors.ButtonFace
+            .Cell(CellPropertySettings.flexcpBackColor, DataRows.rowParameterUnits, DataColumns.colFlowRegime) = SystemColors.ButtonFace
 
             ' Every data row starts with a Laminar regime.
             For J = 3 To (.Rows - 1)
-                .Cell(CellPropertySettings.flexcpData, J, DataColumns.colRegime) = 1
-                .Cell(CellPropertySettings.flexcpAlignment, J, DataColumns.colRegime) = AlignmentSettings.flexAlignLeftCenter
-                .Cell(CellPropertySettings.flexcpText, J, DataColumns.colRegime) = "Laminar"
+                .Cell(CellPropertySettings.flexcpData, J, DataColumns.colFlowRegime) = 1
+                .Cell(CellPropertySettings.flexcpAlignment, J, DataColumns.colFlowRegime) = AlignmentSettings.flexAlignLeftCenter
+                .Cell(CellPropertySettings.flexcpText, J, DataColumns.colFlowRegime) = "Laminar"
             Next J
         End With
 
@@ -146,7 +146,7 @@ Partial Friend Class NSLScalingForm
             .TextMatrix(e.Row, e.Col) = .EditText
 
             Select Case e.Row
-                Case DataRows.rowParameterName
+                Case DataRows.rowParameter
                     'Was a parameter selected in the combobox?
                     Select Case e.Col
 
@@ -156,16 +156,16 @@ Partial Friend Class NSLScalingForm
                             Select Case JUNCTION.GetFlowTypeFromText(.Cell(CellPropertySettings.flexcpText, e.Row, e.Col))
                                 Case ParameterEnum.MassFlowRate
                                     .Cell(CellPropertySettings.flexcpText, DataRows.rowParameterUnits, e.Col) = _
-                                      ParameterData.PreferredUnits(UnitsEnum.MassFlowRate)
+                                      ParameterData.PreferredUnits(UNIT_TYPE_FLOW_RATE_MASS)
                                 Case ParameterEnum.FlowVelocity
                                     .Cell(CellPropertySettings.flexcpText, DataRows.rowParameterUnits, e.Col) = _
-                                      ParameterData.PreferredUnits(UnitsEnum.Velocity)
+                                      ParameterData.PreferredUnits(UNIT_TYPE_VELOCITY)
                                 Case ParameterEnum.VolumetricFlowrate
                                     .Cell(CellPropertySettings.flexcpText, DataRows.rowParameterUnits, e.Col) = _
-                                      ParameterData.PreferredUnits(UnitsEnum.VolumetricFlowRate)
+                                      ParameterData.PreferredUnits(UNIT_TYPE_FLOW_RATE_VOL)
                                 Case ParameterEnum.ReducedVelocity
                                     .Cell(CellPropertySettings.flexcpText, DataRows.rowParameterUnits, e.Col) = _
-                                      ParameterData.PreferredUnits(UnitsEnum.Time_Inverse)
+                                      TimeInverseUnits(0)
                             End Select
 
                         Case DataColumns.colPressureHead
@@ -173,13 +173,13 @@ Partial Friend Class NSLScalingForm
                             Select Case JUNCTION.GetPressureTypeFromText(.Cell(CellPropertySettings.flexcpText, e.Row, e.Col))
                                 Case ParameterEnum.Head_Gradient
                                     .Cell(CellPropertySettings.flexcpText, DataRows.rowParameterUnits, e.Col) = _
-                                      ParameterData.PreferredUnits(UnitsEnum.Head_Gradient)
+                                      ParameterData.PreferredUnits(UNIT_TYPE_HEAD_GRADIENT)
                                 Case ParameterEnum.Pressure_Gradient
                                     .Cell(CellPropertySettings.flexcpText, DataRows.rowParameterUnits, e.Col) = _
-                                      ParameterData.PreferredUnits(UnitsEnum.Pressure_Gradient)
+                                      ParameterData.PreferredUnits(UNIT_TYPE_DP_DL)
                                 Case ParameterEnum.Pressure_Absolute
                                     .Cell(CellPropertySettings.flexcpText, DataRows.rowParameterUnits, e.Col) = _
-                                      ParameterData.PreferredUnits(UnitsEnum.Pressure_Absolute)
+                                      ParameterData.PreferredUnits(UNIT_TYPE_PRES_ABS)
                             End Select
 
                     End Select
@@ -189,7 +189,7 @@ Partial Friend Class NSLScalingForm
                 Case Is > DataRows.rowParameterUnits
                     'Was a regime selected in the combobox
                     Select Case e.Col
-                        Case DataColumns.colRegime
+                        Case DataColumns.colFlowRegime
 
                             Call AllTurbulentAfterFirstTurbulent()
 

@@ -255,21 +255,21 @@ Partial Friend Class NSLScalingForm
         ' GetUserPressureFromJm, or the fitted curve will not line up with the raw points. If no
         ' case matches, a multiplier stays 0 and every curve point plots at 0.
         Select Case GetFlowTypeFromText(CMB_SlurryFlowParameter.Text)
-            Case FlowTypes.Solids_lbm_sec
+            Case ParameterEnum.MassFlowRate
                 FlowMultiplier = CSng(RhoSlurry * (0.785398175 * UnscaledPipeID ^ 2) * Convert_from_lbm_s(CMB_XUnits.Text))
-            Case FlowTypes.Velocity_ft_sec
+            Case ParameterEnum.FlowVelocity
                 FlowMultiplier = Convert_From_FPS(CMB_XUnits.Text)
-            Case FlowTypes.Flow_CFS
+            Case ParameterEnum.VolumetricFlowrate
                 FlowMultiplier = CSng(0.785398175 * UnscaledPipeID ^ 2 * Convert_From_CFS(CMB_XUnits.Text))
-            Case FlowTypes.InverseSeconds
+            Case ParameterEnum.ReducedVelocity
                 FlowMultiplier = 8.0! / UnscaledPipeID * Convert_From_inverseseconds(CMB_XUnits.Text)
         End Select
         Select Case GetPressureTypeFromText(CMB_SlurryPressureParameter.Text)
-            Case PressureTypes.Jm_FtPerFt
+            Case ParameterEnum.Head_Gradient
                 PressureMultiplier = CSng(1.0# / (RhoSlurry * 0.0069444438888889) * Convert_From_FtPerFt(CMB_YUnits.Text))
-            Case PressureTypes.Dx_psiaPerFt
+            Case ParameterEnum.Pressure_Gradient
                 PressureMultiplier = Convert_From_psiaPerFt(CMB_YUnits.Text)
-            Case PressureTypes.Sx_Fix_D0
+            Case ParameterEnum.Pressure_Absolute
                 PressureMultiplier = UnscaledPipeID / 4.0! * GetConversionFactor(12, "psia", CMB_YUnits.Text)
         End Select
         'We now create the graph points.
@@ -279,7 +279,7 @@ Partial Friend Class NSLScalingForm
         For k = 1 To NumPoints
             ' The interpolated value lies between the smallest and largest measured velocity
             ' (uMin..uMax), not 8V/D, and it is multiplied by FlowMultiplier as a velocity.
-            x8VD = CSng(Interpolate_Y_Variant(k, 1, NumPoints, uMin, uMax))
+            x8VD = CSng(Interpolate_Y(k, 1, NumPoints, uMin, uMax))
             x(k) = x8VD * FlowMultiplier
             ' A zero fitted slope makes HeB zero. Single and Double division then gives infinity
             ' rather than an exception.
@@ -358,21 +358,21 @@ Partial Friend Class NSLScalingForm
         'We have to be careful, in the graph, that we convert to the
         'correct flow rate or 4du/d units.
         Select Case GetFlowTypeFromText(CMB_SlurryFlowParameter.Text)
-            Case FlowTypes.Solids_lbm_sec
+            Case ParameterEnum.MassFlowRate
                 FlowMultiplier = CSng(RhoSlurry * (0.785398175 * UnscaledPipeID ^ 2) * Convert_from_lbm_s(CMB_XUnits.Text))
-            Case FlowTypes.Velocity_ft_sec
+            Case ParameterEnum.FlowVelocity
                 FlowMultiplier = Convert_From_FPS(CMB_XUnits.Text)
-            Case FlowTypes.Flow_CFS
+            Case ParameterEnum.VolumetricFlowrate
                 FlowMultiplier = CSng(0.785398175 * UnscaledPipeID ^ 2 * Convert_From_CFS(CMB_XUnits.Text))
-            Case FlowTypes.InverseSeconds
+            Case ParameterEnum.ReducedVelocity
                 FlowMultiplier = 8.0! / UnscaledPipeID * Convert_From_inverseseconds(CMB_XUnits.Text)
         End Select
         Select Case GetPressureTypeFromText(CMB_SlurryPressureParameter.Text)
-            Case PressureTypes.Jm_FtPerFt
+            Case ParameterEnum.Head_Gradient
                 PressureMultiplier = CSng(1.0# / (RhoSlurry * 0.0069444438888889) * Convert_From_FtPerFt(CMB_YUnits.Text))
-            Case PressureTypes.Dx_psiaPerFt
+            Case ParameterEnum.Pressure_Gradient
                 PressureMultiplier = Convert_From_psiaPerFt(CMB_YUnits.Text)
-            Case PressureTypes.Sx_Fix_D0
+            Case ParameterEnum.Pressure_Absolute
                 PressureMultiplier = UnscaledPipeID / 4.0! * GetConversionFactor(12, "psia", CMB_YUnits.Text)
         End Select
         'We now create the graph lines.
@@ -380,7 +380,7 @@ Partial Friend Class NSLScalingForm
         ReDim x(NumPoints)
         ReDim Y(NumPoints)
         For i = 1 To NumPoints
-            x8VD = CSng(Interpolate_Y_Variant(i, 1, NumPoints, uMin, uMax))
+            x8VD = CSng(Interpolate_Y(i, 1, NumPoints, uMin, uMax))
             x(i) = x8VD * FlowMultiplier
             ' This Reynolds number reduces to D*V*rho/K at n' = 1, since 8/(2*4/1)^1 = 1. n' = 0
             ' divides by zero.
@@ -403,18 +403,18 @@ Partial Friend Class NSLScalingForm
             ' functions use the combo boxes. This is what lets data entered in one set of units be
             ' plotted in another.
             Select Case GetFlowTypeFromText(.TextMatrix(1, 1))
-                Case FlowTypes.Solids_lbm_sec
+                Case ParameterEnum.MassFlowRate
                     x *= Convert_To_lbm_s(.TextMatrix(2, 1))
                     'Use average velocity.
                     x = CSng(x / RhoSlurry / (0.785398175 * UnscaledPipeID ^ 2))
-                Case FlowTypes.Velocity_ft_sec
+                Case ParameterEnum.FlowVelocity
                     x *= Convert_To_FPS(.TextMatrix(2, 1))
                     'Use average velocity.
-                Case FlowTypes.Flow_CFS
+                Case ParameterEnum.VolumetricFlowrate
                     x = CSng(x * Convert_To_CFS(.TextMatrix(2, 1)))
                     'Use average velocity.
                     x = CSng(x / (0.785398175 * UnscaledPipeID ^ 2))
-                Case FlowTypes.InverseSeconds
+                Case ParameterEnum.ReducedVelocity
                     x = CSng(x * Convert_To_inverseseconds(.TextMatrix(2, 1)))
                     'Use average velocity.
                     x = x / 8.0! * UnscaledPipeID
@@ -434,14 +434,14 @@ Partial Friend Class NSLScalingForm
             Y = CSingle(temp, False, False)
             ' An unrecognized pressure type returns the grid value unconverted.
             Select Case GetPressureTypeFromText(.TextMatrix(1, 2))
-                Case PressureTypes.Jm_FtPerFt
+                Case ParameterEnum.Head_Gradient
                     Y *= Convert_To_FtPerFt(.TextMatrix(2, 2))
-                Case PressureTypes.Dx_psiaPerFt
+                Case ParameterEnum.Pressure_Gradient
                     'we wish to keep the Y value in "feet of slurry per foot of pipe",
                     'so we get the deltaP first in terms of feet, rho in lbm/ft3.
                     Y = Y * Convert_To_PsiaPerFt(.TextMatrix(2, 2))
                     Y = CSng(Y / RhoSlurry / 0.0069444438888889)
-                Case PressureTypes.Sx_Fix_D0
+                Case ParameterEnum.Pressure_Absolute
                     Y = Y * GetConversionFactor(12, .TextMatrix(2, 2), "psia")
                     ' Sx is a wall stress, so 4*Sx/D turns it into a gradient. For example, 0.25
                     ' psia with D = 1 ft gives 1 psia per foot.
@@ -486,22 +486,22 @@ Partial Friend Class NSLScalingForm
         ' The diameter and density passed in are used, not the form fields. An unrecognized flow
         ' type returns 0.
         Select Case GetFlowTypeFromText(CMB_SlurryFlowParameter.Text)
-            Case FlowTypes.Solids_lbm_sec
+            Case ParameterEnum.MassFlowRate
                 'The parameter "diameter" may actually be the original, unscaled pipe ID.
                 'But in any case, Rho should be the slurry density.
                 'First we get Q flow, in POUNDS PER SECOND
                 x = CSng(Velocity * Density * (0.785398175 * diameter ^ 2))
                 'Then we scale to the user-requested range.
                 x = x * Convert_from_lbm_s(CMB_XUnits.Text)
-            Case FlowTypes.Velocity_ft_sec
+            Case ParameterEnum.FlowVelocity
                 'Then we scale to the user-requested range.
                 x = CSng(Velocity * Convert_From_FPS(CMB_XUnits.Text))
-            Case FlowTypes.Flow_CFS
+            Case ParameterEnum.VolumetricFlowrate
                 'We first get back to Q, in cubic feet per second.
                 x = CSng(Velocity * (0.785398175 * diameter ^ 2))
                 'Then we scale to the user-requested range.
                 x = x * Convert_From_CFS(CMB_XUnits.Text)
-            Case FlowTypes.InverseSeconds
+            Case ParameterEnum.ReducedVelocity
                 'We actually use 8u/d, and measure in inverse seconds.
                 x = Velocity * 8.0! / diameter
                 'Then we scale to the user-requested range.
@@ -517,15 +517,15 @@ Partial Friend Class NSLScalingForm
         Dim YMod As Single
         ' An unrecognized pressure type returns 0.
         Select Case GetPressureTypeFromText(CMB_SlurryPressureParameter.Text)
-            Case PressureTypes.Jm_FtPerFt
+            Case ParameterEnum.Head_Gradient
                 'We wish to keep the Y value in "feet of slurry per foot of pipe",
                 'so we get the deltaP first in terms of feet.
                 YMod = CSng(Jm * Convert_From_FtPerFt(CMB_YUnits.Text))
-            Case PressureTypes.Dx_psiaPerFt
+            Case ParameterEnum.Pressure_Gradient
                 'We get the deltaP first in terms of psi.
                 YMod = CSng(Jm * Density * 0.0069444438888889)
                 YMod = YMod * Convert_From_psiaPerFt(CMB_YUnits.Text)
-            Case PressureTypes.Sx_Fix_D0
+            Case ParameterEnum.Pressure_Absolute
                 'Delta p =jm*rho*0.0069*D/4 here.
                 YMod = CSng(Jm * Density * 0.0069444438888889)
                 YMod = YMod * diameter / 4.0!

@@ -68,36 +68,36 @@ Partial Friend Class NSLScalingForm
             Next Counterx
 
             Select Case GetUnitFamilyIndexFromUnitName(.NSLScaleData.XUnits)
-                Case eUnitFamilyList.e_FLOW_VOLUME
-                    Counterx = eVFMFlowParam.eFPM_Q
-                Case eUnitFamilyList.e_FLOW_MASS
-                    Counterx = eMFMFlowParam.eFPM_W
-                Case eUnitFamilyList.e_FLOW_ENHANCED
-                    Counterx = eEFMFlowParam.eFPM_q
-                Case eUnitFamilyList.e_FLOW_VELOCITY
-                    Counterx = eVelFMFlowParam.eFPM_V
+                Case UNIT_TYPE_FLOW_RATE_VOL
+                    Counterx = ParameterEnum.VolumetricFlowrate
+                Case UNIT_TYPE_FLOW_RATE_MASS
+                    Counterx = ParameterEnum.MassFlowRate
+                Case UNIT_TYPE_TIME_INVERSE
+                    Counterx = ParameterEnum.ReducedVelocity
+                Case UNIT_TYPE_VELOCITY
+                    Counterx = ParameterEnum.FlowVelocity
                 ' An unrecognised flow unit falls back to volumetric flow and also overwrites
                 ' XUnits on the fluid itself, so showing the data can change the stored units.
                 Case Else
-                    Counterx = eVFMFlowParam.eFPM_Q
-                    .NSLScaleData.XUnits = COMPDATA.ParameterData.PreferredUnits(eUnitFamilyList.e_FLOW_VOLUME)
+                    Counterx = ParameterEnum.VolumetricFlowrate
+                    .NSLScaleData.XUnits = COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_FLOW_RATE_VOL)
             End Select
             ' Counterx holds the flow parameter index chosen above here, not a loop count.
             GRD_Data.TextMatrix(1, 1) = FlowParameterText(Counterx, 2)
 
             Select Case GetUnitFamilyIndexFromUnitName(.NSLScaleData.YUnits(1))
-                Case eUnitFamilyList.e_PRESSURE_ABSOLUTE
-                    Countery = ePMFPressureParam.ePPM_P
-                Case eUnitFamilyList.e_PRESSURE_HEAD
-                    Countery = ePMFPressureParam.ePPM_psig
+                Case UNIT_TYPE_PRESSURE
+                    Countery = ParameterEnum.Pressure_Absolute
+                Case UNIT_TYPE_DP_DL
+                    Countery = ParameterEnum.Pressure_Gradient
                 ' Millibar and unitless pressures share the mbar label.
-                Case eUnitFamilyList.e_PRESSURE_MILLIBAR, eUnitFamilyList.e_PRESSURE_UNITLESS
-                    Countery = ePMFPressureParam.ePPM_mbar
+                Case UNIT_TYPE_HEAD_GRADIENT, UNIT_UNITLESS
+                    Countery = ParameterEnum.Head_Gradient
                 ' Same fallback for pressure; YUnits(1) on the fluid is replaced with the
                 ' preferred absolute pressure units.
                 Case Else
-                    Countery = ePMFPressureParam.ePPM_P
-                    .NSLScaleData.YUnits(1) = COMPDATA.ParameterData.PreferredUnits(eUnitFamilyList.e_PRESSURE_ABSOLUTE)
+                    Countery = ParameterEnum.Pressure_Absolute
+                    .NSLScaleData.YUnits(1) = COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_PRESSURE)
             End Select
             GRD_Data.TextMatrix(1, 2) = PressureParameterText(Countery, 2, 2, False)
             GRD_Data.TextMatrix(2, 1) = .NSLScaleData.XUnits

@@ -66,4 +66,35 @@ Friend Module Solver3
         If ShowIt Then MsgBox(ErrorMessage, MsgBoxStyle.Exclamation, "Fluid Properties")
     End Sub
 
+    ''' <summary>
+    ''' Scales the NSL test curve of RawData (velocity, head gradient Jm and the regime flag 0 laminar,
+    ''' 1 turbulent, -1 the transition point, in solver units), measured in a pipe of diameter
+    ''' TestDiameter, to a pipe of diameter NewDiameter (feet), into ScaledData. Laminar points keep
+    ''' their wall shear stress (Density g Jm D/4) at the same 8V/D; turbulent points keep their
+    ''' velocity and follow the smooth-pipe law Jm ~ V^1.75 D^-1.25.
+    ''' </summary>
+    Friend Sub NSLCalcScaledCurve(ByVal TestDiameter As Single, ByVal RawData As CRawDataSet, ByVal NewDiameter As Single, ByRef ScaledData As CRawDataSet, ByVal Density As Single)
+        Dim Ratio As Single = NewDiameter / TestDiameter
+        ScaledData = New CRawDataSet
+        ScaledData.ResetNumYGroups(2)
+        ScaledData.XUnits = "feet/sec"
+        ScaledData.YUnits(1) = "ft/ft"
+        ScaledData.YUnits(2) = "None"
+        For Row As Integer = 1 To RawData.NumDataPoints
+            Dim Velocity As Single = RawData.XValueSolverUnits(Row)
+            Dim Jm As Single = RawData.YValueSolverUnits(Row, 1)
+            Dim Regime As Single = RawData.YValue(Row, 2)
+            If Regime = 1 Then
+                Jm = CSng(Jm * Ratio ^ -1.25)
+            Else
+                Dim WallShearStress As Single = Density * Jm * TestDiameter / 4
+                Velocity *= Ratio
+                Jm = 4 * WallShearStress / (Density * NewDiameter)
+            End If
+            Dim Column As Integer = ScaledData.AddXYData(Velocity, Jm, 1, 0, False)
+            ScaledData.AddXYData(Velocity, Regime, 2, Column, False)
+        Next
+        ScaledData.SetupArraysInSolverUnits(-1, -1, -1)
+    End Sub
+
 End Module

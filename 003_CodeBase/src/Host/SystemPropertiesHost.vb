@@ -5,10 +5,6 @@
 ''' </summary>
 Friend Module WorkspaceHost
 
-    ''' <summary>No output windows are open; Cancelled stays as it is (the user is never asked).</summary>
-    Friend Sub ClearOutputWindows(ByVal Steady As Boolean, ByVal Transient As Boolean, ByVal Graphs As Boolean, ByRef Cancelled As Boolean, ByVal Ask As Boolean)
-    End Sub
-
     ''' <summary>Set when the workspace lists must be refilled when the model data window is next shown.</summary>
     Friend WorkspaceChangeFlag As Boolean
 
