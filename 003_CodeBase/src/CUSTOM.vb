@@ -86,7 +86,7 @@ Friend Module CUSTOM
     ''' <summary>Saves a new fluid into the first database that can be written, and lists it last.</summary>
     Friend Sub AddCustomFluid(ByVal Fluid As CFluid)
         Dim Saved As New CFluid
-        Saved.CopyMeFrom(Fluid)
+        Saved.CopyMeFromFluidData(Fluid)
         Saved.DBSourceNum = UserDatabase()
         Saved.FluidReadOnly = False
         Fluid.DBSourceNum = Saved.DBSourceNum
@@ -98,7 +98,7 @@ Friend Module CUSTOM
     Friend Sub ChangeCustomFluidData(ByVal DBNum As Integer, ByVal Fluid As CFluid, ByVal OldName As String)
         Dim Index As Integer = GetCustomFluidIndex(OldName)
         If Index = 0 Then Exit Sub
-        CustomFluidObj(Index).CopyMeFrom(Fluid)
+        CustomFluidObj(Index).CopyMeFromFluidData(Fluid)
         CustomFluidObj(Index).DBSourceNum = DBNum
         WriteDatabase(DBNum)
     End Sub

@@ -31,6 +31,8 @@ Module HostExample
         SetUpUnitArray()
         ReDim ParameterData.PreferredUnits(37)
         LoadUnitPrefDefaults()
+        ' The standard fluid database the program comes with, beside it (read only).
+        OpenCustomFluidDatabase(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "StandardFluids.dat"), 1)
         With SystemData
             .NumberOfProjectFluids = 1
             ReDim .ProjectFluid(1)
