@@ -64,7 +64,7 @@ dotnet_tests=(
 )
 
 echo "== build stubs/native/libwinstubs.so"
-gcc -shared -fPIC -O2 -o stubs/native/libwinstubs.so stubs/native/winstubs.c || { echo "BUILD FAILED: stubs/native"; status=1; }
+gcc -shared -fPIC -O2 -o stubs/native/libwinstubs.so stubs/native/winstubs.c -lm || { echo "BUILD FAILED: stubs/native"; status=1; }
 
 for p in "${projects[@]}"; do
   echo "== build $p"

@@ -3,15 +3,15 @@
  * the steam-table and liquor-property DLLs (STMCLC32.DLL, AHEAProps.dll), so that the Declare and
  * DllImport lines stay as written. Mono maps each DLL name to this library through the <dllmap>
  * entries in CodeBase.exe.config. Built by build.sh:
- *   gcc -shared -fPIC -O2 -o stubs/native/libwinstubs.so stubs/native/winstubs.c
+ *   gcc -shared -fPIC -O2 -o stubs/native/libwinstubs.so stubs/native/winstubs.c -lm
  * Real work: INI files (GetPrivateProfileString, WritePrivateProfileString), named mutexes within
  * the machine (CreateMutex), current directory, DLL directory, folder item lists
  * (SHGetSpecialFolderLocation, SHGetPathFromIDList, GlobalFree), and SendMessage's EM_SETREADONLY
  * and LB_SETTABSTOPS, done on the Mono control itself.
  * Plain stand-ins (say what they return): SHBrowseForFolder returns 0 (no folder chosen: no shell
  * dialog here); SendMessage returns 0 for other messages (no Windows message queue); the
- * steam-table and liquor entry points are not served here (no steam or liquor property data):
- * StmProp sets its error flag to 1, StmCalc returns 0, the liquor routines set their value to 0.
+ * steam-table entry points are not served here (no steam property data): StmProp sets its error
+ * flag to 1, StmCalc returns 0. The liquor routines compute liquor properties (see there).
  */
 #define _GNU_SOURCE
 #include <ctype.h>
@@ -20,6 +20,7 @@
 #include <errno.h>
 #include <fcntl.h>
 #include <limits.h>
+#include <math.h>
 #include <pwd.h>
 #include <stdio.h>
 #include <stdlib.h>
@@ -395,13 +396,78 @@ void STMPROP(void *a1, void *a2, void *a3, void *a4, void *a5, void *a6, void *a
 /* StmCalc returns 0. */
 double STMCALC(int *i, int *j, int *k, double *l, double *m) { (void)i; (void)j; (void)k; (void)l; (void)m; return 0; }
 
-/* Bayer liquor routines: the value is set to 0 and the units are left as they are. */
-#define LIQUOR(name) void name(double *t, double *ta, double *tc, double *al, double *toc, double *so4, \
-    double *cl, double *value, void *units) { (void)t; (void)ta; (void)tc; (void)al; (void)toc; (void)so4; \
-    (void)cl; (void)units; if (value) *value = 0; }
-LIQUOR(BayerDensity_F)
-LIQUOR(BayerViscosity_F)
-LIQUOR(BayerSpecHeat_F)
-LIQUOR(BayerSpecEnth_F)
-LIQUOR(BayerThermCond_F)
-LIQUOR(BayerPH2O_F)
+/* Bayer liquor routines (AHEAProps.dll): properties of a caustic aluminate liquor from temperature
+ * (deg. C) and composition (g/L: total alkali and total caustic as Na2CO3, dissolved Al2O3, TOC,
+ * Na2SO4, NaCl), by the published liquor correlations that CFluid's built-in branch also uses
+ * (water by reduced-temperature fits, composition terms added). Units as CFluid reads them:
+ * density g/cm3, viscosity centipoise, specific heat kJ/kg-K, conductivity W/m-K, vapour pressure
+ * kPa. The units argument is left as it is; specific enthalpy, which nothing calls, stays 0. */
+#define LIQUOR_ARGS double *t, double *ta, double *tc, double *al, double *toc, double *so4, double *cl, \
+    double *value, void *units
+static double reduced_t(double c) { double r = (c + 273.15) / 647.3; return r > 1 ? 0.9999 : r < 0.0001 ? 0.0001 : r; }
+
+static double liquor_density(double c, double ta, double tc, double a, double toc, double so4, double cl)
+{
+    double tca = ta - tc;
+    return 1.0001 - 5.61e-6 * c * c + 1.728e-8 * pow(c, 3) - 3.08e-11 * pow(c, 4) + 0.000797 * tc
+        - 3.087e-7 * tc * tc - 4.082e-7 * tc * c + 0.0006455 * a + 9.582e-7 * a * a - 6.208e-7 * a * tc
+        + 0.001008 * tca - 5.589e-7 * tca * tca - 1.759e-6 * a * tca + 0.000554 * cl + 0.00052 * so4
+        + 0.00167 * toc;
+}
+void BayerDensity_F(LIQUOR_ARGS) { (void)units; *value = liquor_density(*t, *ta, *tc, *al, *toc, *so4, *cl); }
+
+void BayerViscosity_F(LIQUOR_ARGS)
+{
+    double tr = reduced_t(*t), k = *t + 273.15;
+    double water = exp(-16.173 + 8.12 * pow(1 - tr, 0.68) + 13.02 * pow(tr, 1.44) + 0.0000714 / pow(tr, 10.07)
+        - 8.115 * log(tr));
+    double ln = 0.596 * *tc / k + 222.2 * *tc / (k * k) + 2.832 * *al / k - 320.6 * *al / (k * k)
+        + 1.507 * (*ta - *tc) / k + 0.725 * *so4 / k + 0.373 * *cl / k + 1850 * *toc / (k * k);
+    (void)units; *value = exp(ln) * water;
+}
+
+void BayerSpecHeat_F(LIQUOR_ARGS)
+{
+    double tr = reduced_t(*t), a = *al, c = *tc, tca = *ta - *tc;
+    double water = 2323.73 / 647.3 * pow(tr, -0.15) + 1360.5 / 647.3 * pow(tr, 4) + 1762.0 / 647.3 * pow(tr, 19)
+        + 19.361 / 647.3 * pow(1 - tr, -1.19);
+    (void)units;
+    *value = water + 2.971e-6 * c * c - 0.002826 * c - 0.001209 * a - 1.961e-5 * a * a + 1.296e-5 * a * c
+        - 0.002777 * tca + 1.415e-5 * tca * a - 0.004928 * *cl - 0.002141 * *so4 - 0.003536 * *toc;
+}
+
+void BayerThermCond_F(LIQUOR_ARGS)
+{
+    double tr = reduced_t(*t);
+    double water = -2.092 - 1.864 * pow(tr, 1.7) + 4.41 * pow(tr, 0.4) - 0.027 / pow(1 - tr, 0.3);
+    double salts = -0.01 * *al / 51 + 0.020934 * (*tc / 53 - *al / 51) - 0.00756 * (*ta - *tc) / 106
+        - 0.02 * *toc / 68 + 0.001163 * *so4 / 142 - 0.005466 * *cl / 58.4;
+    (void)units; *value = water + water / 0.60320187 * salts;
+}
+
+/* Water's vapour pressure lowered by the dissolved salts' mole fraction (Raoult, with an activity
+ * factor). */
+void BayerPH2O_F(LIQUOR_ARGS)
+{
+    double tr = reduced_t(*t), c = *t, caustic = *tc, a = *al, alkali = *ta, organic = *toc;
+    double sulfate = *so4, chloride = *cl;
+    double water = exp(16.1805 + 10.518 * tr - 19.237 * log(tr) - 17.329 / (tr + 0.03756));
+    double mass = 79.994 * (caustic / 105.988 - a / 101.961) + a * 163.94 / 101.961 + (alkali - caustic)
+        + sulfate + chloride;
+    double moles = 2 * (caustic / 105.988 - a / 101.961) + a * 163.94 / 8357.74317 + (alkali - caustic) / 105.988
+        + sulfate / 142.042 + chloride / 58.443;
+    if (organic > 0) {
+        mass += 0.0125 * alkali + 3.16 * (organic - 0.0125 * alkali * 24.022 / 133.998);
+        moles += 0.0125 * alkali / 133.998 + 0.0158 * (organic - 0.0125 * alkali * 24.022 / 133.998);
+    }
+    if (organic > 0 && sulfate > 0 && chloride > 0) { mass += 0.0237 * alkali; moles += 0.0237 * alkali / 59.6; }
+    double mw = (liquor_density(25, alkali, caustic, a, organic, sulfate, chloride) * 1000 - mass) / 18.015;
+    double wm = 2 * moles;
+    double cm = wm / (wm + mw), gamma = 3.3697 - 0.2166 * pow(c / 375.8 + 1, 5.17);
+    (void)units; *value = water * (1 - cm) * exp(-exp(gamma) * pow(cm, 2.961 + 0.001856 * c));
+}
+
+void BayerSpecEnth_F(LIQUOR_ARGS)
+{
+    (void)t; (void)ta; (void)tc; (void)al; (void)toc; (void)so4; (void)cl; (void)units; *value = 0;
+}
