@@ -83,6 +83,62 @@ Public Class ViewerTests
         Assert.Equal(ProjectPathName, LastFile(0))
     End Sub
 
+    ''' <summary>
+    ''' Opens the mixture dialog as the main window's Create Mixture button does.
+    ''' </summary>
+    Private Shared Function OpenMixtureForm() As CreateMixtureForm
+        OpenMixtureForm = New CreateMixtureForm With {.Tag = "mixture"}
+        OpenMixtureForm.Show()
+        'It lists the database's fluids once the Tornevia data licence is granted; the stand-ins
+        'refuse it, so the test lists them as the dialog does behind that check
+        If NumTorneviaFluids = 0 Then LoadTorneviaFluidsFromDisk()
+        For i As Integer = 1 To NumTorneviaFluids
+            If Not String.IsNullOrWhiteSpace(TorneviaFluid(i).Name) Then
+                OpenMixtureForm.LVW_AvailableFluids.Items.Add(New ListViewItem(TorneviaFluid(i).Name) With {.Name = MixKey(0, 0) & i})
+            End If
+        Next
+    End Function
+
+    Private Shared Sub AddComponent(ByVal Form As CreateMixtureForm, ByVal IR As Integer, ByVal Percent As String)
+        Form.LVW_AvailableFluids.SelectedItems.Clear()
+        Form.LVW_AvailableFluids.Items(MixKey(0, 0) & IR).Selected = True
+        Form.TXT_Fraction.Text = Percent
+        Form.BTN_AddToMixture.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub Mixture_ExportedAsCpt_ImportsIntoTheTree()
+        Viewer.Start()
+        RemoveFluid()
+        Dim FileName As String = Path.Combine(Viewer.Folder, "wet air.cpt")
+        Dim Builder As CreateMixtureForm = OpenMixtureForm()
+        Builder.TXT_NewMixtureName.Text = "wet air"
+        AddComponent(Builder, 1, "40")
+        AddComponent(Builder, 2, "60")
+        Assert.True(Builder.BTN_ExportMixture.Enabled)
+        Using Answer As Timer = Viewer.FileDialogAnswer(FileName)
+            Builder.BTN_ExportMixture.PerformClick()
+        End Using
+        Builder.Close()
+        'One line: name, basis, number of components, then each one's name, index and fraction
+        Assert.Equal({"wet air,Mass,2,WATER,1,0.4,AIR,2,0.6"}, File.ReadAllLines(FileName))
+
+        Dim Importer As CreateMixtureForm = OpenMixtureForm()
+        Using Answer As Timer = Viewer.FileDialogAnswer(FileName)
+            Importer.BTN_ImportMixture.PerformClick()
+        End Using
+        Importer.BTN_OK.PerformClick()
+        MainForm.FluidChanged()
+
+        Assert.Equal(Fluid.FluidTypes.Mixture, MainForm.FluidType)
+        Assert.Equal(1, MixtureBasis)
+        With MainForm.TVW_ProjectFluids.Nodes(0)
+            Assert.StartsWith("wet air", .Text)
+            Assert.Equal({"WATER (40%)", "AIR (60%)"}, .Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+            Assert.Equal(0.6, CDbl(.Nodes(1).Tag), 5)
+        End With
+    End Sub
+
     <Fact>
     Public Sub Units_ConvertWithinTheirFamilies()
         Viewer.Start()
@@ -204,6 +260,56 @@ Public Class ViewerTests
         Assert.Equal(Order, OutputData.ShownParameters.Skip(1).Select(Function(p) p.PropertyIndex).ToArray())
         LoadOutputPrefDefaults()
         Write_INI_OutputPref()
+    End Sub
+
+    ''' <summary>
+    ''' Saves a preferences dialog's settings to a .dat file through its Save button, then loads
+    ''' them into a new dialog through its Load button and takes them with OK.
+    ''' </summary>
+    Private Shared Sub SaveAndLoadPreferences(Of T As {Form, New})(ByVal FileName As String, ByVal SaveButton As String,
+                                                                 ByVal LoadButton As String, ByVal ResetDefaults As Action)
+        Dim Click As Func(Of Form, String, Button) = Function(f, Name) CType(f.Controls.Find(Name, True)(0), Button)
+        Dim Saving As New T
+        Saving.Show()
+        Using Answer As Timer = Viewer.FileDialogAnswer(FileName)
+            Click(Saving, SaveButton).PerformClick()
+        End Using
+        Saving.Close()
+        ResetDefaults()
+        Dim Loading As New T
+        Loading.Show()
+        Using Answer As Timer = Viewer.FileDialogAnswer(FileName)
+            Click(Loading, LoadButton).PerformClick()
+        End Using
+        Click(Loading, "BTN_OK").PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub UnitPreferences_SavedAsDat_LoadBack()
+        Viewer.Start()
+        ParameterData.PreferredUnits(UNIT_TYPE_PRESSURE) = "bar"
+        Dim FileName As String = Path.Combine(Viewer.Folder, "units.dat")
+        SaveAndLoadPreferences(Of UnitPreferenceForm)(FileName, "BTN_SavePrefs", "BTN_LoadPrefs", AddressOf LoadUnitPrefDefaults)
+
+        Assert.Equal("bar", ParameterData.PreferredUnits(UNIT_TYPE_PRESSURE))
+        Assert.Equal("bar", MainForm.Property1Units)
+        Dim Lines() As String = Viewer.ReadLines(FileName)
+        Assert.Equal("[Unit Preferences]", Lines(2))
+        Assert.Equal(38, Lines.First(Function(l) l.StartsWith("Preferred Units=")).Split(","c).Length)
+        LoadUnitPrefDefaults()
+    End Sub
+
+    <Fact>
+    Public Sub OutputControl_SavedAsDat_LoadsBack()
+        Viewer.Start()
+        RemoveFluid()
+        OutputData.Digits = 4
+        Dim FileName As String = Path.Combine(Viewer.Folder, "output.dat")
+        SaveAndLoadPreferences(Of OutputPreferenceForm)(FileName, "BTN_SaveFormat", "BTN_LoadFormat", AddressOf LoadOutputPrefDefaults)
+
+        Assert.Equal(4, OutputData.Digits)
+        Assert.Equal("[Output Preferences]", Viewer.ReadLines(FileName)(2))
+        LoadOutputPrefDefaults()
     End Sub
 
     <Fact>
