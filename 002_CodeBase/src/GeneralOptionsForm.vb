@@ -14,6 +14,9 @@ Friend Class GeneralOptionsForm
     Friend OPT_GeneralOptions_Option() As System.Windows.Forms.RadioButton
 
     'HelpID
+    Friend Enum HelpIDs_enum As Int64
+        transientstabpreferences
+    End Enum
     Friend WriteOnly Property HelpID() As Int64
         Set(ByVal value As Int64)
         End Set

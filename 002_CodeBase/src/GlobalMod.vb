@@ -550,6 +550,7 @@ Module GlobalMod
         ModuleSSL = 3
         ModuleAPS = 4
         ModuleANS = 5
+        ModulePFA = 6
     End Enum
 
     Friend Enum torneviaStatusEnum As Integer

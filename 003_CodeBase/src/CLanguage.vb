@@ -24,4 +24,38 @@ Friend Class CLanguage
         Return Text
     End Function
 
+    ''' <summary>The language files of the output languages 1 to 7 (languageNames), beside the program.</summary>
+    Private Shared ReadOnly LanguageFiles As String() = {"", "FRENCH.XML", "SPANISH LATIN.XML", "GERMAN.XML", "ITALIAN.XML", "PORTUGUESE.XML", "CHINESE.XML", "SPANISH IBERIAN.XML"}
+
+    ''' <summary>
+    ''' Loads the phrases of OutputLanguage from its language file (UserFileName for a user language):
+    ''' each Phrase element's text is the translation of its English attribute in its Group. English,
+    ''' or a language whose file is missing, has no phrases.
+    ''' </summary>
+    Public Sub UpdateLanguage(ByVal UpdateMenus As Boolean, ByVal QuietMode As Boolean)
+        mvarPhrases.Clear()
+        Dim FileName As String = LanguageFile()
+        If FileName = "" OrElse Not Common.FileExists(FileName) Then Exit Sub
+        For Each Phrase As XElement In XDocument.Load(FileName).Root.Elements("Phrase")
+            mvarPhrases(CStr(Phrase.Attribute("Group")) & "|" & CStr(Phrase.Attribute("English"))) = Phrase.Value
+        Next
+    End Sub
+
+    Private Function LanguageFile() As String
+        If OutputLanguage = languageNames.UserDefined Then Return If(UserFileName = "", "", Common.BuildFilePath(UserFileName, 1, 0))
+        If OutputLanguage < 1 Or OutputLanguage >= LanguageFiles.Length Then Return ""
+        Return Common.BuildFilePath(LanguageFiles(OutputLanguage), 1, 0)
+    End Function
+
+    ''' <summary>The name of the user's language: its file's Name attribute, or the file's name.</summary>
+    Public Function GetUserLanguage() As String
+        Dim Name As String = CStr(XDocument.Load(Common.BuildFilePath(UserFileName, 1, 0)).Root.Attribute("Name"))
+        Return If(String.IsNullOrEmpty(Name), IO.Path.GetFileNameWithoutExtension(UserFileName), Name)
+    End Function
+
+    ''' <summary>Tells the user that windows already open keep their text until they are opened again.</summary>
+    Public Sub GiveUpdateMessage()
+        ShowMessage(GetLangString(LangGroupEnum.langgroupSTARTUP_CONTROL, "The language has been changed. Windows that are open keep their text until they are opened again."), MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+
 End Class

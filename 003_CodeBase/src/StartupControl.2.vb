@@ -262,12 +262,12 @@ Partial Friend Class StartupControl
 
     Private Sub FillTemperatureUnits()
 
-        Call LoadUnitsInCombo(CMB_TemperatureUnits, 7)
+        Call LoadUnitsInControl(CMB_TemperatureUnits, 7)
 
     End Sub
 
     Private Sub FillPressureUnits()
-        Call LoadUnitsInCombo(CMB_PressureUnits, 6)
+        Call LoadUnitsInControl(CMB_PressureUnits, 6)
 
     End Sub
 

@@ -18,7 +18,7 @@ Partial Friend Class StartupControl
             .BindStart() 'this is better than BeginUpdate and EndUpdate
             ' The loop runs from 1, so index 0 of RecentFluidList is never listed. With zero
             ' recent fluids the body never runs and the combo stays empty.
-            For i = 1 To GlobalMod.NumRecentFluids
+            For i = 1 To UBound(GlobalMod.RecentFluidList)
                 Select Case GlobalMod.RecentFluidList(i).FluidDBType
 
                     Case FluidPackageEnum.fldpkgAFT
@@ -42,7 +42,7 @@ Partial Friend Class StartupControl
             Next i
             .BindEnd() 'this is better than BeginUpdate and EndUpdate
         End With
-        If GlobalMod.NumRecentFluids = 0 Then
+        If UBound(GlobalMod.RecentFluidList) = 0 Then
             OPT_RecentFluid.Enabled = False
             CMB_RecentFluids.Enabled = False
         End If
@@ -303,7 +303,7 @@ Partial Friend Class StartupControl
 
     Private Sub LLBL_QSVideoSI_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LLBL_QSVideoSI.LinkClicked
         Dim UNUSED As Boolean
-        UNUSED = LaunchWebVideos(unitsystemEnum.unitsystemSI)
+        UNUSED = LaunchWebVideos(unitsystemEnum.unitsystemMetric)
     End Sub
 
     Private Sub LLBL_QuickStartEnglish_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LLBL_QuickStartEnglish.LinkClicked
@@ -312,7 +312,7 @@ Partial Friend Class StartupControl
     End Sub
 
     Private Sub LLBL_QuickStartSI_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LLBL_QuickStartSI.LinkClicked
-        FORMMDI.MNU_HelpQuickStartGuide(unitsystemEnum.unitsystemSI)
+        FORMMDI.MNU_HelpQuickStartGuide(unitsystemEnum.unitsystemMetric)
         'getting start doc
     End Sub
 
@@ -326,7 +326,7 @@ Partial Friend Class StartupControl
     End Sub
 
     Private Sub LBL_ExampleHelpSI_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LBL_ExampleHelpSI.LinkClicked
-        Call Dialog.Get_ExamplesHelp(unitsystemEnum.unitsystemSI, 4001)
+        Call Dialog.Get_ExamplesHelp(unitsystemEnum.unitsystemMetric, 4001)
     End Sub
 
     Private Sub LLBL_OnlineTutorials_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LLBL_OnlineTutorials.LinkClicked

@@ -21,7 +21,7 @@ Partial Friend Class StartupControl
                     Else
                         UnitPrefString = "Common US and Metric units (US defaults)"
                     End If
-                Case UNITS.unitsystemenum.unitsystemUS
+                Case UNITS.unitsystemenum.unitsystemEnglish
                     UnitPrefString = "Common US units"
                 Case UNITS.unitsystemenum.unitsystemMETRIC
                     UnitPrefString = "Common Metric units"
@@ -34,7 +34,7 @@ Partial Friend Class StartupControl
                     Else
                         UnitPrefString = "All US and Metric units (US defaults)"
                     End If
-                Case UNITS.unitsystemenum.unitsystemUS
+                Case UNITS.unitsystemenum.unitsystemEnglish
                     UnitPrefString = "All US units"
                 Case UNITS.unitsystemenum.unitsystemMETRIC
                     UnitPrefString = "All Metric units"

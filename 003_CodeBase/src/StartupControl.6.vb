@@ -58,7 +58,7 @@ Partial Friend Class StartupControl
                 ' Checked = True raises CheckedChanged only when the value actually changes. An
                 ' option that is already checked does not rerun its handler here.
                 OPT_UnitSystem_US.Checked = True
-            Case UNITS.unitsystemEnum.unitsystemSI
+            Case UNITS.unitsystemEnum.unitsystemMetric
                 OPT_UnitSystem_Metric.Checked = True
             Case UNITS.unitsystemEnum.unitsystemBoth
                 If COMPDATA.ParameterData.SIDefault Then
@@ -172,7 +172,7 @@ Partial Friend Class StartupControl
         LST_Lanquage.AFTListSetSelectedItem(LanguageObj.OutputLanguage, True)
 
         '  Set control values for Drawing Mode option
-        If COMPDATA.WorkspacePref.PipeDrawMode = COMPDATA.PipeDrawModeEnum.Isometric Then
+        If COMPDATA.WorkspacePref.PipeDrawMode = GlobalMod.PipeDrawModeEnum.Isometric Then
             OPT_DrawModeIsometric.Checked = True
         Else
             OPT_DrawMode2D.Checked = True
@@ -276,8 +276,8 @@ Partial Friend Class StartupControl
 
         ' ReDim gives an upper bound of NFamilies, while the loop fills indices 0 to NFamilies -
         ' 1.
-        ReDim mvarSaveUnitFamily(COMPDATA.Constants.NFamilies)
-        For PIndex = 0 To COMPDATA.Constants.NFamilies - 1
+        ReDim mvarSaveUnitFamily(UNITS.NumUnitsFamilies)
+        For PIndex = 0 To UNITS.NumUnitsFamilies - 1
             mvarSaveUnitFamily(PIndex) = New CUnitFamily
             mvarSaveUnitFamily(PIndex).CopyMeFrom(UNITS.UnitFamily(PIndex))
             mvarSavePreferredUnits(PIndex) = COMPDATA.ParameterData.PreferredUnits(PIndex)
@@ -292,7 +292,7 @@ Partial Friend Class StartupControl
             On Error Resume Next
         End If
         Dim PIndex As Integer
-        For PIndex = 0 To COMPDATA.Constants.NFamilies - 1
+        For PIndex = 0 To UNITS.NumUnitsFamilies - 1
             ' Copies back into the existing UNITS family objects instead of replacing them.
             UNITS.UnitFamily(PIndex).CopyMeFrom(mvarSaveUnitFamily(PIndex))
             COMPDATA.ParameterData.PreferredUnits(PIndex) = mvarSavePreferredUnits(PIndex)
@@ -330,7 +330,7 @@ Partial Friend Class StartupControl
     Private Sub OPT_UnitSystem_Metric_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles OPT_UnitSystem_Metric.CheckedChanged
         If OPT_UnitSystem_Metric.Checked = False Then Exit Sub
         'Set main units system configuration
-        Call UNITS.ResetUnitSystem(UNITS.unitsystemEnum.unitsystemSI, True)
+        Call UNITS.ResetUnitSystem(UNITS.unitsystemEnum.unitsystemMetric, True)
         'Re-apply available units setting.
         UNITS.FilterUnits(COMPDATA.ParameterData.UnitFilter)
         'Display only selected industries.
@@ -641,7 +641,7 @@ Partial Friend Class StartupControl
 
         Dim Result As Integer
         Dim UnitType As String
-        For PIndex = 0 To COMPDATA.Constants.NFamilies - 1
+        For PIndex = 0 To UNITS.NumUnitsFamilies - 1
             'Original unit pref
             UnitType = mvarSavePreferredUnits(PIndex)
             'call to ResetUnitSystem creates all units of both US/SI types
@@ -651,17 +651,17 @@ Partial Friend Class StartupControl
             ' Only an index above zero counts as a match. Otherwise the preferred unit keeps
             ' whatever ResetUnitSystem gave it.
             If Result > 0 Then
-                If UNITS.UnitFamily(PIndex).UnitType(Result).Status = UNITS.unittypestatusEnum.unittypestatusNormal Then
+                If UNITS.UnitFamily(PIndex).UnitType(Result).Status = UNITS.NORMAL_UNIT_STATUS Then
                     ' The saved unit is kept if it belongs to the current system. Under "Both", it
                     ' is also kept if it belongs to the side the default points at: English when
                     ' SIDefault is False, SI when it is True.
-                    If UNITS.UnitFamily(PIndex).UnitType(Result).UnitSystem = COMPDATA.ParameterData.UnitSystem Then
+                    If UNITS.UnitFamily(PIndex).UnitType(Result).System = COMPDATA.ParameterData.UnitSystem Then
                         COMPDATA.ParameterData.PreferredUnits(PIndex) = UnitType
-                    ElseIf UNITS.UnitFamily(PIndex).UnitType(Result).UnitSystem = UNITS.unitsystemEnum.unitsystemEnglish _
+                    ElseIf UNITS.UnitFamily(PIndex).UnitType(Result).System = UNITS.unitsystemEnum.unitsystemEnglish _
                         And COMPDATA.ParameterData.UnitSystem = UNITS.unitsystemEnum.unitsystemBoth _
                         And COMPDATA.ParameterData.SIDefault = False Then
                         COMPDATA.ParameterData.PreferredUnits(PIndex) = UnitType
-                    ElseIf UNITS.UnitFamily(PIndex).UnitType(Result).UnitSystem = UNITS.unitsystemEnum.unitsystemSI _
+                    ElseIf UNITS.UnitFamily(PIndex).UnitType(Result).System = UNITS.unitsystemEnum.unitsystemMetric _
                         And COMPDATA.ParameterData.UnitSystem = UNITS.unitsystemEnum.unitsystemBoth _
                         And COMPDATA.ParameterData.SIDefault Then
                         COMPDATA.ParameterData.PreferredUnits(PIndex) = UnitType

@@ -10,7 +10,6 @@ Friend Class MDIForm
     Public costcalcMode As Integer
     Public PrimaryWindowActive As Integer
     Public Icon As Icon
-    Public PipeDrawMode As Integer
     Public HighlightShown As Boolean
     Public ActiveForm As Object
     Private mvarSectionAvailable As New Dictionary(Of Integer, Boolean)
@@ -46,8 +45,9 @@ Friend Class MDIForm
         End Set
     End Property
 
+    ''' <summary>The workspace draws pipes in Mode (PipeDrawModeEnum) from now on: the workspace preference.</summary>
     Public Sub ChangePipeDrawMode(ByVal Mode As Integer)
-        PipeDrawMode = Mode
+        WorkspacePref.PipeDrawMode = Mode
     End Sub
 
     Public Sub MNU_OptionsHighlight(ByVal Show As Boolean)
