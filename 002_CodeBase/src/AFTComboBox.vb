@@ -429,14 +429,14 @@ Friend Class AFTListBox
             End If
         Next
     End Sub
-    Friend Sub AFTListSetSelectedItem(ByVal value As Integer)
+    Friend Sub AFTListSetSelectedItem(ByVal value As Integer, Optional ByVal SelectFirstIfNotFound As Boolean = True)
         Dim i As Integer
 
         For i = 0 To Items.Count - 1
             If value = CType(Items(i), RENVEVIAListItem).Value Then
                 Me.SelectedItem = Items(i)
                 Exit Sub
-            Else
+            ElseIf SelectFirstIfNotFound Then
                 Me.SelectedItem = Items(0)
             End If
         Next

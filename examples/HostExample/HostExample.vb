@@ -106,7 +106,7 @@ Module HostExample
             Case "groups"
                 Return ShowVia("FluidGroupForm", Nothing)
             Case "startup"
-                Return ShowVia("StartupControl", Nothing)
+                Return ShowStartup()
             Case "diagnostics"
                 Return ShowVia("ModelDiagnostics", Nothing)
             Case "nfpa"
@@ -139,6 +139,45 @@ Module HostExample
         End Select
     End Function
 
+    ''' <summary>
+    ''' The start-up dialog as the host shows it when it starts: the program's settings file (made
+    ''' empty when missing, so the dialog opens on its preferences), unit filter and industries, no
+    ''' default pipe material, the recently used fluid (the system's water). The host runs as a
+    ''' program (EXE_Mode), so the module enables go through the program's licence checks. Prints
+    ''' how the dialog closed, what it returned and the preferences as they now stand.
+    ''' </summary>
+    Private Function ShowStartup() As DialogResult
+        EXE_Mode = True
+        INI_FileName = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "RENVEVIA", "HostExample", "HostExample.ini")
+        INIFileNotFound = Not IO.File.Exists(INI_FileName)
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(INI_FileName))
+        If INIFileNotFound Then IO.File.WriteAllText(INI_FileName, "")
+        ParameterData.UnitIndustries = New List(Of Integer)
+        ParameterData.UnitFilter = Units.unitcommonlevelEnum.unitcommonlevelComplete
+        ParameterData.DefaultMaterial = "(User Specified)"
+        ReDim RecentFluidList(1)
+        RecentFluidList(1) = New RecentFluidInfo With {.FluidDBType = FluidPackageEnum.fldpkgSteamCalc, .Name = "ASME '97 Water",
+            .Pressure = 1, .PressureUnits = "atm", .Temperature = 70, .TemperatureUnits = "deg. F"}
+        Using Startup As New StartupControl
+            ShowStartup = Startup.ShowDialog()
+            Console.WriteLine("FormExitType: " & Startup.FormExitType.ToString() & If(Startup.DoNotShow, " (do not show again)", ""))
+            If Startup.FormExitType = StartupControl.FormExitOptions.startupOpenModel Then Console.WriteLine("Model to open: " & Startup.FileToOpen)
+            If Startup.FormExitType = StartupControl.FormExitOptions.startupFastTrackModel Then
+                With Startup.FastTrackOptions
+                    Console.WriteLine("Fast-Track: units " & CType(.UnitType, UnitTypeFlagEnum).ToString() & If(.MetricDefaults, " (metric defaults)", "") &
+                        "; fluid " & .WorkingFluidName & " (database " & .WorkingFluidDB & ") at " & .FluidTemperature & " " & .FluidTemperatureUnits & ", " & .FluidPressure & " " & .FluidPressureUnits &
+                        "; heat transfer " & .ModelHeatTransfer & "; modules XTS " & .UseXTS & ", GSC " & .UseGSC & ", SSL " & .UseSSL & ", APS " & .UseAPS & ", ANS " & .UseANS)
+                End With
+            End If
+        End Using
+        With ParameterData
+            Console.WriteLine("Preferences: unit system " & CType(.UnitSystem, Units.unitsystemEnum).ToString() & If(.SIDefault, " (metric defaults)", "") &
+                ", filter " & CType(.UnitFilter, Units.unitcommonlevelEnum).ToString() & ", industries [" & String.Join(",", .UnitIndustries) & "], pressure in " & .PreferredUnits(UNIT_TYPE_PRESSURE) &
+                "; pipe material " & .DefaultMaterial & "; language " & CType(LanguageObj.OutputLanguage, languageNames).ToString() &
+                "; workspace " & CType(WorkspacePref.PipeDrawMode, PipeDrawModeEnum).ToString() & ", grid " & WorkspacePref.ShowGrid)
+        End With
+        Console.WriteLine("Settings file: " & INI_FileName)
+    End Function
     ''' <summary>A pump junction J3 for the pump dialogs: head, NPSHR and efficiency curve fits in gal/min, feet and percent.</summary>
     Private Sub AddPump()
         ReDim Preserve JctObj(3)
