@@ -10,12 +10,13 @@ Friend Class MDIForm
     Public costcalcMode As Integer
     Public PrimaryWindowActive As Integer
     Public Icon As Icon
-    Public PipeDrawMode As Integer
     Public HighlightShown As Boolean
     Public ActiveForm As Object
     Private mvarSectionAvailable As New Dictionary(Of Integer, Boolean)
     Private mvarCMDialogOpen As OpenFileDialog
     Private mvarCMDialogSave As SaveFileDialog
+    ''' <summary>A file name that answers the next file dialog in the user's place (a test's own call sets it); Nothing shows the dialog.</summary>
+    Public FileDialogAnswer As String
 
     ''' <summary>The window's file dialogs, made when first asked for (they need a display).</summary>
     Public ReadOnly Property CMDialogOpen() As OpenFileDialog
@@ -44,8 +45,9 @@ Friend Class MDIForm
         End Set
     End Property
 
+    ''' <summary>The workspace draws pipes in Mode (PipeDrawModeEnum) from now on: the workspace preference.</summary>
     Public Sub ChangePipeDrawMode(ByVal Mode As Integer)
-        PipeDrawMode = Mode
+        WorkspacePref.PipeDrawMode = Mode
     End Sub
 
     Public Sub MNU_OptionsHighlight(ByVal Show As Boolean)
