@@ -346,6 +346,19 @@ Public Class ViewerTests
     End Sub
 
     <Fact>
+    Public Sub UserLog_HoldsTheCurrentUserUntilQuit()
+        Viewer.Start()
+        Dim LogFile As String = BuildFilePath(AppName & "User.log", 5, CInt(ProtectionMode))
+        AddCurrentUser(logfileTypeEnum.logfileApp, 1, 0)
+        Dim Lines() As String = Viewer.ReadLines(LogFile)
+        Assert.Contains("Number of Current Users=1", Lines)
+        Assert.Contains(Environment.UserName, Lines.First(Function(l) l.StartsWith("User1=")))
+
+        RemoveCurrentUser(logfileTypeEnum.logfileApp)
+        Assert.Contains("Number of Current Users=0", Viewer.ReadLines(LogFile))
+    End Sub
+
+    <Fact>
     Public Sub DebugLog_TakesTheLine()
         Viewer.Start()
         WriteDebugLineToFile("viewer test line", 0)
