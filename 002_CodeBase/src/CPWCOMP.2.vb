@@ -5,8 +5,7 @@ Partial Module CPWCOMP
     ''' of the simple fluid (index 1) and the reference fluid n-octane (index 2), the reference
     ''' fluid's acentric factor, the Lee-Kesler vapour pressure, the grids of the Lee-Kesler tables
     ''' and the saturation tables, and the constants of the viscosity and conductivity
-    ''' correlations. The water reference term (JPL2 > 0) has no constants here: no fluid of the
-    ''' database uses it.
+    ''' correlations, and the constants of the water reference term (JPL2 > 0).
     ''' </summary>
     Friend Sub SetUp()
         B1(1) = 0.1181193 : B1(2) = 0.2026579
@@ -98,6 +97,52 @@ Partial Module CPWCOMP
         EHB(1) = -0.25276496 / 16.04 : EHB(2) = 0.33432859 / 16.04 : EHB(3) = 1.12 : EHB(4) = 168.0
         EHA(1) = -7.19770845 : EHA(2) = 85.67822264 : EHA(3) = 12.47183086 : EHA(4) = -984.6252086
         EHA(5) = 0.3594685805 : EHA(6) = 69.79841325 : EHA(7) = -872.8833322
+
+        ' The water reference term (WATER, P3SATCALC): water's critical temperature (K) and
+        ' pressure (MPa), gas constant (J/(g K)) and acentric factor; Q's inverse temperature
+        ' tau = 1000/T at the critical point (TCW) and TDW, the densities (g/cm3) its density
+        ' series turn on (RCW in the first column, RDW in the others) and EW of its exponential
+        ' terms; the first terms of the series WATER builds up. Q's coefficients AW and the vapour
+        ' pressure series FFW are fitted to IAPWS-95, and water's saturated liquid reduced volume
+        ' and vapour Z are IAPWS-95's (Tornevia Data/make_data.py prints these lines). D7W and
+        ' D8W are AW times the first and second density-derivative factors.
+        TQW = 647.096 : PCW = 22.064 : RRW = 0.46151805 : OMW = 0.3443
+        TCW = 1000 / TQW : TDW = 2.5 : RCW = 0.634 : RDW = 1.0 : EW = 4.8
+        YW(1) = 1 : YW1(2) = 1 : YW2(3) = 2 : TPW(1) = 1 : RQW(1) = 1 : RPW(1, 1) = 1 : RPW(1, 2) = 1
+        AW(1, 1) = 1.22728461 : AW(2, 1) = -13.4307385 : AW(3, 1) = 30.4572937 : AW(4, 1) = -35.1430139 : AW(5, 1) = 31.880065
+        AW(6, 1) = -20.5864015 : AW(7, 1) = 6.85158683 : AW(8, 1) = 0.471011859 : AW(9, 1) = -43.1171184 : AW(10, 1) = -60.191383
+        AW(1, 2) = -126.23263 : AW(2, 2) = 534.164714 : AW(3, 2) = -1144.58922 : AW(4, 2) = 1622.58822 : AW(5, 2) = -1695.51764
+        AW(6, 2) = 1395.80209 : AW(7, 2) = -1017.89574 : AW(8, 2) = 675.191637 : AW(9, 2) = 8196.54315 : AW(10, 2) = 6645.98954
+        AW(1, 3) = -143.039057 : AW(2, 3) = 632.917275 : AW(3, 3) = -1392.70148 : AW(4, 3) = 2024.45621 : AW(5, 3) = -2185.46571
+        AW(6, 3) = 1929.24448 : AW(7, 3) = -1612.45486 : AW(8, 3) = 1060.78937 : AW(9, 3) = 10968.6843 : AW(10, 3) = 6362.30968
+        AW(1, 4) = 113.623815 : AW(2, 4) = -462.865107 : AW(3, 4) = 913.772156 : AW(4, 4) = -1147.99816 : AW(5, 4) = 988.763155
+        AW(6, 4) = -493.945089 : AW(7, 4) = -91.4752459 : AW(8, 4) = 222.223541 : AW(9, 4) = -3815.94239 : AW(10, 4) = -9983.71026
+        AW(1, 5) = 234.980821 : AW(2, 5) = -992.280439 : AW(3, 5) = 2055.55364 : AW(4, 5) = -2765.46825 : AW(5, 5) = 2678.09026
+        AW(6, 5) = -1919.90505 : AW(7, 5) = 1025.3966 : AW(8, 5) = -386.070052 : AW(9, 5) = -12063.271 : AW(10, 5) = -16490.9997
+        AW(1, 6) = 118.036318 : AW(2, 6) = -500.822419 : AW(3, 6) = 1043.97907 : AW(4, 6) = -1416.03708 : AW(5, 6) = 1388.99934
+        AW(6, 6) = -1039.10294 : AW(7, 6) = 604.945426 : AW(8, 6) = -242.655451 : AW(9, 6) = -6356.78098 : AW(10, 6) = -7985.02322
+        AW(1, 7) = 19.2420569 : AW(2, 7) = -81.7435582 : AW(3, 7) = 170.661821 : AW(4, 7) = -231.7372 : AW(5, 7) = 228.436645
+        AW(6, 7) = -173.412125 : AW(7, 7) = 103.804216 : AW(8, 7) = -38.9943927 : AW(9, 7) = -1048.4012 : AW(10, 7) = -1289.95384
+        For I = 1 To 8
+            For J = 1 To 7
+                D7W(I, J) = (I - 1) * AW(I, J)
+                D8W(I, J) = (I - 1) * (I - 2) * AW(I, J)
+            Next J
+        Next I
+        FFW(1) = -742.215177 : FFW(2) = -29.7854236 : FFW(3) = -11.4785429 : FFW(4) = -0.678288634
+        FFW(5) = 0.133475905 : FFW(6) = 0.35569784 : FFW(7) = 0.209765728 : FFW(8) = 0.0465685027
+        VLSATS(3, 1) = 0.073895 : VLSATS(3, 2) = 0.073895 : VLSATS(3, 3) = 0.073895 : VLSATS(3, 4) = 0.073988
+        VLSATS(3, 5) = 0.074791 : VLSATS(3, 6) = 0.076162 : VLSATS(3, 7) = 0.078015 : VLSATS(3, 8) = 0.08036
+        VLSATS(3, 9) = 0.083274 : VLSATS(3, 10) = 0.086912 : VLSATS(3, 11) = 0.091559 : VLSATS(3, 12) = 0.097757
+        VLSATS(3, 13) = 0.10266 : VLSATS(3, 14) = 0.1067 : VLSATS(3, 15) = 0.11167 : VLSATS(3, 16) = 0.11803
+        VLSATS(3, 17) = 0.12203 : VLSATS(3, 18) = 0.12688 : VLSATS(3, 19) = 0.13305 : VLSATS(3, 20) = 0.14159
+        VLSATS(3, 21) = 0.15512 : VLSATS(3, 22) = 0.20932
+        ZVSATS(3, 1) = 0.99942 : ZVSATS(3, 2) = 0.99942 : ZVSATS(3, 3) = 0.99942 : ZVSATS(3, 4) = 0.99875
+        ZVSATS(3, 5) = 0.99604 : ZVSATS(3, 6) = 0.9899 : ZVSATS(3, 7) = 0.97822 : ZVSATS(3, 8) = 0.9588
+        ZVSATS(3, 9) = 0.92967 : ZVSATS(3, 10) = 0.88913 : ZVSATS(3, 11) = 0.83536 : ZVSATS(3, 12) = 0.7656
+        ZVSATS(3, 13) = 0.71407 : ZVSATS(3, 14) = 0.67454 : ZVSATS(3, 15) = 0.62976 : ZVSATS(3, 16) = 0.57807
+        ZVSATS(3, 17) = 0.54878 : ZVSATS(3, 18) = 0.51637 : ZVSATS(3, 19) = 0.47974 : ZVSATS(3, 20) = 0.43665
+        ZVSATS(3, 21) = 0.38095 : ZVSATS(3, 22) = 0.25379
     End Sub
 
 End Module

@@ -73,6 +73,23 @@ Public Class CalculateTests
     End Sub
 
     <Fact>
+    Public Sub Calculate_LiquidWater_TakesTheWaterReferenceTerm()
+        Dim Enthalpy As Integer = Viewer.OutputRow(propertyEnum.propertyEnthalpy, "kJ/kg")
+        Dim Density As Integer = Viewer.OutputRow(propertyEnum.propertyDensity, "kg/m3")
+        Viewer.SetInputs(inputmodeEnum.inputmodeTwoPoints, propertyEnum.propertyPressure, {"1", "1"},
+                         propertyEnum.propertyTemperature, {"25", "150"})
+        MainForm.CMB_Property1Units.Text = "MPa"
+        MainForm.CMB_Property2Units.Text = "deg. C"
+        Viewer.Calculate()
+
+        With MainForm.GRD_Output
+            Assert.Equal("Liquid", CStr(.Item(1, 1).Value))
+            Assert.Equal(997.45, CDbl(.Item(Density, 1).Value), 0)       'IAPWS-95 at 1 MPa, 25 C
+            Assert.InRange(CDbl(.Item(Enthalpy, 3).Value), 521.5, 532.0)  '632.50 - 105.75 kJ/kg
+        End With
+    End Sub
+
+    <Fact>
     Public Sub Calculate_WaterAirMixture_FillsTheGridWithTheMixtureProperties()
         'The mixture as the mixture dialog puts it in the tree: a parent and its components, each
         'with its fraction in the tag, on a mole basis (2, as the dialog sets it)

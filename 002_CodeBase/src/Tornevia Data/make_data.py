@@ -5,11 +5,15 @@
 # reference formulations that python3-iapws implements (IAPWS-95 and its transport and surface
 # tension releases for water; Lemmon's pseudo-pure air for air). The Lee-Kesler tables CP11,
 # CP12, CP14, CP15 are solved from the Lee-Kesler equation with the constants in CPWCOMP.2.vb's
-# SetUp, on the grids SetUp sets. No fluid here uses the water reference term (JPL2 = 0), so the
-# water reference tables CP13, CP16 and the unused CP19 are empty. It also prints SetUp's
-# saturation table lines (VLSATS, ZVSATS on TRSAT, from the same equation at the Lee-Kesler
-# vapour pressure of each fluid).
+# SetUp, on the grids SetUp sets. Water uses the engine's water reference term (JPL2 = 1): its
+# tables CP13 (vapour Z) and CP16 (liquid reduced volume) are solved from IAPWS-95, and the
+# constants of the term's equation (Q's 70 coefficients on tau = 1000/T and density in g/cm3, the
+# vapour pressure series FFW) are fitted to IAPWS-95 in the form WATER and P3SATCALC evaluate.
+# The unused CP19 is empty. It also prints SetUp's saturation table lines (VLSATS, ZVSATS on
+# TRSAT: the Lee-Kesler fluids from their equation at the Lee-Kesler vapour pressure, water from
+# IAPWS-95) and the water term's constants.
 import math, os, struct
+import numpy as np
 from iapws import IAPWS95
 from iapws.humidAir import Air
 
@@ -89,8 +93,107 @@ for i, (zfile, vfile) in enumerate((('CP11.DTR', 'CP14.DTR'), ('CP12.DTR', 'CP15
             vls.append(liq)
     write(zfile, 'f', zs)
     write(vfile, 'f', vls)
-for empty in ('CP13.DTR', 'CP16.DTR', 'CP19.DTR'):
-    open(os.path.join(HERE, empty), 'wb').close()
+open(os.path.join(HERE, 'CP19.DTR'), 'wb').close()
+
+# The water reference term: water's constants as SetUp sets them (TQW, PCW in MPa, RRW in J/(g K),
+# so that PCW / (RRW TQW VR) is a density in g/cm3) and the fixed constants of the form.
+W95 = IAPWS95()
+TQW, PCW, RRW, RHOCW = IAPWS95.Tc, IAPWS95.Pc, 0.46151805, IAPWS95.rhoc / 1000
+TAUC, EW = 1000 / TQW, 4.8
+
+
+def w_pressure(rho, t):
+    """IAPWS-95 pressure (MPa) of water at density rho (g/cm3) and t (K)."""
+    return rho * RRW * t * (1 + rho / RHOCW * W95._phir(TQW / t, rho / RHOCW)['fird'])
+
+
+def w_roots(tr, pr):
+    """(liquid, vapour) densities of water at TR, PR, with the spinodal where a branch has none."""
+    t, p = tr * TQW, max(pr, 1e-12) * PCW
+    rs = list(np.geomspace(1e-14, 1.4, 250))
+    ps = [w_pressure(r, t) - p for r in rs]
+    roots = []
+    for k in range(len(rs) - 1):
+        if (ps[k] > 0) != (ps[k + 1] > 0):
+            a, b = rs[k], rs[k + 1]
+            for _ in range(50):
+                m = 0.5 * (a + b)
+                if (w_pressure(a, t) - p > 0) == (w_pressure(m, t) - p > 0):
+                    a = m
+                else:
+                    b = m
+            roots.append(0.5 * (a + b))
+    turns = [k for k in range(1, len(rs) - 1) if (ps[k] - ps[k - 1]) * (ps[k + 1] - ps[k]) < 0]
+    if not roots and not turns:
+        roots = [p / (RRW * t)]
+    liq = roots[-1] if roots and (not turns or roots[-1] > rs[turns[-1]]) else rs[turns[-1]]
+    vap = roots[0] if roots and (not turns or roots[0] < rs[turns[0]]) else rs[turns[0]]
+    return liq, vap
+
+
+def w_vr(rho):
+    return PCW / (RRW * TQW * rho)
+
+
+zs, vls = [], []
+for tr in TTAB:
+    for pr in PTAB:
+        liq, vap = w_roots(tr, pr)
+        zs.append(max(pr, 1e-12) * w_vr(vap) / tr)
+        vls.append(w_vr(liq))
+write('CP13.DTR', 'f', zs)
+write('CP16.DTR', 'f', vls)
+
+
+def q_terms(rho, tau):
+    """WATER's Q = sum over j of Y_j(tau) times (sum over i of AW(i, j) R_ij(rho)): its 70 terms,
+    (i, j) in AW order, with their tau and rho derivatives."""
+    b, bt, br = [], [], []
+    for j in range(1, 8):
+        ra = 0.634 if j == 1 else 1.0
+        if j == 1:
+            y, yt = 1.0, 0.0
+        else:
+            y = (tau - TAUC) * (tau - 2.5) ** (j - 2)
+            yt = (tau - 2.5) ** (j - 2) + ((j - 2) * (tau - TAUC) * (tau - 2.5) ** (j - 3) if j > 2 else 0.0)
+        for i in range(1, 11):
+            if i <= 8:
+                r, rr = (rho - ra) ** (i - 1), ((i - 1) * (rho - ra) ** (i - 2) if i > 1 else 0.0)
+            else:
+                e = math.exp(-EW * rho)
+                r, rr = (e, -EW * e) if i == 9 else (rho * e, (1 - EW * rho) * e)
+            b.append(y * r)
+            bt.append(yt * r)
+            br.append(y * rr)
+    return b, bt, br
+
+
+# Fit on stable states from 273.16 K to 1273.15 K: the residual Helmholtz energy rho Q, Z - 1 and
+# the residual tau term, each dimensionless, against IAPWS-95.
+rows, rhs = [], []
+for t in np.linspace(273.16, 1273.15, 90):
+    if t < TQW:
+        rl, rv, _ = W95._saturation(t)
+        rl, rv = rl / 1000, rv / 1000
+    for rho in np.concatenate([np.geomspace(1e-5, 0.3, 25), np.linspace(0.3, 1.25, 40)]):
+        if t < TQW and (rv * 1.05 < rho < rl * 0.95 or rho > rl * 1.3):
+            continue
+        ph = W95._phir(TQW / t, rho / RHOCW)
+        if not 0 < w_pressure(rho, t) < 1000:
+            continue
+        tau = 1000 / t
+        b, bt, br = q_terms(rho, tau)
+        rows += [[rho * x for x in b], [rho * x + rho * rho * y for x, y in zip(b, br)], [rho * tau * x for x in bt]]
+        rhs += [ph['fir'], rho / RHOCW * ph['fird'], TQW / t * ph['firt']]
+rows = np.array(rows)
+scale = np.abs(rows).max(axis=0)
+AW = np.linalg.lstsq(rows / scale, np.array(rhs), rcond=None)[0] / scale
+# The vapour pressure series of P3SATCALC: ln(P/PCW) = (TQW - T) / (100 T) sum FFW(i) x^(i-1),
+# x = 0.65 - 0.01 (T - 273.15).
+ts = np.linspace(273.16, TQW - 0.5, 200)
+xs = 0.65 - 0.01 * (ts - 273.15)
+lhs = np.array([[(TQW - t) / (100 * t) * x ** k for k in range(8)] for t, x in zip(ts, xs)])
+FFW = np.linalg.lstsq(lhs, np.array([math.log(W95._saturation(t)[2] / 1000 / PCW) for t in ts]), rcond=None)[0]
 
 # The fluids: (Formula, Name, Synonym, Synonym2, Structure), the formulation, its saturated
 # state at T, and the fluid's triple and freezing points.
@@ -109,7 +212,7 @@ for names, cls, sat, tlo, tf in FLUIDS:
     # Lucas' polarity classes from the reduced dipole moment 52.46 dpm^2 PC[bar] / TC^2.
     mur = 52.46 * dpm ** 2 * (pc / 1e5) / tc ** 2
     jpl = 0 if mur < 0.022 else (1 if mur < 0.075 else 2)
-    cp0 += [1, jpl, 0, 1, 1, 0]                   # JCT, JPL, JPL2, JLST, JST (status 1), spare
+    cp0 += [1, jpl, 1 if cls is IAPWS95 else 0, 1, 1, 0]   # JCT, JPL, JPL2, JLST, JST (status 1), spare
     cp1 += [mw, tlo, tc, tf, cls.Tb, tc, pc, vc, 0.0, dpm, 0.0, 0.0, 0.0]
     info += [s.ljust(40)[:40] for s in names]
     nodes = [tlo + (tc - tlo) * k / 10 for k in range(11)]
@@ -168,3 +271,19 @@ for i, om in ((0, 0.0), (1, OMR)):
         print('        ' + ' : '.join(vl[k:k + 4]))
     for k in range(0, 22, 4):
         print('        ' + ' : '.join(zv[k:k + 4]))
+# Water's saturated liquid reduced volume and vapour Z, and the water term's constants.
+vl, zv = [], []
+for tr in TRSAT:
+    t = min(max(tr * TQW, 273.16), 0.9999 * TQW)    # no saturation below the triple point
+    rl, rv, ps = W95._saturation(t)
+    vl.append('VLSATS(3, %d) = %.5g' % (len(vl) + 1, w_vr(rl / 1000)))
+    zv.append('ZVSATS(3, %d) = %.5g' % (len(zv) + 1, ps / 1000 / PCW * w_vr(rv / 1000) * TQW / t))
+for lines in (vl, zv):
+    for k in range(0, 22, 4):
+        print('        ' + ' : '.join(lines[k:k + 4]))
+aw = ['AW(%d, %d) = %.9g' % (i, j, AW[(j - 1) * 10 + i - 1]) for j in range(1, 8) for i in range(1, 11)]
+for k in range(0, 70, 5):
+    print('        ' + ' : '.join(aw[k:k + 5]))
+ffw = ['FFW(%d) = %.9g' % (i + 1, v) for i, v in enumerate(FFW)]
+print('        ' + ' : '.join(ffw[:4]))
+print('        ' + ' : '.join(ffw[4:]))
