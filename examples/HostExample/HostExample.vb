@@ -20,7 +20,8 @@ Module HostExample
         End If
         Dim Result As DialogResult = OpenDialog(Name)
         Console.WriteLine(Name & ": " & Result.ToString())
-        If Result = DialogResult.OK Then PrintModel()
+        ' The fluid group form writes the groups itself; its OK closes without a dialog result.
+        If Result = DialogResult.OK OrElse Name = "groups" Then PrintModel()
         Return 0
     End Function
 
@@ -170,12 +171,14 @@ Module HostExample
         Return Editor.ShowDialog()
     End Function
 
-    ''' <summary>Creates the dialog and calls its Show method (the dialog's own modal call), or ShowDialog when none is named.</summary>
+    ''' <summary>Creates the dialog and calls its Show method (the dialog's own modal call, or its set-up before ShowDialog), or ShowDialog when none is named.</summary>
     Private Function ShowVia(ByVal FormName As String, ByVal MethodName As String, ParamArray MethodArgs() As Object) As DialogResult
         Dim Dialog As Form = NewDialog(FormName)
         If Dialog Is Nothing Then Return DialogResult.Cancel
         If MethodName Is Nothing Then Return Dialog.ShowDialog()
         Dialog.GetType().GetMethod(MethodName, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).Invoke(Dialog, MethodArgs)
+        ' A Show method that only sets the dialog up (ShowGroupFluid) leaves the modal call to its caller.
+        If Dialog.DialogResult = DialogResult.None Then Return Dialog.ShowDialog()
         Return Dialog.DialogResult
     End Function
 

@@ -42,6 +42,14 @@ namespace DevExpress.XtraTab
         public int ImageIndex { get { return imageIndex; } set { imageIndex = value; TabControl?.Invalidate(); } }
         public XtraTabControl TabControl { get { return Parent as XtraTabControl; } }
         protected override void OnTextChanged(EventArgs e) { base.OnTextChanged(e); TabControl?.Invalidate(); }
+        /// <summary>A page always fills its tab control's page area, below the headers, whatever bounds it is given.</summary>
+        protected override void SetBoundsCore(int x, int y, int width, int height, BoundsSpecified specified)
+        {
+            var tc = TabControl;
+            if (tc == null) { base.SetBoundsCore(x, y, width, height, specified); return; }
+            var r = tc.DisplayRectangle;
+            base.SetBoundsCore(r.X, r.Y, r.Width, r.Height, BoundsSpecified.All);
+        }
     }
 
     public class XtraTabPageCollection : List<XtraTabPage>

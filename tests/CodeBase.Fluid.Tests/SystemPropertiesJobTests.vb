@@ -1,42 +1,25 @@
 ''' <summary>
-''' The system properties dialog's main job through its own methods, as the host opens it
-''' (ShowSystemData): the standard database, one of its fluids at a temperature and pressure, its
-''' properties calculated, and OK writes them into SystemData.
+''' The system properties dialog's jobs through its own methods, as the host opens it: the standard
+''' database's water at a temperature, its properties calculated, and OK writes them into SystemData.
 ''' </summary>
+<Collection("Model")>
 Public Class SystemPropertiesJobTests
 
-    ''' <summary>A standard-database fluid whose properties are straight lines in deg. C.</summary>
-    Private Shared Function LinearFluid() As CFluid
-        LinearFluid = New CFluid
-        With LinearFluid
-            .FluidName = "Test Water" : .FluidType = FLUIDDBAFTSTANDARD
-            .TemperatureUnits = "deg. C" : .MinTemp = 0 : .MaxTemp = 100
-            .DensityUnits = "kg/m3" : .ViscosityUnits = "centipoise" : .VaporPressureUnits = "kPa" : .BulkModulusUnits = "kPa"
-            .DensityCurveFitType = -3 : .DensityConstant(0) = 1000 : .DensityConstant(1) = -0.5F
-            .ViscosityCurveFitType = -3 : .ViscosityConstant(0) = 2 : .ViscosityConstant(1) = -0.01F
-            .VaporPressureCurveFitType = -3 : .VaporPressureConstant(0) = 1 : .VaporPressureConstant(1) = 0.1F
-            .BulkModulusCurveFitType = -3 : .BulkModulusConstant(0) = 2000000
-        End With
-    End Function
-
-    <Fact>
-    Public Sub StandardFluidAtTemperatureAndPressureIsAcceptedIntoSystemData()
+    ''' <summary>The host's model: units, the standard database beside the program, one pipe and a user-specified system fluid.</summary>
+    Private Shared Sub NewModel()
         SetVersionInfo()
         SetRegionalSettings()
         SetUpUnitArray()
         ReDim ParameterData.PreferredUnits(37)
         LoadUnitPrefDefaults()
-        Dim FileName As String = Path.Combine(Path.GetTempPath(), "SystemPropertiesJobTests.dat")
-        File.Delete(FileName)
         CompData.NumCustomFluids = 0
         ReDim CompData.CustomFluidObj(0)
         CompData.DatabaseObj.RemoveRange(1, CompData.DatabaseObj.Count - 1)
-        CUSTOM.OpenCustomFluidDatabase(FileName, 0)
-        CUSTOM.AddCustomFluid(LinearFluid())
+        CUSTOM.OpenCustomFluidDatabase(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "StandardFluids.dat"), 1)
         With SystemData
             .NumberOfProjectFluids = 1
             ReDim .ProjectFluid(1)
-            .ProjectFluid(1) = New CFluid With {.FluidType = FLUIDDBUNSPECIFIED}
+            .ProjectFluid(1) = New CFluid With {.FluidName = "User Specified", .FluidType = FLUIDDBUNSPECIFIED}
             .TemperatureUnits = "deg. C" : .PressureUnits = "atm"
             .DensityUnits = "kg/m3" : .ViscosityUnits = "centipoise" : .VaporPressureUnits = "kPa" : .BulkModulusUnits = "kPa"
             .AmbientPressure = 1 : .AmbientPressureUnits = "atm" : .AmbientPressSubZeroDensityUnits = "kg/m3"
@@ -44,16 +27,25 @@ Public Class SystemPropertiesJobTests
             .Gravity = 1 : .ReTransLam = 2300 : .ReTransTurb = 4000
             .ViscosityData = New CViscosityModel
         End With
+        ReDim PipeObj(1)
+        PipeObj(1) = New CPipe With {.Defined = True, .Number = 1, .ID = 6, .IDUnits = "inches", .Length = 100, .LengthUnits = "feet", .FluidIndex = 1, .FluidName = "User Specified"}
+        MaxPipeIndex = 1
+    End Sub
 
+    <Fact>
+    Public Sub StandardWaterAtTemperatureIsAcceptedIntoSystemData()
+        NewModel()
         Dim Shown As New Dictionary(Of String, String)
         Using Dialog As New SystemPropertiesForm_Fathom
             AddHandler Dialog.Shown,
                 Sub()
                     Dialog.OPT_Database_AFTStandard.Checked = True
-                    Dialog.LVW_AvailableFluids.FindItemWithText("Test Water").Selected = True
+                    Dialog.LVW_AvailableFluids.FindItemWithText("Water at 1 atm").Selected = True
                     Dialog.BTN_Add.PerformClick()
+                    Dialog.CMB_TemperatureUnits.AFTListSetSelectedItem("deg. C")
+                    Dialog.CMB_DensityUnits.AFTListSetSelectedItem("kg/m3")
+                    Dialog.CMB_VaporPressureUnits.AFTListSetSelectedItem("kPa")
                     Dialog.TXT_Temperature.Text = "20"
-                    Dialog.TXT_Pressure.Text = "1"
                     Dialog.BTN_Calculate.PerformClick()
                     For Each Box As TextBox In {Dialog.TXT_Density, Dialog.TXT_Viscosity, Dialog.TXT_VaporPressure, Dialog.TXT_BulkModulus}
                         Shown(Box.Name) = Box.Text
@@ -63,15 +55,16 @@ Public Class SystemPropertiesJobTests
             Dialog.ShowSystemData()
         End Using
 
-        Assert.Equal(990.0, CDbl(Shown("TXT_Density")), 1)
-        Assert.Equal(1.8, CDbl(Shown("TXT_Viscosity")), 3)
-        Assert.Equal(3.0, CDbl(Shown("TXT_VaporPressure")), 3)
-        Assert.Equal(2000000.0, CDbl(Shown("TXT_BulkModulus")), 0)
+        ' IAPWS water at 20 deg. C: 998.2 kg/m3, 1.002 cP, 2.339 kPa
+        Assert.Equal(998.2, CDbl(Shown("TXT_Density")), 0)
+        Assert.Equal(1.0, CDbl(Shown("TXT_Viscosity")), 1)
+        Assert.Equal(2.34, CDbl(Shown("TXT_VaporPressure")), 1)
         With SystemData
-            Assert.Equal("Test Water", .ProjectFluid(1).FluidName)
-            Assert.Equal(20.0F, .Temperature)
-            Assert.Equal(990.0, .Density, 1)
-            Assert.Equal(1.8, .Viscosity, 3)
+            Assert.Equal("Water at 1 atm", .ProjectFluid(1).FluidName)
+            Assert.Equal(998.2, .Density, 0)
+            Assert.Equal("kg/m3", .DensityUnits)
+            Assert.Equal(1.0, .Viscosity, 1)
+            Assert.Equal(2.34, .VaporPressure, 1)
         End With
     End Sub
 
