@@ -22,15 +22,18 @@ Partial Module CommonControls
         Next
     End Sub
 
-    ''' <summary>Keeps at least MinRows data rows, plus one empty row at the end for the next entry.</summary>
-    Friend Sub SetGridMaxRows(ByVal Grid As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic, ByVal MinRows As Integer)
-        Dim LastUsed As Integer = Grid.FixedRows - 1
-        For r As Integer = Grid.FixedRows To Grid.Rows - 1
+    ''' <summary>
+    ''' Sizes the table to the largest number of data points the tables take
+    ''' (GeneralPref.MaxDataPointsInTables) below its HeaderRows header rows, keeping every row in use.
+    ''' </summary>
+    Friend Sub SetGridMaxRows(ByVal Grid As C1.Win.C1FlexGrid.Classic.C1FlexGridClassic, ByVal HeaderRows As Integer)
+        Dim LastUsed As Integer = HeaderRows - 1
+        For r As Integer = HeaderRows To Grid.Rows - 1
             For c As Integer = Grid.FixedCols To Grid.Cols - 1
                 If Grid.get_TextMatrix(r, c) <> "" Then LastUsed = r
             Next
         Next
-        Grid.Rows = Math.Max(Grid.FixedRows + MinRows, LastUsed + 2)
+        Grid.Rows = Math.Max(HeaderRows + GeneralPref.MaxDataPointsInTables, LastUsed + 1)
     End Sub
 
     ''' <summary>Widens each column to its longest text (at least MinWidth characters, Margin pixels added).</summary>

@@ -71,28 +71,46 @@ Friend Module Solver3
     ''' 1 turbulent, -1 the transition point, in solver units), measured in a pipe of diameter
     ''' TestDiameter, to a pipe of diameter NewDiameter (feet), into ScaledData. Laminar points keep
     ''' their wall shear stress (Density g Jm D/4) at the same 8V/D; turbulent points keep their
-    ''' velocity and follow the smooth-pipe law Jm ~ V^1.75 D^-1.25.
+    ''' velocity and follow the smooth-pipe law Jm ~ V^1.75 D^-1.25. The transition point moves to
+    ''' where the two scaled branches (their segments nearest it) cross.
     ''' </summary>
     Friend Sub NSLCalcScaledCurve(ByVal TestDiameter As Single, ByVal RawData As CRawDataSet, ByVal NewDiameter As Single, ByRef ScaledData As CRawDataSet, ByVal Density As Single)
         Dim Ratio As Single = NewDiameter / TestDiameter
-        ScaledData = New CRawDataSet
-        ScaledData.ResetNumYGroups(2)
-        ScaledData.XUnits = "feet/sec"
-        ScaledData.YUnits(1) = "ft/ft"
-        ScaledData.YUnits(2) = "None"
+        Dim Laminar As New List(Of PointF), Turbulent As New List(Of PointF), Transition As New List(Of PointF)
         For Row As Integer = 1 To RawData.NumDataPoints
             Dim Velocity As Single = RawData.XValueSolverUnits(Row)
             Dim Jm As Single = RawData.YValueSolverUnits(Row, 1)
             Dim Regime As Single = RawData.YValue(Row, 2)
             If Regime = 1 Then
-                Jm = CSng(Jm * Ratio ^ -1.25)
+                Turbulent.Add(New PointF(Velocity, CSng(Jm * Ratio ^ -1.25)))
             Else
                 Dim WallShearStress As Single = Density * Jm * TestDiameter / 4
-                Velocity *= Ratio
-                Jm = 4 * WallShearStress / (Density * NewDiameter)
+                Dim Branch As List(Of PointF) = If(Regime = 0, Laminar, Transition)
+                Branch.Add(New PointF(Velocity * Ratio, 4 * WallShearStress / (Density * NewDiameter)))
             End If
-            Dim Column As Integer = ScaledData.AddXYData(Velocity, Jm, 1, 0, False)
-            ScaledData.AddXYData(Velocity, Regime, 2, Column, False)
+        Next
+        If Laminar.Count >= 2 And Turbulent.Count >= 2 Then
+            Dim CrossX, CrossY As Single
+            Dim L1 As PointF = Laminar(Laminar.Count - 2), L2 As PointF = Laminar(Laminar.Count - 1), T1 As PointF = Turbulent(0), T2 As PointF = Turbulent(1)
+            InterpolateTwoLineIntersection(L1.X, L2.X, T1.X, T2.X, L1.Y, L2.Y, T1.Y, T2.Y, CrossX, CrossY)
+            Laminar.RemoveAll(Function(Point) Point.X >= CrossX)
+            Turbulent.RemoveAll(Function(Point) Point.X <= CrossX)
+            Transition.Clear()
+            Transition.Add(New PointF(CrossX, CrossY))
+        End If
+        Dim Points As New List(Of KeyValuePair(Of PointF, Single))
+        For Each Point As PointF In Laminar : Points.Add(New KeyValuePair(Of PointF, Single)(Point, 0)) : Next
+        For Each Point As PointF In Transition : Points.Add(New KeyValuePair(Of PointF, Single)(Point, -1)) : Next
+        For Each Point As PointF In Turbulent : Points.Add(New KeyValuePair(Of PointF, Single)(Point, 1)) : Next
+
+        ScaledData = New CRawDataSet
+        ScaledData.ResetNumYGroups(2)
+        ScaledData.XUnits = "feet/sec"
+        ScaledData.YUnits(1) = "ft/ft"
+        ScaledData.YUnits(2) = "None"
+        For Each Point As KeyValuePair(Of PointF, Single) In Points
+            Dim Column As Integer = ScaledData.AddXYData(Point.Key.X, Point.Key.Y, 1, 0, False)
+            ScaledData.AddXYData(Point.Key.X, Point.Value, 2, Column, False)
         Next
         ScaledData.SetupArraysInSolverUnits(-1, -1, -1)
     End Sub

@@ -68,4 +68,43 @@ Public Class SystemPropertiesJobTests
         End With
     End Sub
 
+    ''' <summary>Velocity (feet/sec), head gradient (ft/100 ft) and regime of an NSL test in a 6 inch pipe: laminar, then turbulent.</summary>
+    Private Shared ReadOnly NSLTest As String() = {"1" & vbTab & "2" & vbTab & "Laminar", "2" & vbTab & "2.5" & vbTab & "Laminar", "3" & vbTab & "3" & vbTab & "Laminar",
+                                                   "4" & vbTab & "5" & vbTab & "Turbulent", "5" & vbTab & "7" & vbTab & "Turbulent", "6" & vbTab & "9.5" & vbTab & "Turbulent"}
+
+    <Fact>
+    Public Sub NSLScalingDataIsPastedGraphedAndScaledUp()
+        NewModel()
+        Dim Series As New List(Of DevExpress.XtraCharts.Series)
+        Using Owner As New SystemPropertiesForm_Fathom, Dialog As New NSLScalingForm
+            Dialog.SetupFormBeforeLoad()
+            Dialog.ShowData(SystemData.ProjectFluid(1), Owner)
+            AddHandler Dialog.Shown,
+                Sub()
+                    Dialog.CMB_InnerDiameterUnits.AFTListSetSelectedItem("inches")
+                    Dialog.TXT_InnerDiameter.Text = "6"
+                    Clipboard.SetText(String.Join(vbCrLf, NSLTest))
+                    Dialog.GRD_Data.Select(3, 1)
+                    Dialog.mPaste.PerformClick()
+                    Dialog.CHK_ScaleupPlots.Checked = True
+                    Dialog.OPT_PlotScaleUp_Single.Checked = True
+                    Dialog.CMB_GraphIDUnits.AFTListSetSelectedItem("inches")
+                    Dialog.TXT_GraphID.Text = "12"
+                    Dialog.BTN_Graph.PerformClick()
+                    Series.AddRange(Dialog.GRA_Curve.Series)
+                    Dialog.BTN_OK.PerformClick()
+                End Sub
+            Dialog.ShowDialog()
+        End Using
+        ' The test curve (six points and the transition between them), and the curve scaled to 12 inches:
+        ' a laminar point keeps its wall shear stress at the same 8V/D, a turbulent one falls by 2^-1.25 at the same velocity.
+        Assert.Equal(2, Series.Count)
+        Assert.Equal(7, Series(0).Points.Count)
+        Dim Test As List(Of DevExpress.XtraCharts.SeriesPoint) = Series(0).Points, Scaled As List(Of DevExpress.XtraCharts.SeriesPoint) = Series(1).Points
+        Assert.Equal(2 * Test(0).Argument, Scaled(0).Argument, 4)
+        Assert.Equal(Test(0).Values(0) / 2, Scaled(0).Values(0), 0)
+        Assert.Equal(Test(4).Argument, Scaled(2).Argument, 4)
+        Assert.Equal(Test(4).Values(0) * 2 ^ -1.25, Scaled(2).Values(0), 0)
+    End Sub
+
 End Class
