@@ -1,7 +1,7 @@
 ''' <summary>
 ''' A table of X values against one or more groups of Y values, kept in user units (XUnits,
 ''' YUnits(group)), with the objects that refer to it: object tag, scenario number and object type
-''' per reference. Rows and groups are 1-based. SetupArraysInSolverUnits fills the solver copies,
+''' per reference. Rows and groups are 1-based; a new table has one group. SetupArraysInSolverUnits fills the solver copies,
 ''' in the base units of each value's unit family.
 ''' </summary>
 Friend Class CRawDataSet
@@ -12,9 +12,9 @@ Friend Class CRawDataSet
     Public XUnits As String = "None"
     Public HeaderColumnNames As New List(Of String)
 
-    Private mvarNumYGroups As Integer
-    Private mvarYUnits(0) As String
-    Private mvarYDataVaries(0) As Boolean
+    Private mvarNumYGroups As Integer = 1
+    Private mvarYUnits() As String = {"None", "None"}
+    Private mvarYDataVaries(1) As Boolean
     Private mvarX As New List(Of Single)
     Private mvarY As New List(Of Single())
     Private mvarXSolver() As Single

@@ -27,6 +27,7 @@ Module HostExample
 
     ''' <summary>The model: units, the system fluid, two pipes, a weir and a jet pump, a group.</summary>
     Sub BuildModel()
+        EMPTY_VALUE = "None"
         SetVersionInfo()
         SetRegionalSettings()
         SetUpUnitArray()

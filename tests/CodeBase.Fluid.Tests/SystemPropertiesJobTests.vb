@@ -7,6 +7,7 @@ Public Class SystemPropertiesJobTests
 
     ''' <summary>The host's model: units, the standard database beside the program, one pipe and a user-specified system fluid.</summary>
     Private Shared Sub NewModel()
+        EMPTY_VALUE = "None"
         SetVersionInfo()
         SetRegionalSettings()
         SetUpUnitArray()
@@ -105,6 +106,35 @@ Public Class SystemPropertiesJobTests
         Assert.Equal(Test(0).Values(0) / 2, Scaled(0).Values(0), 0)
         Assert.Equal(Test(4).Argument, Scaled(2).Argument, 4)
         Assert.Equal(Test(4).Values(0) * 2 ^ -1.25, Scaled(2).Values(0), 0)
+    End Sub
+
+    <Fact>
+    Public Sub SlurryRawDataIsPastedFittedAndKept()
+        NewModel()
+        Dim Fit As String = ""
+        Using Owner As New SystemPropertiesForm_Fathom, Dialog As New SlurryMRawDataForm
+            Dialog.IsWaterSlurry = True
+            Dialog.ShowSlurryForm(Owner)
+            AddHandler Dialog.Shown,
+                Sub()
+                    ' (im-iw)/(Sm-Sw) = 10 V^-1.5; the last point is left out of the fit.
+                    Clipboard.SetText(String.Join(vbCrLf, {"1" & vbTab & "10", "2" & vbTab & "3.5355", "4" & vbTab & "1.25", "8" & vbTab & "0.4419", "16" & vbTab & "5"}))
+                    Dialog.GRD_Data.Select(2, 2)
+                    ' The edit menu's command, as a click on its Paste item raises it (Mono's PerformClick raises only the item's Click).
+                    GetType(SlurryMRawDataForm).GetMethod("mEditGrid_ItemClicked", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Dialog, {Dialog.mEditGrid, New ToolStripItemClickedEventArgs(Dialog.mPaste)})
+                    Dialog.GRD_Data.Cell(Global.C1.Win.C1FlexGrid.Classic.CellPropertySettings.flexcpChecked, 6, 1, 6, 1) = Global.C1.Win.C1FlexGrid.Classic.CellCheckedSettings.flexUnchecked
+                    Dialog.BTN_PerformCurveFit.PerformClick()
+                    Fit = Dialog.GRA_Curve.Titles(0).Text
+                    Dialog.BTN_OK.PerformClick()
+                End Sub
+            Assert.Equal(DialogResult.OK, Dialog.ShowDialog())
+            Assert.StartsWith("M = 1.5", Fit)
+            Assert.Equal(1.5, Dialog.SolidM, 2)
+            With Dialog.RawDataObj
+                Assert.Equal(5, .NumDataPoints)
+                Assert.Equal(-5.0F, .YValue(5, 1))
+            End With
+        End Using
     End Sub
 
 End Class
