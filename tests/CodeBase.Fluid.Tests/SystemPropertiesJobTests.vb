@@ -33,6 +33,69 @@ Public Class SystemPropertiesJobTests
         MaxPipeIndex = 1
     End Sub
 
+    ''' <summary>As the user does: the standard database, its water added to the model, 20 deg. C, Calculate.</summary>
+    Private Shared Sub ChooseStandardWater(ByVal Dialog As SystemPropertiesForm_Fathom)
+        Dialog.OPT_Database_AFTStandard.Checked = True
+        Dialog.LVW_AvailableFluids.FindItemWithText("Water at 1 atm").Selected = True
+        Dialog.BTN_Add.PerformClick()
+        Dialog.CMB_TemperatureUnits.AFTListSetSelectedItem("deg. C")
+        Dialog.CMB_DensityUnits.AFTListSetSelectedItem("kg/m3")
+        Dialog.CMB_VaporPressureUnits.AFTListSetSelectedItem("kPa")
+        Dialog.TXT_Temperature.Text = "20"
+        Dialog.BTN_Calculate.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub PipeFluidIsTheStandardWater()
+        NewModel()
+        Using Dialog As New SystemPropertiesForm_Fathom
+            AddHandler Dialog.Shown, Sub()
+                                         ChooseStandardWater(Dialog)
+                                         Dialog.BTN_OK.PerformClick()
+                                     End Sub
+            Dialog.ShowPipeFluid(PipeObj(1))
+        End Using
+        With PipeObj(1)
+            Assert.Equal("Water at 1 atm", .FluidName)
+            Assert.Equal(998.2, .FluidDensity, 0)
+            Assert.Equal("kg/m3", .FluidDensityUnits)
+            Assert.Equal(1.0, .FluidViscosity, 1)
+        End With
+        Assert.Equal("User Specified", SystemData.ProjectFluid(1).FluidName)
+    End Sub
+
+    ''' <summary>The fluid group form: a group used as a fluid group gets its fluid through the system properties dialog.</summary>
+    <Fact>
+    Public Sub GroupGetsItsOwnFluid()
+        NewModel()
+        WkspGroups = New CGroupManager
+        WkspGroups.AddGroup("Loop").PipeList.Add(1)
+        Dim Driver As New Timer With {.Interval = 50}
+        AddHandler Driver.Tick, Sub()
+                                    For Each Open As Form In Application.OpenForms
+                                        Dim Fluid As SystemPropertiesForm_Fathom = TryCast(Open, SystemPropertiesForm_Fathom)
+                                        If Fluid Is Nothing OrElse Not Fluid.Visible Then Continue For
+                                        Driver.Stop()
+                                        ChooseStandardWater(Fluid)
+                                        Fluid.BTN_OK.PerformClick()
+                                        Exit For
+                                    Next
+                                End Sub
+        Using Groups As New FluidGroupForm
+            AddHandler Groups.Shown, Sub()
+                                         Groups.GRD_Groups.Cell(Global.C1.Win.C1FlexGrid.Classic.CellPropertySettings.flexcpChecked, 1, 0, 1, 0) = Global.C1.Win.C1FlexGrid.Classic.CellCheckedSettings.flexChecked
+                                         Driver.Start()
+                                         GetType(FluidGroupForm).GetMethod("GRD_Groups_CellButtonClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Groups, {Groups.GRD_Groups, New Global.C1.Win.C1FlexGrid.RowColEventArgs(1, 2)})
+                                         Groups.BTN_OK.PerformClick()
+                                     End Sub
+            Groups.ShowDialog()
+        End Using
+        Driver.Dispose()
+        Dim Group As CGroup = WkspGroups(1)
+        Assert.True(Group.Apply)
+        Assert.Equal("Water at 1 atm", Group.Fluidname)
+    End Sub
+
     <Fact>
     Public Sub StandardWaterAtTemperatureIsAcceptedIntoSystemData()
         NewModel()
@@ -40,14 +103,7 @@ Public Class SystemPropertiesJobTests
         Using Dialog As New SystemPropertiesForm_Fathom
             AddHandler Dialog.Shown,
                 Sub()
-                    Dialog.OPT_Database_AFTStandard.Checked = True
-                    Dialog.LVW_AvailableFluids.FindItemWithText("Water at 1 atm").Selected = True
-                    Dialog.BTN_Add.PerformClick()
-                    Dialog.CMB_TemperatureUnits.AFTListSetSelectedItem("deg. C")
-                    Dialog.CMB_DensityUnits.AFTListSetSelectedItem("kg/m3")
-                    Dialog.CMB_VaporPressureUnits.AFTListSetSelectedItem("kPa")
-                    Dialog.TXT_Temperature.Text = "20"
-                    Dialog.BTN_Calculate.PerformClick()
+                    ChooseStandardWater(Dialog)
                     For Each Box As TextBox In {Dialog.TXT_Density, Dialog.TXT_Viscosity, Dialog.TXT_VaporPressure, Dialog.TXT_BulkModulus}
                         Shown(Box.Name) = Box.Text
                     Next
