@@ -132,7 +132,10 @@ Module HostExample
             Case "iqwait"
                 Return ShowVia("IntelliquipWait", Nothing)
             Case Else
+                AddHeatExchanger()
                 ComponentData.SolutionUtilitiesData.HeatExchangerLinkManager.Run()
+                ' The progress window stays open on the host's message loop until it is closed.
+                If Application.OpenForms.Count > 0 Then Application.Run(Application.OpenForms(0))
                 Return DialogResult.OK
         End Select
     End Function
@@ -151,6 +154,34 @@ Module HostExample
             End With
         End With
         MaxJctIndex = 3
+    End Sub
+
+    ''' <summary>
+    ''' A heat exchanger junction J3 with hot water (180 deg. F) in from J1 by pipe P3 and out to J2
+    ''' by pipe P4; its data in the host's API (heat rate in specified, 20 lbm/sec of water); and
+    ''' its thermal link to the second program's heat exchanger J1.
+    ''' </summary>
+    Private Sub AddHeatExchanger()
+        ReDim Preserve JctObj(3)
+        JctObj(3) = NewJunction(3, ArrowAPI.GlobalDeclarationsJunctionTypeEnum.HEAT_EXCH, "Heat Exchanger")
+        MaxJctIndex = 3
+        ReDim Preserve PipeObj(4)
+        PipeObj(3) = NewPipe(3, 1, 3)
+        PipeObj(4) = NewPipe(4, 3, 2)
+        MaxPipeIndex = 4
+        For Each Pipe As CPipe In {PipeObj(3), PipeObj(4)}
+            Pipe.FluidTemperature = 180
+        Next
+        JctObj(3).SetConnectedPipes(True)
+        AFTAPI.AFTAPIService.HeatExchangers(3) = New AFTAPI.HeatExchangerData With {.MassFlow = 20}
+        With ComponentData.SolutionUtilitiesData.HeatExchangerLinkManager
+            .RunCrossAppHXLinking = True
+            With .HeatExchangerLinkObj(.AddLink())
+                .LinkID = ComponentData.SolutionUtilitiesData.HeatExchangerLinkManager.GetLinkIDToUse()
+                .FathomJctTag = 3 : .FathomJctName = "J3 (Heat Exchanger)"
+                .ArrowJctTag = 1 : .ArrowJctName = "J1 (Heat Exchanger)"
+            End With
+        End With
     End Sub
 
     ''' <summary>A junction editor, through the interface the host uses: junction index, usage, set-up, then modal.</summary>

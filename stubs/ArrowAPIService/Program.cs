@@ -10,10 +10,10 @@ namespace ArrowAPIService
     {
         static int Main(string[] args)
         {
-            var Address = args.Length > 0 ? args[0] : "http://localhost:8733/AFTAPI";
+            var Address = args.Length > 0 ? args[0] : "net.tcp://localhost:8733/AFTAPI";
             using (var Host = new ServiceHost(new ArrowModel(), new Uri(Address)))
             {
-                Host.AddServiceEndpoint(typeof(IAFTAPI), new BasicHttpBinding(), "");
+                Host.AddServiceEndpoint(typeof(IAFTAPI), new NetTcpBinding(SecurityMode.None), "");
                 Host.Open();
                 Console.WriteLine("ready " + Address);
                 Console.Out.Flush();
