@@ -60,9 +60,16 @@ namespace DevExpress.XtraCharts
             titleBottom = top;
             var y2 = Diagram.SecondaryAxisY;
             int left = 62 + (AxisTitleShown(Diagram.AxisY) ? Diagram.AxisY.Title.Font.Height + 4 : 0);
-            int right = 14 + (AxisTitleShown(y2) ? 62 + y2.Title.Font.Height : 0);
+            int right = 14 + (SecondaryAxisUsed() ? 48 : 0) + (AxisTitleShown(y2) ? 14 + y2.Title.Font.Height : 0);
             int bottom = 24 + (AxisTitleShown(Diagram.AxisX) ? Diagram.AxisX.Title.Font.Height + 4 : 0);
             return new Rectangle(left, top + 8, Math.Max(10, Width - left - right), Math.Max(10, Height - top - 8 - bottom));
+        }
+
+        /// <summary>Whether a series has its values on the secondary value axis.</summary>
+        bool SecondaryAxisUsed()
+        {
+            foreach (var s in Series) if (Diagram.SecondaryAxisY.OnThisAxis(s)) return true;
+            return false;
         }
 
         static bool AxisTitleShown(Axis a) { return a.Title.Visibility == DefaultBoolean.True && !string.IsNullOrEmpty(a.Title.Text); }
@@ -161,6 +168,17 @@ namespace DevExpress.XtraCharts
                     var s = Label(v); var sz = g.MeasureString(s, Font);
                     g.DrawString(s, Font, text, plot.Left - len - sz.Width - 1, y - sz.Height / 2);
                 }
+                // The secondary value axis: tick marks and labels on the right of the plot.
+                var y2 = Diagram.SecondaryAxisY; var sy2 = y2.WholeRange.Shown();
+                if (SecondaryAxisUsed())
+                    foreach (var v in GridValues(y2, sy2, plot.Height))
+                    {
+                        float y = (float)(plot.Bottom - y2.Fraction(v, sy2) * plot.Height);
+                        int len = y2.Tickmarks.Length;
+                        g.DrawLine(axisPen, plot.Right - (y2.Tickmarks.CrossAxis ? len : 0), y, plot.Right + len, y);
+                        var s = Label(v); var sz = g.MeasureString(s, Font);
+                        g.DrawString(s, Font, text, plot.Right + len + 1, y - sz.Height / 2);
+                    }
                 g.DrawRectangle(axisPen, plot);
                 if (AxisTitleShown(ax))
                 {
