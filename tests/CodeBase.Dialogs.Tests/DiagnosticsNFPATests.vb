@@ -7,6 +7,7 @@ Public Class DiagnosticsNFPATests
 
     ' A small model: a weir J1 and a jet pump J2 joined by P1 (J2 -> J1) and P2 (J1 -> J2), group "Loop".
     Private Shared Sub BuildModel()
+        EMPTY_VALUE = "None"
         SetRegionalSettings()
         SetUpUnitArray()
         ReDim ParameterData.PreferredUnits(37)
@@ -30,7 +31,7 @@ Public Class DiagnosticsNFPATests
             .SupplyPressure = 50 : .SupplyPressureUnits = "psia" : .SupplyFlow = 100 : .SupplyFlowUnits = "gal/min"
             .PRatioZeroFlowRatio = 0.3 : .PRatioMaxFlowRatio = 0.05 : .MaxFlowRatio = 1.5
         End With
-        JctObj(1).JWeir.SurfacePressure = 1 : JctObj(1).JWeir.SurfacePressureUnits = "atm"
+        JctObj(1).JWeir.SurfacePressure = 1 : JctObj(1).JWeir.SurfacePressureUnits = "atm" : JctObj(1).JWeir.UpstreamAreaUnits = "feet2" : JctObj(1).JWeir.DownstreamAreaUnits = "feet2"
         MaxJctIndex = 2
         For i As Integer = 1 To MaxJctIndex
             JctObj(i).SetConnectedPipes(True)
