@@ -91,7 +91,7 @@ Partial Friend Class AEXDataTransferForm
                 temp = DBNull.Value
             Else
                 temp = xmlElement.GetAttribute("unitSet")
-                If IsDBNull(temp) Then
+                If IsDBNull(temp) OrElse temp = "" Then
                     xmlElement = xmlDoc.GetElementsByTagName("uo:materialStream").Item(0)
                     If xmlElement Is Nothing Then
                         temp = DBNull.Value
@@ -190,13 +190,13 @@ Partial Friend Class AEXDataTransferForm
                     Else
                         VaporPressure = CDbl(xmlElement.InnerText)
                         VaporPressureUnits = xmlElement.GetAttribute("symbol")
-                        If IsDBNull(VaporPressureUnits) Then
+                        If IsDBNull(VaporPressureUnits) OrElse VaporPressureUnits = "" Then
                             VaporPressureUnits = DefaultPressureUnits
                         End If
                         ' Only the text "absolute" selects 0. Any other basis text selects 1,
                         ' which gives the gage unit names in ConvertAEXUnitstoAFTUnits.
                         temp = xmlElement.GetAttribute("basis")
-                        If IsDBNull(temp) Then
+                        If IsDBNull(temp) OrElse temp = "" Then
                             VaporBasis = 0
                         ElseIf temp = "absolute" Then
                             VaporBasis = 0
@@ -217,7 +217,7 @@ Partial Friend Class AEXDataTransferForm
                     Else
                         Viscosity = CDbl(xmlElement.InnerText)
                         ViscosityUnits = xmlElement.GetAttribute("symbol")
-                        If IsDBNull(ViscosityUnits) Then
+                        If IsDBNull(ViscosityUnits) OrElse ViscosityUnits = "" Then
                             ViscosityUnits = DefaultViscosityUnits
                         End If
                         DataColor = System.Drawing.Color.Blue
@@ -239,7 +239,7 @@ Partial Friend Class AEXDataTransferForm
                 temp = DBNull.Value
             Else
                 temp = xmlElement.GetAttribute("unitSet")
-                If IsDBNull(temp) Then
+                If IsDBNull(temp) OrElse temp = "" Then
                     xmlElement = xmlDoc.GetElementsByTagName("uo:materialStream").Item(0)
                     If xmlElement Is Nothing Then
                         temp = DBNull.Value
@@ -297,7 +297,7 @@ Partial Friend Class AEXDataTransferForm
                     Else
                         RatedCapacity = CDbl(xmlElement.InnerText)
                         RatedCapacityUnits = xmlElement.GetAttribute("symbol")
-                        If IsDBNull(RatedCapacityUnits) Then
+                        If IsDBNull(RatedCapacityUnits) OrElse RatedCapacityUnits = "" Then
                             RatedCapacityUnits = DefaultVolumetricFlowUnits
                         End If
                         DataColor = System.Drawing.Color.Blue

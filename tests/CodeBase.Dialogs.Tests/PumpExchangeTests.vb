@@ -64,8 +64,9 @@ Public Class PumpExchangeTests
         Assert.EndsWith("&hz=60", Address)
     End Sub
 
-    ' A pump datasheet as the exchange format lays it out: the fluid at the rated condition, the
-    ' rated flow, and the head, efficiency and NPSH curve coefficients.
+    ' A pump datasheet as the exchange format lays it out: the fluid at the rated condition (a
+    ' vapour pressure without a basis is absolute), the rated flow, and the head, efficiency and NPSH
+    ' curve coefficients.
     Private Const Datasheet As String = "<?xml version=""1.0"" encoding=""utf-8""?>
 <dx:dataSheet xmlns:dx=""urn:dx"" xmlns:proj=""urn:proj"" xmlns:eq=""urn:eq"" xmlns:eqRot=""urn:eqRot"" xmlns:uo=""urn:uo"" xmlns:objb=""urn:objb"" xmlns:mtrl=""urn:mtrl"" xmlns:etl=""urn:etl"">
   <dx:dataSheetHeader><proj:project><proj:id>PRJ-1042</proj:id></proj:project></dx:dataSheetHeader>
@@ -76,7 +77,7 @@ Public Class PumpExchangeTests
         <mtrl:context><etl:propertyType>Rated</etl:propertyType><mtrl:fixedProperty><mtrl:t>25</mtrl:t></mtrl:fixedProperty></mtrl:context>
         <mtrl:t>25</mtrl:t>
         <mtrl:specificGravity>0.997</mtrl:specificGravity>
-        <mtrl:vaporP symbol=""bar"" basis=""absolute"">0.0317</mtrl:vaporP>
+        <mtrl:vaporP symbol=""bar"">0.0317</mtrl:vaporP>
         <mtrl:viscosity symbol=""cP"">0.89</mtrl:viscosity>
       </mtrl:property>
     </mtrl:materialProperty>
