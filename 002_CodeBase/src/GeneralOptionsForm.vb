@@ -27,6 +27,10 @@ Friend Class GeneralOptionsForm
         If EXE_Mode Then On Error Resume Next
 
         Dim YTop As Single, XLeft As Single, I As Integer, w As Single, CommandY As Single, OKWidth As Single, YSpacing As Single
+        ' Callers arrange the form before showing it, so before Load has filled the option array.
+        If OPT_GeneralOptions_Option Is Nothing Then
+            OPT_GeneralOptions_Option = {OPT_GeneralOptions_Option0, OPT_GeneralOptions_Option1, OPT_GeneralOptions_Option2, OPT_GeneralOptions_Option3}
+        End If
         YSpacing = 15
         XLeft = 2
         CommandY = 8
@@ -192,7 +196,6 @@ Friend Class GeneralOptionsForm
 
     Private Sub GeneralOptionsForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ' The array stays Nothing until Load runs, so ArrangeForm must not be called before then.
         ' NumOptions must not exceed four, the number of entries filled here.
         ReDim OPT_GeneralOptions_Option(3)
         OPT_GeneralOptions_Option(0) = OPT_GeneralOptions_Option0

@@ -413,4 +413,14 @@ End Class
     Overrides Function ToString() As String
         Return mName
     End Function
+    ''' <summary>
+    ''' A text equals an item of that name: list lookups (Find_ListBox_ListIndex) compare the text
+    ''' they seek with each item of the list.
+    ''' </summary>
+    Public Shared Operator =(ByVal Text As String, ByVal Item As RENVEVIAListItem) As Boolean
+        Return Item IsNot Nothing AndAlso Text = Item.Name
+    End Operator
+    Public Shared Operator <>(ByVal Text As String, ByVal Item As RENVEVIAListItem) As Boolean
+        Return Not Text = Item
+    End Operator
 End Class

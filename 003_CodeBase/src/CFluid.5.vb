@@ -310,7 +310,7 @@ Partial Friend Class CFluid
             mvarNumRawDataSets = I
             mvarRawDataSet = Nothing
             mvarRawDataSet = New CRawDataSet
-            mvarRawDataSet.ParseDataSetData(DataString, IPos)
+            mvarRawDataSet.ParseDataSetData(DataString, IPos, True)
         Else
             mvarNumRawDataSets = 0
             mvarRawDataSet = Nothing

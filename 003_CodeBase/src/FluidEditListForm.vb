@@ -62,9 +62,9 @@ Partial Friend Class FluidEditListForm
                 .ShowRemember = False
                 .LBL_GeneralOptions.Text = "Choose the type of fluid to add to the Fluid Database."
                 .NumOptions = 2
-                .OPT_GeneralOptions_Option1.Text = "AFT Standard Fluid Type"
-                .OPT_GeneralOptions_Option2.Text = "Bayer Liquor"
-                .OPT_GeneralOptions_Option1.Checked = True
+                .OPT_GeneralOptions_Option0.Text = "AFT Standard Fluid Type"
+                .OPT_GeneralOptions_Option1.Text = "Bayer Liquor"
+                .OPT_GeneralOptions_Option0.Checked = True
                 .ArrangeForm()
             End With
 

@@ -351,9 +351,8 @@ static void *mono_call(const char *method, void *target, void **args)
 
 #define EM_SETREADONLY 0x00CF
 #define LB_SETTABSTOPS 0x0192
-long SendMessageA(long hwnd, long msg, long wparam, long lparam)
+static long send_message(long hwnd, long msg, long wparam, long lparam)
 {
-    if (msg != EM_SETREADONLY && msg != LB_SETTABSTOPS) return 0;
     void *args[1] = { &hwnd };
     void *control = mono_call("System.Windows.Forms.Control:FromHandle(intptr)", NULL, args);
     if (!control) return 0;
@@ -375,6 +374,19 @@ long SendMessageA(long hwnd, long msg, long wparam, long lparam)
     args[0] = &flag;
     mono_call("System.Windows.Forms.ListBox:set_UseCustomTabOffsets(bool)", control, args);
     return 1;
+}
+/* A P/Invoke leaves the thread in a GC-safe region, where the runtime may not be called (Mono
+ * aborts, or the collector meets the thread mid-call): the calls run in a GC-unsafe region. */
+long SendMessageA(long hwnd, long msg, long wparam, long lparam)
+{
+    if (msg != EM_SETREADONLY && msg != LB_SETTABSTOPS) return 0;
+    void *(*enter)(void **) = dlsym(RTLD_DEFAULT, "mono_threads_enter_gc_unsafe_region");
+    void (*leave)(void *, void **) = dlsym(RTLD_DEFAULT, "mono_threads_exit_gc_unsafe_region");
+    if (!enter || !leave) return 0;
+    void *stack, *cookie = enter(&stack);
+    long r = send_message(hwnd, msg, wparam, lparam);
+    leave(cookie, &stack);
+    return r;
 }
 long SendMessage(long hwnd, long msg, long wparam, long lparam) { return SendMessageA(hwnd, msg, wparam, lparam); }
 
