@@ -488,6 +488,7 @@ Partial Class StartupControl
         '
         'LBL_ModelPrefSummary
         '
+        Me.LBL_ModelPrefSummary.AllowHtmlString = True
         Me.LBL_ModelPrefSummary.Location = New System.Drawing.Point(16, 390)
         Me.LBL_ModelPrefSummary.Name = "LBL_ModelPrefSummary"
         Me.LBL_ModelPrefSummary.Size = New System.Drawing.Size(348, 60)
@@ -1179,8 +1180,8 @@ Partial Class StartupControl
         '
         'StartupControl
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
         Me.BackColor = System.Drawing.Color.White
         Me.ClientSize = New System.Drawing.Size(1040, 660)
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.PNL_ModelingPrefContainer, Me.PNL_Banner, Me.PNL_OpenModelContainer, Me.PNL_FastTrackContainer, Me.PNL_GettingStartedContainer, Me.PNL_Actions})

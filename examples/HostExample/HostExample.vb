@@ -148,6 +148,7 @@ Module HostExample
     ''' </summary>
     Private Function ShowStartup() As DialogResult
         EXE_Mode = True
+        EMPTY_VALUE = "None"
         INI_FileName = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "RENVEVIA", "HostExample", "HostExample.ini")
         INIFileNotFound = Not IO.File.Exists(INI_FileName)
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(INI_FileName))
@@ -155,6 +156,10 @@ Module HostExample
         ParameterData.UnitIndustries = New List(Of Integer)
         ParameterData.UnitFilter = Units.unitcommonlevelEnum.unitcommonlevelComplete
         ParameterData.DefaultMaterial = "(User Specified)"
+        ' No module licence has been looked for yet: a module's enable box makes the check.
+        XTSTotkenState = copyproStateEnum.copyproStateUnknown : GSCTotkenState = copyproStateEnum.copyproStateUnknown
+        SSLTotkenState = copyproStateEnum.copyproStateUnknown : APSTotkenState = copyproStateEnum.copyproStateUnknown
+        ANSTotkenState = copyproStateEnum.copyproStateUnknown : PFATotkenState = copyproStateEnum.copyproStateUnknown
         ReDim RecentFluidList(1)
         RecentFluidList(1) = New RecentFluidInfo With {.FluidDBType = FluidPackageEnum.fldpkgSteamCalc, .Name = "ASME '97 Water",
             .Pressure = 1, .PressureUnits = "atm", .Temperature = 70, .TemperatureUnits = "deg. F"}

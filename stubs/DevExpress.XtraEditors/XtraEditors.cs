@@ -10,10 +10,17 @@ using DevExpress.Utils;
 
 namespace DevExpress.XtraEditors
 {
-    /// <summary>A label that wraps its text to its width.</summary>
+    /// <summary>A label that wraps its text to its width; with AllowHtmlString its text's tags are markup (<br> a line break).</summary>
     public class LabelControl : Label
     {
         public LabelControl() { AutoSize = false; }
+        public bool AllowHtmlString { get; set; }
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            if (!AllowHtmlString) { base.OnPaint(e); return; }
+            string text = System.Text.RegularExpressions.Regex.Replace(Text.Replace("<br>", "\n"), "<[^>]*>", "");
+            TextRenderer.DrawText(e.Graphics, text, Font, ClientRectangle, ForeColor, TextFormatFlags.WordBreak);
+        }
     }
 }
 
