@@ -142,7 +142,8 @@ Module HostExample
     ''' <summary>
     ''' The start-up dialog as the host shows it when it starts: the program's settings file (made
     ''' empty when missing, so the dialog opens on its preferences), unit filter and industries, no
-    ''' default pipe material, the recently used fluid (the system's water). The host runs as a
+    ''' default pipe material, a pipe material library of one material, the recently used fluid
+    ''' (the system's water). The host runs as a
     ''' program (EXE_Mode), so the module enables go through the program's licence checks. Prints
     ''' how the dialog closed, what it returned and the preferences as they now stand.
     ''' </summary>
@@ -156,6 +157,8 @@ Module HostExample
         ParameterData.UnitIndustries = New List(Of Integer)
         ParameterData.UnitFilter = Units.unitcommonlevelEnum.unitcommonlevelComplete
         ParameterData.DefaultMaterial = "(User Specified)"
+        NumberOfPipeMaterials = 1
+        PipeMaterialList = {Nothing, New CPipeMaterial With {.Name = "Steel - ANSI"}}
         ' No module licence has been looked for yet: a module's enable box makes the check.
         XTSTotkenState = copyproStateEnum.copyproStateUnknown : GSCTotkenState = copyproStateEnum.copyproStateUnknown
         SSLTotkenState = copyproStateEnum.copyproStateUnknown : APSTotkenState = copyproStateEnum.copyproStateUnknown
