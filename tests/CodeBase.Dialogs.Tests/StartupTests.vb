@@ -2,8 +2,17 @@ Imports CodeBase
 
 ' The start-up dialog as the host shows it at its start, driven through its own controls.
 Public Class StartupTests
+    Implements IDisposable
 
     Private Shared ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "Startup Tests")
+    Private ReadOnly SavedEmptyValue As String = EMPTY_VALUE
+
+    ' The other tests' model keeps the program's state as it was: empty value, language, unit system.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        EMPTY_VALUE = SavedEmptyValue
+        LanguageObj = New CLanguage
+        ParameterData.UnitSystem = Units.unitsystemEnum.unitsystemBoth
+    End Sub
 
     ' What the host has when it shows the dialog: its units (both systems, US defaults, all units),
     ' its settings file, one pipe material, one recently used fluid (water at 1 atm, 70 deg. F,
