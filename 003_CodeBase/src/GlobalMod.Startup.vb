@@ -34,7 +34,6 @@ Partial Module GlobalMod
     End Enum
 
     Friend PFATotkenState As copyproStateEnum
-    Friend PFAEnabled As Boolean
 
     ''' <summary>Set by the start when no INI file was found: the start-up dialog then opens on its preferences.</summary>
     Friend INIFileNotFound As Boolean
@@ -56,7 +55,7 @@ Partial Module GlobalMod
     ''' <summary>
     ''' Looks for a licence of module ModuleID as the application's own check does: USB key, then
     ''' CrypKey, then eLicense. Sets the module's token state (checked out or not available) and its
-    ''' enable; with ShowMessages the checks' log is shown when no licence is found.
+    ''' enable where it has one; with ShowMessages the checks' log is shown when no licence is found.
     ''' </summary>
     Friend Sub FindValidModuleProtection(ByVal ModuleID As ModuleEnum, ByVal ShowMessages As Boolean)
         Dim Product As renveviaHASPProdNumEnum
@@ -88,7 +87,7 @@ Partial Module GlobalMod
             Case ModuleEnum.ModuleSSL : SSLTotkenState = State : SSLEnabled = Found
             Case ModuleEnum.ModuleAPS : APSTotkenState = State : APSEnabled = Found
             Case ModuleEnum.ModuleANS : ANSTotkenState = State : ANSEnabled = Found
-            Case ModuleEnum.ModulePFA : PFATotkenState = State : PFAEnabled = Found
+            Case ModuleEnum.ModulePFA : PFATotkenState = State
         End Select
         If Not Found And ShowMessages And Message <> "" Then ShowMessage(Message, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
     End Sub
