@@ -73,6 +73,20 @@ Public Class StartupTests
         End Using
     End Sub
 
+    ' Water with no pressure given: the dialog asks for it and stays open, returning nothing yet.
+    <Fact>
+    Public Sub FastTrack_WaterWithoutPressure_KeepsTheDialogOpen()
+        StartHost()
+        Using Dialog As New StartupControl, Answer As Timer = CloseMessages()
+            Dialog.Show()
+            Dialog.OPT_Water.Checked = True
+            Dialog.TXT_Temperature.Text = "70"
+            Dialog.BTN_BuildModel.PerformClick()
+            Assert.Equal(DialogResult.None, Dialog.DialogResult)
+            Assert.True(Dialog.Visible)
+        End Using
+    End Sub
+
     ' Modeling preferences: metric units, common only, the pipe material and French (its language
     ' file beside the program) remembered: the program takes them and its settings file holds them.
     <Fact>
