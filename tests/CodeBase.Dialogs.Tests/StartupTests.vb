@@ -92,7 +92,8 @@ Public Class StartupTests
     <Fact>
     Public Sub Preferences_Remember_WritesUnitsMaterialAndLanguageIntoTheSettings()
         StartHost()
-        File.WriteAllText(BuildFilePath("FRENCH.XML", 1, 0), "<Language><Phrase Group=""2"" English=""Units"">Unités</Phrase></Language>")
+        Dim French = BuildFilePath("FRENCH.XML", 1, 0)
+        File.WriteAllText(French, "<Language><Phrase Group=""2"" English=""Units"">Unités</Phrase></Language>")
         Using Dialog As New StartupControl, Answer As Timer = CloseMessages()
             Dialog.Show()
             Dialog.BTN_Modify.PerformClick()
@@ -103,6 +104,7 @@ Public Class StartupTests
             Dialog.BTN_RememberPreferences.PerformClick()
             Assert.False(Dialog.PNL_ModelingPrefContainer.Visible)
         End Using
+        File.Delete(French)
         Assert.Equal(Units.unitsystemEnum.unitsystemMetric, CType(ParameterData.UnitSystem, Units.unitsystemEnum))
         Assert.Equal("Steel", ParameterData.DefaultMaterial)
         Assert.Equal("Unités", LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "Units"))
