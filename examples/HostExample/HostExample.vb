@@ -145,12 +145,14 @@ Module HostExample
     ''' <summary>
     ''' The start-up dialog as the host shows it when it starts: the program's settings file (made
     ''' empty when missing, so the dialog opens on its preferences), unit filter and industries, no
-    ''' default pipe material, the recently used fluid (the system's water). The host runs as a
+    ''' default pipe material, a pipe material library of one material, the recently used fluid
+    ''' (the system's water). The host runs as a
     ''' program (EXE_Mode), so the module enables go through the program's licence checks. Prints
     ''' how the dialog closed, what it returned and the preferences as they now stand.
     ''' </summary>
     Private Function ShowStartup() As DialogResult
         EXE_Mode = True
+        EMPTY_VALUE = "None"
         INI_FileName = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "RENVEVIA", "HostExample", "HostExample.ini")
         INIFileNotFound = Not IO.File.Exists(INI_FileName)
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(INI_FileName))
@@ -158,6 +160,12 @@ Module HostExample
         ParameterData.UnitIndustries = New List(Of Integer)
         ParameterData.UnitFilter = Units.unitcommonlevelEnum.unitcommonlevelComplete
         ParameterData.DefaultMaterial = "(User Specified)"
+        NumberOfPipeMaterials = 1
+        PipeMaterialList = {Nothing, New CPipeMaterial With {.Name = "Steel - ANSI"}}
+        ' No module licence has been looked for yet: a module's enable box makes the check.
+        XTSTotkenState = copyproStateEnum.copyproStateUnknown : GSCTotkenState = copyproStateEnum.copyproStateUnknown
+        SSLTotkenState = copyproStateEnum.copyproStateUnknown : APSTotkenState = copyproStateEnum.copyproStateUnknown
+        ANSTotkenState = copyproStateEnum.copyproStateUnknown : PFATotkenState = copyproStateEnum.copyproStateUnknown
         ReDim RecentFluidList(1)
         RecentFluidList(1) = New RecentFluidInfo With {.FluidDBType = FluidPackageEnum.fldpkgSteamCalc, .Name = "ASME '97 Water",
             .Pressure = 1, .PressureUnits = "atm", .Temperature = 70, .TemperatureUnits = "deg. F"}
