@@ -591,17 +591,17 @@ Partial Friend Class StartupControl
 
                 If OtherSettingsChanged Then
                     frmGO.NumOptions = 3
-                    frmGO.OPT_GeneralOptions_Option1.Text = "Continue with these unit preference changes"
-                    frmGO.OPT_GeneralOptions_Option2.Text = "Go back and let me select again"
-                    frmGO.OPT_GeneralOptions_Option3.Text = "Discard my unit preference changes and use my previously configured units (other Modeling Preferences not related to units will be applied)"
+                    frmGO.OPT_GeneralOptions_Option0.Text = "Continue with these unit preference changes"
+                    frmGO.OPT_GeneralOptions_Option1.Text = "Go back and let me select again"
+                    frmGO.OPT_GeneralOptions_Option2.Text = "Discard my unit preference changes and use my previously configured units (other Modeling Preferences not related to units will be applied)"
                     ' Makes the long third option taller, for example a height of 20 becomes 32.
-                    frmGO.OPT_GeneralOptions_Option3.Height = CType(frmGO.OPT_GeneralOptions_Option3.Height * 1.6, Integer)
-                    frmGO.OPT_GeneralOptions_Option1.Checked = True
+                    frmGO.OPT_GeneralOptions_Option2.Height = CType(frmGO.OPT_GeneralOptions_Option2.Height * 1.6, Integer)
+                    frmGO.OPT_GeneralOptions_Option0.Checked = True
                 Else
                     frmGO.NumOptions = 2
-                    frmGO.OPT_GeneralOptions_Option1.Text = "Continue with these unit preference changes"
-                    frmGO.OPT_GeneralOptions_Option2.Text = "Go back and let me select again"
-                    frmGO.OPT_GeneralOptions_Option1.Checked = True
+                    frmGO.OPT_GeneralOptions_Option0.Text = "Continue with these unit preference changes"
+                    frmGO.OPT_GeneralOptions_Option1.Text = "Go back and let me select again"
+                    frmGO.OPT_GeneralOptions_Option0.Checked = True
                 End If
 
             End With

@@ -770,10 +770,10 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
 											.LBL_GeneralOptions.Text = lblMessage
 											.NumOptions = 3
-											.OPT_GeneralOptions_Option1.Text = "Update this pipe only"
-											.OPT_GeneralOptions_Option2.Text = "Update all pipes using this fluid"
-											.OPT_GeneralOptions_Option3.Text = "Cancel change and return"
-											.OPT_GeneralOptions_Option1.Checked = True
+											.OPT_GeneralOptions_Option0.Text = "Update this pipe only"
+											.OPT_GeneralOptions_Option1.Text = "Update all pipes using this fluid"
+											.OPT_GeneralOptions_Option2.Text = "Cancel change and return"
+											.OPT_GeneralOptions_Option0.Checked = True
 											.ArrangeForm(False)
 										End With
 
