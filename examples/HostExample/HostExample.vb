@@ -108,7 +108,7 @@ Module HostExample
             Case "groups"
                 Return ShowVia("FluidGroupForm", Nothing)
             Case "startup"
-                Return ShowVia("StartupControl", Nothing)
+                Return ShowStartup()
             Case "diagnostics"
                 Return ShowVia("ModelDiagnostics", Nothing)
             Case "nfpa"
@@ -136,11 +136,61 @@ Module HostExample
             Case "iqwait"
                 Return ShowVia("IntelliquipWait", Nothing)
             Case Else
+                AddHeatExchanger()
                 ComponentData.SolutionUtilitiesData.HeatExchangerLinkManager.Run()
+                ' The progress window stays open on the host's message loop until it is closed.
+                If Application.OpenForms.Count > 0 Then Application.Run(Application.OpenForms(0))
                 Return DialogResult.OK
         End Select
     End Function
 
+    ''' <summary>
+    ''' The start-up dialog as the host shows it when it starts: the program's settings file (made
+    ''' empty when missing, so the dialog opens on its preferences), unit filter and industries, no
+    ''' default pipe material, a pipe material library of one material, the recently used fluid
+    ''' (the system's water). The host runs as a
+    ''' program (EXE_Mode), so the module enables go through the program's licence checks. Prints
+    ''' how the dialog closed, what it returned and the preferences as they now stand.
+    ''' </summary>
+    Private Function ShowStartup() As DialogResult
+        EXE_Mode = True
+        EMPTY_VALUE = "None"
+        INI_FileName = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "RENVEVIA", "HostExample", "HostExample.ini")
+        INIFileNotFound = Not IO.File.Exists(INI_FileName)
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(INI_FileName))
+        If INIFileNotFound Then IO.File.WriteAllText(INI_FileName, "")
+        ParameterData.UnitIndustries = New List(Of Integer)
+        ParameterData.UnitFilter = Units.unitcommonlevelEnum.unitcommonlevelComplete
+        ParameterData.DefaultMaterial = "(User Specified)"
+        NumberOfPipeMaterials = 1
+        PipeMaterialList = {Nothing, New CPipeMaterial With {.Name = "Steel - ANSI"}}
+        ' No module licence has been looked for yet: a module's enable box makes the check.
+        XTSTotkenState = copyproStateEnum.copyproStateUnknown : GSCTotkenState = copyproStateEnum.copyproStateUnknown
+        SSLTotkenState = copyproStateEnum.copyproStateUnknown : APSTotkenState = copyproStateEnum.copyproStateUnknown
+        ANSTotkenState = copyproStateEnum.copyproStateUnknown : PFATotkenState = copyproStateEnum.copyproStateUnknown
+        ReDim RecentFluidList(1)
+        RecentFluidList(1) = New RecentFluidInfo With {.FluidDBType = FluidPackageEnum.fldpkgSteamCalc, .Name = "ASME '97 Water",
+            .Pressure = 1, .PressureUnits = "atm", .Temperature = 70, .TemperatureUnits = "deg. F"}
+        Using Startup As New StartupControl
+            ShowStartup = Startup.ShowDialog()
+            Console.WriteLine("FormExitType: " & Startup.FormExitType.ToString() & If(Startup.DoNotShow, " (do not show again)", ""))
+            If Startup.FormExitType = StartupControl.FormExitOptions.startupOpenModel Then Console.WriteLine("Model to open: " & Startup.FileToOpen)
+            If Startup.FormExitType = StartupControl.FormExitOptions.startupFastTrackModel Then
+                With Startup.FastTrackOptions
+                    Console.WriteLine("Fast-Track: units " & CType(.UnitType, UnitTypeFlagEnum).ToString() & If(.MetricDefaults, " (metric defaults)", "") &
+                        "; fluid " & .WorkingFluidName & " (database " & .WorkingFluidDB & ") at " & .FluidTemperature & " " & .FluidTemperatureUnits & ", " & .FluidPressure & " " & .FluidPressureUnits &
+                        "; heat transfer " & .ModelHeatTransfer & "; modules XTS " & .UseXTS & ", GSC " & .UseGSC & ", SSL " & .UseSSL & ", APS " & .UseAPS & ", ANS " & .UseANS)
+                End With
+            End If
+        End Using
+        With ParameterData
+            Console.WriteLine("Preferences: unit system " & CType(.UnitSystem, Units.unitsystemEnum).ToString() & If(.SIDefault, " (metric defaults)", "") &
+                ", filter " & CType(.UnitFilter, Units.unitcommonlevelEnum).ToString() & ", industries [" & String.Join(",", .UnitIndustries) & "], pressure in " & .PreferredUnits(UNIT_TYPE_PRESSURE) &
+                "; pipe material " & .DefaultMaterial & "; language " & CType(LanguageObj.OutputLanguage, languageNames).ToString() &
+                "; workspace " & CType(WorkspacePref.PipeDrawMode, PipeDrawModeEnum).ToString() & ", grid " & WorkspacePref.ShowGrid)
+        End With
+        Console.WriteLine("Settings file: " & INI_FileName)
+    End Function
     ''' <summary>A pump junction J3 for the pump dialogs: head, NPSHR and efficiency curve fits in gal/min, feet and percent.</summary>
     Private Sub AddPump()
         ReDim Preserve JctObj(3)
@@ -155,6 +205,34 @@ Module HostExample
             End With
         End With
         MaxJctIndex = 3
+    End Sub
+
+    ''' <summary>
+    ''' A heat exchanger junction J3 with hot water (180 deg. F) in from J1 by pipe P3 and out to J2
+    ''' by pipe P4; its data in the host's API (heat rate in specified, 20 lbm/sec of water); and
+    ''' its thermal link to the second program's heat exchanger J1.
+    ''' </summary>
+    Private Sub AddHeatExchanger()
+        ReDim Preserve JctObj(3)
+        JctObj(3) = NewJunction(3, ArrowAPI.GlobalDeclarationsJunctionTypeEnum.HEAT_EXCH, "Heat Exchanger")
+        MaxJctIndex = 3
+        ReDim Preserve PipeObj(4)
+        PipeObj(3) = NewPipe(3, 1, 3)
+        PipeObj(4) = NewPipe(4, 3, 2)
+        MaxPipeIndex = 4
+        For Each Pipe As CPipe In {PipeObj(3), PipeObj(4)}
+            Pipe.FluidTemperature = 180
+        Next
+        JctObj(3).SetConnectedPipes(True)
+        AFTAPI.AFTAPIService.HeatExchangers(3) = New AFTAPI.HeatExchangerData With {.MassFlow = 20}
+        With ComponentData.SolutionUtilitiesData.HeatExchangerLinkManager
+            .RunCrossAppHXLinking = True
+            With .HeatExchangerLinkObj(.AddLink())
+                .LinkID = ComponentData.SolutionUtilitiesData.HeatExchangerLinkManager.GetLinkIDToUse()
+                .FathomJctTag = 3 : .FathomJctName = "J3 (Heat Exchanger)"
+                .ArrowJctTag = 1 : .ArrowJctName = "J1 (Heat Exchanger)"
+            End With
+        End With
     End Sub
 
     ''' <summary>A junction editor, through the interface the host uses: junction index, usage, set-up, then modal.</summary>
