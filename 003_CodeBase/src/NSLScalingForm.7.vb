@@ -62,7 +62,7 @@ Partial Friend Class NSLScalingForm
                 ' A second Y value of 0 marks the point as Laminar.
                 If CInt(.NSLScaleData.YValue(Counterx, 2)) = 0 Then
                     GRD_Data.TextMatrix(HeaderText, DataColumns.colFlowRegime) = "Laminar"
-                ElseIf CInt(.NSLScaleData.YValue(Countery, Counterx)) = 0 Then
+                ElseIf CInt(.NSLScaleData.YValue(Counterx, 2)) = 1 Then
                     GRD_Data.TextMatrix(HeaderText, DataColumns.colFlowRegime) = "Turbulent"
                 End If
             Next Counterx
