@@ -125,6 +125,53 @@ Public Class SystemPropertiesJobTests
         End With
     End Sub
 
+    ''' <summary>
+    ''' Units of the entered properties: a user-specified density stays as typed when its units
+    ''' change and is written with them; a database fluid's calculated density is converted.
+    ''' </summary>
+    <Fact>
+    Public Sub EnteredDensityKeepsOrConvertsWithItsUnits()
+        NewModel()
+        Dim Converted As String = ""
+        Using Dialog As New SystemPropertiesForm_Fathom
+            AddHandler Dialog.Shown, Sub()
+                                         ChooseStandardWater(Dialog)
+                                         Dialog.CMB_DensityUnits.AFTListSetSelectedItem("lbm/ft3")
+                                         Converted = Dialog.TXT_Density.Text
+                                         Dialog.OPT_Database_Unspecified.Checked = True
+                                         Dialog.CMB_DensityUnits.AFTListSetSelectedItem("kg/m3")
+                                         Dialog.TXT_Density.Text = "1000"
+                                         Dialog.TXT_Viscosity.Text = "1"
+                                         Dialog.CMB_DensityUnits.AFTListSetSelectedItem("lbm/ft3")
+                                         Dialog.BTN_OK.PerformClick()
+                                     End Sub
+            Dialog.ShowSystemData()
+        End Using
+        Assert.Equal(62.32, CDbl(Converted), 2)
+        Assert.Equal(1000.0F, SystemData.Density)
+        Assert.Equal("lbm/ft3", SystemData.DensityUnits)
+    End Sub
+
+    ''' <summary>The rules the NSL grid and graph rest on: parameter names read back to their codes, 8V/D units, a head gradient in solver units.</summary>
+    <Fact>
+    Public Sub NSLParametersAndUnitsReadBack()
+        For Each Flow As Integer In {ParameterEnum.VolumetricFlowrate, ParameterEnum.MassFlowRate, ParameterEnum.FlowVelocity, ParameterEnum.ReducedVelocity}
+            Assert.Equal(Flow, JUNCTION.GetFlowTypeFromText(JUNCTION.FlowParameterText(Flow, 2)))
+        Next
+        For Each Pressure As Integer In {ParameterEnum.Head_Gradient, ParameterEnum.Pressure_Gradient, ParameterEnum.Pressure_Absolute}
+            Assert.Equal(Pressure, JUNCTION.GetPressureTypeFromText(JUNCTION.PressureParameterText(Pressure, 2, 2, False)))
+        Next
+        Assert.Equal(-1, JUNCTION.GetFlowTypeFromText("Wall Shear Stress"))
+        Assert.Equal(1.0, 60 * Convert_To_inverseseconds("1/min"), 6)
+        Assert.Equal(UNIT_TYPE_TIME_INVERSE, GetUnitFamilyIndexFromUnitName("1/hr"))
+        SetUpUnitArray()
+        Dim HeadGradient As New CRawDataSet With {.XUnits = "feet/sec"}
+        HeadGradient.YUnits(1) = "ft/100 ft"
+        HeadGradient.AddXYData(1, 2, 1, 0, False)
+        HeadGradient.SetupArraysInSolverUnits(-1, -1, -1)
+        Assert.Equal(0.02F, HeadGradient.YValueSolverUnits(1, 1), 5)
+    End Sub
+
     ''' <summary>Velocity (feet/sec), head gradient (ft/100 ft) and regime of an NSL test in a 6 inch pipe: laminar, then turbulent.</summary>
     Private Shared ReadOnly NSLTest As String() = {"1" & vbTab & "2" & vbTab & "Laminar", "2" & vbTab & "2.5" & vbTab & "Laminar", "3" & vbTab & "3" & vbTab & "Laminar",
                                                    "4" & vbTab & "5" & vbTab & "Turbulent", "5" & vbTab & "7" & vbTab & "Turbulent", "6" & vbTab & "9.5" & vbTab & "Turbulent"}
