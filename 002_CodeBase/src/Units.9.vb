@@ -582,7 +582,7 @@ Partial Module Units
             Case "m/m"
                 ConversionFactor = 1
             Case "m/100 m"
-                ConversionFactor = 0.0030479999024640033
+                ConversionFactor = 0.01
             Case "ft/ft"
                 ConversionFactor = 1
             Case "ft/100 ft"
@@ -610,7 +610,7 @@ Partial Module Units
             Case "m/m"
                 ConversionFactor = 1
             Case "m/100 m"
-                ConversionFactor = 328.084
+                ConversionFactor = 100
             Case "ft/ft"
                 ConversionFactor = 1
             Case "ft/100 ft"
