@@ -212,6 +212,31 @@ Public Class SystemPropertiesJobTests
     End Sub
 
     <Fact>
+    Public Sub NSLDataIsImportedFromAFileAndCleared()
+        NewModel()
+        Dim FileName As String = Path.Combine(Path.GetTempPath(), "NSLTest.txt")
+        File.WriteAllLines(FileName, Array.ConvertAll(NSLTest, Function(Line) Line.Replace(vbTab, ",")))
+        Dim Imported, Cleared As New List(Of String)
+        Using Owner As New SystemPropertiesForm_Fathom, Dialog As New NSLScalingForm
+            Dialog.SetupFormBeforeLoad()
+            Dialog.ShowData(SystemData.ProjectFluid(1), Owner)
+            AddHandler Dialog.Shown,
+                Sub()
+                    GetType(NSLScalingForm).GetMethod("ImportNSLDataFromFile", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Dialog, {Dialog.GRD_Data, FileName, sepTypeEnum.sepTypeComma, False, -1})
+                    For Row As Integer = 3 To 8
+                        Imported.Add(Dialog.GRD_Data.get_TextMatrix(Row, 1) & " " & Dialog.GRD_Data.get_TextMatrix(Row, 2) & " " & Dialog.GRD_Data.get_TextMatrix(Row, 3))
+                    Next
+                    GetType(NSLScalingForm).GetMethod("ClearGrid", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Dialog, Nothing)
+                    Cleared.Add(Dialog.GRD_Data.get_TextMatrix(6, 1) & Dialog.GRD_Data.get_TextMatrix(6, 2) & " " & Dialog.GRD_Data.get_TextMatrix(6, 3))
+                    Dialog.BTN_Cancel.PerformClick()
+                End Sub
+            Dialog.ShowDialog()
+        End Using
+        Assert.Equal({"1 2 Laminar", "2 2.5 Laminar", "3 3 Laminar", "4 5 Turbulent", "5 7 Turbulent", "6 9.5 Turbulent"}, Imported)
+        Assert.Equal({" Laminar"}, Cleared)
+    End Sub
+
+    <Fact>
     Public Sub SlurryRawDataIsPastedFittedAndKept()
         NewModel()
         Dim Fit As String = ""
