@@ -20,12 +20,14 @@ Module HostExample
         End If
         Dim Result As DialogResult = OpenDialog(Name)
         Console.WriteLine(Name & ": " & Result.ToString())
-        If Result = DialogResult.OK Then PrintModel()
+        ' The fluid group form writes the groups itself; its OK closes without a dialog result.
+        If Result = DialogResult.OK OrElse Name = "groups" Then PrintModel()
         Return 0
     End Function
 
     ''' <summary>The model: units, the system fluid, two pipes, a weir and a jet pump, a group.</summary>
     Sub BuildModel()
+        EMPTY_VALUE = "None"
         SetVersionInfo()
         SetRegionalSettings()
         SetUpUnitArray()
@@ -134,7 +136,10 @@ Module HostExample
             Case "iqwait"
                 Return ShowVia("IntelliquipWait", Nothing)
             Case Else
+                AddHeatExchanger()
                 ComponentData.SolutionUtilitiesData.HeatExchangerLinkManager.Run()
+                ' The progress window stays open on the host's message loop until it is closed.
+                If Application.OpenForms.Count > 0 Then Application.Run(Application.OpenForms(0))
                 Return DialogResult.OK
         End Select
     End Function
@@ -142,12 +147,14 @@ Module HostExample
     ''' <summary>
     ''' The start-up dialog as the host shows it when it starts: the program's settings file (made
     ''' empty when missing, so the dialog opens on its preferences), unit filter and industries, no
-    ''' default pipe material, the recently used fluid (the system's water). The host runs as a
+    ''' default pipe material, a pipe material library of one material, the recently used fluid
+    ''' (the system's water). The host runs as a
     ''' program (EXE_Mode), so the module enables go through the program's licence checks. Prints
     ''' how the dialog closed, what it returned and the preferences as they now stand.
     ''' </summary>
     Private Function ShowStartup() As DialogResult
         EXE_Mode = True
+        EMPTY_VALUE = "None"
         INI_FileName = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "RENVEVIA", "HostExample", "HostExample.ini")
         INIFileNotFound = Not IO.File.Exists(INI_FileName)
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(INI_FileName))
@@ -155,6 +162,12 @@ Module HostExample
         ParameterData.UnitIndustries = New List(Of Integer)
         ParameterData.UnitFilter = Units.unitcommonlevelEnum.unitcommonlevelComplete
         ParameterData.DefaultMaterial = "(User Specified)"
+        NumberOfPipeMaterials = 1
+        PipeMaterialList = {Nothing, New CPipeMaterial With {.Name = "Steel - ANSI"}}
+        ' No module licence has been looked for yet: a module's enable box makes the check.
+        XTSTotkenState = copyproStateEnum.copyproStateUnknown : GSCTotkenState = copyproStateEnum.copyproStateUnknown
+        SSLTotkenState = copyproStateEnum.copyproStateUnknown : APSTotkenState = copyproStateEnum.copyproStateUnknown
+        ANSTotkenState = copyproStateEnum.copyproStateUnknown : PFATotkenState = copyproStateEnum.copyproStateUnknown
         ReDim RecentFluidList(1)
         RecentFluidList(1) = New RecentFluidInfo With {.FluidDBType = FluidPackageEnum.fldpkgSteamCalc, .Name = "ASME '97 Water",
             .Pressure = 1, .PressureUnits = "atm", .Temperature = 70, .TemperatureUnits = "deg. F"}
@@ -194,6 +207,34 @@ Module HostExample
         MaxJctIndex = 3
     End Sub
 
+    ''' <summary>
+    ''' A heat exchanger junction J3 with hot water (180 deg. F) in from J1 by pipe P3 and out to J2
+    ''' by pipe P4; its data in the host's API (heat rate in specified, 20 lbm/sec of water); and
+    ''' its thermal link to the second program's heat exchanger J1.
+    ''' </summary>
+    Private Sub AddHeatExchanger()
+        ReDim Preserve JctObj(3)
+        JctObj(3) = NewJunction(3, ArrowAPI.GlobalDeclarationsJunctionTypeEnum.HEAT_EXCH, "Heat Exchanger")
+        MaxJctIndex = 3
+        ReDim Preserve PipeObj(4)
+        PipeObj(3) = NewPipe(3, 1, 3)
+        PipeObj(4) = NewPipe(4, 3, 2)
+        MaxPipeIndex = 4
+        For Each Pipe As CPipe In {PipeObj(3), PipeObj(4)}
+            Pipe.FluidTemperature = 180
+        Next
+        JctObj(3).SetConnectedPipes(True)
+        AFTAPI.AFTAPIService.HeatExchangers(3) = New AFTAPI.HeatExchangerData With {.MassFlow = 20}
+        With ComponentData.SolutionUtilitiesData.HeatExchangerLinkManager
+            .RunCrossAppHXLinking = True
+            With .HeatExchangerLinkObj(.AddLink())
+                .LinkID = ComponentData.SolutionUtilitiesData.HeatExchangerLinkManager.GetLinkIDToUse()
+                .FathomJctTag = 3 : .FathomJctName = "J3 (Heat Exchanger)"
+                .ArrowJctTag = 1 : .ArrowJctName = "J1 (Heat Exchanger)"
+            End With
+        End With
+    End Sub
+
     ''' <summary>A junction editor, through the interface the host uses: junction index, usage, set-up, then modal.</summary>
     Private Function OpenJunction(ByVal FormName As String, ByVal JctIndex As Integer) As DialogResult
         Dim Editor As Form = NewDialog(FormName)
@@ -209,12 +250,14 @@ Module HostExample
         Return Editor.ShowDialog()
     End Function
 
-    ''' <summary>Creates the dialog and calls its Show method (the dialog's own modal call), or ShowDialog when none is named.</summary>
+    ''' <summary>Creates the dialog and calls its Show method (the dialog's own modal call, or its set-up before ShowDialog), or ShowDialog when none is named.</summary>
     Private Function ShowVia(ByVal FormName As String, ByVal MethodName As String, ParamArray MethodArgs() As Object) As DialogResult
         Dim Dialog As Form = NewDialog(FormName)
         If Dialog Is Nothing Then Return DialogResult.Cancel
         If MethodName Is Nothing Then Return Dialog.ShowDialog()
         Dialog.GetType().GetMethod(MethodName, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).Invoke(Dialog, MethodArgs)
+        ' A Show method that only sets the dialog up (ShowGroupFluid) leaves the modal call to its caller.
+        If Dialog.DialogResult = DialogResult.None Then Return Dialog.ShowDialog()
         Return Dialog.DialogResult
     End Function
 

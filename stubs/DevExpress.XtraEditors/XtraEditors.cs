@@ -10,10 +10,17 @@ using DevExpress.Utils;
 
 namespace DevExpress.XtraEditors
 {
-    /// <summary>A label that wraps its text to its width.</summary>
+    /// <summary>A label that wraps its text to its width; with AllowHtmlString its text's tags are markup (<br> a line break).</summary>
     public class LabelControl : Label
     {
         public LabelControl() { AutoSize = false; }
+        public bool AllowHtmlString { get; set; }
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            if (!AllowHtmlString) { base.OnPaint(e); return; }
+            string text = System.Text.RegularExpressions.Regex.Replace(Text.Replace("<br>", "\n"), "<[^>]*>", "");
+            TextRenderer.DrawText(e.Graphics, text, Font, ClientRectangle, ForeColor, TextFormatFlags.WordBreak);
+        }
     }
 }
 
@@ -42,6 +49,14 @@ namespace DevExpress.XtraTab
         public int ImageIndex { get { return imageIndex; } set { imageIndex = value; TabControl?.Invalidate(); } }
         public XtraTabControl TabControl { get { return Parent as XtraTabControl; } }
         protected override void OnTextChanged(EventArgs e) { base.OnTextChanged(e); TabControl?.Invalidate(); }
+        /// <summary>A page always fills its tab control's page area, below the headers, whatever bounds it is given.</summary>
+        protected override void SetBoundsCore(int x, int y, int width, int height, BoundsSpecified specified)
+        {
+            var tc = TabControl;
+            if (tc == null) { base.SetBoundsCore(x, y, width, height, specified); return; }
+            var r = tc.DisplayRectangle;
+            base.SetBoundsCore(r.X, r.Y, r.Width, r.Height, BoundsSpecified.All);
+        }
     }
 
     public class XtraTabPageCollection : List<XtraTabPage>

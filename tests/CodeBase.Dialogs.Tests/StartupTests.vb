@@ -2,8 +2,17 @@ Imports CodeBase
 
 ' The start-up dialog as the host shows it at its start, driven through its own controls.
 Public Class StartupTests
+    Implements IDisposable
 
     Private Shared ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "Startup Tests")
+    Private ReadOnly SavedEmptyValue As String = EMPTY_VALUE
+
+    ' The other tests' model keeps the program's state as it was: empty value, language, unit system.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        EMPTY_VALUE = SavedEmptyValue
+        LanguageObj = New CLanguage
+        ParameterData.UnitSystem = Units.unitsystemEnum.unitsystemBoth
+    End Sub
 
     ' What the host has when it shows the dialog: its units (both systems, US defaults, all units),
     ' its settings file, one pipe material, one recently used fluid (water at 1 atm, 70 deg. F,
@@ -64,12 +73,27 @@ Public Class StartupTests
         End Using
     End Sub
 
+    ' Water with no pressure given: the dialog asks for it and stays open, returning nothing yet.
+    <Fact>
+    Public Sub FastTrack_WaterWithoutPressure_KeepsTheDialogOpen()
+        StartHost()
+        Using Dialog As New StartupControl, Answer As Timer = CloseMessages()
+            Dialog.Show()
+            Dialog.OPT_Water.Checked = True
+            Dialog.TXT_Temperature.Text = "70"
+            Dialog.BTN_BuildModel.PerformClick()
+            Assert.Equal(DialogResult.None, Dialog.DialogResult)
+            Assert.True(Dialog.Visible)
+        End Using
+    End Sub
+
     ' Modeling preferences: metric units, common only, the pipe material and French (its language
     ' file beside the program) remembered: the program takes them and its settings file holds them.
     <Fact>
     Public Sub Preferences_Remember_WritesUnitsMaterialAndLanguageIntoTheSettings()
         StartHost()
-        File.WriteAllText(BuildFilePath("FRENCH.XML", 1, 0), "<Language><Phrase Group=""2"" English=""Units"">Unités</Phrase></Language>")
+        Dim French = BuildFilePath("FRENCH.XML", 1, 0)
+        File.WriteAllText(French, "<Language><Phrase Group=""2"" English=""Units"">Unités</Phrase></Language>")
         Using Dialog As New StartupControl, Answer As Timer = CloseMessages()
             Dialog.Show()
             Dialog.BTN_Modify.PerformClick()
@@ -80,6 +104,7 @@ Public Class StartupTests
             Dialog.BTN_RememberPreferences.PerformClick()
             Assert.False(Dialog.PNL_ModelingPrefContainer.Visible)
         End Using
+        File.Delete(French)
         Assert.Equal(Units.unitsystemEnum.unitsystemMetric, CType(ParameterData.UnitSystem, Units.unitsystemEnum))
         Assert.Equal("Steel", ParameterData.DefaultMaterial)
         Assert.Equal("Unités", LanguageObj.GetLangString(LangGroupEnum.langgroupGENERAL, "Units"))

@@ -1,42 +1,26 @@
 ''' <summary>
-''' The system properties dialog's main job through its own methods, as the host opens it
-''' (ShowSystemData): the standard database, one of its fluids at a temperature and pressure, its
-''' properties calculated, and OK writes them into SystemData.
+''' The system properties dialog's jobs through its own methods, as the host opens it: the standard
+''' database's water at a temperature, its properties calculated, and OK writes them into SystemData.
 ''' </summary>
+<Collection("Model")>
 Public Class SystemPropertiesJobTests
 
-    ''' <summary>A standard-database fluid whose properties are straight lines in deg. C.</summary>
-    Private Shared Function LinearFluid() As CFluid
-        LinearFluid = New CFluid
-        With LinearFluid
-            .FluidName = "Test Water" : .FluidType = FLUIDDBAFTSTANDARD
-            .TemperatureUnits = "deg. C" : .MinTemp = 0 : .MaxTemp = 100
-            .DensityUnits = "kg/m3" : .ViscosityUnits = "centipoise" : .VaporPressureUnits = "kPa" : .BulkModulusUnits = "kPa"
-            .DensityCurveFitType = -3 : .DensityConstant(0) = 1000 : .DensityConstant(1) = -0.5F
-            .ViscosityCurveFitType = -3 : .ViscosityConstant(0) = 2 : .ViscosityConstant(1) = -0.01F
-            .VaporPressureCurveFitType = -3 : .VaporPressureConstant(0) = 1 : .VaporPressureConstant(1) = 0.1F
-            .BulkModulusCurveFitType = -3 : .BulkModulusConstant(0) = 2000000
-        End With
-    End Function
-
-    <Fact>
-    Public Sub StandardFluidAtTemperatureAndPressureIsAcceptedIntoSystemData()
+    ''' <summary>The host's model: units, the standard database beside the program, one pipe and a user-specified system fluid.</summary>
+    Private Shared Sub NewModel()
+        EMPTY_VALUE = "None"
         SetVersionInfo()
         SetRegionalSettings()
         SetUpUnitArray()
         ReDim ParameterData.PreferredUnits(37)
         LoadUnitPrefDefaults()
-        Dim FileName As String = Path.Combine(Path.GetTempPath(), "SystemPropertiesJobTests.dat")
-        File.Delete(FileName)
         CompData.NumCustomFluids = 0
         ReDim CompData.CustomFluidObj(0)
         CompData.DatabaseObj.RemoveRange(1, CompData.DatabaseObj.Count - 1)
-        CUSTOM.OpenCustomFluidDatabase(FileName, 0)
-        CUSTOM.AddCustomFluid(LinearFluid())
+        CUSTOM.OpenCustomFluidDatabase(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "StandardFluids.dat"), 1)
         With SystemData
             .NumberOfProjectFluids = 1
             ReDim .ProjectFluid(1)
-            .ProjectFluid(1) = New CFluid With {.FluidType = FLUIDDBUNSPECIFIED}
+            .ProjectFluid(1) = New CFluid With {.FluidName = "User Specified", .FluidType = FLUIDDBUNSPECIFIED}
             .TemperatureUnits = "deg. C" : .PressureUnits = "atm"
             .DensityUnits = "kg/m3" : .ViscosityUnits = "centipoise" : .VaporPressureUnits = "kPa" : .BulkModulusUnits = "kPa"
             .AmbientPressure = 1 : .AmbientPressureUnits = "atm" : .AmbientPressSubZeroDensityUnits = "kg/m3"
@@ -44,17 +28,82 @@ Public Class SystemPropertiesJobTests
             .Gravity = 1 : .ReTransLam = 2300 : .ReTransTurb = 4000
             .ViscosityData = New CViscosityModel
         End With
+        ReDim PipeObj(1)
+        PipeObj(1) = New CPipe With {.Defined = True, .Number = 1, .ID = 6, .IDUnits = "inches", .Length = 100, .LengthUnits = "feet", .FluidIndex = 1, .FluidName = "User Specified"}
+        MaxPipeIndex = 1
+    End Sub
 
+    ''' <summary>As the user does: the standard database, its water added to the model, 20 deg. C, Calculate.</summary>
+    Private Shared Sub ChooseStandardWater(ByVal Dialog As SystemPropertiesForm_Fathom)
+        Dialog.OPT_Database_AFTStandard.Checked = True
+        Dialog.LVW_AvailableFluids.FindItemWithText("Water at 1 atm").Selected = True
+        Dialog.BTN_Add.PerformClick()
+        Dialog.CMB_TemperatureUnits.AFTListSetSelectedItem("deg. C")
+        Dialog.CMB_DensityUnits.AFTListSetSelectedItem("kg/m3")
+        Dialog.CMB_VaporPressureUnits.AFTListSetSelectedItem("kPa")
+        Dialog.TXT_Temperature.Text = "20"
+        Dialog.BTN_Calculate.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub PipeFluidIsTheStandardWater()
+        NewModel()
+        Using Dialog As New SystemPropertiesForm_Fathom
+            AddHandler Dialog.Shown, Sub()
+                                         ChooseStandardWater(Dialog)
+                                         Dialog.BTN_OK.PerformClick()
+                                     End Sub
+            Dialog.ShowPipeFluid(PipeObj(1))
+        End Using
+        With PipeObj(1)
+            Assert.Equal("Water at 1 atm", .FluidName)
+            Assert.Equal(998.2, .FluidDensity, 0)
+            Assert.Equal("kg/m3", .FluidDensityUnits)
+            Assert.Equal(1.0, .FluidViscosity, 1)
+        End With
+        Assert.Equal("User Specified", SystemData.ProjectFluid(1).FluidName)
+    End Sub
+
+    ''' <summary>The fluid group form: a group used as a fluid group gets its fluid through the system properties dialog.</summary>
+    <Fact>
+    Public Sub GroupGetsItsOwnFluid()
+        NewModel()
+        WkspGroups = New CGroupManager
+        WkspGroups.AddGroup("Loop").PipeList.Add(1)
+        Dim Driver As New Timer With {.Interval = 50}
+        AddHandler Driver.Tick, Sub()
+                                    For Each Open As Form In Application.OpenForms
+                                        Dim Fluid As SystemPropertiesForm_Fathom = TryCast(Open, SystemPropertiesForm_Fathom)
+                                        If Fluid Is Nothing OrElse Not Fluid.Visible Then Continue For
+                                        Driver.Stop()
+                                        ChooseStandardWater(Fluid)
+                                        Fluid.BTN_OK.PerformClick()
+                                        Exit For
+                                    Next
+                                End Sub
+        Using Groups As New FluidGroupForm
+            AddHandler Groups.Shown, Sub()
+                                         Groups.GRD_Groups.Cell(Global.C1.Win.C1FlexGrid.Classic.CellPropertySettings.flexcpChecked, 1, 0, 1, 0) = Global.C1.Win.C1FlexGrid.Classic.CellCheckedSettings.flexChecked
+                                         Driver.Start()
+                                         GetType(FluidGroupForm).GetMethod("GRD_Groups_CellButtonClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Groups, {Groups.GRD_Groups, New Global.C1.Win.C1FlexGrid.RowColEventArgs(1, 2)})
+                                         Groups.BTN_OK.PerformClick()
+                                     End Sub
+            Groups.ShowDialog()
+        End Using
+        Driver.Dispose()
+        Dim Group As CGroup = WkspGroups(1)
+        Assert.True(Group.Apply)
+        Assert.Equal("Water at 1 atm", Group.Fluidname)
+    End Sub
+
+    <Fact>
+    Public Sub StandardWaterAtTemperatureIsAcceptedIntoSystemData()
+        NewModel()
         Dim Shown As New Dictionary(Of String, String)
         Using Dialog As New SystemPropertiesForm_Fathom
             AddHandler Dialog.Shown,
                 Sub()
-                    Dialog.OPT_Database_AFTStandard.Checked = True
-                    Dialog.LVW_AvailableFluids.FindItemWithText("Test Water").Selected = True
-                    Dialog.BTN_Add.PerformClick()
-                    Dialog.TXT_Temperature.Text = "20"
-                    Dialog.TXT_Pressure.Text = "1"
-                    Dialog.BTN_Calculate.PerformClick()
+                    ChooseStandardWater(Dialog)
                     For Each Box As TextBox In {Dialog.TXT_Density, Dialog.TXT_Viscosity, Dialog.TXT_VaporPressure, Dialog.TXT_BulkModulus}
                         Shown(Box.Name) = Box.Text
                     Next
@@ -63,16 +112,157 @@ Public Class SystemPropertiesJobTests
             Dialog.ShowSystemData()
         End Using
 
-        Assert.Equal(990.0, CDbl(Shown("TXT_Density")), 1)
-        Assert.Equal(1.8, CDbl(Shown("TXT_Viscosity")), 3)
-        Assert.Equal(3.0, CDbl(Shown("TXT_VaporPressure")), 3)
-        Assert.Equal(2000000.0, CDbl(Shown("TXT_BulkModulus")), 0)
+        ' IAPWS water at 20 deg. C: 998.2 kg/m3, 1.002 cP, 2.339 kPa
+        Assert.Equal(998.2, CDbl(Shown("TXT_Density")), 0)
+        Assert.Equal(1.0, CDbl(Shown("TXT_Viscosity")), 1)
+        Assert.Equal(2.34, CDbl(Shown("TXT_VaporPressure")), 1)
         With SystemData
-            Assert.Equal("Test Water", .ProjectFluid(1).FluidName)
-            Assert.Equal(20.0F, .Temperature)
-            Assert.Equal(990.0, .Density, 1)
-            Assert.Equal(1.8, .Viscosity, 3)
+            Assert.Equal("Water at 1 atm", .ProjectFluid(1).FluidName)
+            Assert.Equal(998.2, .Density, 0)
+            Assert.Equal("kg/m3", .DensityUnits)
+            Assert.Equal(1.0, .Viscosity, 1)
+            Assert.Equal(2.34, .VaporPressure, 1)
         End With
+    End Sub
+
+    ''' <summary>
+    ''' Units of the entered properties: a user-specified density stays as typed when its units
+    ''' change and is written with them; a database fluid's calculated density is converted.
+    ''' </summary>
+    <Fact>
+    Public Sub EnteredDensityKeepsOrConvertsWithItsUnits()
+        NewModel()
+        Dim Converted As String = ""
+        Using Dialog As New SystemPropertiesForm_Fathom
+            AddHandler Dialog.Shown, Sub()
+                                         ChooseStandardWater(Dialog)
+                                         Dialog.CMB_DensityUnits.AFTListSetSelectedItem("lbm/ft3")
+                                         Converted = Dialog.TXT_Density.Text
+                                         Dialog.OPT_Database_Unspecified.Checked = True
+                                         Dialog.CMB_DensityUnits.AFTListSetSelectedItem("kg/m3")
+                                         Dialog.TXT_Density.Text = "1000"
+                                         Dialog.TXT_Viscosity.Text = "1"
+                                         Dialog.CMB_DensityUnits.AFTListSetSelectedItem("lbm/ft3")
+                                         Dialog.BTN_OK.PerformClick()
+                                     End Sub
+            Dialog.ShowSystemData()
+        End Using
+        Assert.Equal(62.32, CDbl(Converted), 2)
+        Assert.Equal(1000.0F, SystemData.Density)
+        Assert.Equal("lbm/ft3", SystemData.DensityUnits)
+    End Sub
+
+    ''' <summary>The rules the NSL grid and graph rest on: parameter names read back to their codes, 8V/D units, a head gradient in solver units.</summary>
+    <Fact>
+    Public Sub NSLParametersAndUnitsReadBack()
+        For Each Flow As Integer In {ParameterEnum.VolumetricFlowrate, ParameterEnum.MassFlowRate, ParameterEnum.FlowVelocity, ParameterEnum.ReducedVelocity}
+            Assert.Equal(Flow, JUNCTION.GetFlowTypeFromText(JUNCTION.FlowParameterText(Flow, 2)))
+        Next
+        For Each Pressure As Integer In {ParameterEnum.Head_Gradient, ParameterEnum.Pressure_Gradient, ParameterEnum.Pressure_Absolute}
+            Assert.Equal(Pressure, JUNCTION.GetPressureTypeFromText(JUNCTION.PressureParameterText(Pressure, 2, 2, False)))
+        Next
+        Assert.Equal(-1, JUNCTION.GetFlowTypeFromText("Wall Shear Stress"))
+        Assert.Equal(1.0, 60 * Convert_To_inverseseconds("1/min"), 6)
+        Assert.Equal(UNIT_TYPE_TIME_INVERSE, GetUnitFamilyIndexFromUnitName("1/hr"))
+        SetUpUnitArray()
+        Dim HeadGradient As New CRawDataSet With {.XUnits = "feet/sec"}
+        HeadGradient.YUnits(1) = "ft/100 ft"
+        HeadGradient.AddXYData(1, 2, 1, 0, False)
+        HeadGradient.SetupArraysInSolverUnits(-1, -1, -1)
+        Assert.Equal(0.02F, HeadGradient.YValueSolverUnits(1, 1), 5)
+    End Sub
+
+    ''' <summary>Velocity (feet/sec), head gradient (ft/100 ft) and regime of an NSL test in a 6 inch pipe: laminar, then turbulent.</summary>
+    Private Shared ReadOnly NSLTest As String() = {"1" & vbTab & "2" & vbTab & "Laminar", "2" & vbTab & "2.5" & vbTab & "Laminar", "3" & vbTab & "3" & vbTab & "Laminar",
+                                                   "4" & vbTab & "5" & vbTab & "Turbulent", "5" & vbTab & "7" & vbTab & "Turbulent", "6" & vbTab & "9.5" & vbTab & "Turbulent"}
+
+    <Fact>
+    Public Sub NSLScalingDataIsPastedGraphedAndScaledUp()
+        NewModel()
+        Dim Series As New List(Of DevExpress.XtraCharts.Series)
+        Using Owner As New SystemPropertiesForm_Fathom, Dialog As New NSLScalingForm
+            Dialog.SetupFormBeforeLoad()
+            Dialog.ShowData(SystemData.ProjectFluid(1), Owner)
+            AddHandler Dialog.Shown,
+                Sub()
+                    Dialog.CMB_InnerDiameterUnits.AFTListSetSelectedItem("inches")
+                    Dialog.TXT_InnerDiameter.Text = "6"
+                    Clipboard.SetText(String.Join(vbCrLf, NSLTest))
+                    Dialog.GRD_Data.Select(3, 1)
+                    Dialog.mPaste.PerformClick()
+                    Dialog.CHK_ScaleupPlots.Checked = True
+                    Dialog.OPT_PlotScaleUp_Single.Checked = True
+                    Dialog.CMB_GraphIDUnits.AFTListSetSelectedItem("inches")
+                    Dialog.TXT_GraphID.Text = "12"
+                    Dialog.BTN_Graph.PerformClick()
+                    Series.AddRange(Dialog.GRA_Curve.Series)
+                    Dialog.BTN_OK.PerformClick()
+                End Sub
+            Dialog.ShowDialog()
+        End Using
+        ' The test curve (six points and the transition between them), and the curve scaled to 12 inches:
+        ' a laminar point keeps its wall shear stress at the same 8V/D, a turbulent one falls by 2^-1.25 at the same velocity.
+        Assert.Equal(2, Series.Count)
+        Assert.Equal(7, Series(0).Points.Count)
+        Dim Test As List(Of DevExpress.XtraCharts.SeriesPoint) = Series(0).Points, Scaled As List(Of DevExpress.XtraCharts.SeriesPoint) = Series(1).Points
+        Assert.Equal(2 * Test(0).Argument, Scaled(0).Argument, 4)
+        Assert.Equal(Test(0).Values(0) / 2, Scaled(0).Values(0), 0)
+        Assert.Equal(Test(4).Argument, Scaled(2).Argument, 4)
+        Assert.Equal(Test(4).Values(0) * 2 ^ -1.25, Scaled(2).Values(0), 0)
+    End Sub
+
+    <Fact>
+    Public Sub NSLDataIsImportedFromAFileAndCleared()
+        NewModel()
+        Dim FileName As String = Path.Combine(Path.GetTempPath(), "NSLTest.txt")
+        File.WriteAllLines(FileName, Array.ConvertAll(NSLTest, Function(Line) Line.Replace(vbTab, ",")))
+        Dim Imported, Cleared As New List(Of String)
+        Using Owner As New SystemPropertiesForm_Fathom, Dialog As New NSLScalingForm
+            Dialog.SetupFormBeforeLoad()
+            Dialog.ShowData(SystemData.ProjectFluid(1), Owner)
+            AddHandler Dialog.Shown,
+                Sub()
+                    GetType(NSLScalingForm).GetMethod("ImportNSLDataFromFile", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Dialog, {Dialog.GRD_Data, FileName, sepTypeEnum.sepTypeComma, False, -1})
+                    For Row As Integer = 3 To 8
+                        Imported.Add(Dialog.GRD_Data.get_TextMatrix(Row, 1) & " " & Dialog.GRD_Data.get_TextMatrix(Row, 2) & " " & Dialog.GRD_Data.get_TextMatrix(Row, 3))
+                    Next
+                    GetType(NSLScalingForm).GetMethod("ClearGrid", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Dialog, Nothing)
+                    Cleared.Add(Dialog.GRD_Data.get_TextMatrix(6, 1) & Dialog.GRD_Data.get_TextMatrix(6, 2) & " " & Dialog.GRD_Data.get_TextMatrix(6, 3))
+                    Dialog.BTN_Cancel.PerformClick()
+                End Sub
+            Dialog.ShowDialog()
+        End Using
+        Assert.Equal({"1 2 Laminar", "2 2.5 Laminar", "3 3 Laminar", "4 5 Turbulent", "5 7 Turbulent", "6 9.5 Turbulent"}, Imported)
+        Assert.Equal({" Laminar"}, Cleared)
+    End Sub
+
+    <Fact>
+    Public Sub SlurryRawDataIsPastedFittedAndKept()
+        NewModel()
+        Dim Fit As String = ""
+        Using Owner As New SystemPropertiesForm_Fathom, Dialog As New SlurryMRawDataForm
+            Dialog.IsWaterSlurry = True
+            Dialog.ShowSlurryForm(Owner)
+            AddHandler Dialog.Shown,
+                Sub()
+                    ' (im-iw)/(Sm-Sw) = 10 V^-1.5; the last point is left out of the fit.
+                    Clipboard.SetText(String.Join(vbCrLf, {"1" & vbTab & "10", "2" & vbTab & "3.5355", "4" & vbTab & "1.25", "8" & vbTab & "0.4419", "16" & vbTab & "5"}))
+                    Dialog.GRD_Data.Select(2, 2)
+                    ' The edit menu's command, as a click on its Paste item raises it (Mono's PerformClick raises only the item's Click).
+                    GetType(SlurryMRawDataForm).GetMethod("mEditGrid_ItemClicked", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Dialog, {Dialog.mEditGrid, New ToolStripItemClickedEventArgs(Dialog.mPaste)})
+                    Dialog.GRD_Data.Cell(Global.C1.Win.C1FlexGrid.Classic.CellPropertySettings.flexcpChecked, 6, 1, 6, 1) = Global.C1.Win.C1FlexGrid.Classic.CellCheckedSettings.flexUnchecked
+                    Dialog.BTN_PerformCurveFit.PerformClick()
+                    Fit = Dialog.GRA_Curve.Titles(0).Text
+                    Dialog.BTN_OK.PerformClick()
+                End Sub
+            Assert.Equal(DialogResult.OK, Dialog.ShowDialog())
+            Assert.StartsWith("M = 1.5", Fit)
+            Assert.Equal(1.5, Dialog.SolidM, 2)
+            With Dialog.RawDataObj
+                Assert.Equal(5, .NumDataPoints)
+                Assert.Equal(-5.0F, .YValue(5, 1))
+            End With
+        End Using
     End Sub
 
 End Class
