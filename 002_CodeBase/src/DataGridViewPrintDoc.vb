@@ -113,6 +113,11 @@ Class DataGridViewPrintDoc
             If Not PrintedInputData Then
                 PrintInputData(e)
                 PrintedInputData = True
+                ' With each section on a new page, the results begin on the next page.
+                If MainForm.PrintSectionsOnNewPages AndAlso MainForm.PrintFormats(1).Use Then
+                    e.HasMorePages = True
+                    Exit Sub
+                End If
             End If
         End If
 
@@ -280,9 +285,9 @@ Class DataGridViewPrintDoc
     ''' </summary>
     Private Function PrintGrid(ByVal e As PrintPageEventArgs) As Boolean
         Dim FirstTime As Boolean = True
-        ' Page 1 starts from the reset state, with both ends at 0, so it advances to row 1 and
-        ' column 1. Later pages first print the block the previous page left pending.
-        If mPageCount = 1 Then FirstTime = False
+        ' The grid's first page starts from the reset state, with both ends at 0, so it advances to
+        ' row 1 and column 1. Later pages first print the block the previous page left pending.
+        If ColumnEnd = 0 Then FirstTime = False
         Do
             'print column headers
             If Not FirstTime Then
