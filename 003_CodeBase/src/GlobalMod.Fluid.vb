@@ -19,13 +19,13 @@ End Enum
 
 Partial Module GlobalMod
 
-    ''' <summary>The viscosity models of the system properties dialog's viscosity list.</summary>
+    ''' <summary>The viscosity models of the system properties dialog's viscosity list (the numbers its model page and checks select on).</summary>
     Friend Enum viscModelConsts
-        viscNewtonian
-        viscPowerLaw
-        viscBingham
-        viscWilsonAddieClift
-        viscSRC2Layer
+        viscNewtonian = 0
+        viscPowerLaw = 3
+        viscBingham = 4
+        viscWilsonAddieClift = 5
+        viscSRC2Layer = 7
     End Enum
 
 End Module

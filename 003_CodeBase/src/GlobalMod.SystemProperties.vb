@@ -33,12 +33,12 @@ Partial Module GlobalMod
 
     ''' <summary>CViscosityModel.ViscosityModel.</summary>
     Friend Const VISC_MODEL_NEWTONIAN As Integer = 0
-    Friend Const VISC_MODEL_NSLPOWER As Integer = 1
+    Friend Const VISC_MODEL_NSLPOWER As Integer = 4
     Friend Const VISC_MODEL_BECHINGHAM As Integer = 2
     Friend Const VISC_MODEL_ELLIS As Integer = 3
-    Friend Const VISC_MODEL_NSLTABLE As Integer = 4
-    Friend Const VISC_MODEL_SLURRY As Integer = 5
-    Friend Const VISC_MODEL_COMBINED As Integer = 6
+    Friend Const VISC_MODEL_NSLTABLE As Integer = 6
+    Friend Const VISC_MODEL_SLURRY As Integer = 1
+    Friend Const VISC_MODEL_COMBINED As Integer = 7
 
     ''' <summary>Indices into CViscosityModel.ViscosityConstant of the NSL power law.</summary>
     Friend Const NSL_POWER_COEFFICIENT As Integer = 1
@@ -207,15 +207,15 @@ End Class
 
 Partial Module PIPEMod
 
-    Friend ReadOnly ViscModelText() As String = {"Newtonian", "Power Law", "Bingham Plastic", "Wilson-Addie-Clift", "SRC Two Layer"}
+    Friend ReadOnly ViscModelText() As String = {"Newtonian", "Pulp Stock", "Burke-Humphries Stock", "Power Law", "Bingham Plastic", "Wilson-Addie-Clift", "Scaled Data", "SRC Two Layer"}
 
-    ''' <summary>Lists the viscosity models (the value of each is its viscModelConsts number); AllModels adds the settling slurry models.</summary>
+    ''' <summary>Lists the viscosity models in their order (the value of each is its number, so the list index is the model); AllModels adds the settling slurry models.</summary>
     Friend Sub Load_ViscModel_Text(ByVal Combo As AFTComboBox, ByVal AllModels As Boolean)
         Dim Model As Integer
         With Combo
             .BindStart()
-            For Model = viscModelConsts.viscNewtonian To If(AllModels, viscModelConsts.viscSRC2Layer, viscModelConsts.viscBingham)
-                .AFTListAdd(ViscModelText(Model), Model)
+            For Model = viscModelConsts.viscNewtonian To viscModelConsts.viscSRC2Layer
+                If AllModels OrElse (Model <> viscModelConsts.viscWilsonAddieClift And Model <> viscModelConsts.viscSRC2Layer) Then .AFTListAdd(ViscModelText(Model), Model)
             Next
             .BindEnd()
         End With
@@ -253,13 +253,13 @@ End Enum
 Friend Enum viscositymodelTypeEnum
     viscmodelNotSet = -1
     viscmodelConstant = 0
-    viscmodelNSL = 1
-    viscmodelPower = 2
-    viscmodelPowerLaw = 3
-    viscmodelNSLSimple = 4
+    viscmodelNSL = 6
+    viscmodelPower = 3
+    viscmodelPowerLaw = 4
+    viscmodelNSLSimple = 7
     viscmodelNSLScaleUp = 5
-    viscmodelCAF = 6
-    viscmodelLMH = 7
+    viscmodelCAF = 1
+    viscmodelLMH = 2
 End Enum
 
 Friend Enum VISCOSITYMODEL

@@ -125,6 +125,26 @@ Public Class SystemPropertiesJobTests
         End With
     End Sub
 
+    ''' <summary>A viscosity model picked from the list shows its own page; the scaled data model shows the button to the NSL dialog.</summary>
+    <Fact>
+    Public Sub ViscosityModelShowsItsPage()
+        NewModel()
+        Dim Shown As New List(Of String)
+        Using Dialog As New SystemPropertiesForm_Fathom
+            AddHandler Dialog.Shown,
+                Sub()
+                    Dialog.SSTab.SelectedTabPage = Dialog.SSTab_ViscosityModel
+                    For Each Model As String In {"Power Law", "Pulp Stock", "Scaled Data"}
+                        Dialog.CMB_ViscModel.AFTListSetSelectedItem(Model)
+                        Shown.Add(Model & ": " & Dialog.FRM_Nonnewtonian.Visible & " " & Dialog.IMG_PowerLaw.Visible & " " & Dialog.FRM_PulpStock.Visible & " " & Dialog.BTN_EnterScaledData.Visible)
+                    Next
+                    Dialog.BTN_Cancel.PerformClick()
+                End Sub
+            Dialog.ShowSystemData()
+        End Using
+        Assert.Equal({"Power Law: True True False False", "Pulp Stock: False False True False", "Scaled Data: False False False True"}, Shown)
+    End Sub
+
     ''' <summary>
     ''' Units of the entered properties: a user-specified density stays as typed when its units
     ''' change and is written with them; a database fluid's calculated density is converted.
@@ -217,11 +237,14 @@ Public Class SystemPropertiesJobTests
         Dim FileName As String = Path.Combine(Path.GetTempPath(), "NSLTest.txt")
         File.WriteAllLines(FileName, Array.ConvertAll(NSLTest, Function(Line) Line.Replace(vbTab, ",")))
         Dim Imported, Cleared As New List(Of String)
+        ' Stored reduced-velocity (8V/D) data read back with their parameter and units.
+        SystemData.ProjectFluid(1).NSLScaleData.XUnits = "1/min"
         Using Owner As New SystemPropertiesForm_Fathom, Dialog As New NSLScalingForm
             Dialog.SetupFormBeforeLoad()
             Dialog.ShowData(SystemData.ProjectFluid(1), Owner)
             AddHandler Dialog.Shown,
                 Sub()
+                    Imported.Add(Dialog.GRD_Data.get_TextMatrix(1, 1) & " " & Dialog.GRD_Data.get_TextMatrix(2, 1))
                     GetType(NSLScalingForm).GetMethod("ImportNSLDataFromFile", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Dialog, {Dialog.GRD_Data, FileName, sepTypeEnum.sepTypeComma, False, -1})
                     For Row As Integer = 3 To 8
                         Imported.Add(Dialog.GRD_Data.get_TextMatrix(Row, 1) & " " & Dialog.GRD_Data.get_TextMatrix(Row, 2) & " " & Dialog.GRD_Data.get_TextMatrix(Row, 3))
@@ -232,7 +255,7 @@ Public Class SystemPropertiesJobTests
                 End Sub
             Dialog.ShowDialog()
         End Using
-        Assert.Equal({"1 2 Laminar", "2 2.5 Laminar", "3 3 Laminar", "4 5 Turbulent", "5 7 Turbulent", "6 9.5 Turbulent"}, Imported)
+        Assert.Equal({"Reduced Velocity (8V/D) 1/min", "1 2 Laminar", "2 2.5 Laminar", "3 3 Laminar", "4 5 Turbulent", "5 7 Turbulent", "6 9.5 Turbulent"}, Imported)
         Assert.Equal({" Laminar"}, Cleared)
     End Sub
 
