@@ -30,6 +30,8 @@ Module HostExample
         EMPTY_VALUE = "None"
         SetVersionInfo()
         SetRegionalSettings()
+        ' As the program's start does: the search paths of the Control.aft beside it (the Tornevia data folder).
+        SetupGlobalPaths()
         SetUpUnitArray()
         ReDim ParameterData.PreferredUnits(37)
         LoadUnitPrefDefaults()
