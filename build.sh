@@ -24,6 +24,7 @@ projects=(
   stubs/C1.Win.C1FlexGrid/C1.Win.C1FlexGrid.csproj
   stubs/C1.Win.C1FlexGrid.Classic/C1.Win.C1FlexGrid.Classic.csproj
   stubs/ArrowAPIService/ArrowAPIService.csproj
+  stubs/System.Windows.Forms.DataVisualization/System.Windows.Forms.DataVisualization.csproj
   004_IQTransfer/src/IQTransfer.vbproj
   001_CodeBase/src/eLManager.csproj
   002_CodeBase/src/CodeBase.vbproj
