@@ -215,9 +215,8 @@ namespace System.Windows.Forms.DataVisualization.Charting
                 foreach (var v in l.Y.Ticks) { float y = plot.Bottom - l.Y.Fraction(v) * plot.Height; g.DrawLine(grid, plot.Left, y, plot.Right, y); }
             }
 
-            // Series, clipped to the plot.
+            // Series, their lines clipped to the plot.
             var clip = g.Clip;
-            g.SetClip(plot);
             for (int i = 0; i < l.Series.Count; i++)
             {
                 var s = l.Series[i];
@@ -226,10 +225,14 @@ namespace System.Windows.Forms.DataVisualization.Charting
                 for (int k = 0; k < pts.Length; k++)
                     pts[k] = new PointF(plot.Left + l.X.Fraction(s.Points.X[k]) * plot.Width, plot.Bottom - sy.Fraction(s.Points.Y[k]) * plot.Height);
                 var color = s.Color.IsEmpty ? Palette[Series.IndexOf(s) % Palette.Length] : s.Color;
+                g.SetClip(plot);
                 if (pts.Length > 1) using (var pen = new Pen(color, 1)) g.DrawLines(pen, pts);
+                // A marker at the plot's edge is drawn whole.
+                float r = Math.Max(1, s.MarkerSize) / 2f;
+                g.SetClip(Rectangle.Inflate(plot, (int)r + 1, (int)r + 1));
                 if (s.MarkerStyle != MarkerStyle.None)
                     using (var brush = new SolidBrush(s.MarkerColor.IsEmpty ? color : s.MarkerColor))
-                        foreach (var p in pts) DrawMarker(g, brush, s.MarkerStyle, p, Math.Max(1, s.MarkerSize) / 2f);
+                        foreach (var p in pts) DrawMarker(g, brush, s.MarkerStyle, p, r);
             }
             g.Clip = clip;
 
