@@ -381,8 +381,9 @@ Friend Class CPViewMain
         If sender Is MNU_File_PrintPreview Then
             PrintOutput(True)
         Else
-            PrintDialog()
-            PrintOutput(False)
+            Dim Accepted As Boolean
+            PrintDialog(Accepted)
+            If Accepted Then PrintOutput(False)
         End If
     End Sub
 

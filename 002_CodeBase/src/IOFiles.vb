@@ -289,7 +289,7 @@ InPropErr:
 
     End Sub
 
-    Friend Sub PrintDialog()
+    Friend Sub PrintDialog(ByRef Accepted As Boolean)
 
         'Displays printer selection options.
 
@@ -307,6 +307,7 @@ InPropErr:
         'Now read the result, and do the right thing...
         If result = DialogResult.OK Then
             Cursor.Current = Cursors.Default
+            Accepted = True
             Exit Sub
         ElseIf result = DialogResult.Cancel Then
             Exit Sub
