@@ -147,6 +147,8 @@ Friend Class PrintPreviewForm
 		PrintDialog.Document = (CType(PrintDocument, System.Drawing.Printing.PrintDocument))
 		If (PrintDialog.ShowDialog = DialogResult.OK) Then
 			PrintDocument.PrinterSettings = PrintDialog.PrinterSettings
+			' Mono's preview control leaves its preview controller on the document: print to the printer.
+			PrintDocument.PrintController = New System.Drawing.Printing.StandardPrintController
 			PrintDocument.Print
 		End If
 	End Sub
