@@ -327,6 +327,39 @@ Public Class ViewerTests
     End Sub
 
     <Fact>
+    Public Sub Order_ShowsOnlyInTheDemoWithTheOrderingInformation()
+        Viewer.Start()
+        'This build is no demo (DemoType 0), so the menu is hidden; the test opens the form behind that check
+        Assert.False(MainForm.MNU_Help_Order.Available)
+        Dim Order As New OrderForm
+        Order.Show()
+        Assert.Equal(AFTAppName & " Ordering Information", Order.Text)
+        Assert.NotNull(Order.PIC_AppIcon.Image)
+        Order.BTN_Close.PerformClick()
+        Assert.True(Order.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub Help_OpensTheProgramsHelpFile()
+        Viewer.Start()
+        Dim Message As String = Nothing
+        Using Answer As New Timer With {.Interval = 100}
+            AddHandler Answer.Tick, Sub()
+                                        For Each Open As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                            If Not Open.GetType().Name.Contains("MessageBox") Then Continue For
+                                            Message = CStr(Open.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Open))
+                                            Open.Close()
+                                        Next
+                                    End Sub
+            Answer.Start()
+            MainForm.MNU_Help_Contents.PerformClick()
+        End Using
+        'The help file is not shipped: the program says which one it looked for, beside the program
+        Assert.Equal(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CPView3.chm").Replace("/", "\"), HelpFilePath.Replace("/", "\"))
+        Assert.Equal("Could not find a CPView3.chm file in your installation directory.", Message)
+    End Sub
+
+    <Fact>
     Public Sub Quit_WritesTheRecentFilesAndReleasesTheObjects()
         Viewer.Start()
         LastFile(0) = DosPath("quit.cpv")
