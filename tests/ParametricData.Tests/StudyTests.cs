@@ -220,8 +220,12 @@ namespace ParametricData.Tests
             var grid = model.CreateNewChartOrAddToExistingChart(SeriesTypes.Heatmap, Axis(0), Axis(1), true,
                 zDataSourceIndices: new List<int> { 1 }).Series[0];
 
-            var lineText = line.GetTextRepresentation(model, new List<int> { 1, 0 });
-            var gridText = grid.GetTextRepresentation(model, new List<int> { 0, 0 });
+            // Copying a chart's data passes the study's own current slice, which must not move.
+            var slice = new List<int> { 1, 0 };
+            var lineText = line.GetTextRepresentation(model, slice);
+            var gridText = grid.GetTextRepresentation(model, slice);
+
+            Assert.Equal(new List<int> { 1, 0 }, slice);
 
             Assert.EndsWith("X\tY" + Environment.NewLine + "10\t20" + Environment.NewLine + "20\t40" + Environment.NewLine + "40\t80" + Environment.NewLine, lineText);
             Assert.EndsWith("\t10\t20\t40" + Environment.NewLine + "1\t-9\t-19\t-39" + Environment.NewLine + "2\t-8\t-18\t-38" + Environment.NewLine, gridText);

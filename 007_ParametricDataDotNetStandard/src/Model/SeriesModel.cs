@@ -223,11 +223,12 @@ namespace ParametricDataDotNetStandard.Model
         }
 
         /// <summary>
-        /// Writes a tab-separated table for the current series. currentIndices is changed in place,
-        /// and the swept positions keep their last index afterwards.
+        /// Writes a tab-separated table for the current series. The swept positions are stepped in
+        /// a copy, so the caller's currentIndices (the study's current slice) stay as they were.
         /// </summary>
         public String GetTextRepresentation(ParametricStudyModel model, List<int> currentIndices)
         {
+            currentIndices = new List<int>(currentIndices);
             StringBuilder output = new StringBuilder();
 
             // XY charts produce two columns, X and Y. Other charts produce a grid with X values
