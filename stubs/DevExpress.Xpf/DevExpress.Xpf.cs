@@ -1,14 +1,19 @@
 // Stand-in for the DevExpress WPF controls (DevExpress.Xpf.Core, .Grid, .Editors, .Ribbon and the
-// SVG images of DevExpress.Utils): the types and members that the Viewer's code and XAML use, built
-// on the plain WPF controls. The message-box service shows a WPF message box and the document
-// service opens each document in its own window.
+// SVG images of DevExpress.Utils, the event-to-command behaviour of DevExpress.Mvvm.UI): the types
+// and members that the Viewer's code and XAML use, built on the plain WPF controls. The message-box
+// service shows a WPF message box and the document service opens each document in its own window;
+// the ribbon is a tab control, the tree list a tree view built from its rows' key and parent fields.
 using System;
 using System.Collections;
 using System.Collections.Generic;
 using System.ComponentModel;
 using System.Linq;
 using System.Windows;
+using System.Collections.Specialized;
+using System.Reflection;
 using System.Windows.Controls;
+using System.Windows.Data;
+using System.Windows.Input;
 using System.Windows.Markup;
 using System.Windows.Media;
 using System.Windows.Media.Imaging;
@@ -18,6 +23,76 @@ using DevExpress.Mvvm;
 [assembly: XmlnsDefinition("http://schemas.devexpress.com/winfx/2008/xaml/grid", "DevExpress.Xpf.Grid")]
 [assembly: XmlnsDefinition("http://schemas.devexpress.com/winfx/2008/xaml/editors", "DevExpress.Xpf.Editors")]
 [assembly: XmlnsDefinition("http://schemas.devexpress.com/winfx/2008/xaml/ribbon", "DevExpress.Xpf.Ribbon")]
+[assembly: XmlnsDefinition("http://schemas.devexpress.com/winfx/2008/xaml/mvvm", "DevExpress.Mvvm.UI")]
+
+namespace DevExpress.Mvvm.UI
+{
+    /// <summary>Runs its command each time the named event of the element it is attached to is raised.</summary>
+    public class EventToCommand : Freezable
+    {
+        public static readonly DependencyProperty CommandProperty =
+            DependencyProperty.Register(nameof(Command), typeof(ICommand), typeof(EventToCommand));
+
+        private DependencyObject _source;
+        private string _eventName;
+
+        public ICommand Command { get => (ICommand)GetValue(CommandProperty); set => SetValue(CommandProperty, value); }
+
+        public string EventName { get => _eventName; set { _eventName = value; Subscribe(); } }
+
+        internal void Attach(DependencyObject source)
+        {
+            _source = source;
+            Subscribe();
+        }
+
+        private void Subscribe()
+        {
+            if (_source is null || _eventName is null)
+            {
+                return;
+            }
+            EventInfo info = _source.GetType().GetEvent(_eventName);
+            MethodInfo handler = typeof(EventToCommand).GetMethod(nameof(OnEvent), BindingFlags.NonPublic | BindingFlags.Instance);
+            info.AddEventHandler(_source, Delegate.CreateDelegate(info.EventHandlerType, this, handler));
+        }
+
+        private void OnEvent(object sender, EventArgs e)
+        {
+            if (Command?.CanExecute(null) == true)
+            {
+                Command.Execute(null);
+            }
+        }
+
+        protected override Freezable CreateInstanceCore() => new EventToCommand();
+    }
+
+    /// <summary>Holds the behaviours of an element; those added are attached to it.</summary>
+    public static class Interaction
+    {
+        private static readonly DependencyProperty BehaviorsProperty = DependencyProperty.RegisterAttached(
+            "BehaviorsInternal", typeof(FreezableCollection<EventToCommand>), typeof(Interaction));
+
+        public static FreezableCollection<EventToCommand> GetBehaviors(DependencyObject element)
+        {
+            var behaviors = (FreezableCollection<EventToCommand>)element.GetValue(BehaviorsProperty);
+            if (behaviors is null)
+            {
+                behaviors = new FreezableCollection<EventToCommand>();
+                ((INotifyCollectionChanged)behaviors).CollectionChanged += (sender, e) =>
+                {
+                    foreach (EventToCommand behavior in e.NewItems ?? Array.Empty<EventToCommand>())
+                    {
+                        behavior.Attach(element);
+                    }
+                };
+                element.SetValue(BehaviorsProperty, behaviors);
+            }
+            return behaviors;
+        }
+    }
+}
 
 namespace DevExpress.Utils.Svg
 {
@@ -147,8 +222,11 @@ namespace DevExpress.Xpf.Core
         }
     }
 
-    /// <summary>Shows each document's view model in its own window, through DocumentTemplateSelector.</summary>
-    public class WindowedDocumentUIService : IDocumentManagerService, IDocumentOwner
+    /// <summary>
+    /// Shows each document's view model in its own window, through DocumentTemplateSelector. It
+    /// stands in the owner window's tree, so its events can be bound to the window's view model.
+    /// </summary>
+    public class WindowedDocumentUIService : FrameworkElement, IDocumentManagerService, IDocumentOwner
     {
         /// <summary>
         /// A document in its own window. Closing asks the content first (unless forced); a document
@@ -169,7 +247,16 @@ namespace DevExpress.Xpf.Core
                     Content = content,
                     ContentTemplateSelector = owner.DocumentTemplateSelector,
                 };
-                _window.Activated += (sender, e) => owner.ActiveDocument = this;
+                // The user's activating a window makes it the active document, then gives it focus.
+                _window.Activated += (sender, e) =>
+                {
+                    if (!ReferenceEquals(owner.ActiveDocument, this))
+                    {
+                        owner.ActiveDocument = this;
+                        owner.ActiveDocumentChanged?.Invoke(owner, EventArgs.Empty);
+                    }
+                    owner.DocumentGotFocus?.Invoke(owner, EventArgs.Empty);
+                };
                 _window.Closing += (sender, e) =>
                 {
                     if (!_forcing)
@@ -180,9 +267,14 @@ namespace DevExpress.Xpf.Core
                     {
                         e.Cancel = true;
                         _window.Hide();
+                        ReportClosedByUser();
                     }
                 };
-                _window.Closed += (sender, e) => Destroy();
+                _window.Closed += (sender, e) =>
+                {
+                    Destroy();
+                    ReportClosedByUser();
+                };
             }
 
             public object Id { get; set; }
@@ -233,10 +325,26 @@ namespace DevExpress.Xpf.Core
                 (Content as IDocumentContent)?.OnDestroy();
                 _owner.Remove(this);
             }
+
+            /// <summary>A window the user closed (not one closed by code) is reported once it is hidden or destroyed.</summary>
+            private void ReportClosedByUser()
+            {
+                if (!_forcing)
+                {
+                    _owner.DocumentClosed?.Invoke(_owner, EventArgs.Empty);
+                }
+            }
         }
 
         private readonly List<Document> _documents = new List<Document>();
         private IDocument _activeDocument;
+
+        /// <summary>The user made another document active.</summary>
+        public event EventHandler ActiveDocumentChanged;
+        /// <summary>A document's window was activated.</summary>
+        public event EventHandler DocumentGotFocus;
+        /// <summary>The user closed a document.</summary>
+        public event EventHandler DocumentClosed;
 
         public Window OwnerWindow { get; set; }
         public DataTemplateSelector DocumentTemplateSelector { get; set; }
@@ -286,6 +394,78 @@ namespace DevExpress.Xpf.Core
 
 namespace DevExpress.Xpf.Grid
 {
+    /// <summary>
+    /// A tree of the flat rows in ItemsSource: a row goes under the row whose KeyFieldName value equals
+    /// its ParentFieldName value (parents come first), each node is expanded as its
+    /// ExpandStateFieldName says and shown with ItemTemplate; SelectedItem is the selected row.
+    /// </summary>
+    public class TreeListControl : ContentControl
+    {
+        public static readonly DependencyProperty ItemsSourceProperty = DependencyProperty.Register(
+            nameof(ItemsSource), typeof(IEnumerable), typeof(TreeListControl), new PropertyMetadata((d, e) => ((TreeListControl)d).Build()));
+
+        public static readonly DependencyProperty SelectedItemProperty = DependencyProperty.Register(
+            nameof(SelectedItem), typeof(object), typeof(TreeListControl),
+            new FrameworkPropertyMetadata(null, FrameworkPropertyMetadataOptions.BindsTwoWayByDefault, (d, e) => ((TreeListControl)d).Select(e.NewValue)));
+
+        private readonly TreeView _tree = new TreeView();
+
+        public TreeListControl()
+        {
+            Content = _tree;
+            _tree.SelectedItemChanged += (sender, e) => SelectedItem = (_tree.SelectedItem as TreeViewItem)?.DataContext;
+        }
+
+        public IEnumerable ItemsSource { get => (IEnumerable)GetValue(ItemsSourceProperty); set => SetValue(ItemsSourceProperty, value); }
+        public object SelectedItem { get => GetValue(SelectedItemProperty); set => SetValue(SelectedItemProperty, value); }
+        public string KeyFieldName { get; set; }
+        public string ParentFieldName { get; set; }
+        public string ExpandStateFieldName { get; set; }
+        public DataTemplate ItemTemplate { get; set; }
+
+        private void Build()
+        {
+            _tree.Items.Clear();
+            Dictionary<object, TreeViewItem> nodes = new Dictionary<object, TreeViewItem>();
+            foreach (object row in ItemsSource ?? Array.Empty<object>())
+            {
+                TreeViewItem node = new TreeViewItem { Header = row, HeaderTemplate = ItemTemplate, DataContext = row };
+                if (ExpandStateFieldName is not null)
+                {
+                    node.SetBinding(TreeViewItem.IsExpandedProperty, new Binding(ExpandStateFieldName) { Mode = BindingMode.TwoWay });
+                }
+                nodes[Field(row, KeyFieldName)] = node;
+                object parentKey = Field(row, ParentFieldName);
+                if (parentKey is not null && nodes.TryGetValue(parentKey, out TreeViewItem parent))
+                {
+                    parent.Items.Add(node);
+                }
+                else
+                {
+                    _tree.Items.Add(node);
+                }
+            }
+        }
+
+        private static object Field(object row, string name) => row.GetType().GetProperty(name)?.GetValue(row) ?? string.Empty;
+
+        private void Select(object row)
+        {
+            TreeViewItem node = Nodes(_tree.Items).FirstOrDefault(item => ReferenceEquals(item.DataContext, row));
+            if (node is not null)
+            {
+                node.IsSelected = true;
+            }
+            else if (_tree.SelectedItem is TreeViewItem selected)
+            {
+                selected.IsSelected = false;
+            }
+        }
+
+        private static IEnumerable<TreeViewItem> Nodes(ItemCollection items)
+            => items.OfType<TreeViewItem>().SelectMany(item => new[] { item }.Concat(Nodes(item.Items)));
+    }
+
     /// <summary>A grid over a DataGrid: PopulateColumns makes one column for each field of the items.</summary>
     public class GridControl : DataGrid
     {
@@ -309,20 +489,41 @@ namespace DevExpress.Xpf.Editors
     {
         public event EditValueChangedEventHandler EditValueChanged;
 
+        /// <summary>Reported once the binding has written the new value to its source.</summary>
         protected override void OnValueChanged(double oldValue, double newValue)
         {
             base.OnValueChanged(oldValue, newValue);
-            EditValueChanged?.Invoke(this, new EditValueChangedEventArgs());
+            Dispatcher.BeginInvoke(new Action(() => EditValueChanged?.Invoke(this, new EditValueChangedEventArgs())));
         }
     }
 
-    /// <summary>A colour editor: ShowPopup opens a list of the named colours to pick from.</summary>
+    /// <summary>
+    /// A colour editor showing its colour: a click, or ShowPopup, opens a list of the named colours to
+    /// pick from. ColorChanged is reported once the binding has written the new colour to its source.
+    /// </summary>
     public class PopupColorEdit : ContentControl
     {
         public static readonly DependencyProperty ColorProperty = DependencyProperty.Register(
             nameof(Color), typeof(Color), typeof(PopupColorEdit),
             new FrameworkPropertyMetadata(Colors.Black, FrameworkPropertyMetadataOptions.BindsTwoWayByDefault,
-                (d, e) => ((PopupColorEdit)d).ColorChanged?.Invoke(d, new RoutedEventArgs())));
+                (d, e) => ((PopupColorEdit)d).OnColorChanged()));
+
+        private readonly Border _swatch = new Border
+        {
+            MinWidth = 32, MinHeight = 16, BorderBrush = Brushes.Gray, BorderThickness = new Thickness(1), Background = Brushes.Black,
+        };
+
+        public PopupColorEdit()
+        {
+            Content = _swatch;
+            MouseLeftButtonUp += (sender, e) => ShowPopup();
+        }
+
+        private void OnColorChanged()
+        {
+            _swatch.Background = new SolidColorBrush(Color);
+            Dispatcher.BeginInvoke(new Action(() => ColorChanged?.Invoke(this, new RoutedEventArgs())));
+        }
 
         public Color Color { get => (Color)GetValue(ColorProperty); set => SetValue(ColorProperty, value); }
 
@@ -352,10 +553,33 @@ namespace DevExpress.Xpf.Editors
 
 namespace DevExpress.Xpf.Ribbon
 {
+    /// <summary>Shows the pages of its categories as tabs; SelectedPageName is the name of the page shown.</summary>
     [ContentProperty(nameof(Categories))]
-    public class RibbonControl : Control
+    public class RibbonControl : TabControl
     {
+        public static readonly DependencyProperty SelectedPageNameProperty = DependencyProperty.Register(
+            nameof(SelectedPageName), typeof(string), typeof(RibbonControl),
+            new FrameworkPropertyMetadata(null, FrameworkPropertyMetadataOptions.BindsTwoWayByDefault,
+                (d, e) => ((RibbonControl)d).SelectedItem = ((RibbonControl)d).Items.OfType<RibbonPage>().FirstOrDefault(page => page.Name == (string)e.NewValue)));
+
         public List<RibbonPageCategoryBase> Categories { get; } = new List<RibbonPageCategoryBase>();
+
+        public string SelectedPageName { get => (string)GetValue(SelectedPageNameProperty); set => SetValue(SelectedPageNameProperty, value); }
+
+        public override void EndInit()
+        {
+            foreach (RibbonPage page in Categories.SelectMany(category => category.Pages))
+            {
+                Items.Add(page);
+            }
+            base.EndInit();
+        }
+
+        protected override void OnSelectionChanged(SelectionChangedEventArgs e)
+        {
+            base.OnSelectionChanged(e);
+            SelectedPageName = (SelectedItem as RibbonPage)?.Name;
+        }
     }
 
     [ContentProperty(nameof(Pages))]
@@ -366,5 +590,8 @@ namespace DevExpress.Xpf.Ribbon
 
     public class RibbonDefaultPageCategory : RibbonPageCategoryBase { }
 
-    public class RibbonPage : FrameworkElement { }
+    public class RibbonPage : TabItem
+    {
+        public object Caption { get => Header; set => Header = value; }
+    }
 }

@@ -5,7 +5,6 @@ using System.IO;
 using System.Security.Cryptography;
 using System.Text;
 using System.Windows;
-using System.Windows.Controls;
 using Viewer.Generic.SciChartWrapper;
 using Viewer.ViewModel.Main;
 
@@ -27,12 +26,10 @@ namespace Viewer.View
         {
             // The view models find the document and message-box services in the default service
             // container; they are registered before the view model loads a study from the arguments.
+            // The document service stands in this window's markup, where its events are bound.
             ServiceContainer.Default.RegisterService(new DXMessageBoxService());
-            ServiceContainer.Default.RegisterService(new WindowedDocumentUIService
-            {
-                OwnerWindow = this,
-                DocumentTemplateSelector = (DataTemplateSelector)FindResource("ChildViewTemplateSelector")
-            });
+            DocumentService.OwnerWindow = this;
+            ServiceContainer.Default.RegisterService(DocumentService);
             this.DataContext = new MainViewModel(startupArgs);
         }
 
