@@ -553,14 +553,16 @@ namespace DevExpress.Xpf.Editors
 
 namespace DevExpress.Xpf.Ribbon
 {
-    /// <summary>Shows the pages of its categories as tabs; SelectedPageName is the name of the page shown.</summary>
+    /// <summary>
+    /// Shows the pages of its categories as tabs; SelectedPageName is the name of the page shown (a
+    /// name of no page leaves the page shown as it is).
+    /// </summary>
     [ContentProperty(nameof(Categories))]
     public class RibbonControl : TabControl
     {
         public static readonly DependencyProperty SelectedPageNameProperty = DependencyProperty.Register(
             nameof(SelectedPageName), typeof(string), typeof(RibbonControl),
-            new FrameworkPropertyMetadata(null, FrameworkPropertyMetadataOptions.BindsTwoWayByDefault,
-                (d, e) => ((RibbonControl)d).SelectedItem = ((RibbonControl)d).Items.OfType<RibbonPage>().FirstOrDefault(page => page.Name == (string)e.NewValue)));
+            new FrameworkPropertyMetadata(null, FrameworkPropertyMetadataOptions.BindsTwoWayByDefault, (d, e) => ((RibbonControl)d).ShowPage((string)e.NewValue)));
 
         public List<RibbonPageCategoryBase> Categories { get; } = new List<RibbonPageCategoryBase>();
 
@@ -573,6 +575,15 @@ namespace DevExpress.Xpf.Ribbon
                 Items.Add(page);
             }
             base.EndInit();
+        }
+
+        private void ShowPage(string name)
+        {
+            RibbonPage page = Items.OfType<RibbonPage>().FirstOrDefault(item => item.Name == name);
+            if (page is not null)
+            {
+                SelectedItem = page;
+            }
         }
 
         protected override void OnSelectionChanged(SelectionChangedEventArgs e)
