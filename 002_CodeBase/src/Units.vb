@@ -396,6 +396,8 @@ Partial Module Units
                 GetConversionFactor = Convert_to_FPS(oldUnits) / Convert_to_FPS(NewUnits)
             Case Is = UNIT_VOLUMETRIC_FLOW
                 GetConversionFactor = Convert_To_CFS(oldUnits) / Convert_To_CFS(NewUnits)
+            Case UNIT_TYPE_PRES_ABS
+                GetConversionFactor = Convert_To_psiaOLD(oldUnits) / Convert_To_psiaOLD(NewUnits)
             Case Is = UNIT_MASS
                 GetConversionFactor = Convert_To_lbm_s(oldUnits) / Convert_To_lbm_s(NewUnits)
             ' Only temperature differences fit here, because a plain ratio cannot carry the offset

@@ -259,6 +259,41 @@ Public Class SystemPropertiesJobTests
         Assert.Equal({" Laminar"}, Cleared)
     End Sub
 
+    ''' <summary>
+    ''' A power-law fluid (K = 2 Pa-sec^0.5, n = 0.5, 1000 kg/m3) in a 5 cm pipe, laminar: flow (gal/min) and wall shear stress (psia).
+    ''' The power-law correlation fitted to it passes through its first and last points.
+    ''' </summary>
+    <Fact>
+    Public Sub NSLPowerLawCorrelationPassesThroughItsData()
+        NewModel()
+        Dim PowerLawTest As String() = {"10" & vbTab & "0.002325" & vbTab & "Laminar", "20" & vbTab & "0.003289" & vbTab & "Laminar",
+                                        "40" & vbTab & "0.004651" & vbTab & "Laminar", "80" & vbTab & "0.006577" & vbTab & "Laminar"}
+        Dim Series As New List(Of DevExpress.XtraCharts.Series)
+        Using Owner As New SystemPropertiesForm_Fathom, Dialog As New NSLScalingForm
+            Dialog.SetupFormBeforeLoad()
+            Dialog.ShowData(SystemData.ProjectFluid(1), Owner)
+            AddHandler Dialog.Shown,
+                Sub()
+                    Dialog.CMB_InnerDiameterUnits.AFTListSetSelectedItem("cm")
+                    Dialog.TXT_InnerDiameter.Text = "5"
+                    Clipboard.SetText(String.Join(vbCrLf, PowerLawTest))
+                    Dialog.GRD_Data.Select(3, 1)
+                    Dialog.mPaste.PerformClick()
+                    Dialog.BTN_Graph.PerformClick()
+                    Dialog.CHK_CrossPlotCorrelation.Checked = True
+                    Series.AddRange(Dialog.GRA_Curve.Series)
+                    Dialog.BTN_Cancel.PerformClick()
+                End Sub
+            Dialog.ShowDialog()
+        End Using
+        Dim Data As List(Of DevExpress.XtraCharts.SeriesPoint) = Series(0).Points, Line As List(Of DevExpress.XtraCharts.SeriesPoint) = Series.Last().Points
+        Assert.Equal("Power Law", Series.Last().Name)
+        Assert.Equal(Data.First().Argument, Line.First().Argument, 3)
+        Assert.InRange(Line.First().Values(0) / Data.First().Values(0), 0.97, 1.03)
+        Assert.Equal(Data.Last().Argument, Line.Last().Argument, 3)
+        Assert.InRange(Line.Last().Values(0) / Data.Last().Values(0), 0.97, 1.03)
+    End Sub
+
     <Fact>
     Public Sub SlurryRawDataIsPastedFittedAndKept()
         NewModel()
