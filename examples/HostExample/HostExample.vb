@@ -62,6 +62,7 @@ Module HostExample
             .NotchElevation = 5 : .NotchElevationUnits = "feet"
             .NotchWidth = 2 : .NotchWidthUnits = "feet"
             .SurfacePressure = 1 : .SurfacePressureUnits = "atm"
+            .UpstreamArea = 100 : .UpstreamAreaUnits = "feet2" : .DownstreamArea = 50 : .DownstreamAreaUnits = "feet2"
         End With
         JctObj(2) = NewJunction(2, ArrowAPI.GlobalDeclarationsJunctionTypeEnum.JET_PUMP, "Jet Pump")
         With JctObj(2).JJetPump
@@ -112,7 +113,12 @@ Module HostExample
             Case "startup"
                 Return ShowStartup()
             Case "diagnostics"
-                Return ShowVia("ModelDiagnostics", Nothing)
+                ' A model that is not defined: the dialog says so as it loads and disposes itself.
+                Try
+                    Return ShowVia("ModelDiagnostics", Nothing)
+                Catch ex As ObjectDisposedException
+                    Return DialogResult.Cancel
+                End Try
             Case "nfpa"
                 Return ShowVia("NFPAGroupSelectForm", Nothing)
             Case "pumpexchange"
