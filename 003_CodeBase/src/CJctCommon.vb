@@ -322,6 +322,8 @@ Friend Class CJctCommon
                 JJetPump.CopyJctTypeFrom(OtherJct)
             Case ArrowAPI.GlobalDeclarationsJunctionTypeEnum.VOLUME_BALANCE
                 JVolBal.CopyJctTypeFrom(OtherJct)
+            Case ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP
+                JPump.CopyJctTypeFrom(OtherJct)
         End Select
     End Sub
 

@@ -8,7 +8,7 @@
 ''' </summary>
 Module HostExample
 
-    Private ReadOnly Dialogs As String() = {"weir", "jetpump", "system", "pipefluid", "groupfluid", "groups", "startup", "diagnostics", "nfpa", "pumpexchange", "pumpgraph", "applypump", "iqwait", "thermallink"}
+    Private ReadOnly Dialogs As String() = {"weir", "jetpump", "system", "pipefluid", "groupfluid", "groups", "startup", "diagnostics", "nfpa", "pumpexchange", "pumpexport", "pumpgraph", "applypump", "iqwait", "thermallink"}
 
     Function Main(ByVal Args() As String) As Integer
         BuildModel()
@@ -20,8 +20,9 @@ Module HostExample
         End If
         Dim Result As DialogResult = OpenDialog(Name)
         Console.WriteLine(Name & ": " & Result.ToString())
-        ' The fluid group form writes the groups itself; its OK closes without a dialog result.
-        If Result = DialogResult.OK OrElse Name = "groups" Then PrintModel()
+        ' The fluid group form writes the groups itself, and the pump datasheet dialog closes through its Cancel
+        ' on both paths: their OK closes without a dialog result.
+        If Result = DialogResult.OK OrElse Name = "groups" OrElse Name = "pumpexchange" OrElse Name = "pumpexport" Then PrintModel()
         Return 0
     End Function
 
@@ -124,6 +125,13 @@ Module HostExample
             Case "pumpexchange"
                 AddPump()
                 Return ShowVia("AEXDataTransferForm", Nothing)
+            Case "pumpexport"
+                AddPump()
+                ' The host shows the export modeless; its message loop runs until the dialog closes.
+                Dim Export As New AEXDataTransferForm
+                Export.ShowExportPump()
+                Application.Run(Export)
+                Return Export.DialogResult
             Case "pumpgraph"
                 AddPump()
                 Dim Graph As New PumpGraphForm With {.FormJctObj = JctObj(3), .LocalCustomJctObj = New CCustomJct, .LocalPumpIndex = 3,
@@ -134,7 +142,12 @@ Module HostExample
                 AddPump()
                 OpenCustomFluidDatabase(IO.Path.Combine(IO.Path.GetTempPath(), "UserDatabase.dat"), 0)
                 Dim Suggest As New PumpSuggestForm
-                Suggest.Suggestions.Add(New CCustomJct With {.CustomName = "Suggested 4x3-10", .JctType = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP})
+                ' The suggested pump: its head in feet and one configuration, the curve of its raw data set.
+                Dim SuggestedPump As New CJctCommon
+                SuggestedPump.InitializeJctType(ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP)
+                SuggestedPump.JPump.PressureUnits = "feet"
+                SuggestedPump.JPump.AddConfig().RawDataFileName = "4x3-10 at 1780 rpm"
+                Suggest.Suggestions.Add(New CCustomJct With {.CustomName = "Suggested 4x3-10", .JctType = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP, .JctData = SuggestedPump})
                 Suggest.ValidRowTempIndex.Add(1)
                 Suggest.GRD_Pumps.Rows = 2 : Suggest.GRD_Pumps.Cols = 2
                 Suggest.GRD_Pumps.set_TextMatrix(1, 1, "Suggested 4x3-10")
@@ -278,6 +291,34 @@ Module HostExample
         Return CType(Activator.CreateInstance(DialogType, True), Form)
     End Function
 
+    ''' <summary>The pump's data that BuildData does not write: rated (design) flow or curves, their units, each configuration's curve fits.</summary>
+    Private Sub PrintPump(ByVal Pump As CJctPump)
+        With Pump
+            Console.WriteLine("  pump: " & If(.PumpType = 1, "design flow " & .DesignFlowHead & " " & .DesignFlowHeadUnits, "curves") &
+                "; flow in " & .FlowUnits & ", head in " & .PressureUnits & ", efficiency in " & .PowerUnits)
+            For c As Integer = 1 To .NumConfigs
+                Dim Config As CPumpConfiguration = .PumpConfig(c)
+                Console.WriteLine("  configuration " & c & If(Config.RawDataFileName <> "", " (" & Config.RawDataFileName & ")", "") &
+                    ": head [" & String.Join(" ", Enumerable.Range(0, Config.NumCurveFitConsts).Select(Function(k) Config.CurveFitConstant(k))) &
+                    "], efficiency [" & String.Join(" ", Enumerable.Range(0, Config.NumEffCurveFitConsts).Select(Function(k) Config.EffCurveFitConstant(k))) &
+                    "], NPSHR [" & String.Join(" ", Enumerable.Range(0, Config.NumNPSHCurveFitConsts).Select(Function(k) Config(k))) & "]")
+            Next
+        End With
+    End Sub
+
+    ''' <summary>A heat exchanger's results as the host's API gives them: the heat rate into its stream and the temperature of the pipe leaving it.</summary>
+    Private Sub PrintHeatExchanger(ByVal Exchanger As CJctCommon)
+        Dim Api As New AFTAPI.AFTAPIService
+        Dim Outlet As String = "ERR"
+        For p As Integer = 1 To MaxPipeIndex
+            If PipeObj(p).UpstreamJctIndex = Exchanger.JctIndex Then
+                Outlet = System.Xml.Linq.XElement.Parse(Api.AFTAPIGetPipeOutputValue(PipeObj(p).Number, AFTAPI.AFTAPIParameters.APIParamPipeOutput.TemperatureStagnationOutlet, "deg. R")).Descendants("value").First().Value
+            End If
+        Next
+        If Outlet <> "ERR" Then Outlet = FormatNumber(ConvertTemperature(CDbl(Outlet), "deg. R", "deg. F"), 2) & " deg. F"
+        Console.WriteLine("  heat exchanger: heat rate " & AFTAPI.AFTAPIService.HeatExchangers(Exchanger.Number).HeatRate & " Btu/s, outlet temperature " & Outlet)
+    End Sub
+
     ''' <summary>Prints the system fluid, the pipes, the junctions with their type data, and the groups.</summary>
     Sub PrintModel()
         With SystemData
@@ -293,6 +334,8 @@ Module HostExample
             With JctObj(i)
                 Console.WriteLine(.NumberAndName(True) & ": " & JunctionTypeText(.JctType) & ", elevation " & .Elevation & " " & .ElevationUnits & ", pipes " & .NumberOfPipes)
                 Console.WriteLine("  data: " & .BuildData(False, False))
+                If .JctType = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP Then PrintPump(.JPump)
+                If AFTAPI.AFTAPIService.HeatExchangers.ContainsKey(.Number) Then PrintHeatExchanger(JctObj(i))
             End With
         Next
         For i As Integer = 1 To WkspGroups.NumGroups

@@ -131,6 +131,43 @@ Public Class PumpExchangeTests
         End With
     End Function
 
+    ' A suggested pump applied to the model's pump junction (Change Junctions to Use Data, the
+    ' junction ticked, OK and Yes): the junction takes the suggested pump's configuration and units.
+    <Fact>
+    Public Sub SuggestedPumpAppliedToTheModelsPumpJunction()
+        NewPumpModel()
+        JctObj(3).JPump.AddConfig().CurveFitConstant(0) = 150
+        Dim Suggested As New CJctCommon
+        Suggested.InitializeJctType(ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP)
+        Suggested.JPump.PressureUnits = "meters"
+        Suggested.JPump.AddConfig().RawDataFileName = "4x3-10 curve"
+        ' The host has a user database open, which the dialog offers to add the pump to.
+        CUSTOM.OpenCustomFluidDatabase(Path.Combine(Path.GetTempPath(), "UserDatabase.dat"), 0)
+        Dim Suggest As New PumpSuggestForm
+        Suggest.Suggestions.Add(New CCustomJct With {.CustomName = "4x3-10", .JctType = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP, .JctData = Suggested})
+        Suggest.ValidRowTempIndex.Add(1)
+        Suggest.GRD_Pumps.Rows = 2 : Suggest.GRD_Pumps.Cols = 2
+        Suggest.GRD_Pumps.set_TextMatrix(1, 1, "4x3-10")
+        Dim Answer As New Timer With {.Interval = 200}
+        AddHandler Answer.Tick, Sub()
+                                    For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name.Contains("MessageBox")).ToList()
+                                        Box.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Yes" OrElse b.Text = "OK").PerformClick()
+                                    Next
+                                End Sub
+        Answer.Start()
+        Using Apply As New ApplySuggestedPumpDataForm
+            Apply.ShowApplyForm(Suggest)
+            Apply.Show()
+            Apply.CHK_Model.CheckState = CheckState.Checked
+            Apply.LST_PumpsInModel.SetItemChecked(0, True)
+            Apply.BTN_OK.PerformClick()
+        End Using
+        Answer.Dispose()
+        With JctObj(3).JPump
+            Assert.Equal({"meters", "1", "4x3-10 curve"}, {.PressureUnits, CStr(.NumConfigs), .PumpConfig(1).RawDataFileName})
+        End With
+    End Sub
+
     ' Export writes the loaded datasheet, with the model's rated results (none here: no solver),
     ' to the file named in the save dialog; importing that file gives the pump the same data, in
     ' the rated and the verification case, as the datasheet it came from.
