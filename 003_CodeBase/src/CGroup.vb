@@ -50,10 +50,10 @@ Friend Class CGroup
     End Sub
 
     ''' <summary>
-    ''' The group's pipes along the flow path to its spray junctions (type 16), from the source end
-    ''' on, as indexes into PipeObj after a leading 0. ErrorNumber: 0 done, 1 no spray in the group,
-    ''' 2 more than one path to a spray, 3 the sprays' paths start at different junctions, 4 a spray
-    ''' with no connected pipe of the group.
+    ''' The group's pipes along the flow path to its spray junctions (type 16), from each spray back
+    ''' to the source as the NFPA sheet lists them, as indexes into PipeObj after a leading 0.
+    ''' ErrorNumber: 0 done, 1 no spray in the group, 2 more than one path to a spray, 3 the sprays'
+    ''' paths start at different junctions, 4 a spray with no connected pipe of the group.
     ''' </summary>
     Public Sub BuildNFPAFlowPipeList(ByVal NumGroupPipes As Integer, ByRef PipeArray() As Integer, ByRef ErrorNumber As Integer)
         Dim Result As New List(Of Integer) From {0}
@@ -70,7 +70,7 @@ Friend Class CGroup
                 If Inflow.Count > 1 Then ErrorNumber = 2 : Exit Sub
                 If Inflow.Count = 0 Then Exit Do
                 If Path.Contains(Inflow(0)) Then ErrorNumber = 2 : Exit Sub
-                Path.Insert(0, Inflow(0))
+                Path.Add(Inflow(0))
                 AtJct = PipeObj(Inflow(0)).UpstreamJctIndex
             Loop
             If Path.Count = 0 Then ErrorNumber = 4 : Exit Sub

@@ -121,7 +121,10 @@ Module HostExample
                     Return DialogResult.Cancel
                 End Try
             Case "nfpa"
-                Return ShowVia("NFPAGroupSelectForm", Nothing)
+                AddSpray()
+                Dim GroupChosen As DialogResult = ShowVia("NFPAGroupSelectForm", Nothing)
+                If GroupChosen = DialogResult.OK Then ShowNFPASheet()
+                Return GroupChosen
             Case "pumpexchange"
                 AddPump()
                 Return ShowVia("AEXDataTransferForm", Nothing)
@@ -212,6 +215,39 @@ Module HostExample
         End With
         Console.WriteLine("Settings file: " & INI_FileName)
     End Function
+    ''' <summary>
+    ''' A spray junction J3 fed from the jet pump J2 by pipe P3 (two standard elbows), in group "Sprinkler"
+    ''' with P2 (J1 to J2): one path from J1 to the spray. The host's results of a run: 120 gal/min through both pipes.
+    ''' </summary>
+    Private Sub AddSpray()
+        ReDim Preserve JctObj(3)
+        JctObj(3) = NewJunction(3, ArrowAPI.GlobalDeclarationsJunctionTypeEnum.SPRAY, "Spray")
+        MaxJctIndex = 3
+        ReDim Preserve PipeObj(3)
+        PipeObj(3) = NewPipe(3, 2, 3)
+        PipeObj(3).PipeEquivLengthTableQuantities = New Single() {0, 0, 2, 0, 0, 0, 0, 0}
+        MaxPipeIndex = 3
+        JctObj(3).SetConnectedPipes(True)
+        With WkspGroups.AddGroup("Sprinkler")
+            .PipeList.AddRange({2, 3})
+            .JctList.AddRange({1, 2, 3})
+        End With
+        For Each Pipe As Integer In {2, 3}
+            SteadyPipeOutput(New KeyValuePair(Of Integer, Integer)(Pipe, PipeOutputParameters.OUT_PIPE_Q_AVG)) = 120
+        Next
+    End Sub
+
+    ''' <summary>The NFPA sheet of the chosen group, written after the run and shown in the host's output window until it is closed.</summary>
+    Private Sub ShowNFPASheet()
+        ResetNFPAOutput()
+        If Not OutputNFPAData() Then Exit Sub
+        Using Output As New Form With {.Text = "NFPA Output", .Size = New Drawing.Size(1000, 700)}
+            NFPASpreadSheetControl.Dock = DockStyle.Fill
+            Output.Controls.Add(NFPASpreadSheetControl)
+            Output.ShowDialog()
+        End Using
+    End Sub
+
     ''' <summary>A pump junction J3 for the pump dialogs: head, NPSHR and efficiency curve fits in gal/min, feet and percent.</summary>
     Private Sub AddPump()
         ReDim Preserve JctObj(3)

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Stand-in for the pipe-network program's steady-state pipe results (host program): the output
-''' parameters the NFPA report reads. The solver is absent, so, as WORKMOD's junction results, no
-''' pipe output values are kept and they stay 0.
+''' parameters the NFPA report reads. The solver is absent: the pipe results are those its host
+''' keeps (the host example's flows), the others stay 0, as WORKMOD's junction results.
 ''' </summary>
 Friend Module OutputVars
 
@@ -17,7 +17,7 @@ Friend Module OutputVars
         OUT_JCT_EQIV_LEN
     End Enum
 
-    ''' <summary>The steady results the host's solver would keep, by pipe index and output parameter; none here.</summary>
+    ''' <summary>The steady results the host keeps, by pipe index and output parameter.</summary>
     Friend ReadOnly SteadyPipeOutput As New Dictionary(Of KeyValuePair(Of Integer, Integer), Double)
 
     ''' <summary>Output value OutputID of the pipes, as kept; with no solver output they stay 0.</summary>
