@@ -1,5 +1,6 @@
 ' Names of the pipe-network program that the start-up dialog (StartupControl) reads and sets: the
-' output languages, the recently used fluids, the module licence checks and the preferences it saves.
+' output languages, the recently used fluids, the module licence checks and the preferences it saves
+' (read back at the program's start).
 Partial Module GlobalMod
 
     ''' <summary>The output languages (LanguageObj.OutputLanguage); a user-defined language file is 99.</summary>
@@ -148,5 +149,37 @@ Partial Module GlobalMod
         WritePrivateProfileString("Language", "Output Language", CStr(LanguageObj.OutputLanguage), INI_FileName)
         WritePrivateProfileString("Language", "User File", LanguageObj.UserFileName, INI_FileName)
     End Sub
+
+    ''' <summary>
+    ''' Reads back, as the program's start does, what the writers above keep in the INI file: the NFPA,
+    ''' workspace, parameter (default pipe material, metric defaults, unit filter and industries) and
+    ''' language preferences, and loads the language. A key not in the INI file keeps its value.
+    ''' </summary>
+    Friend Sub Read_INI_Preferences()
+        With GeneralPref
+            .NFPAAccessMode = CInt(ReadINIValue("General Preferences", "NFPA Access Mode", CStr(.NFPAAccessMode)))
+            .NFPAHWValue = CSng(ReadINIValue("General Preferences", "NFPA HW Value", CStr(.NFPAHWValue)))
+            Dim Ambient() As String = ReadINIValue("General Preferences", "NFPA Ambient Pressure", CStr(.NFPAAmbientPressure) & "," & .NFPAAmbientPressureUnits).Split(","c)
+            .NFPAAmbientPressure = CSng(Ambient(0)) : .NFPAAmbientPressureUnits = Ambient(1)
+        End With
+        WorkspacePref.PipeDrawMode = CInt(ReadINIValue("Workspace Preferences", "Pipe Draw Mode", CStr(WorkspacePref.PipeDrawMode)))
+        WorkspacePref.ShowGrid = CInt(ReadINIValue("Workspace Preferences", "Show Grid", CStr(CInt(WorkspacePref.ShowGrid)))) <> 0
+        With ParameterData
+            .DefaultMaterial = ReadINIValue("Parameter Preferences", "Default Material", .DefaultMaterial)
+            .SIDefault = CInt(ReadINIValue("Parameter Preferences", "SI Default", CStr(CInt(.SIDefault)))) <> 0
+            .UnitFilter = CInt(ReadINIValue("Parameter Preferences", "Unit Filter", CStr(.UnitFilter)))
+            Dim Industries As String = ReadINIValue("Parameter Preferences", "Unit Industries", String.Join(",", .UnitIndustries))
+            .UnitIndustries = New List(Of Integer)(Industries.Split({","c}, StringSplitOptions.RemoveEmptyEntries).Select(Function(Industry) CInt(Industry)))
+        End With
+        LanguageObj.OutputLanguage = CInt(ReadINIValue("Language", "Output Language", CStr(LanguageObj.OutputLanguage)))
+        LanguageObj.UserFileName = ReadINIValue("Language", "User File", LanguageObj.UserFileName)
+        LanguageObj.UpdateLanguage(False, True)
+    End Sub
+
+    Private Function ReadINIValue(ByVal Section As String, ByVal Key As String, ByVal CurrentValue As String) As String
+        Dim Value As New System.Text.StringBuilder(1024)
+        GetPrivateProfileString(Section, Key, CurrentValue, Value, Value.Capacity, INI_FileName)
+        Return Value.ToString()
+    End Function
 
 End Module

@@ -170,8 +170,9 @@ Module HostExample
 
     ''' <summary>
     ''' The start-up dialog as the host shows it when it starts: the program's settings file (made
-    ''' empty when missing, so the dialog opens on its preferences), unit filter and industries, no
-    ''' default pipe material, a pipe material library of one material, the recently used fluid
+    ''' empty when missing, so the dialog opens on its preferences) and the preferences it remembers
+    ''' (a new user's: all units, no industries, no default pipe material), a pipe material library
+    ''' of one material, the recently used fluid
     ''' (the system's water). The host runs as a
     ''' program (EXE_Mode), so the module enables go through the program's licence checks. Prints
     ''' how the dialog closed, what it returned and the preferences as they now stand.
@@ -183,9 +184,11 @@ Module HostExample
         INIFileNotFound = Not IO.File.Exists(INI_FileName)
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(INI_FileName))
         If INIFileNotFound Then IO.File.WriteAllText(INI_FileName, "")
+        ' A new user's preferences, then those the settings file remembers, read as the program's start reads them.
         ParameterData.UnitIndustries = New List(Of Integer)
         ParameterData.UnitFilter = Units.unitcommonlevelEnum.unitcommonlevelComplete
         ParameterData.DefaultMaterial = "(User Specified)"
+        Read_INI_Preferences()
         NumberOfPipeMaterials = 1
         PipeMaterialList = {Nothing, New CPipeMaterial With {.Name = "Steel - ANSI"}}
         ' No module licence has been looked for yet: a module's enable box makes the check.

@@ -88,7 +88,8 @@ Public Class StartupTests
     End Sub
 
     ' Modeling preferences: metric units, common only, the pipe material and French (its language
-    ' file beside the program) remembered: the program takes them and its settings file holds them.
+    ' file beside the program) remembered: the program takes them, its settings file holds them and
+    ' the next start reads them back.
     <Fact>
     Public Sub Preferences_Remember_WritesUnitsMaterialAndLanguageIntoTheSettings()
         StartHost()
@@ -113,6 +114,13 @@ Public Class StartupTests
         Assert.Contains("DefaultMaterial=Steel", Settings)
         Assert.Contains("UnitFilter=1", Settings)
         Assert.Contains("OutputLanguage=1", Settings)
+        ' The next start, with a new user's preferences, reads them back.
+        ParameterData.UnitFilter = Units.unitcommonlevelEnum.unitcommonlevelComplete
+        ParameterData.DefaultMaterial = "(User Specified)"
+        LanguageObj = New CLanguage
+        Read_INI_Preferences()
+        Assert.Equal(Of Object)({Units.unitcommonlevelEnum.unitcommonlevelCommon, "Steel", languageNames.French},
+            {CType(ParameterData.UnitFilter, Units.unitcommonlevelEnum), ParameterData.DefaultMaterial, CType(LanguageObj.OutputLanguage, languageNames)})
     End Sub
 
     ' A module enable is a licence check: with no key, CrypKey or eLicense licence (the stand-ins
