@@ -196,30 +196,38 @@ Public Class SystemPropertiesJobTests
     Private Shared ReadOnly NSLTest As String() = {"1" & vbTab & "2" & vbTab & "Laminar", "2" & vbTab & "2.5" & vbTab & "Laminar", "3" & vbTab & "3" & vbTab & "Laminar",
                                                    "4" & vbTab & "5" & vbTab & "Turbulent", "5" & vbTab & "7" & vbTab & "Turbulent", "6" & vbTab & "9.5" & vbTab & "Turbulent"}
 
-    <Fact>
-    Public Sub NSLScalingDataIsPastedGraphedAndScaledUp()
+    ''' <summary>The NSL dialog as the system-properties dialog opens it: once shown, a test pipe of Diameter (Units) and Lines pasted as its data, then Job.</summary>
+    Private Shared Sub WithPastedNSLData(ByVal Lines As String(), ByVal Diameter As String, ByVal Units As String, ByVal Job As Action(Of NSLScalingForm))
         NewModel()
-        Dim Series As New List(Of DevExpress.XtraCharts.Series)
         Using Owner As New SystemPropertiesForm_Fathom, Dialog As New NSLScalingForm
             Dialog.SetupFormBeforeLoad()
             Dialog.ShowData(SystemData.ProjectFluid(1), Owner)
             AddHandler Dialog.Shown,
                 Sub()
-                    Dialog.CMB_InnerDiameterUnits.AFTListSetSelectedItem("inches")
-                    Dialog.TXT_InnerDiameter.Text = "6"
-                    Clipboard.SetText(String.Join(vbCrLf, NSLTest))
+                    Dialog.CMB_InnerDiameterUnits.AFTListSetSelectedItem(Units)
+                    Dialog.TXT_InnerDiameter.Text = Diameter
+                    Clipboard.SetText(String.Join(vbCrLf, Lines))
                     Dialog.GRD_Data.Select(3, 1)
                     Dialog.mPaste.PerformClick()
-                    Dialog.CHK_ScaleupPlots.Checked = True
-                    Dialog.OPT_PlotScaleUp_Single.Checked = True
-                    Dialog.CMB_GraphIDUnits.AFTListSetSelectedItem("inches")
-                    Dialog.TXT_GraphID.Text = "12"
-                    Dialog.BTN_Graph.PerformClick()
-                    Series.AddRange(Dialog.GRA_Curve.Series)
-                    Dialog.BTN_OK.PerformClick()
+                    Job(Dialog)
                 End Sub
             Dialog.ShowDialog()
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub NSLScalingDataIsPastedGraphedAndScaledUp()
+        Dim Series As New List(Of DevExpress.XtraCharts.Series)
+        WithPastedNSLData(NSLTest, "6", "inches",
+            Sub(Dialog)
+                Dialog.CHK_ScaleupPlots.Checked = True
+                Dialog.OPT_PlotScaleUp_Single.Checked = True
+                Dialog.CMB_GraphIDUnits.AFTListSetSelectedItem("inches")
+                Dialog.TXT_GraphID.Text = "12"
+                Dialog.BTN_Graph.PerformClick()
+                Series.AddRange(Dialog.GRA_Curve.Series)
+                Dialog.BTN_OK.PerformClick()
+            End Sub)
         ' The test curve (six points and the transition between them), and the curve scaled to 12 inches:
         ' a laminar point keeps its wall shear stress at the same 8V/D, a turbulent one falls by 2^-1.25 at the same velocity.
         Assert.Equal(2, Series.Count)
@@ -265,27 +273,16 @@ Public Class SystemPropertiesJobTests
     ''' </summary>
     <Fact>
     Public Sub NSLPowerLawCorrelationPassesThroughItsData()
-        NewModel()
         Dim PowerLawTest As String() = {"10" & vbTab & "0.002325" & vbTab & "Laminar", "20" & vbTab & "0.003289" & vbTab & "Laminar",
                                         "40" & vbTab & "0.004651" & vbTab & "Laminar", "80" & vbTab & "0.006577" & vbTab & "Laminar"}
         Dim Series As New List(Of DevExpress.XtraCharts.Series)
-        Using Owner As New SystemPropertiesForm_Fathom, Dialog As New NSLScalingForm
-            Dialog.SetupFormBeforeLoad()
-            Dialog.ShowData(SystemData.ProjectFluid(1), Owner)
-            AddHandler Dialog.Shown,
-                Sub()
-                    Dialog.CMB_InnerDiameterUnits.AFTListSetSelectedItem("cm")
-                    Dialog.TXT_InnerDiameter.Text = "5"
-                    Clipboard.SetText(String.Join(vbCrLf, PowerLawTest))
-                    Dialog.GRD_Data.Select(3, 1)
-                    Dialog.mPaste.PerformClick()
-                    Dialog.BTN_Graph.PerformClick()
-                    Dialog.CHK_CrossPlotCorrelation.Checked = True
-                    Series.AddRange(Dialog.GRA_Curve.Series)
-                    Dialog.BTN_Cancel.PerformClick()
-                End Sub
-            Dialog.ShowDialog()
-        End Using
+        WithPastedNSLData(PowerLawTest, "5", "cm",
+            Sub(Dialog)
+                Dialog.BTN_Graph.PerformClick()
+                Dialog.CHK_CrossPlotCorrelation.Checked = True
+                Series.AddRange(Dialog.GRA_Curve.Series)
+                Dialog.BTN_Cancel.PerformClick()
+            End Sub)
         Dim Data As List(Of DevExpress.XtraCharts.SeriesPoint) = Series(0).Points, Line As List(Of DevExpress.XtraCharts.SeriesPoint) = Series.Last().Points
         Assert.Equal("Power Law", Series.Last().Name)
         Assert.Equal(Data.First().Argument, Line.First().Argument, 3)
