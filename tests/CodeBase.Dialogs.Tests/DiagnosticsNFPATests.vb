@@ -82,24 +82,4 @@ Public Class DiagnosticsNFPATests
         Assert.Contains(Texts, Function(t) t = "J2 (J2)" OrElse t.Contains("J2"))
     End Sub
 
-    ' The sheet runs from the spray back to the source, as its flow column adds each node's
-    ' flow: a group J1 -> J2 -> spray J3 lists P3, then P2.
-    <Fact>
-    Public Sub NFPA_FlowPathRunsFromTheSprayBackToTheSource()
-        BuildModel()
-        ReDim Preserve JctObj(3)
-        JctObj(3) = New CJctCommon With {.JctIndex = 3, .Number = 3, .Name = "J3"}
-        JctObj(3).InitializeJctType(ArrowAPI.GlobalDeclarationsJunctionTypeEnum.SPRAY)
-        ReDim Preserve PipeObj(3)
-        PipeObj(3) = New CPipe With {.Defined = True, .Number = 3, .UpstreamJctIndex = 2, .DownstreamJctIndex = 3}
-        MaxPipeIndex = 3 : MaxJctIndex = 3
-        Dim Group As CGroup = WkspGroups.AddGroup("Path")
-        Group.PipeList.AddRange({2, 3})
-        Group.JctList.AddRange({1, 2, 3})
-        Dim PipeArray() As Integer = Nothing, ErrorNumber As Integer
-        Group.BuildNFPAFlowPipeList(2, PipeArray, ErrorNumber)
-        Assert.Equal(0, ErrorNumber)
-        Assert.Equal({0, 3, 2}, PipeArray)
-    End Sub
-
 End Class

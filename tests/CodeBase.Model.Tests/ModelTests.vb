@@ -91,7 +91,7 @@ Public Class ModelTests
     End Sub
 
     <Fact>
-    Public Sub Groups_AreFoundByNameAndType_AndTheNFPAPathRunsFromTheSourceToTheSpray()
+    Public Sub Groups_AreFoundByNameAndType_AndTheNFPAPathRunsFromTheSprayBackToTheSource()
         Dim Groups As New CGroupManager
         Groups.AddGroup("Main")
         Dim Sprinklers As CGroup = Groups.AddGroup("Sprinklers")
@@ -114,7 +114,8 @@ Public Class ModelTests
         Sprinklers.JctList.Add(3)
         Sprinklers.BuildNFPAFlowPipeList(2, Path, ErrorNumber)
         Assert.Equal(0, ErrorNumber)
-        Assert.Equal(New Integer() {0, 2, 1}, Path)
+        ' As the NFPA sheet lists it: P1 into the spray, then P2 before it.
+        Assert.Equal(New Integer() {0, 1, 2}, Path)
 
         Dim Copy As New CGroupManager
         Copy.CopyMeFrom(Groups)
