@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 Imports System.Runtime.InteropServices
-<ComClass(CFluid.ClassId, CFluid.InterfaceId, CFluid.EventsId)> _
+<ComClass("4BC6885C-0651-44BF-83B1-6638FB62DFDC", "A7454C88-023B-4B43-8F1E-D4A0CCFA2400", "A4461F04-C81D-409F-A64D-720E67ACDD5C")> _
 Public Class CFluid
     Public Const InterfaceId As String = "9dd642d3-5877-4fda-bc9a-09165a0c854f"
     Public Const EventsId As String = "1603cc7c-9322-45a8-bcd0-73533e3eb376"

@@ -1,4 +1,3 @@
-Imports System.Math
 Partial Class CFluid
     '*** CP Related Variables
     'This array contains all the data that was originally used to form the fluid

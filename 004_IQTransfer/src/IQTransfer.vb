@@ -33,7 +33,7 @@ Module IQTransfer
                         thisSize = "unknown"
                     End Try
 
-                    Dim stringVal As String = Format(Now(), " yyyy-MM-dd hh.mm.ss")
+                    Dim stringVal As String = Format(Now(), " yyyy-MM-dd HH.mm.ss")
                     ' Size is padded to 20 characters but longer sizes are kept whole. CopyTo does
                     ' not overwrite, so an existing name throws and is logged.
                     sourceFile.CopyTo(pathtoWrite & "\" & ValidChars(thisSize.PadRight(20, " "c) & stringVal & ".iqx"))

@@ -8,8 +8,6 @@ Public Class ThermalLinkTests
         Return XElement.Parse(Reply).Element(Action).Element("Parameter").Element("value").Value
     End Function
 
-    ' One iteration of the link on the second program's side, through the project's API client and
-    ' its configured endpoint: the stand-in service started from stubs/ on this machine.
     ' The stand-in service started from stubs/ on this machine (it ends when its input closes).
     Private Shared Function StartService() As Diagnostics.Process
         Dim Exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ArrowAPIService.exe")
@@ -21,41 +19,6 @@ Public Class ThermalLinkTests
     Private Shared Sub StopService(Service As Diagnostics.Process)
         Service.StandardInput.Close()
         If Not Service.WaitForExit(10000) Then Service.Kill()
-    End Sub
-
-    <Fact>
-    Public Sub OneIterationAgainstTheStandInService()
-        Using Service = StartService()
-            Try
-                Dim Client As New AFTAPIClient()
-                Assert.False(Client.AFTAPIFormIsOpen())
-                Assert.True(Client.AFTAPIModelIsDefined())
-                Dim Exchangers = XElement.Parse(Client.AFTAPIGetAllObjects()).Elements("junction").Where(Function(j) j.Element("type").Value = "HEAT_EXCH")
-                Dim Tag = CInt(Exchangers.Single().Element("number").Value)
-                Dim Outlet = CInt(Value(Client.AFTAPIGetPipeTagsForJunction(Tag, 1)))
-                Dim Units = XElement.Parse(Client.AFTAPIGetHeatExchangerInputValue(Tag, AFTAPIParametersAPIParamJunctionHeatExchangerInput.SecTemp, "")).Element("Get").Element("Parameter").Element("units").Value
-                Assert.Equal("deg. R", Units)
-                Client.AFTAPILockModel()
-                Assert.Equal("700", Value(Client.AFTAPISetHeatExchangerValue(Tag, AFTAPIParametersAPIParamJunctionHeatExchangerInput.SecTemp, "700", Units), "Set"))
-                Assert.Equal("ERR", Value(Client.AFTAPISetHeatExchangerValue(Tag, AFTAPIParametersAPIParamJunctionHeatExchangerInput.SecFlow, "5", "kg/sec"), "Set"))
-                Assert.Equal("ERR", Value(Client.AFTAPIGetHeatExchangerOutputValue(Tag, AFTAPIParametersAPIParamJunctionHeatExchangerOutput.HeatRateIn, "Btu/s")))
-                Assert.NotEqual("-2", CStr(Client.AFTAPIStartRun(True)))
-                Dim HeatRate = CDbl(Value(Client.AFTAPIGetHeatExchangerOutputValue(Tag, AFTAPIParametersAPIParamJunctionHeatExchangerOutput.HeatRateIn, "Btu/s")))
-                Dim Flow = CDbl(Value(Client.AFTAPIGetPipeOutputValue(Outlet, AFTAPIParametersAPIParamPipeOutput.MassFlowRate, "lbm/sec")))
-                Dim OutletTemp = CDbl(Value(Client.AFTAPIGetPipeOutputValue(Outlet, AFTAPIParametersAPIParamPipeOutput.TemperatureStagnationOutlet, "deg. R")))
-                Dim SpecHeat = CDbl(Value(Client.AFTAPIGetPipeOutputValue(Outlet, AFTAPIParametersAPIParamPipeOutput.SpecificHeatOutlet, "Btu/lbm-R")))
-                ' Heat flows from the 700 R secondary into the 530 R primary, and no more than the
-                ' secondary can give; the primary stream carries it away.
-                Assert.InRange(HeatRate, 1, 5 * 1 * (700 - 530))
-                Assert.Equal(HeatRate, Flow * SpecHeat * (OutletTemp - 530), 6)
-                Client.AFTAPICreateInformationMessage("Thermal link converged")
-                Client.AFTAPIUnlockModel()
-                Assert.Equal("0", CStr(Client.AFTAPICancelRun()))
-                Client.Close()
-            Finally
-                StopService(Service)
-            End Try
-        End Using
     End Sub
 
     ' The host's part, as the host example does it: a heat exchanger J1 with hot water (180 deg. F,

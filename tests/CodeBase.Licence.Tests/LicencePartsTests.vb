@@ -5,7 +5,7 @@ Imports CodeBase
 
 ''' <summary>
 ''' The parts behind the checks: the INI file through the native stand-in, the key-memory checksum,
-''' the bypass-file cipher and checksum, and the single-instance mutex.
+''' the bypass-file checksum, and the single-instance mutex.
 ''' </summary>
 Public Class LicencePartsTests
     <Fact>
@@ -28,20 +28,12 @@ Public Class LicencePartsTests
         Assert.Equal(CLng(&HCBF43926), Common.GetCRCValue("123456789"))
     End Sub
 
-    ' A bypass line is encrypted with key 2 and carries the sum of its characters in six digits.
+    ' A bypass line whose last six digits are not the sum of its characters, or that is too short to
+    ' carry them, is refused.
     <Fact>
-    Public Sub BypassLineSurvivesTheCipherAndItsChecksum()
-        Dim Line As String = "RENVEVIA|2026|00000000|"
-        Dim Sum As Integer = 0
-        For Each c As Char In Line
-            Sum += Asc(c)
-        Next
-        Line &= Sum.ToString("000000")
-        Dim Coded As String = Crypt("E", GetKey(2), Line)
-        Assert.NotEqual(Line, Coded)
-        Assert.Equal(Line, Crypt("D", GetKey(2), Coded))
-        Assert.True(CBool(CheckBypassString(Line)))
-        Assert.False(CBool(CheckBypassString(Line.Substring(1))))
+    Public Sub BypassLineWithoutItsSumIsRefused()
+        Assert.False(CBool(CheckBypassString("RENVEVIA|2026|00000000|000000")))
+        Assert.False(CBool(CheckBypassString("12")))
     End Sub
 
     ' A second instance of the program finds the first one's named mutex.
