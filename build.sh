@@ -65,7 +65,8 @@ dotnet_tests=(
 )
 
 echo "== build stubs/native/libwinstubs.so"
-gcc -shared -fPIC -O2 -o stubs/native/libwinstubs.so stubs/native/winstubs.c -lm || { echo "BUILD FAILED: stubs/native"; status=1; }
+gcc -shared -fPIC -O2 -o stubs/native/libwinstubs.so stubs/native/winstubs.c -lm \
+  $(/usr/bin/python3-config --embed --includes --ldflags) || { echo "BUILD FAILED: stubs/native"; status=1; }
 
 for p in "${projects[@]}"; do
   echo "== build $p"

@@ -3,17 +3,21 @@
  * the steam-table and liquor-property DLLs (STMCLC32.DLL, AHEAProps.dll), so that the Declare and
  * DllImport lines stay as written. Mono maps each DLL name to this library through the <dllmap>
  * entries in CodeBase.exe.config. Built by build.sh:
- *   gcc -shared -fPIC -O2 -o stubs/native/libwinstubs.so stubs/native/winstubs.c -lm
+ *   gcc -shared -fPIC -O2 -o stubs/native/libwinstubs.so stubs/native/winstubs.c -lm \
+ *       $(/usr/bin/python3-config --embed --includes --ldflags)
  * Real work: INI files (GetPrivateProfileString, WritePrivateProfileString), named mutexes within
  * the machine (CreateMutex), current directory, DLL directory, folder item lists
  * (SHGetSpecialFolderLocation, SHGetPathFromIDList, GlobalFree), and SendMessage's EM_SETREADONLY
  * and LB_SETTABSTOPS, done on the Mono control itself.
  * Plain stand-ins (say what they return): SHBrowseForFolder returns 0 (no folder chosen: no shell
- * dialog here); SendMessage returns 0 for other messages (no Windows message queue); the
- * steam-table entry points are not served here (no steam property data): StmProp sets its error
- * flag to 1, StmCalc returns 0. The liquor routines compute liquor properties (see there).
+ * dialog here); SendMessage returns 0 for other messages (no Windows message queue); StmProp
+ * sets its error flag to 1 (nothing calls it). StmCalc hands on to IAPWS-IF97 in Debian's
+ * python3-iapws, and the liquor routines compute liquor properties (see there).
  */
 #define _GNU_SOURCE
+#define PY_SSIZE_T_CLEAN
+#include <Python.h>
+#include <pthread.h>
 #include <ctype.h>
 #include <dirent.h>
 #include <dlfcn.h>
@@ -390,7 +394,7 @@ long SendMessageA(long hwnd, long msg, long wparam, long lparam)
 }
 long SendMessage(long hwnd, long msg, long wparam, long lparam) { return SendMessageA(hwnd, msg, wparam, lparam); }
 
-/* ---- steam tables and liquor properties: no data here ----------------------------------- */
+/* ---- steam tables and liquor properties --------------------------------------------------- */
 /* Mono reaches these through <dllentry> names in the config, as the decorated names of the
  * DLL (_STMPROP@100, _STMCALC@20) are no C names. */
 
@@ -405,8 +409,61 @@ void STMPROP(void *a1, void *a2, void *a3, void *a4, void *a5, void *a6, void *a
     if (err) *err = 1;
 }
 
-/* StmCalc returns 0. */
-double STMCALC(int *i, int *j, int *k, double *l, double *m) { (void)i; (void)j; (void)k; (void)l; (void)m; return 0; }
+/* StmCalc(i, j, k, l, m): property k of water from the known property i = l and j = m, by
+ * IAPWS-IF97 (with the IAPWS viscosity formulation) in python3-iapws. Types are those of FLUID's
+ * stmcalcPropEnum, in the units of GetAppUnitsForStmCalc: 1 pressure (psia), 2 temperature
+ * (deg. R), 4 density (lbm/ft3), 13 viscosity (lbm/s-ft); 9 and 10 as a known property put the
+ * state on the saturated liquid or vapour line (its value unused). A state outside the
+ * formulation's range, or a type not served here, gives NaN. */
+static const char steam_code[] =
+    "from iapws import IAPWS97\n"
+    "US = {1: ('P', 0.006894757293168361), 2: ('T', 1 / 1.8), 4: ('rho', 16.018463373960138),\n"
+    "      13: ('mu', 1.4881639435695537)}\n"
+    "def stmcalc(i, j, k, l, m):\n"
+    "    try:\n"
+    "        known = {}\n"
+    "        for kind, value in ((i, l), (j, m)):\n"
+    "            if kind in (9, 10): known['x'] = kind - 9.0\n"
+    "            else: known[US[kind][0]] = value * US[kind][1]\n"
+    "        return getattr(IAPWS97(**known), US[k][0]) / US[k][1]\n"
+    "    except Exception:\n"
+    "        return float('nan')\n";
+static PyObject *steam_calc;
+static pthread_once_t steam_once = PTHREAD_ONCE_INIT;
+
+/* Starts Debian's interpreter once, inside Mono: no signal handlers of its own, no PYTHON*
+ * settings of the environment; then lets go of the interpreter lock for the calls. */
+static void steam_start(void)
+{
+    Dl_info lib;  /* numpy's modules take the interpreter's names from the global scope */
+    if (dladdr((void *)Py_InitializeFromConfig, &lib)) dlopen(lib.dli_fname, RTLD_NOW | RTLD_GLOBAL | RTLD_NOLOAD);
+    PyConfig config;
+    PyConfig_InitIsolatedConfig(&config);
+    config.install_signal_handlers = 0;
+    PyConfig_SetString(&config, &config.program_name, L"/usr/bin/python3");
+    PyStatus status = Py_InitializeFromConfig(&config);
+    PyConfig_Clear(&config);
+    if (PyStatus_Exception(status)) return;
+    PyObject *scope = PyDict_New();
+    PyDict_SetItemString(scope, "__builtins__", PyEval_GetBuiltins());
+    PyObject *done = PyRun_String(steam_code, Py_file_input, scope, scope);
+    if (done) { steam_calc = PyDict_GetItemString(scope, "stmcalc"); Py_INCREF(steam_calc); Py_DECREF(done); }
+    else PyErr_Print();
+    PyEval_SaveThread();
+}
+
+double STMCALC(int *i, int *j, int *k, double *l, double *m)
+{
+    pthread_once(&steam_once, steam_start);
+    if (!steam_calc) return NAN;
+    PyGILState_STATE gil = PyGILState_Ensure();
+    PyObject *r = PyObject_CallFunction(steam_calc, "iiidd", *i, *j, *k, *l, *m);
+    double v = r ? PyFloat_AsDouble(r) : NAN;
+    if (!r) PyErr_Clear();
+    Py_XDECREF(r);
+    PyGILState_Release(gil);
+    return v;
+}
 
 /* Bayer liquor routines (AHEAProps.dll): properties of a caustic aluminate liquor from temperature
  * (deg. C) and composition (g/L: total alkali and total caustic as Na2CO3, dissolved Al2O3, TOC,
