@@ -12,13 +12,15 @@ Friend Module ASMEMod97
     Private Const HighTemperatureMaxPressurePsia As Double = 50000000.0 * 0.0001450377
 
     ''' <summary>
-    ''' Finds the NumToFind properties FindType(0 ...) from the two known properties of types Type1
-    ''' and Type2 into Solved(0 ...). ResultFlag is 0 when all were solved.
+    ''' Finds the NumToFind properties FindType(1 ...) from the two known properties of types Type1
+    ''' and Type2 into Solved(1 ...). ResultFlag is 0 when all were solved; StmCalc gives NaN for a
+    ''' state outside the steam tables.
     ''' </summary>
     Friend Sub CalcASME97Props(ByVal Type1 As Integer, ByVal Value1 As Double, ByVal Units1 As String, ByVal Type2 As Integer, ByVal Value2 As Double, ByVal Units2 As String, ByVal NumToFind As Integer, ByVal FindType() As Integer, ByVal Solved() As Double, ByVal AllowPhase As FLUID.allowphaseEnum, ByRef ResultFlag As Integer)
         ResultFlag = 0
-        For i As Integer = 0 To NumToFind - 1
+        For i As Integer = 1 To NumToFind
             Solved(i) = GlobalMod.StmCalc(Type1, Type2, FindType(i), Value1, Value2)
+            If Double.IsNaN(Solved(i)) Then ResultFlag = 1
         Next
     End Sub
 
