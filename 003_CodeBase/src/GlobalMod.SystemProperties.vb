@@ -162,13 +162,13 @@ Partial Module GlobalMod
         fluidIVQuality
     End Enum
 
-    ''' <summary>The fluid lists of the standard database.</summary>
+    ''' <summary>The fluid lists of the standard database, in the numbers of GetFluidTypeFromForm (WorkingFluidType) that TXT_Pressure_Leave selects on.</summary>
     Friend Enum fluidtypeEnum
-        fluidtypePure
-        fluidtypeCustom
-        fluidtypeSteam
-        fluidtypeREFPROPGases
-        fluidtypeREFPROPRefrigerants
+        fluidtypePure = 6
+        fluidtypeCustom = 7
+        fluidtypeSteam = 4
+        fluidtypeREFPROPGases = 2
+        fluidtypeREFPROPRefrigerants = 3
     End Enum
 
 End Module
