@@ -125,6 +125,49 @@ Public Class SystemPropertiesJobTests
         End With
     End Sub
 
+    ''' <summary>
+    ''' ASME water through the steam library: liquid, then superheated vapour, against the steam
+    ''' tables; a pressure beyond the steam tables shows no properties. OK keeps the vapour.
+    ''' </summary>
+    <Fact>
+    Public Sub AsmeWaterShowsSteamTablePropertiesOfLiquidAndVapour()
+        NewModel()
+        Dim Shown As New List(Of String)
+        Using Dialog As New SystemPropertiesForm_Fathom
+            AddHandler Dialog.Shown,
+                Sub()
+                    Dialog.OPT_Database_ASMESteam.Checked = True
+                    Dialog.CMB_PressureUnits.AFTListSetSelectedItem("psia")
+                    Dialog.CMB_TemperatureUnits.AFTListSetSelectedItem("deg. F")
+                    Dialog.CMB_DensityUnits.AFTListSetSelectedItem("lbm/ft3")
+                    Dialog.CMB_ViscosityUnits.AFTListSetSelectedItem("centipoise")
+                    Dialog.CMB_VaporPressureUnits.AFTListSetSelectedItem("psia")
+                    For Each State As String() In {({"50", "100"}), ({"20000", "500"}), ({"200", "600"})}
+                        If State(0) = "200" Then Dialog.OPT_Phase_Gas.Checked = True
+                        Dialog.TXT_Pressure.Text = State(0)
+                        Dialog.TXT_Temperature.Text = State(1)
+                        Dialog.BTN_Calculate.PerformClick()
+                        Shown.Add(Dialog.TXT_Density.Text & " " & Dialog.TXT_Viscosity.Text & " " & Dialog.TXT_VaporPressure.Text)
+                    Next
+                    Dialog.BTN_OK.PerformClick()
+                End Sub
+            Dialog.ShowSystemData()
+        End Using
+
+        ' Steam tables: 50 psia, 100 deg. F: 0.01613 ft3/lbm, 0.681 cP, saturated at 0.9503 psia;
+        ' 200 psia, 600 deg. F: 3.0586 ft3/lbm, 0.0208 cP.
+        Dim Liquid As String() = Shown(0).Split(" "c), Vapour As String() = Shown(2).Split(" "c)
+        Assert.Equal(62.0, CDbl(Liquid(0)), 1)
+        Assert.Equal(0.68, CDbl(Liquid(1)), 2)
+        Assert.Equal(0.95, CDbl(Liquid(2)), 2)
+        Assert.Equal(0.327, CDbl(Vapour(0)), 3)
+        Assert.Equal(0.021, CDbl(Vapour(1)), 3)
+        Assert.Equal("", Vapour(2))
+        Assert.Equal("  ", Shown(1))
+        Assert.Equal("ASME '97 Water", SystemData.ProjectFluid(1).FluidName)
+        Assert.Equal(0.327, SystemData.Density * Convert_To_lbm_ft3(SystemData.DensityUnits), 3)
+    End Sub
+
     ''' <summary>A viscosity model picked from the list shows its own page; the scaled data model shows the button to the NSL dialog.</summary>
     <Fact>
     Public Sub ViscosityModelShowsItsPage()
