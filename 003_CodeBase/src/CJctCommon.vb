@@ -194,11 +194,11 @@ Friend Class CJctCommon
     End Sub
 
     ''' <summary>Lists in the spec window's status list what the junction still lacks (its undefined properties).</summary>
-    Public Sub ShowSpecWindowStatus(ByVal StatusList As ListBox)
+    Public Sub ShowSpecWindowStatus(ByVal StatusList As AFTListBox)
         Dim Line As Integer = -2
         Dim Text As String = ""
-        StatusList.Items.Clear()
-        If SpecificJunctionType Is Nothing Then Exit Sub
+        StatusList.BindStart()
+        If SpecificJunctionType Is Nothing Then StatusList.BindEnd() : Exit Sub
         With SpecificJunctionType
             .GetPropertyDefinedString(Line, 0, True, Text)
             .JctConnectionsOK(Me)
@@ -207,9 +207,10 @@ Friend Class CJctCommon
             Do
                 .GetPropertyDefinedString(Line, 0, True, Text)
                 If Line = 0 Then Exit Do
-                StatusList.Items.Add(Text)
+                StatusList.AFTListAdd(Text)
             Loop
         End With
+        StatusList.BindEnd()
     End Sub
 
     '--- design alerts
