@@ -190,17 +190,19 @@ Public Module CompData
     Friend Function Change_ComboBox_ListIndex(ByVal Combo As System.Windows.Forms.ComboBox, ByVal ComboBox_Text As String, Optional Unused1 As Boolean = False, Optional Unused2 As Boolean = False, Optional Unused3 As Boolean = False) As Boolean
 
         Dim ListIndex As Integer
+        Dim Found As Integer
         'Finds proper List index given Combobox.Text and changes the Combobox list index if different.
         ListIndex = Combo.SelectedIndex
-        Combo.SelectedIndex = Find_ComboBox_ListIndex(Combo, ComboBox_Text)
+        Found = Find_ComboBox_ListIndex(Combo, ComboBox_Text)
+        Combo.SelectedIndex = Found
 
         ' If no match leaves SelectedIndex negative, the previous index is put back. Each
         ' assignment can raise SelectedIndexChanged.
         If Combo.SelectedIndex < 0 Then   'restore listindex
             Combo.SelectedIndex = ListIndex
         End If
-        ' Always True, whether or not a match was found.
-        Return True
+        ' True only when the text was found in the list.
+        Return Found >= 0
     End Function
 
 End Module

@@ -65,6 +65,7 @@ Module HostExample
         End With
         JctObj(2) = NewJunction(2, ArrowAPI.GlobalDeclarationsJunctionTypeEnum.JET_PUMP, "Jet Pump")
         With JctObj(2).JJetPump
+            .SupplyPressureType = SuppliedPressureTypeEnum.suppliedpressurePressure
             .SupplyPressure = 50 : .SupplyPressureUnits = "psia"
             .SupplyFlow = 100 : .SupplyFlowUnits = "gal/min"
             .PRatioZeroFlowRatio = 0.3 : .PRatioMaxFlowRatio = 0.05 : .MaxFlowRatio = 1.5
