@@ -366,6 +366,8 @@ namespace C1.Win.C1FlexGrid.Classic
             {
                 var box = new TextBox { BorderStyle = BorderStyle.None, Font = Font, Text = typed ?? d.Text };
                 box.KeyDown += EditorKeyDown;
+                // Enter and Escape end the edit in the grid, not through the form's OK or Cancel button.
+                box.PreviewKeyDown += (s, e) => { if (e.KeyCode == Keys.Enter || e.KeyCode == Keys.Escape) e.IsInputKey = true; };
                 editor = box;
             }
             editRow = r; editCol = c; editing = true;
