@@ -220,6 +220,7 @@ Partial Class JetPumpForm
         Me.CMB_CustomList.Name = "CMB_CustomList"
         Me.CMB_CustomList.Location = New System.Drawing.Point(721, 6)
         Me.CMB_CustomList.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_CustomList.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.LBL_SameAs.Name = "LBL_SameAs"
         Me.LBL_SameAs.Location = New System.Drawing.Point(6, 33)
         Me.LBL_SameAs.Size = New System.Drawing.Size(165, 20)
@@ -269,6 +270,7 @@ Partial Class JetPumpForm
         Me.CMB_ElevationUnits.Name = "CMB_ElevationUnits"
         Me.CMB_ElevationUnits.Location = New System.Drawing.Point(265, 20)
         Me.CMB_ElevationUnits.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_ElevationUnits.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.LBL_ElevationOut.Name = "LBL_ElevationOut"
         Me.LBL_ElevationOut.Location = New System.Drawing.Point(8, 47)
         Me.LBL_ElevationOut.Size = New System.Drawing.Size(165, 20)
@@ -306,6 +308,7 @@ Partial Class JetPumpForm
         Me.CMB_SupplyFlowUnits.Name = "CMB_SupplyFlowUnits"
         Me.CMB_SupplyFlowUnits.Location = New System.Drawing.Point(94, 46)
         Me.CMB_SupplyFlowUnits.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_SupplyFlowUnits.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.IMG_Flow.Name = "IMG_Flow"
         Me.IMG_Flow.Location = New System.Drawing.Point(210, 46)
         Me.IMG_Flow.Size = New System.Drawing.Size(64, 64)
@@ -328,6 +331,7 @@ Partial Class JetPumpForm
         Me.CMB_SupplyPressureUnits.Name = "CMB_SupplyPressureUnits"
         Me.CMB_SupplyPressureUnits.Location = New System.Drawing.Point(94, 46)
         Me.CMB_SupplyPressureUnits.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_SupplyPressureUnits.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.IMG_Pressure.Name = "IMG_Pressure"
         Me.IMG_Pressure.Location = New System.Drawing.Point(210, 46)
         Me.IMG_Pressure.Size = New System.Drawing.Size(64, 64)
@@ -342,6 +346,7 @@ Partial Class JetPumpForm
         Me.CMB_SupplyTempUnits.Name = "CMB_SupplyTempUnits"
         Me.CMB_SupplyTempUnits.Location = New System.Drawing.Point(94, 20)
         Me.CMB_SupplyTempUnits.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_SupplyTempUnits.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.IMG_JetPump.Name = "IMG_JetPump"
         Me.IMG_JetPump.Location = New System.Drawing.Point(230, 132)
         Me.IMG_JetPump.Size = New System.Drawing.Size(64, 64)
@@ -425,6 +430,7 @@ Partial Class JetPumpForm
         Me.CMB_InitialPressureUnits.Name = "CMB_InitialPressureUnits"
         Me.CMB_InitialPressureUnits.Location = New System.Drawing.Point(94, 46)
         Me.CMB_InitialPressureUnits.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_InitialPressureUnits.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.LBL_InitialTemperature.Name = "LBL_InitialTemperature"
         Me.LBL_InitialTemperature.Location = New System.Drawing.Point(8, 73)
         Me.LBL_InitialTemperature.Size = New System.Drawing.Size(165, 20)
@@ -435,6 +441,7 @@ Partial Class JetPumpForm
         Me.CMB_InitialTemperatureUnits.Name = "CMB_InitialTemperatureUnits"
         Me.CMB_InitialTemperatureUnits.Location = New System.Drawing.Point(265, 73)
         Me.CMB_InitialTemperatureUnits.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_InitialTemperatureUnits.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.FRM_Icon.Name = "FRM_Icon"
         Me.FRM_Icon.Location = New System.Drawing.Point(401, 88)
         Me.FRM_Icon.Size = New System.Drawing.Size(303, 150)
@@ -454,6 +461,7 @@ Partial Class JetPumpForm
         Me.CMB_IconSize.Name = "CMB_IconSize"
         Me.CMB_IconSize.Location = New System.Drawing.Point(179, 90)
         Me.CMB_IconSize.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_IconSize.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.BTN_ChangeIcon.Name = "BTN_ChangeIcon"
         Me.BTN_ChangeIcon.Location = New System.Drawing.Point(8, 117)
         Me.BTN_ChangeIcon.Size = New System.Drawing.Size(75, 23)

@@ -294,6 +294,7 @@ Partial Class WeirForm
         Me.CMB_CustomList.Name = "CMB_CustomList"
         Me.CMB_CustomList.Location = New System.Drawing.Point(721, 6)
         Me.CMB_CustomList.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_CustomList.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.LBL_SameAs.Name = "LBL_SameAs"
         Me.LBL_SameAs.Location = New System.Drawing.Point(6, 33)
         Me.LBL_SameAs.Size = New System.Drawing.Size(165, 20)
@@ -343,6 +344,7 @@ Partial Class WeirForm
         Me.CMB_ElevationUnits.Name = "CMB_ElevationUnits"
         Me.CMB_ElevationUnits.Location = New System.Drawing.Point(265, 20)
         Me.CMB_ElevationUnits.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_ElevationUnits.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.LBL_ElevationOut.Name = "LBL_ElevationOut"
         Me.LBL_ElevationOut.Location = New System.Drawing.Point(8, 47)
         Me.LBL_ElevationOut.Size = New System.Drawing.Size(165, 20)
@@ -369,6 +371,7 @@ Partial Class WeirForm
         Me.CMB_WeirType.Name = "CMB_WeirType"
         Me.CMB_WeirType.Location = New System.Drawing.Point(177, 6)
         Me.CMB_WeirType.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_WeirType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.LBL_NumContractions.Name = "LBL_NumContractions"
         Me.LBL_NumContractions.Location = New System.Drawing.Point(293, 6)
         Me.LBL_NumContractions.Size = New System.Drawing.Size(165, 20)
@@ -376,6 +379,7 @@ Partial Class WeirForm
         Me.CMB_NumContractions.Name = "CMB_NumContractions"
         Me.CMB_NumContractions.Location = New System.Drawing.Point(464, 6)
         Me.CMB_NumContractions.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_NumContractions.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.LBL_NumContractEx.Name = "LBL_NumContractEx"
         Me.LBL_NumContractEx.Location = New System.Drawing.Point(580, 6)
         Me.LBL_NumContractEx.Size = New System.Drawing.Size(165, 20)
@@ -390,6 +394,7 @@ Partial Class WeirForm
         Me.CMB_NotchWidthUnits.Name = "CMB_NotchWidthUnits"
         Me.CMB_NotchWidthUnits.Location = New System.Drawing.Point(263, 33)
         Me.CMB_NotchWidthUnits.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_NotchWidthUnits.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.LBL_NotchElevation.Name = "LBL_NotchElevation"
         Me.LBL_NotchElevation.Location = New System.Drawing.Point(379, 33)
         Me.LBL_NotchElevation.Size = New System.Drawing.Size(165, 20)
@@ -400,6 +405,7 @@ Partial Class WeirForm
         Me.CMB_NotchElevation.Name = "CMB_NotchElevation"
         Me.CMB_NotchElevation.Location = New System.Drawing.Point(636, 33)
         Me.CMB_NotchElevation.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_NotchElevation.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.LBL_ChannelWidth.Name = "LBL_ChannelWidth"
         Me.LBL_ChannelWidth.Location = New System.Drawing.Point(6, 60)
         Me.LBL_ChannelWidth.Size = New System.Drawing.Size(165, 20)
@@ -410,6 +416,7 @@ Partial Class WeirForm
         Me.CMB_ChannelWidthUnits.Name = "CMB_ChannelWidthUnits"
         Me.CMB_ChannelWidthUnits.Location = New System.Drawing.Point(263, 60)
         Me.CMB_ChannelWidthUnits.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_ChannelWidthUnits.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.LBL_TankHeightExplanation.Name = "LBL_TankHeightExplanation"
         Me.LBL_TankHeightExplanation.Location = New System.Drawing.Point(379, 60)
         Me.LBL_TankHeightExplanation.Size = New System.Drawing.Size(165, 20)
@@ -432,6 +439,7 @@ Partial Class WeirForm
         Me.CMB_UpstreamWeirHeightUnits.Name = "CMB_UpstreamWeirHeightUnits"
         Me.CMB_UpstreamWeirHeightUnits.Location = New System.Drawing.Point(265, 20)
         Me.CMB_UpstreamWeirHeightUnits.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_UpstreamWeirHeightUnits.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.LBL_UpstreamBottomElevation.Name = "LBL_UpstreamBottomElevation"
         Me.LBL_UpstreamBottomElevation.Location = New System.Drawing.Point(8, 47)
         Me.LBL_UpstreamBottomElevation.Size = New System.Drawing.Size(165, 20)
@@ -442,6 +450,7 @@ Partial Class WeirForm
         Me.CMB_UpstreamBottomElevation.Name = "CMB_UpstreamBottomElevation"
         Me.CMB_UpstreamBottomElevation.Location = New System.Drawing.Point(265, 47)
         Me.CMB_UpstreamBottomElevation.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_UpstreamBottomElevation.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.LBL_SurfacePressure.Name = "LBL_SurfacePressure"
         Me.LBL_SurfacePressure.Location = New System.Drawing.Point(8, 74)
         Me.LBL_SurfacePressure.Size = New System.Drawing.Size(165, 20)
@@ -452,6 +461,7 @@ Partial Class WeirForm
         Me.CMB_SurfacePressureUnits.Name = "CMB_SurfacePressureUnits"
         Me.CMB_SurfacePressureUnits.Location = New System.Drawing.Point(265, 74)
         Me.CMB_SurfacePressureUnits.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_SurfacePressureUnits.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.FRM_UpstreamArea.Name = "FRM_UpstreamArea"
         Me.FRM_UpstreamArea.Location = New System.Drawing.Point(8, 101)
         Me.FRM_UpstreamArea.Size = New System.Drawing.Size(364, 226)
@@ -466,6 +476,7 @@ Partial Class WeirForm
         Me.CMB_UpstreamAreaUnits.Name = "CMB_UpstreamAreaUnits"
         Me.CMB_UpstreamAreaUnits.Location = New System.Drawing.Point(240, 20)
         Me.CMB_UpstreamAreaUnits.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_UpstreamAreaUnits.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.OPT_UpstreamArea_Variable.Name = "OPT_UpstreamArea_Variable"
         Me.OPT_UpstreamArea_Variable.Location = New System.Drawing.Point(8, 47)
         Me.OPT_UpstreamArea_Variable.Size = New System.Drawing.Size(140, 20)
@@ -491,6 +502,7 @@ Partial Class WeirForm
         Me.CMB_DownstreamBottomElevation.Name = "CMB_DownstreamBottomElevation"
         Me.CMB_DownstreamBottomElevation.Location = New System.Drawing.Point(265, 20)
         Me.CMB_DownstreamBottomElevation.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_DownstreamBottomElevation.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.FRM_DownstreamArea.Name = "FRM_DownstreamArea"
         Me.FRM_DownstreamArea.Location = New System.Drawing.Point(8, 47)
         Me.FRM_DownstreamArea.Size = New System.Drawing.Size(364, 252)
@@ -509,6 +521,7 @@ Partial Class WeirForm
         Me.CMB_DownstreamAreaUnits.Name = "CMB_DownstreamAreaUnits"
         Me.CMB_DownstreamAreaUnits.Location = New System.Drawing.Point(240, 46)
         Me.CMB_DownstreamAreaUnits.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_DownstreamAreaUnits.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.OPT_DownstreamArea_Variable.Name = "OPT_DownstreamArea_Variable"
         Me.OPT_DownstreamArea_Variable.Location = New System.Drawing.Point(8, 73)
         Me.OPT_DownstreamArea_Variable.Size = New System.Drawing.Size(140, 20)
@@ -627,6 +640,7 @@ Partial Class WeirForm
         Me.CMB_EventParameter_FirstEvent.Name = "CMB_EventParameter_FirstEvent"
         Me.CMB_EventParameter_FirstEvent.Location = New System.Drawing.Point(177, 6)
         Me.CMB_EventParameter_FirstEvent.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_EventParameter_FirstEvent.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.LBL_EventValue_FirstEvent.Name = "LBL_EventValue_FirstEvent"
         Me.LBL_EventValue_FirstEvent.Location = New System.Drawing.Point(6, 33)
         Me.LBL_EventValue_FirstEvent.Size = New System.Drawing.Size(165, 20)
@@ -634,12 +648,14 @@ Partial Class WeirForm
         Me.CMB_EventOperator_FirstEvent.Name = "CMB_EventOperator_FirstEvent"
         Me.CMB_EventOperator_FirstEvent.Location = New System.Drawing.Point(177, 33)
         Me.CMB_EventOperator_FirstEvent.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_EventOperator_FirstEvent.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.TXT_EventValue_FirstEvent.Name = "TXT_EventValue_FirstEvent"
         Me.TXT_EventValue_FirstEvent.Location = New System.Drawing.Point(293, 33)
         Me.TXT_EventValue_FirstEvent.Size = New System.Drawing.Size(80, 20)
         Me.CMB_EventValueUnits_FirstEvent.Name = "CMB_EventValueUnits_FirstEvent"
         Me.CMB_EventValueUnits_FirstEvent.Location = New System.Drawing.Point(379, 33)
         Me.CMB_EventValueUnits_FirstEvent.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_EventValueUnits_FirstEvent.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.LBL_Operator_FirstEvent.Name = "LBL_Operator_FirstEvent"
         Me.LBL_Operator_FirstEvent.Location = New System.Drawing.Point(495, 33)
         Me.LBL_Operator_FirstEvent.Size = New System.Drawing.Size(165, 20)
@@ -651,9 +667,11 @@ Partial Class WeirForm
         Me.CMB_EventFirstLocation_FirstEvent.Name = "CMB_EventFirstLocation_FirstEvent"
         Me.CMB_EventFirstLocation_FirstEvent.Location = New System.Drawing.Point(177, 60)
         Me.CMB_EventFirstLocation_FirstEvent.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_EventFirstLocation_FirstEvent.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.CMB_EventFirstObject_FirstEvent.Name = "CMB_EventFirstObject_FirstEvent"
         Me.CMB_EventFirstObject_FirstEvent.Location = New System.Drawing.Point(293, 60)
         Me.CMB_EventFirstObject_FirstEvent.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_EventFirstObject_FirstEvent.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.LBL_EventSecondObject_FirstEvent.Name = "LBL_EventSecondObject_FirstEvent"
         Me.LBL_EventSecondObject_FirstEvent.Location = New System.Drawing.Point(6, 87)
         Me.LBL_EventSecondObject_FirstEvent.Size = New System.Drawing.Size(165, 20)
@@ -661,9 +679,11 @@ Partial Class WeirForm
         Me.CMB_EventSecondLocation_FirstEvent.Name = "CMB_EventSecondLocation_FirstEvent"
         Me.CMB_EventSecondLocation_FirstEvent.Location = New System.Drawing.Point(177, 87)
         Me.CMB_EventSecondLocation_FirstEvent.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_EventSecondLocation_FirstEvent.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.CMB_EventSecondObject_FirstEvent.Name = "CMB_EventSecondObject_FirstEvent"
         Me.CMB_EventSecondObject_FirstEvent.Location = New System.Drawing.Point(293, 87)
         Me.CMB_EventSecondObject_FirstEvent.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_EventSecondObject_FirstEvent.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.TAB_Event_SecondEvent.Name = "TAB_Event_SecondEvent"
         Me.TAB_Event_SecondEvent.Text = "Event Second Event"
         Me.FRM_EventTab_SecondEvent.Name = "FRM_EventTab_SecondEvent"
@@ -676,6 +696,7 @@ Partial Class WeirForm
         Me.CMB_EventParameter_SecondEvent.Name = "CMB_EventParameter_SecondEvent"
         Me.CMB_EventParameter_SecondEvent.Location = New System.Drawing.Point(177, 6)
         Me.CMB_EventParameter_SecondEvent.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_EventParameter_SecondEvent.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.LBL_EventValue_SecondEvent.Name = "LBL_EventValue_SecondEvent"
         Me.LBL_EventValue_SecondEvent.Location = New System.Drawing.Point(6, 33)
         Me.LBL_EventValue_SecondEvent.Size = New System.Drawing.Size(165, 20)
@@ -683,12 +704,14 @@ Partial Class WeirForm
         Me.CMB_EventOperator_SecondEvent.Name = "CMB_EventOperator_SecondEvent"
         Me.CMB_EventOperator_SecondEvent.Location = New System.Drawing.Point(177, 33)
         Me.CMB_EventOperator_SecondEvent.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_EventOperator_SecondEvent.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.TXT_EventValue_SecondEvent.Name = "TXT_EventValue_SecondEvent"
         Me.TXT_EventValue_SecondEvent.Location = New System.Drawing.Point(293, 33)
         Me.TXT_EventValue_SecondEvent.Size = New System.Drawing.Size(80, 20)
         Me.CMB_EventValueUnits_SecondEvent.Name = "CMB_EventValueUnits_SecondEvent"
         Me.CMB_EventValueUnits_SecondEvent.Location = New System.Drawing.Point(379, 33)
         Me.CMB_EventValueUnits_SecondEvent.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_EventValueUnits_SecondEvent.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.LBL_Operator_SecondEvent.Name = "LBL_Operator_SecondEvent"
         Me.LBL_Operator_SecondEvent.Location = New System.Drawing.Point(495, 33)
         Me.LBL_Operator_SecondEvent.Size = New System.Drawing.Size(165, 20)
@@ -700,9 +723,11 @@ Partial Class WeirForm
         Me.CMB_EventFirstLocation_SecondEvent.Name = "CMB_EventFirstLocation_SecondEvent"
         Me.CMB_EventFirstLocation_SecondEvent.Location = New System.Drawing.Point(177, 60)
         Me.CMB_EventFirstLocation_SecondEvent.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_EventFirstLocation_SecondEvent.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.CMB_EventFirstObject_SecondEvent.Name = "CMB_EventFirstObject_SecondEvent"
         Me.CMB_EventFirstObject_SecondEvent.Location = New System.Drawing.Point(293, 60)
         Me.CMB_EventFirstObject_SecondEvent.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_EventFirstObject_SecondEvent.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.LBL_EventSecondObject_SecondEvent.Name = "LBL_EventSecondObject_SecondEvent"
         Me.LBL_EventSecondObject_SecondEvent.Location = New System.Drawing.Point(6, 87)
         Me.LBL_EventSecondObject_SecondEvent.Size = New System.Drawing.Size(165, 20)
@@ -710,9 +735,11 @@ Partial Class WeirForm
         Me.CMB_EventSecondLocation_SecondEvent.Name = "CMB_EventSecondLocation_SecondEvent"
         Me.CMB_EventSecondLocation_SecondEvent.Location = New System.Drawing.Point(177, 87)
         Me.CMB_EventSecondLocation_SecondEvent.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_EventSecondLocation_SecondEvent.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.CMB_EventSecondObject_SecondEvent.Name = "CMB_EventSecondObject_SecondEvent"
         Me.CMB_EventSecondObject_SecondEvent.Location = New System.Drawing.Point(293, 87)
         Me.CMB_EventSecondObject_SecondEvent.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_EventSecondObject_SecondEvent.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.TAB_Optional.Name = "TAB_Optional"
         Me.TAB_Optional.Text = "Optional"
         Me._FRM_TabFolder_3.Name = "_FRM_TabFolder_3"
@@ -761,6 +788,7 @@ Partial Class WeirForm
         Me.CMB_IconSize.Name = "CMB_IconSize"
         Me.CMB_IconSize.Location = New System.Drawing.Point(179, 90)
         Me.CMB_IconSize.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_IconSize.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.BTN_ChangeIcon.Name = "BTN_ChangeIcon"
         Me.BTN_ChangeIcon.Location = New System.Drawing.Point(8, 117)
         Me.BTN_ChangeIcon.Size = New System.Drawing.Size(75, 23)
@@ -783,6 +811,7 @@ Partial Class WeirForm
         Me.CMB_InitialPressureUnits.Name = "CMB_InitialPressureUnits"
         Me.CMB_InitialPressureUnits.Location = New System.Drawing.Point(94, 46)
         Me.CMB_InitialPressureUnits.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_InitialPressureUnits.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.LBL_InitialTemperature.Name = "LBL_InitialTemperature"
         Me.LBL_InitialTemperature.Location = New System.Drawing.Point(8, 73)
         Me.LBL_InitialTemperature.Size = New System.Drawing.Size(165, 20)
@@ -793,6 +822,7 @@ Partial Class WeirForm
         Me.CMB_InitialTemperatureUnits.Name = "CMB_InitialTemperatureUnits"
         Me.CMB_InitialTemperatureUnits.Location = New System.Drawing.Point(265, 73)
         Me.CMB_InitialTemperatureUnits.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_InitialTemperatureUnits.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.CHK_ReferencePressure.Name = "CHK_ReferencePressure"
         Me.CHK_ReferencePressure.Location = New System.Drawing.Point(401, 162)
         Me.CHK_ReferencePressure.Size = New System.Drawing.Size(170, 20)
@@ -807,6 +837,7 @@ Partial Class WeirForm
         Me.CMB_ReferencePressureUnits.Name = "CMB_ReferencePressureUnits"
         Me.CMB_ReferencePressureUnits.Location = New System.Drawing.Point(94, 20)
         Me.CMB_ReferencePressureUnits.Size = New System.Drawing.Size(110, 21)
+        Me.CMB_ReferencePressureUnits.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.TAB_Notes.Name = "TAB_Notes"
         Me.TAB_Notes.Text = "Notes"
         Me._FRM_TabFolder_4.Name = "_FRM_TabFolder_4"
