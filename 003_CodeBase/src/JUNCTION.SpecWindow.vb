@@ -40,6 +40,16 @@ Partial Module JUNCTION
                 Form.cOPT_SpecialCondition_Alt2.Checked = True
             End If
             Form.cTXT_Notes.Text = .Notes
+            ' The icon size list; a junction's ImageSize of 0 takes the workspace's size.
+            With Form.cCMB_IconSize
+                .BindStart()
+                For Each Size As Integer In JctIconSizes
+                    .AFTListAdd(CStr(Size), Size)
+                Next
+                .BindEnd()
+            End With
+            SetCheckBox(Form.cCHK_DefaultIconSize, .ImageSize = 0)
+            If .ImageSize <> 0 Then Form.cCMB_IconSize.SelectedIndex = GetWSJctIconSizeIndex(.ImageSize)
         End With
     End Sub
 
@@ -61,6 +71,7 @@ Partial Module JUNCTION
             .InitialTemperatureUnits = Form.cCMB_InitialTemperatureUnits.Text
             .SpecialCondition = If(Form.cOPT_SpecialCondition_None.Checked, specialconditionEnum.Specialconditiontypenone, specialconditionEnum.Specialconditiontypeignore)
             .Notes = Form.cTXT_Notes.Text
+            .ImageSize = If(Form.cCHK_DefaultIconSize.Checked, 0, Math.Max(0, Form.cCMB_IconSize.AFTListSelectedValue))
         End With
     End Sub
 
@@ -101,9 +112,12 @@ Partial Module JUNCTION
         Next
     End Sub
 
-    ''' <summary>The workspace's junction icon size is kept as the index of the editors' icon size list.</summary>
+    ''' <summary>The junction icon sizes (pixels) of the editors' icon size list.</summary>
+    Friend ReadOnly JctIconSizes() As Integer = {16, 24, 32, 48, 64}
+
+    ''' <summary>The index of an icon size (the workspace's or a junction's) in the editors' icon size list; -1 when it is not there.</summary>
     Friend Function GetWSJctIconSizeIndex(ByVal IconSize As Integer) As Integer
-        Return IconSize
+        Return Array.IndexOf(JctIconSizes, IconSize)
     End Function
 
     ''' <summary>Whether the editors highlight the required fields, as the host's highlight menu says.</summary>
