@@ -25,6 +25,7 @@ Public Class JunctionEditorTests
         End With
         JctObj(2) = NewJunction(2, ArrowAPI.GlobalDeclarationsJunctionTypeEnum.JET_PUMP)
         With JctObj(2).JJetPump
+            .SupplyPressureType = SuppliedPressureTypeEnum.suppliedpressurePressure
             .SupplyPressure = 50 : .SupplyPressureUnits = "psia"
             .SupplyFlow = 100 : .SupplyFlowUnits = "gal/min"
         End With
@@ -135,6 +136,66 @@ Public Class JunctionEditorTests
             Editor.OPT_SpecialCondition_IgnoreWeir.Checked = True
             Editor.TAB_Specs.SelectedTab = Editor.TAB_Notes
             Assert.Equal(4, Editor.TAB_Optional.ImageIndex)
+        End Using
+    End Sub
+
+    ' A weir with one pipe and a downstream area lacks a pipe connection.
+    <Fact>
+    Public Sub WeirEditor_StatusTab_ListsTheUndefinedItems()
+        PipeObj(1).DownstreamJctIndex = 0
+        JctObj(1).SetConnectedPipes(True)
+        Using Editor As WeirForm = OpenEditor(Of WeirForm)(1)
+            Editor.TAB_Specs.SelectedTab = Editor.TAB_Status
+            Assert.True(Editor.LST_Undefined.AFTListGetIndex("Pipe Connections") >= 0)
+            Assert.Equal(-1, Editor.LST_Undefined.SelectedIndex)
+        End Using
+    End Sub
+
+    ' Enter in a cell's text box ends the edit in the grid; the dialog stays open.
+    <Fact>
+    Public Sub WeirEditor_EnterInAnAreaCell_EndsTheEditNotTheDialog()
+        Using Editor As WeirForm = OpenEditor(Of WeirForm)(1)
+            Editor.OPT_UpstreamArea_Variable.Checked = True
+            Dim Grid As C1FlexGridClassic = Editor.GRD_UpstreamArea
+            Assert.True(GridStep(Grid, "StartEditing", 1, 2, "10"))
+            Dim Box As Control = Grid.Editor
+            Dim Enter As Message = Message.Create(Box.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero)
+            If Box.PreProcessControlMessage(Enter) <> PreProcessControlState.MessageProcessed Then
+                GetType(Control).GetMethod("WndProc", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Box, New Object() {Enter})
+            End If
+            Assert.Equal(DialogResult.None, Editor.DialogResult)
+            Assert.Equal("10", Grid.TextMatrix(1, 2))
+        End Using
+    End Sub
+
+    ' A units list takes no typed text: what is typed over it is not saved as the units.
+    <Fact>
+    Public Sub WeirEditor_OK_KeepsUnitsTypedOverTheList()
+        Using Editor As WeirForm = OpenEditor(Of WeirForm)(1), Closer As Timer = MessageBoxCloser()
+            Editor.CMB_NotchElevation.Text = "200"
+            Editor.BTN_OK.PerformClick()
+        End Using
+        Assert.Equal("feet", JctObj(1).JWeir.NotchElevationUnits)
+    End Sub
+
+    <Fact>
+    Public Sub WeirEditor_OK_WritesTheChosenIconSize()
+        Using Editor As WeirForm = OpenEditor(Of WeirForm)(1), Closer As Timer = MessageBoxCloser()
+            Editor.CHK_DefaultIconSize.CheckState = CheckState.Unchecked
+            Assert.Equal("32", Editor.CMB_IconSize.Text)
+            Editor.CMB_IconSize.SelectedIndex = Editor.CMB_IconSize.AFTListGetIndex(48)
+            Editor.BTN_OK.PerformClick()
+        End Using
+        Assert.Equal(48, JctObj(1).ImageSize)
+    End Sub
+
+    ' Supply pressure units that are not in the list of its type (a head in psia) are not found:
+    ' the value is not shown against the list's first units.
+    <Fact>
+    Public Sub JetPumpEditor_ShowsNoSupplyPressureWhoseUnitsAreNotInTheList()
+        JctObj(2).JJetPump.SupplyPressureType = SuppliedPressureTypeEnum.suppliedpressureHead
+        Using Editor As JetPumpForm = OpenEditor(Of JetPumpForm)(2)
+            Assert.Equal("", Editor.TXT_SupplyPressure.Text)
         End Using
     End Sub
 
