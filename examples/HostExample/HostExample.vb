@@ -8,7 +8,7 @@
 ''' </summary>
 Module HostExample
 
-    Private ReadOnly Dialogs As String() = {"weir", "jetpump", "system", "pipefluid", "groupfluid", "groups", "startup", "diagnostics", "nfpa", "pumpexchange", "pumpgraph", "applypump", "iqwait", "thermallink"}
+    Private ReadOnly Dialogs As String() = {"weir", "jetpump", "system", "pipefluid", "groupfluid", "groups", "startup", "diagnostics", "nfpa", "pumpexchange", "pumpexport", "pumpgraph", "applypump", "iqwait", "thermallink"}
 
     Function Main(ByVal Args() As String) As Integer
         BuildModel()
@@ -20,8 +20,9 @@ Module HostExample
         End If
         Dim Result As DialogResult = OpenDialog(Name)
         Console.WriteLine(Name & ": " & Result.ToString())
-        ' The fluid group form writes the groups itself; its OK closes without a dialog result.
-        If Result = DialogResult.OK OrElse Name = "groups" Then PrintModel()
+        ' The fluid group form writes the groups itself, and the pump datasheet dialog closes through its Cancel
+        ' on both paths: their OK closes without a dialog result.
+        If Result = DialogResult.OK OrElse Name = "groups" OrElse Name = "pumpexchange" OrElse Name = "pumpexport" Then PrintModel()
         Return 0
     End Function
 
@@ -62,9 +63,11 @@ Module HostExample
             .NotchElevation = 5 : .NotchElevationUnits = "feet"
             .NotchWidth = 2 : .NotchWidthUnits = "feet"
             .SurfacePressure = 1 : .SurfacePressureUnits = "atm"
+            .UpstreamArea = 100 : .UpstreamAreaUnits = "feet2" : .DownstreamArea = 50 : .DownstreamAreaUnits = "feet2"
         End With
         JctObj(2) = NewJunction(2, ArrowAPI.GlobalDeclarationsJunctionTypeEnum.JET_PUMP, "Jet Pump")
         With JctObj(2).JJetPump
+            .SupplyPressureType = SuppliedPressureTypeEnum.suppliedpressurePressure
             .SupplyPressure = 50 : .SupplyPressureUnits = "psia"
             .SupplyFlow = 100 : .SupplyFlowUnits = "gal/min"
             .PRatioZeroFlowRatio = 0.3 : .PRatioMaxFlowRatio = 0.05 : .MaxFlowRatio = 1.5
@@ -112,12 +115,27 @@ Module HostExample
             Case "startup"
                 Return ShowStartup()
             Case "diagnostics"
-                Return ShowVia("ModelDiagnostics", Nothing)
+                ' A model that is not defined: the dialog says so as it loads and disposes itself.
+                Try
+                    Return ShowVia("ModelDiagnostics", Nothing)
+                Catch ex As ObjectDisposedException
+                    Return DialogResult.Cancel
+                End Try
             Case "nfpa"
-                Return ShowVia("NFPAGroupSelectForm", Nothing)
+                AddSpray()
+                Dim GroupChosen As DialogResult = ShowVia("NFPAGroupSelectForm", Nothing)
+                If GroupChosen = DialogResult.OK Then ShowNFPASheet()
+                Return GroupChosen
             Case "pumpexchange"
                 AddPump()
                 Return ShowVia("AEXDataTransferForm", Nothing)
+            Case "pumpexport"
+                AddPump()
+                ' The host shows the export modeless; its message loop runs until the dialog closes.
+                Dim Export As New AEXDataTransferForm
+                Export.ShowExportPump()
+                Application.Run(Export)
+                Return Export.DialogResult
             Case "pumpgraph"
                 AddPump()
                 Dim Graph As New PumpGraphForm With {.FormJctObj = JctObj(3), .LocalCustomJctObj = New CCustomJct, .LocalPumpIndex = 3,
@@ -128,7 +146,12 @@ Module HostExample
                 AddPump()
                 OpenCustomFluidDatabase(IO.Path.Combine(IO.Path.GetTempPath(), "UserDatabase.dat"), 0)
                 Dim Suggest As New PumpSuggestForm
-                Suggest.Suggestions.Add(New CCustomJct With {.CustomName = "Suggested 4x3-10", .JctType = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP})
+                ' The suggested pump: its head in feet and one configuration, the curve of its raw data set.
+                Dim SuggestedPump As New CJctCommon
+                SuggestedPump.InitializeJctType(ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP)
+                SuggestedPump.JPump.PressureUnits = "feet"
+                SuggestedPump.JPump.AddConfig().RawDataFileName = "4x3-10 at 1780 rpm"
+                Suggest.Suggestions.Add(New CCustomJct With {.CustomName = "Suggested 4x3-10", .JctType = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP, .JctData = SuggestedPump})
                 Suggest.ValidRowTempIndex.Add(1)
                 Suggest.GRD_Pumps.Rows = 2 : Suggest.GRD_Pumps.Cols = 2
                 Suggest.GRD_Pumps.set_TextMatrix(1, 1, "Suggested 4x3-10")
@@ -148,8 +171,9 @@ Module HostExample
 
     ''' <summary>
     ''' The start-up dialog as the host shows it when it starts: the program's settings file (made
-    ''' empty when missing, so the dialog opens on its preferences), unit filter and industries, no
-    ''' default pipe material, a pipe material library of one material, the recently used fluid
+    ''' empty when missing, so the dialog opens on its preferences) and the preferences it remembers
+    ''' (a new user's: all units, no industries, no default pipe material), a pipe material library
+    ''' of one material, the recently used fluid
     ''' (the system's water). The host runs as a
     ''' program (EXE_Mode), so the module enables go through the program's licence checks. Prints
     ''' how the dialog closed, what it returned and the preferences as they now stand.
@@ -161,9 +185,11 @@ Module HostExample
         INIFileNotFound = Not IO.File.Exists(INI_FileName)
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(INI_FileName))
         If INIFileNotFound Then IO.File.WriteAllText(INI_FileName, "")
+        ' A new user's preferences, then those the settings file remembers, read as the program's start reads them.
         ParameterData.UnitIndustries = New List(Of Integer)
         ParameterData.UnitFilter = Units.unitcommonlevelEnum.unitcommonlevelComplete
         ParameterData.DefaultMaterial = "(User Specified)"
+        Read_INI_Preferences()
         NumberOfPipeMaterials = 1
         PipeMaterialList = {Nothing, New CPipeMaterial With {.Name = "Steel - ANSI"}}
         ' No module licence has been looked for yet: a module's enable box makes the check.
@@ -193,6 +219,39 @@ Module HostExample
         End With
         Console.WriteLine("Settings file: " & INI_FileName)
     End Function
+    ''' <summary>
+    ''' A spray junction J3 fed from the jet pump J2 by pipe P3 (two standard elbows), in group "Sprinkler"
+    ''' with P2 (J1 to J2): one path from J1 to the spray. The host's results of a run: 120 gal/min through both pipes.
+    ''' </summary>
+    Private Sub AddSpray()
+        ReDim Preserve JctObj(3)
+        JctObj(3) = NewJunction(3, ArrowAPI.GlobalDeclarationsJunctionTypeEnum.SPRAY, "Spray")
+        MaxJctIndex = 3
+        ReDim Preserve PipeObj(3)
+        PipeObj(3) = NewPipe(3, 2, 3)
+        PipeObj(3).PipeEquivLengthTableQuantities = New Single() {0, 0, 2, 0, 0, 0, 0, 0}
+        MaxPipeIndex = 3
+        JctObj(3).SetConnectedPipes(True)
+        With WkspGroups.AddGroup("Sprinkler")
+            .PipeList.AddRange({2, 3})
+            .JctList.AddRange({1, 2, 3})
+        End With
+        For Each Pipe As Integer In {2, 3}
+            SteadyPipeOutput(New KeyValuePair(Of Integer, Integer)(Pipe, PipeOutputParameters.OUT_PIPE_Q_AVG)) = 120
+        Next
+    End Sub
+
+    ''' <summary>The NFPA sheet of the chosen group, written after the run and shown in the host's output window until it is closed.</summary>
+    Private Sub ShowNFPASheet()
+        ResetNFPAOutput()
+        If Not OutputNFPAData() Then Exit Sub
+        Using Output As New Form With {.Text = "NFPA Output", .Size = New Drawing.Size(1000, 700)}
+            NFPASpreadSheetControl.Dock = DockStyle.Fill
+            Output.Controls.Add(NFPASpreadSheetControl)
+            Output.ShowDialog()
+        End Using
+    End Sub
+
     ''' <summary>A pump junction J3 for the pump dialogs: head, NPSHR and efficiency curve fits in gal/min, feet and percent.</summary>
     Private Sub AddPump()
         ReDim Preserve JctObj(3)
@@ -272,6 +331,34 @@ Module HostExample
         Return CType(Activator.CreateInstance(DialogType, True), Form)
     End Function
 
+    ''' <summary>The pump's data that BuildData does not write: rated (design) flow or curves, their units, each configuration's curve fits.</summary>
+    Private Sub PrintPump(ByVal Pump As CJctPump)
+        With Pump
+            Console.WriteLine("  pump: " & If(.PumpType = 1, "design flow " & .DesignFlowHead & " " & .DesignFlowHeadUnits, "curves") &
+                "; flow in " & .FlowUnits & ", head in " & .PressureUnits & ", efficiency in " & .PowerUnits)
+            For c As Integer = 1 To .NumConfigs
+                Dim Config As CPumpConfiguration = .PumpConfig(c)
+                Console.WriteLine("  configuration " & c & If(Config.RawDataFileName <> "", " (" & Config.RawDataFileName & ")", "") &
+                    ": head [" & String.Join(" ", Enumerable.Range(0, Config.NumCurveFitConsts).Select(Function(k) Config.CurveFitConstant(k))) &
+                    "], efficiency [" & String.Join(" ", Enumerable.Range(0, Config.NumEffCurveFitConsts).Select(Function(k) Config.EffCurveFitConstant(k))) &
+                    "], NPSHR [" & String.Join(" ", Enumerable.Range(0, Config.NumNPSHCurveFitConsts).Select(Function(k) Config(k))) & "]")
+            Next
+        End With
+    End Sub
+
+    ''' <summary>A heat exchanger's results as the host's API gives them: the heat rate into its stream and the temperature of the pipe leaving it.</summary>
+    Private Sub PrintHeatExchanger(ByVal Exchanger As CJctCommon)
+        Dim Api As New AFTAPI.AFTAPIService
+        Dim Outlet As String = "ERR"
+        For p As Integer = 1 To MaxPipeIndex
+            If PipeObj(p).UpstreamJctIndex = Exchanger.JctIndex Then
+                Outlet = System.Xml.Linq.XElement.Parse(Api.AFTAPIGetPipeOutputValue(PipeObj(p).Number, AFTAPI.AFTAPIParameters.APIParamPipeOutput.TemperatureStagnationOutlet, "deg. R")).Descendants("value").First().Value
+            End If
+        Next
+        If Outlet <> "ERR" Then Outlet = FormatNumber(ConvertTemperature(CDbl(Outlet), "deg. R", "deg. F"), 2) & " deg. F"
+        Console.WriteLine("  heat exchanger: heat rate " & AFTAPI.AFTAPIService.HeatExchangers(Exchanger.Number).HeatRate & " Btu/s, outlet temperature " & Outlet)
+    End Sub
+
     ''' <summary>Prints the system fluid, the pipes, the junctions with their type data, and the groups.</summary>
     Sub PrintModel()
         With SystemData
@@ -287,6 +374,8 @@ Module HostExample
             With JctObj(i)
                 Console.WriteLine(.NumberAndName(True) & ": " & JunctionTypeText(.JctType) & ", elevation " & .Elevation & " " & .ElevationUnits & ", pipes " & .NumberOfPipes)
                 Console.WriteLine("  data: " & .BuildData(False, False))
+                If .JctType = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP Then PrintPump(.JPump)
+                If AFTAPI.AFTAPIService.HeatExchangers.ContainsKey(.Number) Then PrintHeatExchanger(JctObj(i))
             End With
         Next
         For i As Integer = 1 To WkspGroups.NumGroups

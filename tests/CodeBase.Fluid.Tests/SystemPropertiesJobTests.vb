@@ -125,6 +125,49 @@ Public Class SystemPropertiesJobTests
         End With
     End Sub
 
+    ''' <summary>
+    ''' ASME water through the steam library: liquid, then superheated vapour, against the steam
+    ''' tables; a pressure beyond the steam tables shows no properties. OK keeps the vapour.
+    ''' </summary>
+    <Fact>
+    Public Sub AsmeWaterShowsSteamTablePropertiesOfLiquidAndVapour()
+        NewModel()
+        Dim Shown As New List(Of String)
+        Using Dialog As New SystemPropertiesForm_Fathom
+            AddHandler Dialog.Shown,
+                Sub()
+                    Dialog.OPT_Database_ASMESteam.Checked = True
+                    Dialog.CMB_PressureUnits.AFTListSetSelectedItem("psia")
+                    Dialog.CMB_TemperatureUnits.AFTListSetSelectedItem("deg. F")
+                    Dialog.CMB_DensityUnits.AFTListSetSelectedItem("lbm/ft3")
+                    Dialog.CMB_ViscosityUnits.AFTListSetSelectedItem("centipoise")
+                    Dialog.CMB_VaporPressureUnits.AFTListSetSelectedItem("psia")
+                    For Each State As String() In {({"50", "100"}), ({"20000", "500"}), ({"200", "600"})}
+                        If State(0) = "200" Then Dialog.OPT_Phase_Gas.Checked = True
+                        Dialog.TXT_Pressure.Text = State(0)
+                        Dialog.TXT_Temperature.Text = State(1)
+                        Dialog.BTN_Calculate.PerformClick()
+                        Shown.Add(Dialog.TXT_Density.Text & " " & Dialog.TXT_Viscosity.Text & " " & Dialog.TXT_VaporPressure.Text)
+                    Next
+                    Dialog.BTN_OK.PerformClick()
+                End Sub
+            Dialog.ShowSystemData()
+        End Using
+
+        ' Steam tables: 50 psia, 100 deg. F: 0.01613 ft3/lbm, 0.681 cP, saturated at 0.9503 psia;
+        ' 200 psia, 600 deg. F: 3.0586 ft3/lbm, 0.0208 cP.
+        Dim Liquid As String() = Shown(0).Split(" "c), Vapour As String() = Shown(2).Split(" "c)
+        Assert.Equal(62.0, CDbl(Liquid(0)), 1)
+        Assert.Equal(0.68, CDbl(Liquid(1)), 2)
+        Assert.Equal(0.95, CDbl(Liquid(2)), 2)
+        Assert.Equal(0.327, CDbl(Vapour(0)), 3)
+        Assert.Equal(0.021, CDbl(Vapour(1)), 3)
+        Assert.Equal("", Vapour(2))
+        Assert.Equal("  ", Shown(1))
+        Assert.Equal("ASME '97 Water", SystemData.ProjectFluid(1).FluidName)
+        Assert.Equal(0.327, SystemData.Density * Convert_To_lbm_ft3(SystemData.DensityUnits), 3)
+    End Sub
+
     ''' <summary>A viscosity model picked from the list shows its own page; the scaled data model shows the button to the NSL dialog.</summary>
     <Fact>
     Public Sub ViscosityModelShowsItsPage()
@@ -196,30 +239,38 @@ Public Class SystemPropertiesJobTests
     Private Shared ReadOnly NSLTest As String() = {"1" & vbTab & "2" & vbTab & "Laminar", "2" & vbTab & "2.5" & vbTab & "Laminar", "3" & vbTab & "3" & vbTab & "Laminar",
                                                    "4" & vbTab & "5" & vbTab & "Turbulent", "5" & vbTab & "7" & vbTab & "Turbulent", "6" & vbTab & "9.5" & vbTab & "Turbulent"}
 
-    <Fact>
-    Public Sub NSLScalingDataIsPastedGraphedAndScaledUp()
+    ''' <summary>The NSL dialog as the system-properties dialog opens it: once shown, a test pipe of Diameter (Units) and Lines pasted as its data, then Job.</summary>
+    Private Shared Sub WithPastedNSLData(ByVal Lines As String(), ByVal Diameter As String, ByVal Units As String, ByVal Job As Action(Of NSLScalingForm))
         NewModel()
-        Dim Series As New List(Of DevExpress.XtraCharts.Series)
         Using Owner As New SystemPropertiesForm_Fathom, Dialog As New NSLScalingForm
             Dialog.SetupFormBeforeLoad()
             Dialog.ShowData(SystemData.ProjectFluid(1), Owner)
             AddHandler Dialog.Shown,
                 Sub()
-                    Dialog.CMB_InnerDiameterUnits.AFTListSetSelectedItem("inches")
-                    Dialog.TXT_InnerDiameter.Text = "6"
-                    Clipboard.SetText(String.Join(vbCrLf, NSLTest))
+                    Dialog.CMB_InnerDiameterUnits.AFTListSetSelectedItem(Units)
+                    Dialog.TXT_InnerDiameter.Text = Diameter
+                    Clipboard.SetText(String.Join(vbCrLf, Lines))
                     Dialog.GRD_Data.Select(3, 1)
                     Dialog.mPaste.PerformClick()
-                    Dialog.CHK_ScaleupPlots.Checked = True
-                    Dialog.OPT_PlotScaleUp_Single.Checked = True
-                    Dialog.CMB_GraphIDUnits.AFTListSetSelectedItem("inches")
-                    Dialog.TXT_GraphID.Text = "12"
-                    Dialog.BTN_Graph.PerformClick()
-                    Series.AddRange(Dialog.GRA_Curve.Series)
-                    Dialog.BTN_OK.PerformClick()
+                    Job(Dialog)
                 End Sub
             Dialog.ShowDialog()
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub NSLScalingDataIsPastedGraphedAndScaledUp()
+        Dim Series As New List(Of DevExpress.XtraCharts.Series)
+        WithPastedNSLData(NSLTest, "6", "inches",
+            Sub(Dialog)
+                Dialog.CHK_ScaleupPlots.Checked = True
+                Dialog.OPT_PlotScaleUp_Single.Checked = True
+                Dialog.CMB_GraphIDUnits.AFTListSetSelectedItem("inches")
+                Dialog.TXT_GraphID.Text = "12"
+                Dialog.BTN_Graph.PerformClick()
+                Series.AddRange(Dialog.GRA_Curve.Series)
+                Dialog.BTN_OK.PerformClick()
+            End Sub)
         ' The test curve (six points and the transition between them), and the curve scaled to 12 inches:
         ' a laminar point keeps its wall shear stress at the same 8V/D, a turbulent one falls by 2^-1.25 at the same velocity.
         Assert.Equal(2, Series.Count)
@@ -257,6 +308,30 @@ Public Class SystemPropertiesJobTests
         End Using
         Assert.Equal({"Reduced Velocity (8V/D) 1/min", "1 2 Laminar", "2 2.5 Laminar", "3 3 Laminar", "4 5 Turbulent", "5 7 Turbulent", "6 9.5 Turbulent"}, Imported)
         Assert.Equal({" Laminar"}, Cleared)
+    End Sub
+
+    ''' <summary>
+    ''' A power-law fluid (K = 2 Pa-sec^0.5, n = 0.5, 1000 kg/m3) in a 5 cm pipe, laminar: flow (gal/min) and wall shear stress (psia).
+    ''' The power-law correlation fitted to it passes through its first and last points.
+    ''' </summary>
+    <Fact>
+    Public Sub NSLPowerLawCorrelationPassesThroughItsData()
+        Dim PowerLawTest As String() = {"10" & vbTab & "0.002325" & vbTab & "Laminar", "20" & vbTab & "0.003289" & vbTab & "Laminar",
+                                        "40" & vbTab & "0.004651" & vbTab & "Laminar", "80" & vbTab & "0.006577" & vbTab & "Laminar"}
+        Dim Series As New List(Of DevExpress.XtraCharts.Series)
+        WithPastedNSLData(PowerLawTest, "5", "cm",
+            Sub(Dialog)
+                Dialog.BTN_Graph.PerformClick()
+                Dialog.CHK_CrossPlotCorrelation.Checked = True
+                Series.AddRange(Dialog.GRA_Curve.Series)
+                Dialog.BTN_Cancel.PerformClick()
+            End Sub)
+        Dim Data As List(Of DevExpress.XtraCharts.SeriesPoint) = Series(0).Points, Line As List(Of DevExpress.XtraCharts.SeriesPoint) = Series.Last().Points
+        Assert.Equal("Power Law", Series.Last().Name)
+        Assert.Equal(Data.First().Argument, Line.First().Argument, 3)
+        Assert.InRange(Line.First().Values(0) / Data.First().Values(0), 0.97, 1.03)
+        Assert.Equal(Data.Last().Argument, Line.Last().Argument, 3)
+        Assert.InRange(Line.Last().Values(0) / Data.Last().Values(0), 0.97, 1.03)
     End Sub
 
     <Fact>
