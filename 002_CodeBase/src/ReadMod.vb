@@ -42,7 +42,7 @@ Module ReadMod
         ' foundIt must stay 0 or -1. Not of any other nonzero value is still nonzero, so a hit
         ' would read as not found below.
         While ((errFlag <> 0) Or foundIt) = 0
-            Seek(fileNum, startSeek)
+            SeekInput(fileNum, startSeek)
             'File could be in middle of area searched so search above - i.e. do not assume structured input
             While Not EOF(fileNum)
                 lineStr = LineInput(fileNum)
@@ -74,6 +74,15 @@ Module ReadMod
 ErrorRead:
         errFlag = 2
 
+    End Sub
+
+    ''' <summary>
+    ''' Seek(fileNum, position) on a file open for Input. Mono's VB run-time counts two characters
+    ''' for each line end read, so after a last line with a shorter end (or none) the position lies
+    ''' past the end, where its Seek fails (it would lengthen the file): the end stands for it.
+    ''' </summary>
+    Private Sub SeekInput(ByVal fileNum As Integer, ByVal position As Long)
+        Seek(fileNum, Math.Min(position, LOF(fileNum) + 1))
     End Sub
 
     Friend Sub GetInputLine(ByVal varName As String, ByRef lineNum As Long, ByRef dataLine As String, ByRef errLocation As String)
@@ -279,7 +288,7 @@ ErrorRead:
         Loop
         ' Str puts a leading space before a non-negative number, as in " 12".
         FileDataName(0) = Str(numDataLines)
-        If startPos > 0 Then Seek(fileNum, startPos)
+        If startPos > 0 Then SeekInput(fileNum, startPos)
         Exit Sub
 
 ErrorRead:

@@ -21,7 +21,6 @@ Friend Module Viewer
             SetVersionInfo()
             SetRegionalSettings()
             SetupGlobalPaths()
-            PathObj(gTorneviaPath).CurrentPath = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Tornevia Data")
             SetInitialFileNames()
             SetUpUnitArray()
             SetUpOutputParamObjects()

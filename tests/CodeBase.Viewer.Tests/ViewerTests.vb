@@ -47,6 +47,23 @@ Public Class ViewerTests
     End Sub
 
     <Fact>
+    Public Sub ControlAft_ItsLastSectionRunningToTheEnd_NamesTheDataFolder()
+        Viewer.Start()
+        'A user's Control.aft (read before the one beside the program) with LF line ends and no end after its last line
+        Dim DataFolder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Tornevia Data")
+        Dim UserControl As String = BuildFilePath("Control.aft", 8, 0).Replace("\", "/")
+        File.WriteAllText(UserControl, "[CONTROL FLAGS]" & vbLf & "USBIdleTime=30" & vbLf & "[SEARCH PATHS]" & vbLf & "TorneviaDataPath=" & DataFolder)
+        Try
+            SetupGlobalPaths()
+            Assert.Equal(DataFolder, PathObj(gTorneviaPath).CurrentPath)
+            Assert.Equal(30, USBNetworkIdleTimeMin)
+        Finally
+            File.Delete(UserControl)
+            SetupGlobalPaths()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Project_SavedAsCpv_OpensWithItsFluidAndInputs()
         Viewer.Start()
         Viewer.SelectPureFluid("water", 1)
