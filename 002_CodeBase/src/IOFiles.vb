@@ -772,10 +772,10 @@ Save_Build_Err:
             'File OK - try to write it to disk...
             Cursor.Current = Cursors.WaitCursor
             ProjectPathName = dlg.FileName
-            ' Example: in "C:\Work\pump.cpv" the last "\" is at position 8, so Substring(8) gives
-            ' "pump.cpv". The next line cuts that to "pump".
-            ProjectName = ProjectPathName.Substring(InStrRev(ProjectPathName,
-                                                             "\"))
+            ' Example: in "C:\Work\pump.cpv" the last "\" (here "/") is at position 8, so Substring(8)
+            ' gives "pump.cpv". The next line cuts that to "pump".
+            ProjectName = ProjectPathName.Substring(Math.Max(InStrRev(ProjectPathName, "\"),
+                                                             InStrRev(ProjectPathName, "/")))
             ProjectName = ProjectName.Substring(0, InStrRev(ProjectName,
                                                              ".") - 1)
             ' The project file must be written before Update_LastFileOnMenus runs, because that
@@ -1588,7 +1588,7 @@ Read_INI_UnitPref_Err:
             Else
                 'Find the start of the file name...
                 slashPos = Len(LastFile(ndx))
-                Do Until Mid(LastFile(ndx), slashPos, 1) = "\" Or slashPos = 0
+                Do Until slashPos = 0 OrElse Mid(LastFile(ndx), slashPos, 1) = "\" OrElse Mid(LastFile(ndx), slashPos, 1) = "/"
                     slashPos -= 1
                 Loop
                 If slashPos > 0 Then

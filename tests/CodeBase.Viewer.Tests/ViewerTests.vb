@@ -64,17 +64,20 @@ Public Class ViewerTests
     End Sub
 
     <Fact>
-    Public Sub Project_SavedAsCpv_OpensWithItsFluidAndInputs()
+    Public Sub Project_SavedAsCpv_OpensFromTheRecentFilesWithItsFluidAndInputs()
         Viewer.Start()
         Viewer.SelectPureFluid("water", 1)
         Viewer.SetInputs(inputmodeEnum.inputmodeTwoPoints, propertyEnum.propertyPressure, {"14.7", "100"},
                          propertyEnum.propertyTemperature, {"300", "400"})
         Dim Units1 As String = MainForm.Property1Units
-        ProjectPathName = DosPath("project.cpv")
-        ProjectName = "project"
-        SaveBuildFile()
+        Dim FileName As String = Path.Combine(Viewer.Folder, "project.cpv")
+        Using Answer As Timer = Viewer.FileDialogAnswer(FileName)
+            MainForm.MNU_File_SaveAs.PerformClick()
+        End Using
+        Assert.Equal(AFTAppName & " - [project]", MainForm.Text)
+        Assert.Equal("&1 - project.cpv (" & FileName & ")", MainForm.MNU_File_Recent0.Text)
 
-        Dim Lines() As String = Viewer.ReadLines(ProjectPathName)
+        Dim Lines() As String = Viewer.ReadLines(FileName)
         Assert.Equal("AFT Tornevia Viewer " & GetAppVersionString(1) & " Input File", Lines(0))
         Assert.Contains("[INPUT PREFERENCES]", Lines)
         Assert.Contains("Prop Type= 1", Lines)
@@ -83,12 +86,8 @@ Public Class ViewerTests
 
         NewProject()
         Assert.Equal(0, MainForm.TVW_ProjectFluids.Nodes.Count)
-        ProjectPathName = DosPath("project.cpv")
-        ProjectName = "project"
-        Dim Failed As Boolean = False
-        OpenBuildFile(Failed)
+        MainForm.MNU_File_Recent0.PerformClick()
 
-        Assert.False(Failed)
         Assert.Equal("water", MainForm.TVW_ProjectFluids.Nodes(0).Text)
         Assert.Equal(inputmodeEnum.inputmodeTwoPoints, MainForm.InputMode)
         Assert.Equal(propertyEnum.propertyPressure, MainForm.Property1Type)
@@ -97,7 +96,7 @@ Public Class ViewerTests
         Assert.Equal(400.0, MainForm.Property2Value2)
         Assert.True(MainForm.TXT_Property2Value2.Visible)
         Assert.Equal(AFTAppName & " - [project]", MainForm.Text)
-        Assert.Equal(ProjectPathName, LastFile(0))
+        Assert.Equal(FileName, LastFile(0))
     End Sub
 
     ''' <summary>
