@@ -276,7 +276,7 @@ Friend Class OutputPreferenceForm
 				index = index + 1
 				pickOrder(tempParam.AppDefault) = i
 				If tempParam.UsesUnits Then
-					pickUnits(tempParam.AppDefault) = tempParam.Units
+					pickUnits(tempParam.AppDefault) = ParameterData.PreferredUnits(tempParam.UnitType)
 				Else
 					pickUnits(tempParam.AppDefault) = EMPTY_VALUE
 				End If

@@ -329,6 +329,20 @@ Public Class ViewerTests
     End Sub
 
     <Fact>
+    Public Sub OutputControl_AppDefaults_ShowThePreferredUnits()
+        Viewer.Start()
+        ParameterData.PreferredUnits(UNIT_TYPE_PRESSURE) = "bar"
+        Dim Dialog As New OutputPreferenceForm
+        Dialog.Show()
+        Dialog.BTN_AppDefaults.PerformClick()
+        Dialog.BTN_OK.PerformClick()
+
+        Assert.Equal("bar", OutputData.ShownParameters.First(Function(p) p.PropertyIndex = propertyEnum.propertyPressure).Units)
+        LoadUnitPrefDefaults()
+        LoadOutputPrefDefaults()
+    End Sub
+
+    <Fact>
     Public Sub AboutAndSupport_ShowTheProgramAndItsMaker()
         Viewer.Start()
         Dim About As New AboutForm
