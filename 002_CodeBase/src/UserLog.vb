@@ -303,8 +303,8 @@ Module UserLog
         Else
 
             ' add the logoff information to the usage log 
-            Dim LogOffDate As String = Format$(Now, "mm-dd-yyyy")
-            Dim LogOffTime As String = Format$(Now, "hh:mm:ss")
+            Dim LogOffDate As String = Format$(Now, "MM-dd-yyyy")
+            Dim LogOffTime As String = Format$(Now, "HH:mm:ss")
 
             ' Appending these two fields makes the log-off date and time the ninth and tenth
             ' fields, which are the positions ParseLogOffDate and ParseLogOffTime read.
@@ -329,7 +329,7 @@ Module UserLog
         End If
 
         rc = WritePrivateProfileString("GENERAL", "Updated On",
-        Format(Now, "mm-dd-yyyy ttttt"), LogFilePath)
+        Format(Now, "MM-dd-yyyy HH:mm:ss"), LogFilePath)
 
 ExitPoint:
     End Sub
@@ -608,7 +608,7 @@ ExitPoint:
 
 
         rc = WritePrivateProfileString("GENERAL", "Updated On",
-        Format(Now, "mm-dd-yyyy ttttt"), LogFilePath)
+        Format(Now, "MM-dd-yyyy HH:mm:ss"), LogFilePath)
 
         Select Case LogTypeProtection
             Case protectmodeEnum.protectmodeNetworkKey
@@ -696,15 +696,15 @@ ExitPoint:
 
         Select Case LogFileType
             Case logfileTypeEnum.logfileApp '0 'user log
-                Print(i, AFTAppName & " Usage Log for " & Format(Now, "MMMM YYYY"))
+                Print(i, AFTAppName & " Usage Log for " & Format(Now, "MMMM yyyy"))
             Case logfileTypeEnum.logfileTornevia '1 'usage log
-                Print(i, "Tornevia Data Usage Log for " & Format(Now, "MMMM YYYY"))
+                Print(i, "Tornevia Data Usage Log for " & Format(Now, "MMMM yyyy"))
             Case logfileTypeEnum.logfileCST '2 'usage log
-                Print(i, AFTAppName & " CST Module Usage Log for " & Format(Now, "MMMM YYYY"))
+                Print(i, AFTAppName & " CST Module Usage Log for " & Format(Now, "MMMM yyyy"))
             Case logfileTypeEnum.logfileGSC '3 'usage log
-                Print(i, AFTAppName & " GSC Module Usage Log for " & Format(Now, "MMMM YYYY"))
+                Print(i, AFTAppName & " GSC Module Usage Log for " & Format(Now, "MMMM yyyy"))
             Case logfileTypeEnum.logfileXTS '4 'usage log
-                Print(i, AFTAppName & " XTS Module Usage Log for " & Format(Now, "MMMM YYYY"))
+                Print(i, AFTAppName & " XTS Module Usage Log for " & Format(Now, "MMMM yyyy"))
             Case Else
         End Select
         Print(i, "")
@@ -793,7 +793,7 @@ ExitPoint:
         ' create a log file and save the current usage information
 
         ResultsCode = WritePrivateProfileString("GENERAL", "Created On",
-        Format(Now, "mm-dd-yyyy ttttt"), LogFilePath)
+        Format(Now, "MM-dd-yyyy HH:mm:ss"), LogFilePath)
         If ResultsCode = 0 Then
             Msg = "Creating user log file failed " &
                 "- this is typically caused by a write protected file."
@@ -803,7 +803,7 @@ ExitPoint:
         End If
 
         ResultsCode = WritePrivateProfileString("GENERAL", "Updated On",
-        Format(Now, "mm-dd-yyyy ttttt"), LogFilePath)
+        Format(Now, "MM-dd-yyyy HH:mm:ss"), LogFilePath)
 
         ResultsCode = WritePrivateProfileString("GENERAL", "High Usage", 0, LogFilePath)
 
@@ -1195,20 +1195,20 @@ ExitPoint:
         ' calls can rebuild the exact entry written here.
         Select Case LogFileType
             Case logfileTypeEnum.logfileApp
-                LogOnDate = Format$(Now, "mm-dd-yyyy")
-                LogOnTime = Format$(Now, "hh:mm:ss")
+                LogOnDate = Format$(Now, "MM-dd-yyyy")
+                LogOnTime = Format$(Now, "HH:mm:ss")
             Case logfileTypeEnum.logfileTornevia
-                CPLogOnDate = Format$(Now, "mm-dd-yyyy")
-                CPLogOnTime = Format$(Now, "hh:mm:ss")
+                CPLogOnDate = Format$(Now, "MM-dd-yyyy")
+                CPLogOnTime = Format$(Now, "HH:mm:ss")
             Case logfileTypeEnum.logfileCST
-                CSTLogOnDate = Format$(Now, "mm-dd-yyyy")
-                CSTLogOnTime = Format$(Now, "hh:mm:ss")
+                CSTLogOnDate = Format$(Now, "MM-dd-yyyy")
+                CSTLogOnTime = Format$(Now, "HH:mm:ss")
             Case logfileTypeEnum.logfileGSC
-                GSCLogOnDate = Format$(Now, "mm-dd-yyyy")
-                GSCLogOnTime = Format$(Now, "hh:mm:ss")
+                GSCLogOnDate = Format$(Now, "MM-dd-yyyy")
+                GSCLogOnTime = Format$(Now, "HH:mm:ss")
             Case logfileTypeEnum.logfileXTS
-                XTSLogOnDate = Format$(Now, "mm-dd-yyyy")
-                XTSLogOnTime = Format$(Now, "hh:mm:ss")
+                XTSLogOnDate = Format$(Now, "MM-dd-yyyy")
+                XTSLogOnTime = Format$(Now, "HH:mm:ss")
         End Select
 
         ResultCode = GetPrivateProfileString("FILE CONTROL", "Enable Log", "True", dbuffer, dbuffer.Capacity, LogFilePath)

@@ -418,7 +418,21 @@ Public Class ViewerTests
         Assert.Contains(Environment.UserName, Lines.First(Function(l) l.StartsWith("User1=")))
 
         RemoveCurrentUser(logfileTypeEnum.logfileApp)
-        Assert.Contains("Number of Current Users=0", Viewer.ReadLines(LogFile))
+        Lines = Viewer.ReadLines(LogFile)
+        Assert.Contains("Number of Current Users=0", Lines)
+
+        'With Log All Usage set in it (by hand, as its administrator does), the month's usage log dates each session
+        File.WriteAllLines(LogFile.Replace("\", "/"), Lines.Select(Function(l) If(l = "Log All Usage=False", "Log All Usage=True", l)))
+        AddCurrentUser(logfileTypeEnum.logfileApp, 1, 0)
+        RemoveCurrentUser(logfileTypeEnum.logfileApp)
+        Dim UsageLog As String = BuildFilePath(AppName & " Usage " & Now.ToString("yyyy-MM") & ".Log ", 5, CInt(ProtectionMode))
+        Dim Usage() As String = Viewer.ReadLines(UsageLog.Replace("\", "/"))
+        Assert.EndsWith(" for " & Now.ToString("MMMM yyyy"), Usage(0))
+        Dim Session() As String = Usage.Last(Function(l) l.StartsWith("User")).Split(","c).Select(Function(f) f.Trim()).ToArray()
+        'Month-day-year and a 24-hour time: the session's log-on and log-off, and the log's last update
+        For Each Stamp As String In {Session(2) & " " & Session(3), Session(8) & " " & Session(9), Usage.First(Function(l) l.StartsWith("Updated On=")).Substring(11)}
+            Assert.InRange(Date.ParseExact(Stamp, "MM-dd-yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture), Now.AddMinutes(-1), Now)
+        Next
     End Sub
 
     <Fact>
