@@ -24,6 +24,11 @@ Public Class LicenceCheckTests
 
     <Fact>
     Public Sub CrypKeyFindsNoLicenceAndStartsNoTrial()
+        'The program's check finds the library's interop assembly beside it and asks the library
+        CKObj = Nothing
+        CheckAppProtection(0, "", False, False)
+        Assert.NotNull(CKObj)
+        Assert.Equal(protectmodeEnum.protectmodeNoProtection, ProtectionMode)
         Dim Msg As String = "", ErrorCode As String = ""
         Assert.False(CheckCrypKey(0, renveviaHASPProdNumEnum.renveviaHASPProdNumTorneviaData, Msg, ErrorCode, 0, 0))
         Assert.Equal("LIC file does not exist in directory", ErrorCode)
