@@ -90,6 +90,24 @@ Public Class CalculateTests
     End Sub
 
     <Fact>
+    Public Sub Calculate_ColdWater_BulkModulusFollowsIAPWS95()
+        'The bulk modulus shown, as Output Control adds it
+        ReDim Preserve OutputData.ShownParameters(OutputData.ShownParameters.Length)
+        OutputData.ShownParameters(OutputData.ShownParameters.Length - 1).PropertyIndex = propertyEnum.propertyBulkModulus
+        Dim BulkModulus As Integer = Viewer.OutputRow(propertyEnum.propertyBulkModulus, "MPa")
+        Viewer.SetInputs(inputmodeEnum.inputmodeTwoPoints, propertyEnum.propertyPressure, {"0.101325", "0.101325"},
+                         propertyEnum.propertyTemperature, {"10", "20"})
+        MainForm.CMB_Property1Units.Text = "MPa"
+        MainForm.CMB_Property2Units.Text = "deg. C"
+        Viewer.Calculate()
+
+        'rho c^2 from IAPWS-95 at 1 atm: 2094 MPa at 10 C, 2193 MPa at 20 C
+        Assert.InRange(CDbl(MainForm.GRD_Output.Item(BulkModulus, 1).Value), 2073, 2115)
+        Assert.InRange(CDbl(MainForm.GRD_Output.Item(BulkModulus, 2).Value), 2171, 2215)
+        LoadOutputPrefDefaults()
+    End Sub
+
+    <Fact>
     Public Sub Calculate_WaterAirMixture_FillsTheGridWithTheMixtureProperties()
         'The mixture as the mixture dialog puts it in the tree: a parent and its components, each
         'with its fraction in the tag, on a mole basis (2, as the dialog sets it)

@@ -6,9 +6,10 @@
 # tension releases for water; Lemmon's pseudo-pure air for air). The Lee-Kesler tables CP11,
 # CP12, CP14, CP15 are solved from the Lee-Kesler equation with the constants in CPWCOMP.2.vb's
 # SetUp, on the grids SetUp sets. Water uses the engine's water reference term (JPL2 = 1): its
-# tables CP13 (vapour Z) and CP16 (liquid reduced volume) are solved from IAPWS-95, and the
-# constants of the term's equation (Q's 70 coefficients on tau = 1000/T and density in g/cm3, the
-# vapour pressure series FFW) are fitted to IAPWS-95 in the form WATER and P3SATCALC evaluate.
+# tables CP13 (vapour Z) and CP16 (liquid reduced volume) are solved from IAPWS-95 (CP16's TR 0.35
+# row fitted, below), and the constants of the term's equation (Q's 70 coefficients on tau = 1000/T
+# and density in g/cm3, the vapour pressure series FFW) are fitted to IAPWS-95 in the form WATER
+# and P3SATCALC evaluate.
 # The unused CP19 is empty. It also prints SetUp's saturation table lines (VLSATS, ZVSATS on
 # TRSAT: the Lee-Kesler fluids from their equation at the Lee-Kesler vapour pressure, water from
 # IAPWS-95) and the water term's constants.
@@ -141,6 +142,15 @@ for tr in TTAB:
         liq, vap = w_roots(tr, pr)
         zs.append(max(pr, 1e-12) * w_vr(vap) / tr)
         vls.append(w_vr(liq))
+# ESINTERP takes liquid water between the triple point and TR 0.45 from a cubic in TR through the
+# rows 0.35 to 0.50. At TR 0.35 (226 K) IAPWS-95 has no liquid, and its spinodal stand-in bent that
+# cubic (the liquid's compressibility came out 8 % low at 10 C): the row is fitted so that the cubic
+# follows IAPWS-95 there.
+i, trs = TTAB.index(0.35), np.linspace(273.16 / TQW, 0.45, 12)
+lag = [[np.prod([(tr - n) / (TTAB[i + k] - n) for n in TTAB[i:i + 4] if n != TTAB[i + k]]) for k in range(4)] for tr in trs]
+for j, pr in enumerate(PTAB):
+    rest = [w_vr(w_roots(tr, pr)[0]) - sum(l[k] * vls[(i + k) * len(PTAB) + j] for k in (1, 2, 3)) for tr, l in zip(trs, lag)]
+    vls[i * len(PTAB) + j] = sum(l[0] * r for l, r in zip(lag, rest)) / sum(l[0] ** 2 for l in lag)
 write('CP13.DTR', 'f', zs)
 write('CP16.DTR', 'f', vls)
 
