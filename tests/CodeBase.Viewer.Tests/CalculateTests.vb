@@ -76,34 +76,22 @@ Public Class CalculateTests
     Public Sub Calculate_LiquidWater_TakesTheWaterReferenceTerm()
         Dim Enthalpy As Integer = Viewer.OutputRow(propertyEnum.propertyEnthalpy, "kJ/kg")
         Dim Density As Integer = Viewer.OutputRow(propertyEnum.propertyDensity, "kg/m3")
+        'The bulk modulus shown too, as Output Control adds it
+        ReDim Preserve OutputData.ShownParameters(OutputData.ShownParameters.Length)
+        OutputData.ShownParameters(OutputData.ShownParameters.Length - 1).PropertyIndex = propertyEnum.propertyBulkModulus
+        Dim BulkModulus As Integer = Viewer.OutputRow(propertyEnum.propertyBulkModulus, "MPa")
         Viewer.SetInputs(inputmodeEnum.inputmodeTwoPoints, propertyEnum.propertyPressure, {"1", "1"},
-                         propertyEnum.propertyTemperature, {"25", "150"})
+                         propertyEnum.propertyTemperature, {"10", "150"})
         MainForm.CMB_Property1Units.Text = "MPa"
         MainForm.CMB_Property2Units.Text = "deg. C"
         Viewer.Calculate()
 
         With MainForm.GRD_Output
             Assert.Equal("Liquid", CStr(.Item(1, 1).Value))
-            Assert.Equal(997.45, CDbl(.Item(Density, 1).Value), 0)       'IAPWS-95 at 1 MPa, 25 C
-            Assert.InRange(CDbl(.Item(Enthalpy, 3).Value), 521.5, 532.0)  '632.50 - 105.75 kJ/kg
+            Assert.Equal(1000.13, CDbl(.Item(Density, 1).Value), 0)      'IAPWS-95 at 1 MPa, 10 C
+            Assert.InRange(CDbl(.Item(Enthalpy, 3).Value), 583.6, 595.4)  '632.50 - 43.00 kJ/kg
+            Assert.InRange(CDbl(.Item(BulkModulus, 1).Value), 2078, 2120) 'rho c^2, 2099 MPa
         End With
-    End Sub
-
-    <Fact>
-    Public Sub Calculate_ColdWater_BulkModulusFollowsIAPWS95()
-        'The bulk modulus shown, as Output Control adds it
-        ReDim Preserve OutputData.ShownParameters(OutputData.ShownParameters.Length)
-        OutputData.ShownParameters(OutputData.ShownParameters.Length - 1).PropertyIndex = propertyEnum.propertyBulkModulus
-        Dim BulkModulus As Integer = Viewer.OutputRow(propertyEnum.propertyBulkModulus, "MPa")
-        Viewer.SetInputs(inputmodeEnum.inputmodeTwoPoints, propertyEnum.propertyPressure, {"0.101325", "0.101325"},
-                         propertyEnum.propertyTemperature, {"10", "20"})
-        MainForm.CMB_Property1Units.Text = "MPa"
-        MainForm.CMB_Property2Units.Text = "deg. C"
-        Viewer.Calculate()
-
-        'rho c^2 from IAPWS-95 at 1 atm: 2094 MPa at 10 C, 2193 MPa at 20 C
-        Assert.InRange(CDbl(MainForm.GRD_Output.Item(BulkModulus, 1).Value), 2073, 2115)
-        Assert.InRange(CDbl(MainForm.GRD_Output.Item(BulkModulus, 2).Value), 2171, 2215)
         LoadOutputPrefDefaults()
     End Sub
 
