@@ -424,6 +424,9 @@ Friend Module CPViewMod
     End Sub
 
     Friend Sub ClearOutput()
+        'Mono's grid keeps its first shown column when its columns go, and its next paint fails:
+        'the first cell scrolls it back first
+        If MainForm.GRD_Output.RowCount > 0 Then MainForm.GRD_Output.CurrentCell = MainForm.GRD_Output(0, 0)
         MainForm.GRD_Output.Rows.Clear()
         MainForm.GRD_Output.ColumnCount = 0
         SetToolsEnabled(False)

@@ -84,7 +84,11 @@ Public Class ViewerTests
         Assert.Contains("Property #1= 1,Pressure," & Units1 & ",1,14.7,100", Lines)
         Assert.Contains("[UNIT PREFERENCES]", Lines)
 
+        'A new project over an output scrolled to its last column
+        Viewer.Calculate()
+        MainForm.GRD_Output.CurrentCell = MainForm.GRD_Output(MainForm.GRD_Output.ColumnCount - 1, 0)
         NewProject()
+        MainForm.GRD_Output.Refresh()
         Assert.Equal(0, MainForm.TVW_ProjectFluids.Nodes.Count)
         MainForm.MNU_File_Recent0.PerformClick()
 
