@@ -47,31 +47,51 @@ Public Class ViewerTests
     End Sub
 
     <Fact>
-    Public Sub Project_SavedAsCpv_OpensWithItsFluidAndInputs()
+    Public Sub ControlAft_ItsLastSectionRunningToTheEnd_NamesTheDataFolder()
+        Viewer.Start()
+        'A user's Control.aft (read before the one beside the program) with LF line ends and no end after its last line
+        Dim DataFolder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Tornevia Data")
+        Dim UserControl As String = BuildFilePath("Control.aft", 8, 0).Replace("\", "/")
+        File.WriteAllText(UserControl, "[CONTROL FLAGS]" & vbLf & "USBIdleTime=30" & vbLf & "[SEARCH PATHS]" & vbLf & "TorneviaDataPath=" & DataFolder)
+        Try
+            SetupGlobalPaths()
+            Assert.Equal(DataFolder, PathObj(gTorneviaPath).CurrentPath)
+            Assert.Equal(30, USBNetworkIdleTimeMin)
+        Finally
+            File.Delete(UserControl)
+            SetupGlobalPaths()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Project_SavedAsCpv_OpensFromTheRecentFilesWithItsFluidAndInputs()
         Viewer.Start()
         Viewer.SelectPureFluid("water", 1)
         Viewer.SetInputs(inputmodeEnum.inputmodeTwoPoints, propertyEnum.propertyPressure, {"14.7", "100"},
                          propertyEnum.propertyTemperature, {"300", "400"})
         Dim Units1 As String = MainForm.Property1Units
-        ProjectPathName = DosPath("project.cpv")
-        ProjectName = "project"
-        SaveBuildFile()
+        Dim FileName As String = Path.Combine(Viewer.Folder, "project.cpv")
+        Using Answer As Timer = Viewer.FileDialogAnswer(FileName)
+            MainForm.MNU_File_SaveAs.PerformClick()
+        End Using
+        Assert.Equal(AFTAppName & " - [project]", MainForm.Text)
+        Assert.Equal("&1 - project.cpv (" & FileName & ")", MainForm.MNU_File_Recent0.Text)
 
-        Dim Lines() As String = Viewer.ReadLines(ProjectPathName)
+        Dim Lines() As String = Viewer.ReadLines(FileName)
         Assert.Equal("AFT Tornevia Viewer " & GetAppVersionString(1) & " Input File", Lines(0))
         Assert.Contains("[INPUT PREFERENCES]", Lines)
         Assert.Contains("Prop Type= 1", Lines)
         Assert.Contains("Property #1= 1,Pressure," & Units1 & ",1,14.7,100", Lines)
         Assert.Contains("[UNIT PREFERENCES]", Lines)
 
+        'A new project over an output scrolled to its last column
+        Viewer.Calculate()
+        MainForm.GRD_Output.CurrentCell = MainForm.GRD_Output(MainForm.GRD_Output.ColumnCount - 1, 0)
         NewProject()
+        MainForm.GRD_Output.Refresh()
         Assert.Equal(0, MainForm.TVW_ProjectFluids.Nodes.Count)
-        ProjectPathName = DosPath("project.cpv")
-        ProjectName = "project"
-        Dim Failed As Boolean = False
-        OpenBuildFile(Failed)
+        MainForm.MNU_File_Recent0.PerformClick()
 
-        Assert.False(Failed)
         Assert.Equal("water", MainForm.TVW_ProjectFluids.Nodes(0).Text)
         Assert.Equal(inputmodeEnum.inputmodeTwoPoints, MainForm.InputMode)
         Assert.Equal(propertyEnum.propertyPressure, MainForm.Property1Type)
@@ -80,7 +100,7 @@ Public Class ViewerTests
         Assert.Equal(400.0, MainForm.Property2Value2)
         Assert.True(MainForm.TXT_Property2Value2.Visible)
         Assert.Equal(AFTAppName & " - [project]", MainForm.Text)
-        Assert.Equal(ProjectPathName, LastFile(0))
+        Assert.Equal(FileName, LastFile(0))
     End Sub
 
     ''' <summary>
@@ -313,6 +333,20 @@ Public Class ViewerTests
     End Sub
 
     <Fact>
+    Public Sub OutputControl_AppDefaults_ShowThePreferredUnits()
+        Viewer.Start()
+        ParameterData.PreferredUnits(UNIT_TYPE_PRESSURE) = "bar"
+        Dim Dialog As New OutputPreferenceForm
+        Dialog.Show()
+        Dialog.BTN_AppDefaults.PerformClick()
+        Dialog.BTN_OK.PerformClick()
+
+        Assert.Equal("bar", OutputData.ShownParameters.First(Function(p) p.PropertyIndex = propertyEnum.propertyPressure).Units)
+        LoadUnitPrefDefaults()
+        LoadOutputPrefDefaults()
+    End Sub
+
+    <Fact>
     Public Sub AboutAndSupport_ShowTheProgramAndItsMaker()
         Viewer.Start()
         Dim About As New AboutForm
@@ -388,7 +422,21 @@ Public Class ViewerTests
         Assert.Contains(Environment.UserName, Lines.First(Function(l) l.StartsWith("User1=")))
 
         RemoveCurrentUser(logfileTypeEnum.logfileApp)
-        Assert.Contains("Number of Current Users=0", Viewer.ReadLines(LogFile))
+        Lines = Viewer.ReadLines(LogFile)
+        Assert.Contains("Number of Current Users=0", Lines)
+
+        'With Log All Usage set in it (by hand, as its administrator does), the month's usage log dates each session
+        File.WriteAllLines(LogFile.Replace("\", "/"), Lines.Select(Function(l) If(l = "Log All Usage=False", "Log All Usage=True", l)))
+        AddCurrentUser(logfileTypeEnum.logfileApp, 1, 0)
+        RemoveCurrentUser(logfileTypeEnum.logfileApp)
+        Dim UsageLog As String = BuildFilePath(AppName & " Usage " & Now.ToString("yyyy-MM") & ".Log ", 5, CInt(ProtectionMode))
+        Dim Usage() As String = Viewer.ReadLines(UsageLog.Replace("\", "/"))
+        Assert.EndsWith(" for " & Now.ToString("MMMM yyyy"), Usage(0))
+        Dim Session() As String = Usage.Last(Function(l) l.StartsWith("User")).Split(","c).Select(Function(f) f.Trim()).ToArray()
+        'Month-day-year and a 24-hour time: the session's log-on and log-off, and the log's last update
+        For Each Stamp As String In {Session(2) & " " & Session(3), Session(8) & " " & Session(9), Usage.First(Function(l) l.StartsWith("Updated On=")).Substring(11)}
+            Assert.InRange(Date.ParseExact(Stamp, "MM-dd-yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture), Now.AddMinutes(-1), Now)
+        Next
     End Sub
 
     <Fact>
