@@ -181,12 +181,12 @@ Module JUNCTION
         Combo.BindEnd()
     End Sub
 
-    ''' <summary>Fills the initial pressure units: pressure units (Kind 0) or, for a head, length units.</summary>
+    ''' <summary>Fills the initial pressure units: length units for a head (Kind 0) or pressure units (Kind 1).</summary>
     Friend Sub LoadInitialPressureUnits(ByVal Kind As Integer, ByVal Combo As AFTComboBox, ByVal Unused As Boolean)
         If Kind = 0 Then
-            Load_Pressure_Units(Combo)
-        Else
             Load_Length_Units(Combo)
+        Else
+            Load_Pressure_Units(Combo)
         End If
     End Sub
 

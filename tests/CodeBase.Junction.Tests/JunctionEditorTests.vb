@@ -189,6 +189,28 @@ Public Class JunctionEditorTests
         Assert.Equal(48, JctObj(1).ImageSize)
     End Sub
 
+    ' An initial pressure given as a head (feet) or as a pressure (psia): each editor checks its
+    ' option, whose unit list holds those units, and shows the value; OK keeps value and units.
+    <Theory>
+    <InlineData(1, "feet", 20.0F)>
+    <InlineData(1, "psia", 30.0F)>
+    <InlineData(2, "feet", 20.0F)>
+    <InlineData(2, "psia", 30.0F)>
+    Public Sub JunctionEditor_ShowsTheInitialPressureAsHeadOrPressure_AndOKKeepsIt(ByVal JctIndex As Integer, ByVal Units As String, ByVal Value As Single)
+        JctObj(JctIndex).InitialPressure = Value : JctObj(JctIndex).InitialPressureUnits = Units
+        Using Editor As Form = If(JctIndex = 1, CType(OpenEditor(Of WeirForm)(1), Form), OpenEditor(Of JetPumpForm)(2)), Closer As Timer = MessageBoxCloser()
+            With CType(CObj(Editor), JUNCTION.iCommonJunctionForm)
+                Assert.Equal(Units = "feet", .cOPT_InitialPressureHead.Checked)
+                Assert.Equal(Units, .cCMB_InitialPressureUnits.Text)
+                Assert.Equal(CStr(Value), .cTXT_InitialPressure.Text)
+            End With
+            CType(Editor.AcceptButton, Button).PerformClick()
+            Assert.Equal(DialogResult.OK, Editor.DialogResult)
+        End Using
+        Assert.Equal(Value, JctObj(JctIndex).InitialPressure)
+        Assert.Equal(Units, JctObj(JctIndex).InitialPressureUnits)
+    End Sub
+
     ' Supply pressure units that are not in the list of its type (a head in psia) are not found:
     ' the value is not shown against the list's first units.
     <Fact>
