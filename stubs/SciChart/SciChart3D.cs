@@ -136,9 +136,9 @@ namespace SciChart.Charting3D.Model
         private readonly T[,] _yValues;
         public NonUniformGridDataSeries3D(int xSize, int zSize, Func<int, double> xPositionMapping, Func<int, double> zPositionMapping)
         {
-            _yValues = new T[xSize, zSize];
+            _yValues = new T[zSize, xSize];
         }
-        public T this[int xIndex, int zIndex] { get => _yValues[xIndex, zIndex]; set => _yValues[xIndex, zIndex] = value; }
+        public T this[int zIndex, int xIndex] { get => _yValues[zIndex, xIndex]; set => _yValues[zIndex, xIndex] = value; }
     }
 }
 
