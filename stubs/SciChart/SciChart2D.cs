@@ -1,15 +1,22 @@
 // Stand-in for the SciChart WPF 2D charting library (a renderer): the types and members that the
-// Viewer's code and XAML use, so that it builds. Nothing is drawn; view models keep their values.
+// Viewer's code and XAML use, so that it builds. Nothing is drawn; view models keep their values,
+// and the surface's binding extensions make one series, axis or annotation per bound view model.
 using System;
+using System.Collections;
 using System.Collections.Generic;
 using System.Collections.ObjectModel;
+using System.Collections.Specialized;
 using System.ComponentModel;
+using System.Globalization;
 using System.Windows;
 using System.Windows.Controls;
+using System.Windows.Data;
 using System.Windows.Markup;
 using System.Windows.Media;
+using SciChart.Charting.ChartModifiers;
 using SciChart.Charting.Model.ChartSeries;
 using SciChart.Charting.Model.DataSeries;
+using SciChart.Charting.Visuals.Annotations;
 using SciChart.Charting.Visuals.Axes;
 using SciChart.Charting.Visuals.RenderableSeries;
 using SciChart.Data.Model;
@@ -86,10 +93,132 @@ namespace SciChart.Charting.Visuals
 {
     public class SciChartSurface : Control
     {
-        public object ChartModifier { get; set; }
-        public AxisCollection XAxes { get; } = new AxisCollection();
-        public AxisCollection YAxes { get; } = new AxisCollection();
-        public ObservableCollection<IRenderableSeries> RenderableSeries { get; } = new ObservableCollection<IRenderableSeries>();
+        public static readonly DependencyProperty RenderableSeriesProperty =
+            DependencyProperty.Register(nameof(RenderableSeries), typeof(ObservableCollection<IRenderableSeries>), typeof(SciChartSurface));
+        public static readonly DependencyProperty XAxesProperty =
+            DependencyProperty.Register(nameof(XAxes), typeof(AxisCollection), typeof(SciChartSurface));
+        public static readonly DependencyProperty YAxesProperty =
+            DependencyProperty.Register(nameof(YAxes), typeof(AxisCollection), typeof(SciChartSurface));
+        public static readonly DependencyProperty AnnotationsProperty =
+            DependencyProperty.Register(nameof(Annotations), typeof(ObservableCollection<AnnotationBase>), typeof(SciChartSurface));
+
+        private FrameworkElement _chartModifier;
+
+        /// <summary>The modifier shares the surface's DataContext, as it would inside the surface.</summary>
+        public FrameworkElement ChartModifier
+        {
+            get => _chartModifier;
+            set
+            {
+                _chartModifier = value;
+                ModifierGroup.ShareDataContext(this, value);
+            }
+        }
+
+        public ObservableCollection<IRenderableSeries> RenderableSeries
+        {
+            get => (ObservableCollection<IRenderableSeries>)GetValue(RenderableSeriesProperty);
+            set => SetValue(RenderableSeriesProperty, value);
+        }
+
+        public AxisCollection XAxes { get => (AxisCollection)GetValue(XAxesProperty); set => SetValue(XAxesProperty, value); }
+        public AxisCollection YAxes { get => (AxisCollection)GetValue(YAxesProperty); set => SetValue(YAxesProperty, value); }
+
+        public ObservableCollection<AnnotationBase> Annotations
+        {
+            get => (ObservableCollection<AnnotationBase>)GetValue(AnnotationsProperty);
+            set => SetValue(AnnotationsProperty, value);
+        }
+    }
+
+    /// <summary>
+    /// Binds a surface's collection to the view models' collection at Path: each view model becomes
+    /// one TElement whose DataContext is that view model, and the elements follow the collection's
+    /// additions, removals and resets, and its replacement by another collection. The same
+    /// collection announced again keeps its elements.
+    /// </summary>
+    public abstract class CollectionBinding<TCollection, TElement> : MarkupExtension
+        where TCollection : IList, new()
+        where TElement : FrameworkElement, new()
+    {
+        protected CollectionBinding(string path) => Path = path;
+
+        public string Path { get; set; }
+
+        public override object ProvideValue(IServiceProvider serviceProvider)
+            => new Binding(Path) { Converter = new ElementsConverter() }.ProvideValue(serviceProvider);
+
+        private sealed class ElementsConverter : IValueConverter
+        {
+            private IEnumerable _viewModels;
+            private TCollection _elements;
+
+            public object Convert(object value, Type targetType, object parameter, CultureInfo culture)
+            {
+                if (_elements != null && ReferenceEquals(value, _viewModels))
+                {
+                    return _elements;
+                }
+                if (_viewModels is INotifyCollectionChanged previous)
+                {
+                    previous.CollectionChanged -= ViewModelsChanged;
+                }
+                _viewModels = value as IEnumerable;
+                _elements = new TCollection();
+                AddAll();
+                if (_viewModels is INotifyCollectionChanged changing)
+                {
+                    changing.CollectionChanged += ViewModelsChanged;
+                }
+                return _elements;
+            }
+
+            public object ConvertBack(object value, Type targetType, object parameter, CultureInfo culture) => throw new NotSupportedException();
+
+            private void AddAll()
+            {
+                foreach (object viewModel in _viewModels ?? Array.Empty<object>())
+                {
+                    _elements.Add(new TElement { DataContext = viewModel });
+                }
+            }
+
+            private void ViewModelsChanged(object sender, NotifyCollectionChangedEventArgs e)
+            {
+                if (e.Action == NotifyCollectionChangedAction.Reset)
+                {
+                    _elements.Clear();
+                    AddAll();
+                    return;
+                }
+                for (int i = 0; i < (e.OldItems?.Count ?? 0); i++)
+                {
+                    _elements.RemoveAt(e.OldStartingIndex);
+                }
+                for (int i = 0; i < (e.NewItems?.Count ?? 0); i++)
+                {
+                    _elements.Insert(e.NewStartingIndex + i, new TElement { DataContext = e.NewItems[i] });
+                }
+            }
+        }
+    }
+
+    /// <summary>RenderableSeries="{s:SeriesBinding ...}": one series per series view model.</summary>
+    public class SeriesBinding : CollectionBinding<ObservableCollection<IRenderableSeries>, BaseRenderableSeries>
+    {
+        public SeriesBinding(string path) : base(path) { }
+    }
+
+    /// <summary>XAxes or YAxes="{s:AxesBinding ...}": one axis per axis view model, with its Id.</summary>
+    public class AxesBinding : CollectionBinding<AxisCollection, NumericAxis>
+    {
+        public AxesBinding(string path) : base(path) { }
+    }
+
+    /// <summary>Annotations="{s:AnnotationsBinding ...}": one annotation per annotation view model.</summary>
+    public class AnnotationsBinding : CollectionBinding<ObservableCollection<AnnotationBase>, AnnotationBase>
+    {
+        public AnnotationsBinding(string path) : base(path) { }
     }
 }
 
@@ -97,15 +226,49 @@ namespace SciChart.Charting.ChartModifiers
 {
     public enum LegendPlacement { Top, Bottom, Left, Right, TopLeft, TopRight, BottomLeft, BottomRight, Inside }
 
+    /// <summary>The group's modifiers share its DataContext, as they would inside the surface.</summary>
     [ContentProperty(nameof(ChildModifiers))]
     public class ModifierGroup : FrameworkElement
     {
-        public Collection<object> ChildModifiers { get; } = new Collection<object>();
+        public ModifierGroup()
+        {
+            ChildModifiers.CollectionChanged += (sender, e) =>
+            {
+                foreach (FrameworkElement modifier in e.NewItems ?? Array.Empty<FrameworkElement>())
+                {
+                    ShareDataContext(this, modifier);
+                }
+            };
+        }
+
+        public ObservableCollection<FrameworkElement> ChildModifiers { get; } = new ObservableCollection<FrameworkElement>();
+
+        internal static void ShareDataContext(FrameworkElement owner, FrameworkElement modifier)
+            => modifier?.SetBinding(DataContextProperty, new Binding(nameof(DataContext)) { Source = owner });
     }
 
     public class LegendModifier : FrameworkElement
     {
+        public static readonly DependencyProperty ShowLegendProperty =
+            DependencyProperty.Register(nameof(ShowLegend), typeof(bool), typeof(LegendModifier));
+        public static readonly DependencyProperty OrientationProperty =
+            DependencyProperty.Register(nameof(Orientation), typeof(Orientation), typeof(LegendModifier));
+        public static readonly DependencyProperty LegendPlacementProperty =
+            DependencyProperty.Register(nameof(LegendPlacement), typeof(LegendPlacement), typeof(LegendModifier));
+        public static readonly DependencyProperty ShowVisibilityCheckboxesProperty =
+            DependencyProperty.Register(nameof(ShowVisibilityCheckboxes), typeof(bool), typeof(LegendModifier));
+
+        public bool ShowLegend { get => (bool)GetValue(ShowLegendProperty); set => SetValue(ShowLegendProperty, value); }
+        public Orientation Orientation { get => (Orientation)GetValue(OrientationProperty); set => SetValue(OrientationProperty, value); }
+        public LegendPlacement LegendPlacement { get => (LegendPlacement)GetValue(LegendPlacementProperty); set => SetValue(LegendPlacementProperty, value); }
+        public bool ShowVisibilityCheckboxes { get => (bool)GetValue(ShowVisibilityCheckboxesProperty); set => SetValue(ShowVisibilityCheckboxesProperty, value); }
     }
+
+    /// <summary>The crosshair, on while IsEnabled.</summary>
+    public class CursorModifier : FrameworkElement { }
+
+    /// <summary>The rollover, on while IsEnabled.</summary>
+    public class RolloverModifier : FrameworkElement { }
 }
 
 namespace SciChart.Charting.Visuals.Axes
@@ -116,9 +279,17 @@ namespace SciChart.Charting.Visuals.Axes
 
     public interface IAxis
     {
-        string Id { get; set; }
+        string Id { get; }
         Style MajorGridLineStyle { get; set; }
         Style MinorGridLineStyle { get; set; }
+    }
+
+    /// <summary>An axis made from its view model (the DataContext): its Id is the view model's.</summary>
+    public class NumericAxis : FrameworkElement, IAxis
+    {
+        public string Id => (DataContext as IAxisViewModel)?.Id;
+        public Style MajorGridLineStyle { get; set; }
+        public Style MinorGridLineStyle { get; set; }
     }
 
     public class AxisCollection : ObservableCollection<IAxis>
@@ -291,6 +462,9 @@ namespace SciChart.Charting.Visuals.Annotations
 {
     public enum AnnotationCanvas { AboveChart, BelowChart }
     public enum LabelPlacement { Auto, Top, Bottom, Left, Right, TopLeft, TopRight, BottomLeft, BottomRight }
+
+    /// <summary>An annotation made from its view model (the DataContext).</summary>
+    public class AnnotationBase : FrameworkElement { }
 
     public class AnnotationLabel
     {

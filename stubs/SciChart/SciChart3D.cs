@@ -1,14 +1,20 @@
 // Stand-in for the SciChart WPF 3D charting library (a renderer): the types and members that the
-// Viewer's code and XAML use, so that it builds. Nothing is drawn; view models keep their values.
+// Viewer's code and XAML use, so that it builds. Nothing is drawn; view models keep their values,
+// and the surface's binding extensions make one series per series view model and an axis per axis
+// view model.
 using System;
 using System.Collections.Generic;
 using System.Collections.ObjectModel;
+using System.Globalization;
 using System.Threading.Tasks;
 using System.Windows;
 using System.Windows.Controls;
+using System.Windows.Data;
+using System.Windows.Markup;
 using System.Windows.Media;
 using System.Windows.Media.Imaging;
 using SciChart.Charting.Model.ChartSeries;
+using SciChart.Charting.Visuals;
 using SciChart.Charting3D.Axis;
 using SciChart.Charting3D.Model;
 using SciChart.Charting3D.RenderableSeries;
@@ -47,10 +53,23 @@ namespace SciChart.Charting3D
 
     public class SciChart3DSurface : Control
     {
+        public static readonly DependencyProperty RenderableSeriesProperty =
+            DependencyProperty.Register(nameof(RenderableSeries), typeof(ObservableCollection<IRenderableSeries3D>), typeof(SciChart3DSurface));
+        public static readonly DependencyProperty XAxisProperty = DependencyProperty.Register(nameof(XAxis), typeof(IAxis3D), typeof(SciChart3DSurface));
+        public static readonly DependencyProperty YAxisProperty = DependencyProperty.Register(nameof(YAxis), typeof(IAxis3D), typeof(SciChart3DSurface));
+        public static readonly DependencyProperty ZAxisProperty = DependencyProperty.Register(nameof(ZAxis), typeof(IAxis3D), typeof(SciChart3DSurface));
+
         public Viewport3D Viewport3D { get; } = new Viewport3D();
-        public IAxis3D XAxis { get; set; } = new NumericAxis3D();
-        public IAxis3D YAxis { get; set; } = new NumericAxis3D();
-        public IAxis3D ZAxis { get; set; } = new NumericAxis3D();
+
+        public ObservableCollection<IRenderableSeries3D> RenderableSeries
+        {
+            get => (ObservableCollection<IRenderableSeries3D>)GetValue(RenderableSeriesProperty);
+            set => SetValue(RenderableSeriesProperty, value);
+        }
+
+        public IAxis3D XAxis { get => (IAxis3D)GetValue(XAxisProperty); set => SetValue(XAxisProperty, value); }
+        public IAxis3D YAxis { get => (IAxis3D)GetValue(YAxisProperty); set => SetValue(YAxisProperty, value); }
+        public IAxis3D ZAxis { get => (IAxis3D)GetValue(ZAxisProperty); set => SetValue(ZAxisProperty, value); }
         public Vector3 WorldDimensions { get; set; } = new Vector3 { X = 300, Y = 200, Z = 300 };
         public Camera3D Camera { get; set; } = new Camera3D();
 
@@ -60,6 +79,44 @@ namespace SciChart.Charting3D
             int width = Math.Max(1, (int)ActualWidth), height = Math.Max(1, (int)ActualHeight);
             return BitmapSource.Create(width, height, 96, 96, PixelFormats.Bgra32, null, new byte[width * height * 4], width * 4);
         }
+    }
+
+    /// <summary>RenderableSeries="{s3D:SeriesBinding ...}": one series per series view model.</summary>
+    public class SeriesBinding : CollectionBinding<ObservableCollection<IRenderableSeries3D>, BaseRenderableSeries3D>
+    {
+        public SeriesBinding(string path) : base(path) { }
+    }
+
+    /// <summary>
+    /// XAxis, YAxis or ZAxis="{s3D:AxisBinding ...}": an axis for the axis view model at Path (none
+    /// for none); the same view model announced again keeps its axis.
+    /// </summary>
+    public class AxisBinding : MarkupExtension
+    {
+        private sealed class AxisConverter : IValueConverter
+        {
+            private object _viewModel;
+            private IAxis3D _axis;
+
+            public object Convert(object value, Type targetType, object parameter, CultureInfo culture)
+            {
+                if (!ReferenceEquals(value, _viewModel))
+                {
+                    _viewModel = value;
+                    _axis = value is null ? null : new NumericAxis3D();
+                }
+                return _axis;
+            }
+
+            public object ConvertBack(object value, Type targetType, object parameter, CultureInfo culture) => throw new NotSupportedException();
+        }
+
+        public AxisBinding(string path) => Path = path;
+
+        public string Path { get; set; }
+
+        public override object ProvideValue(IServiceProvider serviceProvider)
+            => new Binding(Path) { Converter = new AxisConverter() }.ProvideValue(serviceProvider);
     }
 }
 
@@ -175,6 +232,9 @@ namespace SciChart.Charting3D.PointMarkers
 namespace SciChart.Charting3D.RenderableSeries
 {
     public interface IRenderableSeries3D { }
+
+    /// <summary>A series made from its view model (the DataContext).</summary>
+    public class BaseRenderableSeries3D : FrameworkElement, IRenderableSeries3D { }
 
     public interface IPaletteProvider3D { }
 
