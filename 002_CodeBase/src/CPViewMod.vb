@@ -56,6 +56,9 @@ Friend Module CPViewMod
         MainForm.CMB_Property2.BindEnd()
         LoadInputStateSelections(1, True)
         LoadInputStateSelections(2, True)
+        'A new project takes the preferred units
+        MainForm.CMB_Property1Units.Tag = Nothing
+        MainForm.CMB_Property2Units.Tag = Nothing
         LoadStateUnits(MainForm.CMB_Property1, MainForm.CMB_Property1Units)
         LoadStateUnits(MainForm.CMB_Property2, MainForm.CMB_Property2Units)
         ClearInputProps(True)
@@ -160,6 +163,8 @@ Friend Module CPViewMod
 
     ''' <summary>
     ''' Loads the units of the property type chosen in PropCombo, with the preferred unit selected.
+    ''' A list reloaded for the same type at the same preferred unit keeps its choice: a project's
+    ''' saved units stay when loading its other input reloads them.
     ''' </summary>
     Friend Sub LoadStateUnits(ByVal PropCombo As AFTComboBox, ByVal UnitsCombo As AFTComboBox)
         If EXE_Mode Then On Error Resume Next
@@ -174,7 +179,10 @@ Friend Module CPViewMod
         With PropOutputParams(PropType)
             If .UsesUnits And .UnitType >= 0 Then Preferred = ParameterData.PreferredUnits(.UnitType)
         End With
+        Dim Current As String = UnitsCombo.AFTListSelectedNameText()
         LoadParamComboBox(UnitsCombo, PropType, Preferred)
+        If (PropType & " " & Preferred).Equals(UnitsCombo.Tag) Then UnitsCombo.AFTListSetSelectedItem(Current, False)
+        UnitsCombo.Tag = PropType & " " & Preferred
         UnitsCombo.Enabled = UnitsCombo.Items.Count > 0
     End Sub
 

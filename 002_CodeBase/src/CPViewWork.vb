@@ -1196,7 +1196,7 @@ Friend Module CPViewWork
     Dim CalcStart, CalcEnd, StepVal As Double
     Dim calculations As Integer
 
-    ' When RangeCheck fails, nothing is calculated and CancelOp stays False.
+    ' When RangeCheck fails, nothing is calculated and CancelOp is set, so no output is shown.
     If RangeCheck() = True Then 'we need to call the routine again if it is a list
       GetRangeSettings(inputmode, CalcStart, CalcEnd, StepVal)
       If FluidType = Fluid.FluidTypes.Pure Then
@@ -1236,6 +1236,8 @@ Friend Module CPViewWork
           CalcStart = CalcStart + StepVal
         Next
       End If
+    Else
+      CancelOp = True
     End If
 
   End Sub

@@ -88,7 +88,7 @@ Friend Module Viewer
                         .Property2Type, .Property2Value1, .Property2Units, False}
             End If
             Work.GetMethod(Name, Flags).Invoke(Nothing, Args)
-            Assert.False(CBool(Args(Args.Length - 1)))
+            If CBool(Args(Args.Length - 1)) Then ClearOutput() : Return
             LoadOutputGrid(.InputMode)
             SizeOutputGrid()
         End With
@@ -125,6 +125,25 @@ Friend Module Viewer
                                 End Sub
         Answer.Start()
         Return Answer
+    End Function
+
+    ''' <summary>
+    ''' Runs Job and closes the message box it shows, as a user answers it; returns its text.
+    ''' </summary>
+    Friend Function MessageOf(ByVal Job As Action) As String
+        Dim Message As String = Nothing
+        Using Answer As New Timer With {.Interval = 100}
+            AddHandler Answer.Tick, Sub()
+                                        For Each Open As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                            If Not Open.GetType().Name.Contains("MessageBox") Then Continue For
+                                            Message = CStr(Open.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Open))
+                                            Open.Close()
+                                        Next
+                                    End Sub
+            Answer.Start()
+            Job()
+        End Using
+        Return Message
     End Function
 
     Friend Function ReadLines(ByVal FileName As String) As String()

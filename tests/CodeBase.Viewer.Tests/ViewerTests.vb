@@ -67,9 +67,12 @@ Public Class ViewerTests
     Public Sub Project_SavedAsCpv_OpensFromTheRecentFilesWithItsFluidAndInputs()
         Viewer.Start()
         Viewer.SelectPureFluid("water", 1)
-        Viewer.SetInputs(inputmodeEnum.inputmodeTwoPoints, propertyEnum.propertyPressure, {"14.7", "100"},
-                         propertyEnum.propertyTemperature, {"300", "400"})
-        Dim Units1 As String = MainForm.Property1Units
+        Viewer.SetInputs(inputmodeEnum.inputmodeTwoPoints, propertyEnum.propertyPressure, {"5", "7"},
+                         propertyEnum.propertyTemperature, {"80", "120"})
+        'Units other than the preferred ones
+        MainForm.CMB_Property1Units.Text = "bar"
+        MainForm.CMB_Property2Units.Text = "deg. C"
+        Assert.NotEqual("bar", ParameterData.PreferredUnits(UNIT_TYPE_PRESSURE))
         Dim FileName As String = Path.Combine(Viewer.Folder, "project.cpv")
         Using Answer As Timer = Viewer.FileDialogAnswer(FileName)
             MainForm.MNU_File_SaveAs.PerformClick()
@@ -81,7 +84,7 @@ Public Class ViewerTests
         Assert.Equal("AFT Tornevia Viewer " & GetAppVersionString(1) & " Input File", Lines(0))
         Assert.Contains("[INPUT PREFERENCES]", Lines)
         Assert.Contains("Prop Type= 1", Lines)
-        Assert.Contains("Property #1= 1,Pressure," & Units1 & ",1,14.7,100", Lines)
+        Assert.Contains("Property #1= 1,Pressure,bar,1,5,7", Lines)
         Assert.Contains("[UNIT PREFERENCES]", Lines)
 
         'A new project over an output scrolled to its last column
@@ -96,11 +99,16 @@ Public Class ViewerTests
         Assert.Equal(inputmodeEnum.inputmodeTwoPoints, MainForm.InputMode)
         Assert.Equal(propertyEnum.propertyPressure, MainForm.Property1Type)
         Assert.Equal(propertyEnum.propertyTemperature, MainForm.Property2Type)
-        Assert.Equal(Units1, MainForm.Property1Units)
-        Assert.Equal(400.0, MainForm.Property2Value2)
+        Assert.Equal("bar", MainForm.Property1Units)
+        Assert.Equal("deg. C", MainForm.Property2Units)
+        Assert.Equal(120.0, MainForm.Property2Value2)
         Assert.True(MainForm.TXT_Property2Value2.Visible)
         Assert.Equal(AFTAppName & " - [project]", MainForm.Text)
         Assert.Equal(FileName, LastFile(0))
+        'It calculates at the saved units: liquid water at 5 bar and 80 C
+        Dim Density As Integer = Viewer.OutputRow(propertyEnum.propertyDensity, "kg/m3")
+        Viewer.Calculate()
+        Assert.Equal(971.99, CDbl(MainForm.GRD_Output.Item(Density, 1).Value), 1)
     End Sub
 
     ''' <summary>
@@ -193,6 +201,11 @@ Public Class ViewerTests
 
         MainForm.TXT_Property2Value2.Text = "390"
         Assert.Equal(4, NumRangeCalcs())
+
+        'A step of 0 is refused with its message, and no output is shown
+        MainForm.TXT_Property2Inc.Text = "0"
+        Assert.StartsWith("The range increment must be nonzero", Viewer.MessageOf(AddressOf Viewer.Calculate))
+        Assert.Equal(0, MainForm.GRD_Output.RowCount)
     End Sub
 
     ''' <summary>
@@ -263,6 +276,8 @@ Public Class ViewerTests
         Assert.Equal("bar", ParameterData.PreferredUnits(UNIT_TYPE_PRESSURE))
         Dim Units As String = Viewer.ReadLines(INI_FileName).First(Function(l) l.StartsWith("Preferred Units="))
         Assert.Equal(38, Units.Split(","c).Length)
+        LoadUnitPrefDefaults()
+        Write_INI_UnitPref()
     End Sub
 
     <Fact>
@@ -376,18 +391,7 @@ Public Class ViewerTests
     <Fact>
     Public Sub Help_OpensTheProgramsHelpFile()
         Viewer.Start()
-        Dim Message As String = Nothing
-        Using Answer As New Timer With {.Interval = 100}
-            AddHandler Answer.Tick, Sub()
-                                        For Each Open As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                            If Not Open.GetType().Name.Contains("MessageBox") Then Continue For
-                                            Message = CStr(Open.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Open))
-                                            Open.Close()
-                                        Next
-                                    End Sub
-            Answer.Start()
-            MainForm.MNU_Help_Contents.PerformClick()
-        End Using
+        Dim Message As String = Viewer.MessageOf(Sub() MainForm.MNU_Help_Contents.PerformClick())
         'The help file is not shipped: the program says which one it looked for, beside the program
         Assert.Equal(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CPView3.chm").Replace("/", "\"), HelpFilePath.Replace("/", "\"))
         Assert.Equal("Could not find a CPView3.chm file in your installation directory.", Message)
