@@ -117,15 +117,14 @@ Friend Class CCrypkey
 		End Get
 	End Property
 	''' <summary>
-	''' ClearMessage starts a new log; otherwise lines are appended. "hh" is a 12-hour clock, so
-	''' morning and evening times look alike.
+	''' ClearMessage starts a new log; otherwise lines are appended. Times are on a 24-hour clock.
 	''' </summary>
 	Private Sub LogMessage(ByVal s As String, Optional ByVal ClearMessage As Boolean = False)
 		If ClearMessage = True Then
 			mMessage = ""
-			mMessage = "  " & Format(Now, "hh:mm:ss") & "  = " & s
+			mMessage = "  " & Format(Now, "HH:mm:ss") & "  = " & s
 		Else
-			mMessage &= vbCrLf & "  " & Format(Now, "hh:mm:ss") & "  = " & s
+			mMessage &= vbCrLf & "  " & Format(Now, "HH:mm:ss") & "  = " & s
 		End If
 	End Sub
 ''' <summary>

@@ -109,4 +109,10 @@ Partial Module GlobalMod
     'GetWindowLong index of the owner window
     Friend Const GWL_HWNDPARENT As Integer = -8
 
+    'The run-time's ChDrive as Fluid.CPVersion needs it: a path with no drive letter (every path under
+    'Mono, where the run-time's ChDrive throws for one) leaves the drive as it is
+    Friend Sub ChDrive(ByVal Drive As String)
+        If Drive Like "[A-Za-z]:*" Then Microsoft.VisualBasic.FileSystem.ChDrive(Drive)
+    End Sub
+
 End Module

@@ -127,6 +127,22 @@ Friend Module Viewer
         Return Answer
     End Function
 
+    ''' <summary>
+    ''' Answers each message box as a user does: reads its text into Messages and closes it.
+    ''' </summary>
+    Friend Function MessageAnswer(ByVal Messages As List(Of String)) As Timer
+        Dim Answer As New Timer With {.Interval = 100}
+        AddHandler Answer.Tick, Sub()
+                                    For Each Open As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                        If Not Open.GetType().Name.Contains("MessageBox") Then Continue For
+                                        Messages.Add(CStr(Open.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Open)))
+                                        Open.Close()
+                                    Next
+                                End Sub
+        Answer.Start()
+        Return Answer
+    End Function
+
     Friend Function ReadLines(ByVal FileName As String) As String()
         Return File.ReadAllLines(FileName).Select(Function(l) l.Trim()).ToArray()
     End Function

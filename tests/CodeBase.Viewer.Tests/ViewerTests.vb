@@ -103,14 +103,27 @@ Public Class ViewerTests
         Assert.Equal(FileName, LastFile(0))
     End Sub
 
+    <Fact>
+    Public Sub TorneviaVersion_CheckedFromAnotherFolder_PassesAndLeavesThatFolderCurrent()
+        Viewer.Start()
+        Directory.SetCurrentDirectory(Viewer.Folder)
+        Fluid.CheckTorneviaVersion()
+        Assert.Equal(Viewer.Folder, CurDir())
+    End Sub
+
     ''' <summary>
     ''' Opens the mixture dialog as the main window's Create Mixture button does.
     ''' </summary>
     Private Shared Function OpenMixtureForm() As CreateMixtureForm
         OpenMixtureForm = New CreateMixtureForm With {.Tag = "mixture"}
-        OpenMixtureForm.Show()
+        Dim Messages As New List(Of String)
+        Using Viewer.MessageAnswer(Messages)
+            OpenMixtureForm.Show()
+        End Using
         'It lists the database's fluids once the Tornevia data licence is granted; the stand-ins
-        'refuse it, so the test lists them as the dialog does behind that check
+        'refuse it, so the list ends at the licence message and the test lists them as the dialog
+        'does behind that check
+        Assert.StartsWith("There was a problem obtaining a license for the Tornevia fluid database.", Messages.Single())
         If NumTorneviaFluids = 0 Then LoadTorneviaFluidsFromDisk()
         For i As Integer = 1 To NumTorneviaFluids
             If Not String.IsNullOrWhiteSpace(TorneviaFluid(i).Name) Then
@@ -376,21 +389,13 @@ Public Class ViewerTests
     <Fact>
     Public Sub Help_OpensTheProgramsHelpFile()
         Viewer.Start()
-        Dim Message As String = Nothing
-        Using Answer As New Timer With {.Interval = 100}
-            AddHandler Answer.Tick, Sub()
-                                        For Each Open As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                            If Not Open.GetType().Name.Contains("MessageBox") Then Continue For
-                                            Message = CStr(Open.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Open))
-                                            Open.Close()
-                                        Next
-                                    End Sub
-            Answer.Start()
+        Dim Messages As New List(Of String)
+        Using Viewer.MessageAnswer(Messages)
             MainForm.MNU_Help_Contents.PerformClick()
         End Using
         'The help file is not shipped: the program says which one it looked for, beside the program
         Assert.Equal(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CPView3.chm").Replace("/", "\"), HelpFilePath.Replace("/", "\"))
-        Assert.Equal("Could not find a CPView3.chm file in your installation directory.", Message)
+        Assert.Equal("Could not find a CPView3.chm file in your installation directory.", Messages.Single())
     End Sub
 
     <Fact>
