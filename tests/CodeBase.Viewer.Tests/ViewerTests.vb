@@ -111,14 +111,25 @@ Public Class ViewerTests
         Assert.Equal(971.99, CDbl(MainForm.GRD_Output.Item(Density, 1).Value), 1)
     End Sub
 
+    <Fact>
+    Public Sub TorneviaVersion_CheckedFromAnotherFolder_PassesAndLeavesThatFolderCurrent()
+        Viewer.Start()
+        Directory.SetCurrentDirectory(Viewer.Folder)
+        Fluid.CheckTorneviaVersion()
+        Assert.Equal(Viewer.Folder, CurDir())
+    End Sub
+
     ''' <summary>
     ''' Opens the mixture dialog as the main window's Create Mixture button does.
     ''' </summary>
     Private Shared Function OpenMixtureForm() As CreateMixtureForm
-        OpenMixtureForm = New CreateMixtureForm With {.Tag = "mixture"}
-        OpenMixtureForm.Show()
+        Dim Form As New CreateMixtureForm With {.Tag = "mixture"}
+        OpenMixtureForm = Form
+        Dim Message As String = Viewer.MessageOf(Sub() Form.Show())
         'It lists the database's fluids once the Tornevia data licence is granted; the stand-ins
-        'refuse it, so the test lists them as the dialog does behind that check
+        'refuse it, so the list ends at the licence message and the test lists them as the dialog
+        'does behind that check
+        Assert.StartsWith("There was a problem obtaining a license for the Tornevia fluid database.", Message)
         If NumTorneviaFluids = 0 Then LoadTorneviaFluidsFromDisk()
         For i As Integer = 1 To NumTorneviaFluids
             If Not String.IsNullOrWhiteSpace(TorneviaFluid(i).Name) Then
