@@ -294,8 +294,10 @@ internal static class Series2DLibrary
             // output, independent of the slice that is shown.
             contourModel.ZMin = dataModel.ProcessedData.DependentMinimums[seriesModel.YDataSourceIndex];
             contourModel.ZMax = dataModel.ProcessedData.DependentMaximums[seriesModel.YDataSourceIndex];
-            // This step is an absolute value in data units, not a fraction of the range.
-            contourModel.ZStep = 0.05;
+            // This step is a fraction of the range, so the number of levels does not depend on
+            // the data units.
+            var zRange = contourModel.ZMax - contourModel.ZMin;
+            contourModel.ZStep = zRange > 0 ? zRange * 0.05 : 0.05;
             contourModel.MajorLineStyle = new Style
             {
                 Setters =
