@@ -381,9 +381,18 @@ namespace Viewer.Generic.ChartLibrary
                     {
                         // The value is normalised to 0..1 against the series' colormap limits; for
                         // example limits 10..30 and a value of 15 give 0.25. Equal limits make
-                        // cmapRange zero. Unlike the update path, this always reads the colormap
-                        // value from the dependent point.
-                        color = Colormapping.GetNearestColormapColor((point[seriesModel.ColormapDataSourceIndex] - seriesModel.ColormapMinValue) / cmapRange, seriesModel.Colormap);
+                        // cmapRange zero. As in the update path, an independent source reads its
+                        // value from that independent's first value list.
+                        if (seriesModel.ColormapSourceIsIndependent)
+                        {
+                            int indepIndex = seriesModel.ColormapDataSourceIndex;
+                            float colormapValue = independentData[indepIndex][0][indexList[indepIndex]];
+                            color = Colormapping.GetNearestColormapColor((colormapValue - seriesModel.ColormapMinValue) / cmapRange, seriesModel.Colormap);
+                        }
+                        else
+                        {
+                            color = Colormapping.GetNearestColormapColor((point[seriesModel.ColormapDataSourceIndex] - seriesModel.ColormapMinValue) / cmapRange, seriesModel.Colormap);
+                        }
                     }
                     xyzDataSeries3D.Append(x, y, z, new PointMetadata3D(color, bubbleSize, false, null));
                 }
