@@ -42,7 +42,7 @@ internal class SciChartWrapperMeshPalette(ParametricStudyModel dataModel, Series
 		{
 			ParametricDataDotNetStandard.Model.SeriesModel.ColorSources.YDataSource => mediaColor,
 			ParametricDataDotNetStandard.Model.SeriesModel.ColorSources.Custom => mediaColor,
-			ParametricDataDotNetStandard.Model.SeriesModel.ColorSources.Colormap => Colors.Green,
+			ParametricDataDotNetStandard.Model.SeriesModel.ColorSources.Colormap => mediaColor,
 			_ => throw new NotImplementedException()
 		};
 	}
