@@ -160,7 +160,10 @@ namespace Viewer.View
             }
             else if (e.PropertyName == "Color")
             {
-                _sectionPlanes[vm].UpdateColor(vm.Color);
+                if (vm.Visible)
+                {
+                    _sectionPlanes[vm].UpdateColor(vm.Color);
+                }
             }
         }
 
