@@ -471,7 +471,8 @@ namespace Viewer.ViewModel
                             AxisKey = axis.AxisKey,
                             Name = axis.TitleWithKey,
                             ShowExpanded = false,
-                            IsSelected = axis.AxisKey == _mainViewModel.SelectedAxisKey,
+                            IsSelected = chartModel.ChartKey == _mainViewModel.SelectedChartKey &&
+                                axis.AxisKey == _mainViewModel.SelectedAxisKey,
                             Image = null
                         };
                         TreeData.Add(treeItem);
@@ -571,7 +572,8 @@ namespace Viewer.ViewModel
                             AxisKey = null,
                             Name = series.TitleWithKey,
                             ShowExpanded = false,
-                            IsSelected = series.SeriesKey == _mainViewModel.SelectedSeriesKey,
+                            IsSelected = chartModel.ChartKey == _mainViewModel.SelectedChartKey &&
+                                series.SeriesKey == _mainViewModel.SelectedSeriesKey,
                             Image = image
                         };
                         TreeData.Add(treeItem);
