@@ -108,6 +108,7 @@ namespace Viewer.ViewModel
                 {
                     _colorMap = value;
                     RaisePropertyChanged(nameof(Colormap));
+                    RaisePropertyChanged(nameof(GradientBrush));
                     RaisePropertyChanged(nameof(LabelValues));
                     RaisePropertyChanged(nameof(LabelBrushes));
                 }
