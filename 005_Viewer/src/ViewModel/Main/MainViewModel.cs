@@ -2146,11 +2146,10 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
                 }
                 else
                 {
-                    // Axes and Series are dictionaries keyed by int. This reads key 0, not the
-                    // first entry. If no entry has key 0 the lookup throws, so the code relies on
-                    // the first axis and series of a chart using key 0.
-                    SelectedAxis = _selectedChart.Axes.Count > 0 ? _selectedChart.Axes[0] : null;
-                    SelectedSeries = _selectedChart.Series.Count > 0 ? _selectedChart.Series[0] : null;
+                    // Axes and Series are dictionaries keyed by int. Key 0 is preferred when
+                    // present; otherwise the first remaining entry is used, or null if none remain.
+                    SelectedAxis = _selectedChart.Axes.ContainsKey(0) ? _selectedChart.Axes[0] : _selectedChart.Axes.Values.FirstOrDefault();
+                    SelectedSeries = _selectedChart.Series.ContainsKey(0) ? _selectedChart.Series[0] : _selectedChart.Series.Values.FirstOrDefault();
                 }
                 // For a null chart this repeats the null assignment made above, which is harmless
                 // because the key setter ignores unchanged values.
