@@ -80,8 +80,8 @@ namespace Viewer.ViewModel
         private QuickAddDataSourceRowViewModel()
         {
             _itemNamesAndStates = new ObservableCollection<ItemViewModel>();
-            // The property is static, so every row built replaces it. Item changes from any row
-            // are reported through the most recently constructed row's owner.
+            // The property is static, so every row built replaces it. Items built by a row report
+            // through that row's owner; other items use the most recently constructed row's owner.
             ItemViewModel.QuickAddVariableRowViewModel = this;
         }
 
@@ -95,7 +95,7 @@ namespace Viewer.ViewModel
             // unchecked.
             foreach (var kvp in indexNamePairs)
             {
-                _itemNamesAndStates.Add(new ItemViewModel(kvp.Value, kvp.Key, false));
+                _itemNamesAndStates.Add(new ItemViewModel(kvp.Value, kvp.Key, false) { OwnerRow = this });
             }
 
             // An empty dictionary leaves the row with no checked item.
@@ -186,6 +186,7 @@ namespace Viewer.ViewModel
             }
 
             public static QuickAddDataSourceRowViewModel? QuickAddVariableRowViewModel { get; set; }
+            internal QuickAddDataSourceRowViewModel? OwnerRow { get; set; }
             public string Name { get; set; }
             public int Index { get; set; }
 
@@ -203,7 +204,7 @@ namespace Viewer.ViewModel
                         RaisePropertyChanged(nameof(IsChecked));
                         // Fires only on a real change, so the item set unchecked in the
                         // constructor and repeated equal assignments do not notify the owner.
-                        QuickAddVariableRowViewModel?.ItemStateChanged();
+                        (OwnerRow ?? QuickAddVariableRowViewModel)?.ItemStateChanged();
                     }
                 }
             }
