@@ -773,9 +773,9 @@ namespace ParametricDataDotNetStandard.Model
                     var dependentMinimumsThisDependentIndependent = new List<float>();
                     var dependentMaximumsThisDependentIndependent = new List<float>();
                     var isUniform = true;
-                    // Uses the first gap as the reference spacing, so every sweep needs at least
-                    // two values or index [1] throws.
-                    var indSpacingForCheck = RawData.IndependentData[indSeriesIndex][0][1] - RawData.IndependentData[indSeriesIndex][0][0];
+                    // Uses the first gap as the reference spacing; a sweep with a single value
+                    // has no gap and is treated as uniform.
+                    var indSpacingForCheck = RawData.IndependentData[indSeriesIndex][0].Count > 1 ? RawData.IndependentData[indSeriesIndex][0][1] - RawData.IndependentData[indSeriesIndex][0][0] : 0f;
                     for (int indValIndex = 0; indValIndex < RawData.IndependentData[indSeriesIndex][0].Count; indValIndex++)
                     {
                         // Minimums, maximums and uniformity depend only on the independent data,
@@ -790,7 +790,7 @@ namespace ParametricDataDotNetStandard.Model
                                 // The relative tolerance is 0.01% of the first gap. For example,
                                 // with a first gap of 0.5, any later gap differing by more than
                                 // 0.00005 marks the sweep non-uniform.
-                                if (Math.Abs(indSpacingForCheck - thisIndSpacing) > indSpacingForCheck * 0.0001)
+                                if (Math.Abs(indSpacingForCheck - thisIndSpacing) > Math.Abs(indSpacingForCheck) * 0.0001)
                                 {
                                     isUniform = false;
                                 }
