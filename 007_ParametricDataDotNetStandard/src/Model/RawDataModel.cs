@@ -58,7 +58,13 @@ namespace ParametricDataDotNetStandard.Model
                 List<float> outputValues = new List<float>();
 
                 // Every row is read with the heading row's column count, so a shorter later row
-                // throws on indexing.
+                // is reported as an error.
+                if (inputRows[r].Length < inputRows[0].Length)
+                {
+                    errors.Add("All rows must have as many columns as the first row.");
+                    return null;
+                }
+
                 for (int c = 0; c < inputRows[0].Length; c++)
                 {
                     if (r == 0)
