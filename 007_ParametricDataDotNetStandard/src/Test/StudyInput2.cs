@@ -98,8 +98,8 @@ namespace ParametricDataDotNetStandard.Test
             List<float> returnValues = new List<float>();
 
             // The step between points. For example, -4 to 4 in 50 points gives 8/49 ≈ 0.163. A
-            // count of 1 divides by 0.
-            float numberDifference = (final - start) / (count - 1);
+            // count of 1 uses a step of 0.
+            float numberDifference = count > 1 ? (final - start) / (count - 1) : 0f;
 
             for (int i = 0, maxRow = count - 1; i <= maxRow; i++)
             {
@@ -123,8 +123,8 @@ namespace ParametricDataDotNetStandard.Test
             if (rate == 1)
             {
                 // A rate of exactly 1 would make the denominator below zero, so it falls back to
-                // even spacing.
-                float numberDifference = (final - start) / (count - 1);
+                // even spacing; a count of 1 uses a step of 0.
+                float numberDifference = count > 1 ? (final - start) / (count - 1) : 0f;
                 for (var i = 0; i < count; i++)
                 {
                     returnValues.Add(start + (i * numberDifference));
@@ -137,7 +137,7 @@ namespace ParametricDataDotNetStandard.Test
                 // For -4 to 4 with 50 points at 1.1: j = 1.1⁴⁹ ≈ 106.7 and k = 8/105.7 ≈ 0.0757,
                 // so the second value is about -3.992.
                 var j = (float)System.Math.Pow(rate, count - 1);
-                var k = (final - start) / (j - a);
+                var k = count > 1 ? (final - start) / (j - a) : 0f;
                 var jormp = a;
                 for (var i = 0; i < count; i++)
                 {
