@@ -48,6 +48,7 @@ namespace ParametricData.Tests
         [InlineData("In\tOut\nA\t \n1\t2\n", "A name must be supplied for all columns in the second row.")]
         [InlineData("In\tIn\tOut\nA\tB\tP\n1\t1\t5\n2\t2\t6\n", "All input combinations must be represented with no duplicates.")]
         [InlineData("In\tOut\nA\tP\n1\t5\n1\t6\n2\t7\n", "All input combinations must be represented with no duplicates.")]
+        [InlineData("In\tOut\nA\tP\n1\n", "All rows must have as many columns as the first row.")]
         public void ImportFromStringRefusesBadTablesWithItsMessage(string text, string message)
         {
             var model = ParametricStudyModel.ImportFromString(text, out var errors);
@@ -89,6 +90,18 @@ namespace ParametricData.Tests
             Assert.Equal(new[] { true, false }, processed.IndependentIsUniform.Take(2));
             Assert.Equal(new[] { 3, 1 }, model.IndexOffsets);
             Assert.Equal(ParametricStudyModel.GetDutchFieldColor(5), model.IndependentColors[0]);
+        }
+
+        [Fact]
+        public void ProcessDataTakesAnInputWithOneValueAsUniform()
+        {
+            var model = ParametricStudyModel.ImportFromString("In\tIn\tOut\nA\tB\tP\n1\t5\t10\n2\t5\t20\n", out var errors);
+            Assert.Empty(errors);
+
+            model.ProcessData();
+
+            Assert.Equal(new[] { true, true }, model.ProcessedData.IndependentIsUniform.Take(2));
+            Assert.Equal(new float[] { 5 }, model.ProcessedData.IndependentMinimums.Skip(1));
         }
 
         [Fact]
