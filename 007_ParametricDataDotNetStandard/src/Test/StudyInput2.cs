@@ -138,13 +138,13 @@ namespace ParametricDataDotNetStandard.Test
                 // so the second value is about -3.992.
                 var j = (float)System.Math.Pow(rate, count - 1);
                 var k = count > 1 ? (final - start) / (j - a) : 0f;
-                var jormp = a;
+                var ratePower = a;
                 for (var i = 0; i < count; i++)
                 {
-                    returnValues.Add(start + k * (jormp - a));
+                    returnValues.Add(start + k * (ratePower - a));
                     // Multiplies step by step instead of calling Pow each time. Rounding can leave
                     // the last value slightly off final.
-                    jormp *= rate;
+                    ratePower *= rate;
                 }
             }
 
