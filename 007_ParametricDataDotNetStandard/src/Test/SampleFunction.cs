@@ -80,8 +80,8 @@ namespace ParametricDataDotNetStandard.Test
             // a² − b². When it is 0, sin(x)/x is replaced by its limit of 1, which avoids dividing
             // by zero.
             var tempAIsqrd = _alpha * _alpha - _bravo * _bravo;
-            var tempDenominator = tempAIsqrd == 0 ? _charlie : _charlie * Math.Sin(tempAIsqrd) / tempAIsqrd;
-            _tango = (float)(_delta + tempDenominator);
+            var tempSincTerm = tempAIsqrd == 0 ? _charlie : _charlie * Math.Sin(tempAIsqrd) / tempAIsqrd;
+            _tango = (float)(_delta + tempSincTerm);
 
             _uniform = (float)(_delta + Math.Sin(_alpha + _charlie) * Math.Sin(_bravo + _charlie));
 
