@@ -29,7 +29,7 @@ namespace ParametricDataDotNetStandard.Model
 
             // Rows split on '\n' only; trimming drops a trailing '\r', so Windows and Unix line
             // endings both parse. Cells are not trimmed, so spaces stay in each value.
-            List<string[]> inputRows = new List<string[]>(input.Split('\n').Cast<string>()
+            List<string[]> inputRows = new List<string[]>(input.Split('\n')
                 .Select(row => row.Trim('\n', '\r').Split('\t')));
 
             Dictionary<int, SortedSet<float>> inputSources = new Dictionary<int, SortedSet<float>>();
