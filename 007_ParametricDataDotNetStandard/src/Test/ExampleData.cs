@@ -207,8 +207,7 @@ namespace ParametricDataDotNetStandard.Test
         /// </summary>
         public static string FormatCol(string input)
         {
-            int number = 25;
-            return string.Format("{0,-" + number.ToString() + "}", input);
+            return string.Format("{0,-25}", input);
         }
         static IEnumerable<T> OptionsGen<T>(List<T> options)
         {
