@@ -240,7 +240,6 @@ namespace HASPKeyFind
                 }
                 long SourcePos = 1L;
                 long DestinationPos;
-                long num;
                 do
                 {
                     DestinationPos = Strings.InStr(unchecked((int)SourcePos), MyData, RemoveChar, Microsoft.VisualBasic.CompareMethod.Binary);
@@ -255,9 +254,8 @@ namespace HASPKeyFind
                             MyData = ReplaceChar + HASPKeyFindMod.RightX(MyData, DestinationPos + (long)Strings.Len(RemoveChar) - 1L);
                         }
                     }
-                    num = DestinationPos;
                 }
-                while (num != 0L);
+                while (DestinationPos != 0L);
                 return MyData;
             }
         }
