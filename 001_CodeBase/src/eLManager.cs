@@ -27,7 +27,7 @@ internal partial class eLManager : Form
         // The message loop runs on the instance exposed by My.MyProject.Forms, so that default
         // instance is this window for the application's lifetime; closing it ends Run and the
         // program.
-        global::System.Windows.Forms.Application.Run((Form)global::CodeBase.My.MyProject.Forms.eLManager);
+        global::System.Windows.Forms.Application.Run(global::CodeBase.My.MyProject.Forms.eLManager);
     }
 
     [DebuggerNonUserCode()]
