@@ -34,7 +34,7 @@ internal partial class eLManager
         return type == null ? null : (ILicenseOperations)Activator.CreateInstance(type, true);
     }
 
-    private void NSLExample_Load(object sender, EventArgs e)
+    private void eLManager_Load(object sender, EventArgs e)
     {
         License ??= FindLicense();
         if (License == null)

@@ -35,7 +35,7 @@ internal partial class eLManager : Form
         // Handlers are attached before InitializeComponent so they are in place before any Load
         // event fires.
         this.FormClosing += elManager_FormClosing;
-        this.Load += NSLExample_Load;
+        this.Load += eLManager_Load;
         this.ImeModeChanged += eLManager_ImeModeChanged;
         // Every instance starts in Normal usage mode, with no license checked out, an empty log,
         // no cancel request and an empty key list.
