@@ -656,12 +656,12 @@ namespace HASPKeyFind
             gLocalGrid = null;
         }
 
-        public static void EnableTree(TreeView LocalGrid, bool State)
+        public static void EnableTree(TreeView LocalTree, bool State)
         {
-            TreeView gLocalGrid = LocalGrid;
-            gLocalGrid.BackColor = State ? Color.White : Color.WhiteSmoke;
-            gLocalGrid.Enabled = State;
-            gLocalGrid = null;
+            TreeView gLocalTree = LocalTree;
+            gLocalTree.BackColor = State ? Color.White : Color.WhiteSmoke;
+            gLocalTree.Enabled = State;
+            gLocalTree = null;
         }
 
         public static void dbgDumpCollection(AKSHASP.HaspCollection collection)
