@@ -33,10 +33,10 @@ Module IQTransfer
                         thisSize = "unknown"
                     End Try
 
-                    Dim stringVal As String = Format(Now(), " yyyy-MM-dd HH.mm.ss")
+                    Dim timeStamp As String = Format(Now(), " yyyy-MM-dd HH.mm.ss")
                     ' Size is padded to 20 characters but longer sizes are kept whole. CopyTo does
                     ' not overwrite, so an existing name throws and is logged.
-                    sourceFile.CopyTo(pathtoWrite & "\" & ValidChars(thisSize.PadRight(20, " "c) & stringVal & ".iqx"))
+                    sourceFile.CopyTo(pathtoWrite & "\" & ValidChars(thisSize.PadRight(20, " "c) & timeStamp & ".iqx"))
                 End If
             End If
 
