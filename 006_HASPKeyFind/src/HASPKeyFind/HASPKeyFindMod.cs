@@ -240,7 +240,6 @@ namespace HASPKeyFind
                 }
                 long SourcePos = 1L;
                 long DestinationPos;
-                long num;
                 do
                 {
                     DestinationPos = Strings.InStr(unchecked((int)SourcePos), MyData, RemoveChar, Microsoft.VisualBasic.CompareMethod.Binary);
@@ -255,9 +254,8 @@ namespace HASPKeyFind
                             MyData = ReplaceChar + HASPKeyFindMod.RightX(MyData, DestinationPos + (long)Strings.Len(RemoveChar) - 1L);
                         }
                     }
-                    num = DestinationPos;
                 }
-                while (num != 0L);
+                while (DestinationPos != 0L);
                 return MyData;
             }
         }
@@ -658,12 +656,12 @@ namespace HASPKeyFind
             gLocalGrid = null;
         }
 
-        public static void EnableTree(TreeView LocalGrid, bool State)
+        public static void EnableTree(TreeView LocalTree, bool State)
         {
-            TreeView gLocalGrid = LocalGrid;
-            gLocalGrid.BackColor = State ? Color.White : Color.WhiteSmoke;
-            gLocalGrid.Enabled = State;
-            gLocalGrid = null;
+            TreeView gLocalTree = LocalTree;
+            gLocalTree.BackColor = State ? Color.White : Color.WhiteSmoke;
+            gLocalTree.Enabled = State;
+            gLocalTree = null;
         }
 
         public static void dbgDumpCollection(AKSHASP.HaspCollection collection)
