@@ -220,7 +220,7 @@ Partial Friend Class NSLScalingForm
                     ' PSIA, but scaled to 2g12inch pipe ("standard tau").
                     Y(NumPoints) = CalcTauForUserDataPoint(j)
                     'Note that we're converting from psia to Pascals to do the actual curve fitting
-                    Y(NumPoints) = Y(NumPoints) * GetConversionFactor(12, "psia", "Pascals")
+                    Y(NumPoints) = Y(NumPoints) * GetConversionFactor(UNIT_TYPE_PRES_ABS, "psia", "Pascals")
                 End If
             End If
         Next
@@ -270,7 +270,7 @@ Partial Friend Class NSLScalingForm
             Case ParameterEnum.Pressure_Gradient
                 PressureMultiplier = Convert_From_psiaPerFt(CMB_YUnits.Text)
             Case ParameterEnum.Pressure_Absolute
-                PressureMultiplier = UnscaledPipeID / 4.0! * GetConversionFactor(12, "psia", CMB_YUnits.Text)
+                PressureMultiplier = UnscaledPipeID / 4.0! * GetConversionFactor(UNIT_TYPE_PRES_ABS, "psia", CMB_YUnits.Text)
         End Select
         'We now create the graph points.
         NumPoints = 50
@@ -326,7 +326,7 @@ Partial Friend Class NSLScalingForm
                     ' PSIA, but scaled to 2g12inch pipe ("standard tau").
                     Y(NumPoints) = CalcTauForUserDataPoint(j)
                     'Note that we're converting from psia to Pascals to do the actual curve fitting
-                    Y(NumPoints) = Y(NumPoints) * GetConversionFactor(12, "psia", "Pascals")
+                    Y(NumPoints) = Y(NumPoints) * GetConversionFactor(UNIT_TYPE_PRES_ABS, "psia", "Pascals")
                 End If
             End If
         Next
@@ -373,7 +373,7 @@ Partial Friend Class NSLScalingForm
             Case ParameterEnum.Pressure_Gradient
                 PressureMultiplier = Convert_From_psiaPerFt(CMB_YUnits.Text)
             Case ParameterEnum.Pressure_Absolute
-                PressureMultiplier = UnscaledPipeID / 4.0! * GetConversionFactor(12, "psia", CMB_YUnits.Text)
+                PressureMultiplier = UnscaledPipeID / 4.0! * GetConversionFactor(UNIT_TYPE_PRES_ABS, "psia", CMB_YUnits.Text)
         End Select
         'We now create the graph lines.
         NumPoints = 50
@@ -442,7 +442,7 @@ Partial Friend Class NSLScalingForm
                     Y = Y * Convert_To_PsiaPerFt(.TextMatrix(2, 2))
                     Y = CSng(Y / RhoSlurry / 0.0069444438888889)
                 Case ParameterEnum.Pressure_Absolute
-                    Y = Y * GetConversionFactor(12, .TextMatrix(2, 2), "psia")
+                    Y = Y * GetConversionFactor(UNIT_TYPE_PRES_ABS, .TextMatrix(2, 2), "psia")
                     ' Sx is a wall stress, so 4*Sx/D turns it into a gradient. For example, 0.25
                     ' psia with D = 1 ft gives 1 psia per foot.
                     Y = (4 * Y) / UnscaledPipeID
@@ -529,7 +529,7 @@ Partial Friend Class NSLScalingForm
                 'Delta p =jm*rho*0.0069*D/4 here.
                 YMod = CSng(Jm * Density * 0.0069444438888889)
                 YMod = YMod * diameter / 4.0!
-                YMod = YMod * GetConversionFactor(12, "psia", CMB_YUnits.Text)
+                YMod = YMod * GetConversionFactor(UNIT_TYPE_PRES_ABS, "psia", CMB_YUnits.Text)
         End Select
         GetUserPressureFromJm = YMod
     End Function

@@ -347,11 +347,11 @@ Partial Friend Class NSLScalingForm
                 Call Load_Diameter_Units(CMB_InnerDiameterUnits)
                 ' The unit list is reloaded and set to the preferred diameter units before the
                 ' value is written, so the number shown matches the units selected.
-                OK_Flag = Change_ComboBox_ListIndex(CMB_InnerDiameterUnits, COMPDATA.ParameterData.PreferredUnits(10), False, False, False)
+                OK_Flag = Change_ComboBox_ListIndex(CMB_InnerDiameterUnits, COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_DIAMETER), False, False, False)
                 ' The stored ID is first converted to feet using its own units, then from feet
-                ' into the preferred diameter units, PreferredUnits(10). For example, 6 inches
+                ' into the preferred diameter units, PreferredUnits(UNIT_TYPE_DIAMETER). For example, 6 inches
                 ' becomes 0.5 ft, which becomes 152.4 mm.
-                Size = .ID * Convert_To_Feet(.IDUnits) * Convert_From_Feet(COMPDATA.ParameterData.PreferredUnits(10))
+                Size = .ID * Convert_To_Feet(.IDUnits) * Convert_From_Feet(COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_DIAMETER))
                 TXT_InnerDiameter.Text = CStr(Size)
             End With
             ' A library diameter is not typed by the user, so the box is disabled here. "(User
@@ -389,10 +389,10 @@ Partial Friend Class NSLScalingForm
             With COMPDATA.PipeMaterialList(MaterialIndex).PipeSize(SizeIndex).PipeType(TypeIndex)
                 TXT_GraphID.Text = ""
                 Call Load_Diameter_Units(CMB_GraphIDUnits)
-                OK_Flag = Change_ComboBox_ListIndex(CMB_GraphIDUnits, COMPDATA.ParameterData.PreferredUnits(10), False, False, False)
+                OK_Flag = Change_ComboBox_ListIndex(CMB_GraphIDUnits, COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_DIAMETER), False, False, False)
                 ' This uses the same two-step conversion as the main picker: the stored units go
                 ' to feet, and feet go to the preferred diameter units.
-                Diameter = .ID * Convert_To_Feet(.IDUnits) * Convert_From_Feet(COMPDATA.ParameterData.PreferredUnits(10))
+                Diameter = .ID * Convert_To_Feet(.IDUnits) * Convert_From_Feet(COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_DIAMETER))
                 TXT_GraphID.Text = CStr(Diameter)
             End With
             EnableTextBox(TXT_GraphID, False, False, False)

@@ -187,7 +187,7 @@ Partial Friend Class SlurryMRawDataForm
                         eventArgs.Cancel = True
                     ElseIf eventArgs.Col = SlurryMColumns.colVelocity Then
                         ' *** Units
-                        .ComboList = UNITS.GetAllUnitString(3) ' Velocity
+                        .ComboList = UNITS.GetAllUnitString(UNIT_TYPE_VELOCITY) ' Velocity
 
                     End If
                     If eventArgs.Cancel = True Then
@@ -471,7 +471,7 @@ locExitRoutine:
             If Common.UnitsExist(GRD_Data.TextMatrix(1, 2)) Then
                 GRA_Curve.AxisX.Title.Text = "Velocity " & Common.AddParen((GRD_Data.TextMatrix(1, 2)), False)
             Else
-                GRA_Curve.AxisX.Title.Text = "Velocity " & Common.AddParen(COMPDATA.ParameterData.PreferredUnits(3), False)
+                GRA_Curve.AxisX.Title.Text = "Velocity " & Common.AddParen(COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_VELOCITY), False)
             End If
             GRA_Curve.AxisX.Title.Visibility = DevExpress.Utils.DefaultBoolean.True
         End If
@@ -540,7 +540,7 @@ locExitRoutine:
             If Common.UnitsExist(RawDataObj.XUnits) Then
                 GRD_Data.Cell(CellPropertySettings.flexcpText, SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity, SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity) = RawDataObj.XUnits
             Else
-                GRD_Data.Cell(CellPropertySettings.flexcpText, SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity, SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity) = COMPDATA.ParameterData.PreferredUnits(3)
+                GRD_Data.Cell(CellPropertySettings.flexcpText, SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity, SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity) = COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_VELOCITY)
             End If
             If IsWaterSlurry = True Then
                 GRD_Data.Cell(CellPropertySettings.flexcpText, SlurryMRows.rowFixed, SlurryMColumns.colHeadTerm, SlurryMRows.rowFixed, SlurryMColumns.colHeadTerm) = "(im-iw)/(Sm-Sw)"
@@ -606,7 +606,7 @@ locExitRoutine:
             If Common.UnitsExist(GRD_Data.TextMatrix(1, 2)) Then
                 .AxisX.Title.Text = "Velocity " & Common.AddParen((GRD_Data.TextMatrix(1, 2)), False)
             Else
-                .AxisX.Title.Text = "Velocity " & Common.AddParen(COMPDATA.ParameterData.PreferredUnits(3), False)
+                .AxisX.Title.Text = "Velocity " & Common.AddParen(COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_VELOCITY), False)
             End If
         End With
         Call SizeGrid()

@@ -262,12 +262,12 @@ Partial Friend Class StartupControl
 
     Private Sub FillTemperatureUnits()
 
-        Call LoadUnitsInControl(CMB_TemperatureUnits, 7)
+        Call LoadUnitsInControl(CMB_TemperatureUnits, UNIT_TYPE_TEMPERATURE)
 
     End Sub
 
     Private Sub FillPressureUnits()
-        Call LoadUnitsInControl(CMB_PressureUnits, 6)
+        Call LoadUnitsInControl(CMB_PressureUnits, UNIT_TYPE_PRESSURE)
 
     End Sub
 

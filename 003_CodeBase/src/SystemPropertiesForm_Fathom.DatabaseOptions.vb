@@ -224,7 +224,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
             ' unit.
             If UnitsExist(oldUnitStr) And CMB_ViscModelUnits_K.Text.Length > 0 Then
                 ' Example: 2 in the old unit with a factor of 0.5 shows as 1.
-                viscModKNew = viscModKOld * UNITS.GetConversionFactor(19, oldUnitStr, CMB_ViscModelUnits_K.Text)
+                viscModKNew = viscModKOld * UNITS.GetConversionFactor(UNIT_TYPE_VISCOSITY, oldUnitStr, CMB_ViscModelUnits_K.Text)
                 TXT_ViscModelValue_K.Text = ToSTR(viscModKNew)
             End If
         ElseIf OPT_NSLConstantCalculation_Rheological.Checked Then
@@ -234,7 +234,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                 oldUnitStr = CMB_ViscModelUnits_K.Tag
 
                 If UnitsExist(oldUnitStr) And viscModKOld > 0 And UnitsExist(CMB_ViscModelUnits_K.Text) Then
-                    viscModKNew = viscModKOld * UNITS.GetConversionFactor(19, oldUnitStr, CMB_ViscModelUnits_K.Text)
+                    viscModKNew = viscModKOld * UNITS.GetConversionFactor(UNIT_TYPE_VISCOSITY, oldUnitStr, CMB_ViscModelUnits_K.Text)
                     TXT_ViscModelValue_K.Text = ToSTR(viscModKNew)
                 End If
             End If

@@ -672,7 +672,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
             SetupIndependentType()
             SetHTOption()
             Me.OPT_PropertyVariation_Constant.Checked = True
-            defVal = Change_ComboBox_ListIndex(Me.CMB_TemperatureUnits, COMPDATA.ParameterData.PreferredUnits(7), False, False, False)
+            defVal = Change_ComboBox_ListIndex(Me.CMB_TemperatureUnits, COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE), False, False, False)
             ' Custom fluids take their range from UpdateTemperatureRange, and LDB fluids from
             ' the Tornevia limits.
             If SelectedFluidType = FluidDatabaseType.eDatabaseType_Custom Then

@@ -17,8 +17,8 @@ Partial Friend Class SystemPropertiesForm_Fathom
         ' An empty target unit converts the entered pressure into internal units.
         PropertyValue = UNITS.ConvertPressure((temp_sng), CMB_PressureUnits.Text, "", True)
         ASMEMod97.CalcSteamCalcTempLimits(AcctProp, PropertyValue, TempMaxTemperature, TempMinTemperature)
-        TempMaxTemperature = UNITS.ConvertTemperature(TempMaxTemperature, "", COMPDATA.ParameterData.PreferredUnits(7))
-        TempMinTemperature = UNITS.ConvertTemperature(TempMinTemperature, "", COMPDATA.ParameterData.PreferredUnits(7))
+        TempMaxTemperature = UNITS.ConvertTemperature(TempMaxTemperature, "", COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE))
+        TempMinTemperature = UNITS.ConvertTemperature(TempMinTemperature, "", COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE))
         UpdateTemperatureRange()
 
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
@@ -196,8 +196,8 @@ Partial Friend Class SystemPropertiesForm_Fathom
         COMPDATA.SystemData.InterpolationAccuracy = i
 
         ' Tornevia returns internal units, so an empty source unit is used here.
-        TempMaxTemperature = UNITS.ConvertTemperature(TempMaxTemperature, "", COMPDATA.ParameterData.PreferredUnits(7))
-        TempMinTemperature = UNITS.ConvertTemperature(TempMinTemperature, "", COMPDATA.ParameterData.PreferredUnits(7))
+        TempMaxTemperature = UNITS.ConvertTemperature(TempMaxTemperature, "", COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE))
+        TempMinTemperature = UNITS.ConvertTemperature(TempMinTemperature, "", COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE))
         UpdateTemperatureRange()
 
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
@@ -253,24 +253,24 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
         If PressureCalc > MaxPressure Then
             LBL_TempRange.Text = ""
-            temp_dbl = UNITS.ConvertPressure(MaxPressure, "psia", COMPDATA.ParameterData.PreferredUnits(6), True)
+            temp_dbl = UNITS.ConvertPressure(MaxPressure, "psia", COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_PRESSURE), True)
             ' The limit is rounded to six decimals for display, e.g. 3200.1234567 shows as
             ' 3200.123457.
-            Dim tmpString As String = "Pressure is above the maximum of " & Math.Round(temp_dbl, 6) & " " & COMPDATA.ParameterData.PreferredUnits(6)
+            Dim tmpString As String = "Pressure is above the maximum of " & Math.Round(temp_dbl, 6) & " " & COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_PRESSURE)
             COMMON.ShowMessage(tmpString, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Me, -1, MessageBoxDefaultButton.Button1, Nothing)
             LBL_TempRange.Text = ""
         ElseIf PressureCalc < MinPressure Then
             LBL_TempRange.Text = ""
-            temp_dbl = UNITS.ConvertPressure(MinPressure, "psia", COMPDATA.ParameterData.PreferredUnits(6), True)
-            Dim tmpString As String = "Pressure is below the minimum of " & Math.Round(temp_dbl, 6) & " " & COMPDATA.ParameterData.PreferredUnits(6)
+            temp_dbl = UNITS.ConvertPressure(MinPressure, "psia", COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_PRESSURE), True)
+            Dim tmpString As String = "Pressure is below the minimum of " & Math.Round(temp_dbl, 6) & " " & COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_PRESSURE)
             COMMON.ShowMessage(tmpString, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Me, -1, MessageBoxDefaultButton.Button1, Nothing)
         Else
             ' This branch is reached only when the pressure lies within both bounds. RefProp
             ' temperatures are in deg. R and are narrowed to Single before conversion.
             TempMinTemperature = CType(RefProp.GetMinTemp_FromPandPhase(PressureCalc, CurrentFluidObj.RefPropComposition, AcctProp), Single)
             TempMaxTemperature = CType(RefProp.GetMaxTemp_FromPandPhase(PressureCalc, CurrentFluidObj.RefPropComposition, AcctProp), Single)
-            TempMaxTemperature = UNITS.ConvertTemperature(TempMaxTemperature, "deg. R", COMPDATA.ParameterData.PreferredUnits(7))
-            TempMinTemperature = UNITS.ConvertTemperature(TempMinTemperature, "deg. R", COMPDATA.ParameterData.PreferredUnits(7))
+            TempMaxTemperature = UNITS.ConvertTemperature(TempMaxTemperature, "deg. R", COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE))
+            TempMinTemperature = UNITS.ConvertTemperature(TempMinTemperature, "deg. R", COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE))
             UpdateTemperatureRange()
         End If
 
@@ -545,15 +545,15 @@ Partial Friend Class SystemPropertiesForm_Fathom
                         ' its own temperature units.
                         Case 0
 
-                            TempMin = UNITS.ConvertTemperature(.MinTemp, .TemperatureUnits, COMPDATA.ParameterData.PreferredUnits(7))
-                            TempMax = UNITS.ConvertTemperature(.MaxTemp, .TemperatureUnits, COMPDATA.ParameterData.PreferredUnits(7))
+                            TempMin = UNITS.ConvertTemperature(.MinTemp, .TemperatureUnits, COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE))
+                            TempMax = UNITS.ConvertTemperature(.MaxTemp, .TemperatureUnits, COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE))
                             ' A minimum within 0.05 of zero is shown as 0.0, e.g. -0.03 becomes
                             ' "Range: 0.0 to ...". Otherwise "#####.##" gives at most two
                             ' decimals, e.g. 212.456 shows as 212.46.
                             If Math.Abs(TempMin) > 0.05 Then
-                                LBL_TempRange.Text = "Range: " + Format((TempMin), "#####.##").Trim + " to " & Format((TempMax), "#####.##").Trim & " " & COMPDATA.ParameterData.PreferredUnits(7)
+                                LBL_TempRange.Text = "Range: " + Format((TempMin), "#####.##").Trim + " to " & Format((TempMax), "#####.##").Trim & " " & COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE)
                             Else
-                                LBL_TempRange.Text = "Range: 0.0 to " & Format((TempMax), "#####.##").Trim & " " & COMPDATA.ParameterData.PreferredUnits(7)
+                                LBL_TempRange.Text = "Range: 0.0 to " & Format((TempMax), "#####.##").Trim & " " & COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE)
                             End If
                             LBL_TempRange.Visible = True
                         Case 1, 2
@@ -565,31 +565,31 @@ Partial Friend Class SystemPropertiesForm_Fathom
             Case 2, 3
                 ' The range is shown only when the maximum, converted back to internal units, is
                 ' positive. Otherwise the label is left untouched.
-                If (UNITS.ConvertTemperature(TempMaxTemperature, COMPDATA.ParameterData.PreferredUnits(7), "") > 0) Then
+                If (UNITS.ConvertTemperature(TempMaxTemperature, COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE), "") > 0) Then
                     If Math.Abs(TempMinTemperature) > 0.05 Then 'we were getting -0.0 for the value of tempmin which showed a wierd 0 error box
-                        LBL_TempRange.Text = "Range: " + Format((TempMinTemperature), "#####.##").Trim + " to " & Format((TempMaxTemperature), "#####.##").Trim & " " & COMPDATA.ParameterData.PreferredUnits(7)
+                        LBL_TempRange.Text = "Range: " + Format((TempMinTemperature), "#####.##").Trim + " to " & Format((TempMaxTemperature), "#####.##").Trim & " " & COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE)
                     Else 'this is for the tempmin to be 0.0
-                        LBL_TempRange.Text = "Range: 0.0 to " & Format((TempMaxTemperature), "#####.##").Trim & " " & COMPDATA.ParameterData.PreferredUnits(7)
+                        LBL_TempRange.Text = "Range: 0.0 to " & Format((TempMaxTemperature), "#####.##").Trim & " " & COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE)
                     End If
                     LBL_TempRange.Visible = True
                 End If
             Case 4
-                If (UNITS.ConvertTemperature(TempMaxTemperature, COMPDATA.ParameterData.PreferredUnits(7), "") > 0) Then
+                If (UNITS.ConvertTemperature(TempMaxTemperature, COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE), "") > 0) Then
                     ' Values within 0.05 of zero are shown as 0.0, the same as for types 2, 3, 6
                     ' and 7.
                     If Math.Abs(TempMinTemperature) > 0.05 Then
-                        LBL_TempRange.Text = "Range: " + Format((TempMinTemperature), "#####.##").Trim + " to " & Format((TempMaxTemperature), "#####.##").Trim & " " & COMPDATA.ParameterData.PreferredUnits(7)
+                        LBL_TempRange.Text = "Range: " + Format((TempMinTemperature), "#####.##").Trim + " to " & Format((TempMaxTemperature), "#####.##").Trim & " " & COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE)
                     Else
-                        LBL_TempRange.Text = "Range: 0.0 to " & Format((TempMaxTemperature), "#####.##").Trim & " " & COMPDATA.ParameterData.PreferredUnits(7)
+                        LBL_TempRange.Text = "Range: 0.0 to " & Format((TempMaxTemperature), "#####.##").Trim & " " & COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE)
                     End If
                     LBL_TempRange.Visible = True
                 End If
             Case 6, 7
-                If (UNITS.ConvertTemperature(TempMaxTemperature, COMPDATA.ParameterData.PreferredUnits(7), "") > 0) Then
+                If (UNITS.ConvertTemperature(TempMaxTemperature, COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE), "") > 0) Then
                     If Math.Abs(TempMinTemperature) > 0.05 Then 'we were getting -0.0 for the value of tempmin which showed a wierd 0 error box
-                        LBL_TempRange.Text = "Range: " + Format((TempMinTemperature), "#####.##").Trim + " to " & Format((TempMaxTemperature), "#####.##").Trim & " " & COMPDATA.ParameterData.PreferredUnits(7)
+                        LBL_TempRange.Text = "Range: " + Format((TempMinTemperature), "#####.##").Trim + " to " & Format((TempMaxTemperature), "#####.##").Trim & " " & COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE)
                     Else 'this is for the tempmin to be 0.0
-                        LBL_TempRange.Text = "Range: 0.0 to " & Format((TempMaxTemperature), "#####.##").Trim & " " & COMPDATA.ParameterData.PreferredUnits(7)
+                        LBL_TempRange.Text = "Range: 0.0 to " & Format((TempMaxTemperature), "#####.##").Trim & " " & COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE)
                     End If
                     LBL_TempRange.Visible = True
                 End If

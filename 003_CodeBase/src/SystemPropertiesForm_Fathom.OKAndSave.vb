@@ -553,7 +553,7 @@ SkipDataOnCloseOKCall:
                     End Select
                     .MaxTemp = TempMaxTemperature
                     .MinTemp = TempMinTemperature
-                    .TemperatureUnits = ParameterData.PreferredUnits(7)
+                    .TemperatureUnits = ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE)
 
                 End With
 
@@ -662,7 +662,7 @@ SkipDataOnCloseOKCall:
                     .RefPropComposition = CurrentFluidObj.RefPropComposition
                     .MaxTemp = TempMaxTemperature
                     .MinTemp = TempMinTemperature
-                    .TemperatureUnits = ParameterData.PreferredUnits(7)
+                    .TemperatureUnits = ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE)
 
                 End With
 

@@ -400,14 +400,14 @@ Partial Class SystemPropertiesForm_Fathom
 
             ' Both limits are converted to the preferred units at index 7, and the same units
             ' label the range.
-            MinT = ConvertTemperature(.MinTemp, .TemperatureUnits, ParameterData.PreferredUnits(7))
-            MaxT = ConvertTemperature(.MaxTemp, .TemperatureUnits, ParameterData.PreferredUnits(7))
+            MinT = ConvertTemperature(.MinTemp, .TemperatureUnits, ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE))
+            MaxT = ConvertTemperature(.MaxTemp, .TemperatureUnits, ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE))
             ' A minimum within 0.05 of zero, such as 0.03, is written as a literal "0.0", because
             ' the # pattern prints no digits for zero.
             If Math.Abs(MinT) > 0.05 Then
-                LBL_SimpleTempRange.Text = "Range: " & Format(MinT, "#####.##").Trim & " to " & Format(MaxT, "#####.##").Trim & " " & ParameterData.PreferredUnits(7)
+                LBL_SimpleTempRange.Text = "Range: " & Format(MinT, "#####.##").Trim & " to " & Format(MaxT, "#####.##").Trim & " " & ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE)
             Else
-                LBL_SimpleTempRange.Text = "Range: 0.0 to " & Format(MaxT, "#####.##").Trim & " " & ParameterData.PreferredUnits(7)
+                LBL_SimpleTempRange.Text = "Range: 0.0 to " & Format(MaxT, "#####.##").Trim & " " & ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE)
             End If
 
         End With

@@ -247,7 +247,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 			Case FluidTypeEnum.FluidTypeTornevia, FluidTypeEnum.FluidTypeMixture
 				' The entry is converted to the preferred units entry, and TempMin/MaxTemperature
 				' are compared in that unit.
-				TestValue = ConvertTemperature(CSingle(TXT_Temperature.Text), CMB_TemperatureUnits.Text, ParameterData.PreferredUnits(7))
+				TestValue = ConvertTemperature(CSingle(TXT_Temperature.Text), CMB_TemperatureUnits.Text, ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE))
 				
 				' LDB fluids under these two types are never reported out of range.
 				If IsLDBFluid = True Then
@@ -261,7 +261,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 				End If
 				
 			Case FluidTypeEnum.FluidTypeLDB, FluidTypeEnum.FluidTypeMulti, FluidTypeEnum.FluidTypePureFluid
-				TestValue = ConvertTemperature(CSingle(TXT_Temperature.Text), CMB_TemperatureUnits.Text, ParameterData.PreferredUnits(7))
+				TestValue = ConvertTemperature(CSingle(TXT_Temperature.Text), CMB_TemperatureUnits.Text, ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE))
 				
 				If TestValue < TempMinTemperature Then
 					OutOfTemperatureRange = -1

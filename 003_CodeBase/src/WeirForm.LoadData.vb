@@ -144,13 +144,13 @@ Partial Friend Class WeirForm
                             With .TransientData(I)
                                 'The first row of this table is reserved for Duration.
                                 For J = 1 To .NumDataPoints
-                                    If ParameterData.PreferredUnits(24) = .XUnits Then
+                                    If ParameterData.PreferredUnits(UNIT_TYPE_TIME) = .XUnits Then
                                         GRD_TransientData_FirstTransient.TextMatrix(J, 1) = CStr(.XValue(J))
                                     Else
                                         ' Times stored in units other than the preferred time
                                         ' units are converted and formatted. Times already in
                                         ' those units are shown exactly as stored.
-                                        GRD_TransientData_FirstTransient.TextMatrix(J, 1) = FormatStandard(.XValue(J) * GetConversionFactor(24, .XUnits, ParameterData.PreferredUnits(24)), True)
+                                        GRD_TransientData_FirstTransient.TextMatrix(J, 1) = FormatStandard(.XValue(J) * GetConversionFactor(UNIT_TYPE_TIME, .XUnits, ParameterData.PreferredUnits(UNIT_TYPE_TIME)), True)
                                     End If
                                     ' Y values not above the threshold from
                                     ' GetSpecialOutputFlags(0, True) show as an empty cell rather
@@ -168,10 +168,10 @@ Partial Friend Class WeirForm
                             With .TransientData(I)
                                 'The first row of this table is reserved for Duration.
                                 For J = 1 To .NumDataPoints
-                                    If ParameterData.PreferredUnits(24) = .XUnits Then
+                                    If ParameterData.PreferredUnits(UNIT_TYPE_TIME) = .XUnits Then
                                         GRD_TransientData_SecondTransient.TextMatrix(J, 1) = CStr(.XValue(J))
                                     Else
-                                        GRD_TransientData_SecondTransient.TextMatrix(J, 1) = FormatStandard(.XValue(J) * GetConversionFactor(24, .XUnits, ParameterData.PreferredUnits(24)), True)
+                                        GRD_TransientData_SecondTransient.TextMatrix(J, 1) = FormatStandard(.XValue(J) * GetConversionFactor(UNIT_TYPE_TIME, .XUnits, ParameterData.PreferredUnits(UNIT_TYPE_TIME)), True)
                                     End If
                                     ' Same blank-cell rule as the first table. Keep both branches
                                     ' in step when changing either.
