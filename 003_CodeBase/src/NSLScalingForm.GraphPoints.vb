@@ -318,10 +318,10 @@ Partial Friend Class NSLScalingForm
                 If t1 > 0 Then
                     Incr(NumPoints)
                     x(NumPoints) = t1
-                    Dim unottemp As Single
-                    unottemp = CalcVelocityForUserDataPoint(j)
-                    uMin = Minimum(unottemp, uMin)
-                    uMax = Maximum(unottemp, uMax)
+                    Dim Velocity As Single
+                    Velocity = CalcVelocityForUserDataPoint(j)
+                    uMin = Minimum(Velocity, uMin)
+                    uMax = Maximum(Velocity, uMax)
                     'This calculates the wall shear stress, in
                     ' PSIA, but scaled to 2g12inch pipe ("standard tau").
                     Y(NumPoints) = CalcTauForUserDataPoint(j)

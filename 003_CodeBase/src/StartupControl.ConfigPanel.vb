@@ -251,7 +251,7 @@ Partial Friend Class StartupControl
         Dim vb As Single
         Dim NewValue As Single
 
-        Dim rchk As Integer
+        Dim Result As Integer
 
 
         ' This check only runs when the unit system or SI-default flag differs from the saved
@@ -299,13 +299,13 @@ Partial Friend Class StartupControl
                 Case -1
                     Exit Sub
                 Case 0
-                    ChangeOutputControl(False, False, False, 0, False, rchk)
+                    ChangeOutputControl(False, False, False, 0, False, Result)
                     Write_INI_OutputPref()
 
                     FillPressureUnits()
                     FillTemperatureUnits()
                 Case 1
-                    ChangeOutputControl(False, True, False, 0, False, rchk)
+                    ChangeOutputControl(False, True, False, 0, False, Result)
                     Write_INI_OutputPref()
 
                     FillPressureUnits()

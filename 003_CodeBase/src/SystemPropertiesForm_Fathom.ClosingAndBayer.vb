@@ -93,7 +93,7 @@ Partial Class SystemPropertiesForm_Fathom
     ''' </summary>
     Private Sub AdjustBayerControls(ByRef Index As Integer)
         Dim PriceVal As Integer
-        Dim pricecavity As Integer
+        Dim RowOffset As Integer
 
         ' Layout errors are skipped only in EXE mode; otherwise they reach the caller.
         If EXE_Mode Then On Error Resume Next
@@ -106,13 +106,13 @@ Partial Class SystemPropertiesForm_Fathom
 
                 If SlurryMode() = slurrymodeEnum.slurrymodeSettling Then
 
-                    ' A nonzero pricecavity marks settling-slurry mode and pushes the property
+                    ' A nonzero RowOffset marks settling-slurry mode and pushes the property
                     ' rows down to make room for the column headers.
-                    pricecavity = 10
+                    RowOffset = 10
                     Me.LBL_PureFluidHeaderAdv.Top = 80
                     Me.LBL_SlurryHeaderAdv.Top = Me.LBL_PureFluidHeaderAdv.Top
                 Else
-                    pricecavity = 0
+                    RowOffset = 0
                 End If
 
                 Me.TVW_ProjectFluids.Height = PriceVal + 22
@@ -132,43 +132,43 @@ Partial Class SystemPropertiesForm_Fathom
                 Me.BTN_Calculate.Top = 53
                 ' Labels sit 5 pixels below their text boxes to line up with the text. For
                 ' example, in settling mode the density label is at 99 and its box at 94.
-                Me.LBL_Density.Top = 89 + pricecavity
-                Me.TXT_Density.Top = 84 + pricecavity
-                Me.CMB_DensityUnits.Top = 84 + pricecavity
-                Me.LBL_Viscosity.Top = 113 + pricecavity
-                Me.TXT_Viscosity.Top = 108 + pricecavity
-                Me.CMB_ViscosityUnits.Top = 108 + pricecavity
+                Me.LBL_Density.Top = 89 + RowOffset
+                Me.TXT_Density.Top = 84 + RowOffset
+                Me.CMB_DensityUnits.Top = 84 + RowOffset
+                Me.LBL_Viscosity.Top = 113 + RowOffset
+                Me.TXT_Viscosity.Top = 108 + RowOffset
+                Me.CMB_ViscosityUnits.Top = 108 + RowOffset
 
-                ' An Integer is used as a condition here, so this is True only when pricecavity is
+                ' An Integer is used as a condition here, so this is True only when RowOffset is
                 ' nonzero, which means settling mode.
-                If pricecavity Then
+                If RowOffset Then
                     Me.CHK_ViscosityOverrideAdv.Visible = True
                     Me.CHK_ViscosityOverrideAdv.Checked = False
                     Me.CHK_ViscosityOverrideAdv.Top = Me.TXT_Viscosity.Top + Me.TXT_Viscosity.Height + 4
                     ' The offset grows by the checkbox height plus a 4-pixel gap, so every row
                     ' below clears the viscosity override. With a 17-pixel checkbox the offset
                     ' becomes 10 + 17 + 4 = 31.
-                    pricecavity = pricecavity + CHK_ViscosityOverrideAdv.Height + 4
+                    RowOffset = RowOffset + CHK_ViscosityOverrideAdv.Height + 4
                 End If
 
-                Me.LBL_VaporPressure.Top = 137 + pricecavity
-                Me.TXT_VaporPressure.Top = 132 + pricecavity
-                Me.CMB_VaporPressureUnits.Top = 132 + pricecavity
+                Me.LBL_VaporPressure.Top = 137 + RowOffset
+                Me.TXT_VaporPressure.Top = 132 + RowOffset
+                Me.CMB_VaporPressureUnits.Top = 132 + RowOffset
                 Me.LBL_SpecificHeat.Visible = True
-                Me.LBL_SpecificHeat.Top = 161 + pricecavity
+                Me.LBL_SpecificHeat.Top = 161 + RowOffset
                 Me.TXT_SpecificHeat.Visible = True
-                Me.TXT_SpecificHeat.Top = 156 + pricecavity
+                Me.TXT_SpecificHeat.Top = 156 + RowOffset
                 Me.CMB_SpecificHeatUnits.Visible = True
-                Me.CMB_SpecificHeatUnits.Top = 156 + pricecavity
+                Me.CMB_SpecificHeatUnits.Top = 156 + RowOffset
                 Me.LBL_ThermalConductivity.Visible = True
-                Me.LBL_ThermalConductivity.Top = 185 + pricecavity
+                Me.LBL_ThermalConductivity.Top = 185 + RowOffset
                 Me.TXT_ThermalConductivity.Visible = True
-                Me.TXT_ThermalConductivity.Top = 180 + pricecavity
+                Me.TXT_ThermalConductivity.Top = 180 + RowOffset
                 Me.CMB_ThermalConductivityUnits.Visible = True
-                Me.CMB_ThermalConductivityUnits.Top = 180 + pricecavity
+                Me.CMB_ThermalConductivityUnits.Top = 180 + RowOffset
 
                 ' Still True only in settling mode, because the enlarged offset stays nonzero.
-                If pricecavity Then
+                If RowOffset Then
                     ' Each slurry box is put on the same row as its pure-fluid box, so the two
                     ' columns pair up value by value.
                     Me.TXT_SlurryDensityAdv.Top = Me.TXT_Density.Top
@@ -180,13 +180,13 @@ Partial Class SystemPropertiesForm_Fathom
                     Me.TXT_SlurryThermCondAdv.Top = Me.TXT_ThermalConductivity.Top
                     Me.TXT_SlurryThermCondAdv.Visible = True
 
-                    Me.OPT_PropertyVariation_Constant.Top = 209 + pricecavity
-                    Me.OPT_PropertyVariation_Variable.Top = 229 + pricecavity
-                    Me.OPT_PropertyVariation_HT.Top = 249 + pricecavity
+                    Me.OPT_PropertyVariation_Constant.Top = 209 + RowOffset
+                    Me.OPT_PropertyVariation_Variable.Top = 229 + RowOffset
+                    Me.OPT_PropertyVariation_HT.Top = 249 + RowOffset
                     Me.OPT_PropertyVariation_HT.Visible = True
-                    Me.OPT_PropertyVariation_HTMultFluid.Top = 269 + pricecavity
+                    Me.OPT_PropertyVariation_HTMultFluid.Top = 269 + RowOffset
                     Me.OPT_PropertyVariation_HTMultFluid.Visible = True
-                    Me.CHK_ConstantDensity.Top = 289 + pricecavity
+                    Me.CHK_ConstantDensity.Top = 289 + RowOffset
                     Me.CHK_ConstantDensity.Visible = True
                     ' The frame ends 10 pixels below its last visible control, the
                     ' constant-density checkbox.

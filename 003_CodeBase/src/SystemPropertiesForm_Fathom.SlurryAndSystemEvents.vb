@@ -355,15 +355,15 @@ Partial Friend Class SystemPropertiesForm_Fathom
         Me.LVW_AvailableFluids.Sort()
     End Sub
     Private Sub FillVsmCalcMethodCombo()
-        Dim repo As AFTComboBox = CMB_VSMCalcMethod
-        repo.BindStart()
+        Dim Combo As AFTComboBox = CMB_VSMCalcMethod
+        Combo.BindStart()
         ' The order is fixed: the handlers below take index 2 as "User Specified".
-        repo.AFTListAdd("Nomograph - Equation Limited", -1)
-        repo.AFTListAdd("Equation Only", -1)
-        repo.AFTListAdd("User Specified", -1)
-        repo.BindEnd()
-        repo.SelectedIndex = 0
-        repo = Nothing
+        Combo.AFTListAdd("Nomograph - Equation Limited", -1)
+        Combo.AFTListAdd("Equation Only", -1)
+        Combo.AFTListAdd("User Specified", -1)
+        Combo.BindEnd()
+        Combo.SelectedIndex = 0
+        Combo = Nothing
     End Sub
     Private Sub CMB_VSMCalcMethod_Click(sender As Object, e As EventArgs) Handles CMB_VSMCalcMethod.Click
         'These two methods do the same thing.
@@ -601,7 +601,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
     End Sub
     Private Sub CMB_SlurryBulkModulusUnits_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CMB_SlurryBulkModulusUnits.SelectedIndexChanged
-        Dim repo As AFTComboBox = CMB_SlurryBulkModulusUnits
+        Dim Combo As AFTComboBox = CMB_SlurryBulkModulusUnits
         Dim FromUnit As String
         Dim InValue As Single
 
@@ -609,18 +609,18 @@ Partial Friend Class SystemPropertiesForm_Fathom
         If FormDisplayMode = formmodeEnum.formmodeSimpleSlurry Then
             ' Both bulk moduli are converted only in simple-slurry mode, when the pure-fluid value
             ' is not empty, an item is chosen and the old units in Tag exist.
-            If Not String.IsNullOrEmpty(TXT_PureFluidBulkModulus.Text) And repo.SelectedIndex >= 0 And UnitsExist(repo.Tag) Then
-                FromUnit = repo.Tag
+            If Not String.IsNullOrEmpty(TXT_PureFluidBulkModulus.Text) And Combo.SelectedIndex >= 0 And UnitsExist(Combo.Tag) Then
+                FromUnit = Combo.Tag
                 InValue = CSingle(TXT_PureFluidBulkModulus.Text, False, False)
-                InValue = ConvertPressure(InValue, FromUnit, repo.Text, -1)
+                InValue = ConvertPressure(InValue, FromUnit, Combo.Text, -1)
                 TXT_PureFluidBulkModulus.Text = ToSTR(InValue)
                 InValue = CSingle(TXT_SlurryBulkModulus.Text, False, False)
-                InValue = ConvertPressure(InValue, FromUnit, repo.Text, -1)
+                InValue = ConvertPressure(InValue, FromUnit, Combo.Text, -1)
                 TXT_SlurryBulkModulus.Text = ToSTR(InValue)
             End If
         End If
         ' Tag is always updated, so the next change converts from the units now shown.
-        repo.Tag = repo.Text
+        Combo.Tag = Combo.Text
 
     End Sub
 

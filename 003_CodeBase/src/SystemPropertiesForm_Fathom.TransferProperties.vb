@@ -294,7 +294,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 		Dim CalcViscK As Single
 		Dim CalcViscN As Single
 		
-		Dim Temp5 As Single
+		Dim YieldStress As Single
 		Dim TempName As String
 		Dim ErrorFlag As Boolean
 		
@@ -409,11 +409,11 @@ Partial Friend Class SystemPropertiesForm_Fathom
 			
 			If UnitsExist(CurrentFluidObj.YieldStressUnits) Then 'N
 				
-				Temp5 = CurrentFluidObj.GetYieldStressValue(AbsTemperature)
+				YieldStress = CurrentFluidObj.GetYieldStressValue(AbsTemperature)
 				TempUnitString = CMB_ViscModelUnits_n.Text
 				If UnitsExist(TempUnitString) Then
 					' Yield stress is converted as a pressure.
-					Temp5 = ConvertPressure(Temp5, CurrentFluidObj.YieldStressUnits, TempUnitString)
+					YieldStress = ConvertPressure(YieldStress, CurrentFluidObj.YieldStressUnits, TempUnitString)
 				Else 'Use original units
 					TXT_ViscModelValue_n.Text = ""
 					TempUnitString = CurrentFluidObj.YieldStressUnits
@@ -424,10 +424,10 @@ Partial Friend Class SystemPropertiesForm_Fathom
 					End If
 				End If
 				
-				If Temp5 < 0.001 Or Temp5 >= 10000 Then
-					TXT_ViscModelValue_n.Text = Format(Temp5, "0.0000e+00")
+				If YieldStress < 0.001 Or YieldStress >= 10000 Then
+					TXT_ViscModelValue_n.Text = Format(YieldStress, "0.0000e+00")
 				Else
-					TXT_ViscModelValue_n.Text = Format(Temp5, "###0.0####")
+					TXT_ViscModelValue_n.Text = Format(YieldStress, "###0.0####")
 				End If
 			End If
 			

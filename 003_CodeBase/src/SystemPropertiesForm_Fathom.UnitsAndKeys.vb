@@ -4,9 +4,9 @@ Partial Friend Class SystemPropertiesForm_Fathom
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Counts activations. Only the first activation (dq = 0) moves focus to the starting input.
+    ''' Counts activations. Only the first activation (ActivationCount = 0) moves focus to the starting input.
     ''' </summary>
-    Dim dq As Integer
+    Dim ActivationCount As Integer
 
 	Public WithEvents OPT_Database_AFTStandard As System.Windows.Forms.RadioButton
 
@@ -255,7 +255,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 	Private Sub SystemPropertiesForm_Fathom_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
         ' Activated fires every time the form regains focus. Without this guard, returning to the
         ' form would move focus back to the starting field.
-        If dq = 0 Then
+        If ActivationCount = 0 Then
             Select Case GetFluidTypeFromForm()
                 Case 0
                     With TXT_Density
@@ -276,7 +276,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                         End If
                     End With
             End Select
-            dq = dq + 1
+            ActivationCount = ActivationCount + 1
         End If
     End Sub
 
@@ -455,7 +455,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
     End Sub
 
     Private Sub dbgPrintAllFluids()
-        Dim pcp As Integer
+        Dim ErrFlag As Integer
         ' The file number is taken before the database is checked. No file is opened when no
         ' database option is checked.
         Dim fi As Integer = FreeFile()
@@ -516,7 +516,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                 ' CustomFluidObj index. Example: "C4" gives 5.
                 index = CInt(cpIndex.Substring(1, cpIndex.Length - 1) + 1)
                 aftfluid = CustomFluidObj(index)
-                aftfluid.SetUpCustomData(pcp)
+                aftfluid.SetUpCustomData(ErrFlag)
 
                 ' Only read-only fluids are written to the dump.
                 If aftfluid.FluidReadOnly = True Then
