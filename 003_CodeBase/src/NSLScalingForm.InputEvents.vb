@@ -496,7 +496,7 @@ Partial Friend Class NSLScalingForm
         Dim ValidChange As Boolean
         If CMB_Material.SelectedItem Is Nothing Then Exit Sub
 
-        If CStr(CMB_Material.Text) = "(User Specified)" Then
+        If CMB_Material.Text = "(User Specified)" Then
             ' A user-specified material has no sizes or types, so both lists are emptied and
             ' disabled. The diameter is then entered by hand.
             With CMB_Size

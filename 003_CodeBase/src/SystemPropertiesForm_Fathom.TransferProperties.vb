@@ -174,7 +174,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 			.EditMode = True
 			' This needs a selected node. The Edit button is enabled only from NodeClick, for
 			' custom fluid nodes.
-			.TXT_NewMixtureName.Text = RemoveEndParentheticalString(CStr(TVW_ProjectFluids.SelectedNode.Text))
+			.TXT_NewMixtureName.Text = RemoveEndParentheticalString(TVW_ProjectFluids.SelectedNode.Text)
 			.SetupEditMixtures()
 		End With
 		
