@@ -69,7 +69,7 @@ Partial Class SystemPropertiesForm_Fathom
         ' Jalbelia mode is tested before FormDisplayMode, so it gets this layout even though
         ' FormDisplayMode was set to advanced slurry above. When mvarFormUsageType is 3, Jalbelia
         ' falls through to the advanced slurry branch instead.
-        If smode = slurrymodeEnum.slurrymodeJalbelia And Not (mvarFormUsageType = 3) Then
+        If smode = slurrymodeEnum.slurrymodeJalbelia And Not (mvarFormUsageType = formusageEnum.formusageGroupProperties) Then
             'Adjust Jalbelia controls
             OPT_Database_BayerLiquor.Visible = True
             FRM_TorneviaPhase.Left = 473

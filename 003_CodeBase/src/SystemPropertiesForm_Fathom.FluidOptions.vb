@@ -125,7 +125,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
 
             'Turn off phase selection if in Slurry mode.
-            If mvarFormUsageType = 3 Then
+            If mvarFormUsageType = formusageEnum.formusageGroupProperties Then
 				FRM_TorneviaPhase.Visible = False
 			Else
 				FRM_TorneviaPhase.Visible = True
@@ -410,7 +410,7 @@ ExitPoint:
 
 			BTN_EditFluids.Enabled = False
 
-			If mvarFormUsageType = 3 Then
+			If mvarFormUsageType = formusageEnum.formusageGroupProperties Then
 				FRM_TorneviaPhase.Visible = False
 			Else
 				FRM_TorneviaPhase.Visible = True
@@ -457,7 +457,7 @@ ExitPoint:
 	Private Sub OPT_Phase_Gas_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OPT_Phase_Gas.CheckedChanged
 		'Read inverse with _Liquid
 
-        If (mvarFormUsageType = 1) Then Call SetHTOption()
+        If (mvarFormUsageType = formusageEnum.formusageSystemProperties) Then Call SetHTOption()
 
 		'Only reload this if the standard items have been unloaded.
         If CMB_ViscModel.AFTList.Count > 1 Then
@@ -480,7 +480,7 @@ ExitPoint:
 		' Ignored until the form has loaded, so setting the phase during setup does not clear or
 		' recalculate values.
 		If Loaded = False Then Exit Sub
-        If (mvarFormUsageType = 1) Then Call SetHTOption()
+        If (mvarFormUsageType = formusageEnum.formusageSystemProperties) Then Call SetHTOption()
 
 		'Only reload this if the standard items have been unloaded.
 		If CMB_ViscModel.AFTList.Count <= 1 Then
@@ -538,7 +538,7 @@ ExitPoint:
 
         ' The K panel shows for usage type 1 only, and only when the model is not Newtonian,
         ' WilsonAddieClift or SRC2Layer.
-        If mvarFormUsageType = 1 And CMB_ViscModel.SelectedItem.Value <> GlobalMod.viscModelConsts.viscNewtonian And CMB_ViscModel.SelectedItem.Value <> GlobalMod.viscModelConsts.viscWilsonAddieClift And CMB_ViscModel.SelectedItem.Value <> GlobalMod.viscModelConsts.viscSRC2Layer Then
+        If mvarFormUsageType = formusageEnum.formusageSystemProperties And CMB_ViscModel.SelectedItem.Value <> GlobalMod.viscModelConsts.viscNewtonian And CMB_ViscModel.SelectedItem.Value <> GlobalMod.viscModelConsts.viscWilsonAddieClift And CMB_ViscModel.SelectedItem.Value <> GlobalMod.viscModelConsts.viscSRC2Layer Then
 			FRM_KNonNewtonian.Visible = True
 		Else
 			FRM_KNonNewtonian.Visible = False
@@ -548,7 +548,7 @@ ExitPoint:
 
 		' Below complexity level 100, both frames show whatever model is selected. This overrides
 		' the choice above.
-		If mvarFormUsageType = 1 And GlobalMod.ComplexityLevel < 100 Then
+		If mvarFormUsageType = formusageEnum.formusageSystemProperties And GlobalMod.ComplexityLevel < 100 Then
 			FRM_NSLFittings.Visible = True
 			FRM_KNonNewtonian.Visible = True
 		End If
@@ -565,7 +565,7 @@ ExitPoint:
         CHK_ConstantDensity.Enabled = True
         CHK_ConstantDensity.CheckState = System.Windows.Forms.CheckState.Unchecked
 
-        If mvarFormUsageType = 1 Then
+        If mvarFormUsageType = formusageEnum.formusageSystemProperties Then
             LBL_PropNote.Visible = True
             ' Uses note 2. The multi-fluid option uses note 3.
             LBL_PropNote.Text = GetVariablePropertyNote(2)
@@ -576,7 +576,7 @@ ExitPoint:
 		FRM_KNonNewtonian.Visible = False
 		TXT_NewtonianOnlyWarning.Visible = True
 
-		If mvarFormUsageType = 1 And GlobalMod.ComplexityLevel < 100 Then
+		If mvarFormUsageType = formusageEnum.formusageSystemProperties And GlobalMod.ComplexityLevel < 100 Then
 			FRM_NSLFittings.Visible = True
 			FRM_KNonNewtonian.Visible = True
 		End If
@@ -592,7 +592,7 @@ ExitPoint:
         CHK_ConstantDensity.Enabled = True
         CHK_ConstantDensity.CheckState = System.Windows.Forms.CheckState.Unchecked
 
-        If mvarFormUsageType = 1 Then
+        If mvarFormUsageType = formusageEnum.formusageSystemProperties Then
             LBL_PropNote.Visible = True
             LBL_PropNote.Text = GetVariablePropertyNote(3)
         End If
@@ -602,7 +602,7 @@ ExitPoint:
 		FRM_KNonNewtonian.Visible = False
 		TXT_NewtonianOnlyWarning.Visible = True
 
-		If mvarFormUsageType = 1 And GlobalMod.ComplexityLevel < 100 Then
+		If mvarFormUsageType = formusageEnum.formusageSystemProperties And GlobalMod.ComplexityLevel < 100 Then
 			FRM_NSLFittings.Visible = True
 			FRM_KNonNewtonian.Visible = True
 		End If

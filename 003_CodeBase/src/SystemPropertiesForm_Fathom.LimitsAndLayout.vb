@@ -517,7 +517,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                 TXT_Pressure.BackColor = bgColor
                 ' With usage type 1 and phase option 1, the heat-transfer property-variation
                 ' options are turned off.
-                If mvarFormUsageType = 1 And GetOption(FRM_TorneviaPhase, -1) = 1 Then
+                If mvarFormUsageType = formusageEnum.formusageSystemProperties And GetOption(FRM_TorneviaPhase, -1) = 1 Then
                     OPT_PropertyVariation_HT.Enabled = False
                     OPT_PropertyVariation_HTMultFluid.Enabled = False
                 End If

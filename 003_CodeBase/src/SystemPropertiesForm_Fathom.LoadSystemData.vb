@@ -61,7 +61,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
         ' Empty density units with a usage type other than 3 mark a system saved from a database
         ' fluid rather than user-entered properties.
-        If EmptyString(COMPDATA.SystemData.DensityUnits) And Not (mvarFormUsageType = 3) Then
+        If EmptyString(COMPDATA.SystemData.DensityUnits) And Not (mvarFormUsageType = formusageEnum.formusageGroupProperties) Then
             DummyString = ""
             If Not EmptyString(CurrentFluidObj.FluidName) Then
                 DummyString = CurrentFluidObj.FluidName.Trim

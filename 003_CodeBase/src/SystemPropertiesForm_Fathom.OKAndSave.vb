@@ -497,7 +497,7 @@ SkipDataOnCloseOKCall:
 
                 ' For usage types 2 and 3 every top-level node writes the same slot,
                 ' parentLocation. With several nodes, the last one wins.
-                If mvarFormUsageType = 2 Or mvarFormUsageType = 3 Then
+                If mvarFormUsageType = formusageEnum.formusagePipeProperties Or mvarFormUsageType = formusageEnum.formusageGroupProperties Then
                     Treenumber = parentLocation
                 End If
 
@@ -611,7 +611,7 @@ SkipDataOnCloseOKCall:
             If iTreeNode.Parent Is Nothing Then
                 Treenumber = Treenumber + 1
 
-                If mvarFormUsageType = 2 Or mvarFormUsageType = 3 Then
+                If mvarFormUsageType = formusageEnum.formusagePipeProperties Or mvarFormUsageType = formusageEnum.formusageGroupProperties Then
                     Treenumber = parentLocation
                 End If
 

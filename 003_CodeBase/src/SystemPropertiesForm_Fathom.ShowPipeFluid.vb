@@ -12,7 +12,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
     Friend Sub ShowPipeFluid(ByRef FormPipeObj As CPipe)
 
-        mvarFormUsageType = 2
+        mvarFormUsageType = formusageEnum.formusagePipeProperties
 
         'Make a copy of the current data so any changes may be canceled
         SaveSystemData.CopyMeFrom(SystemData)

@@ -317,7 +317,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
         With CurrentFluidObj
             ' Empty density units mean no slurry has been stored yet. In that case water is used
             ' as the default, except for usage type 3.
-            If EmptyString(SystemData.DensityUnits) And mvarFormUsageType <> 3 Then
+            If EmptyString(SystemData.DensityUnits) And mvarFormUsageType <> formusageEnum.formusageGroupProperties Then
                 .FluidType = 1
                 .FluidName = "Water at 1 atm"
                 .FluidNameAlias = "Water slurry"

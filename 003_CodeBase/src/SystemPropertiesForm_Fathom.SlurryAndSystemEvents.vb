@@ -25,7 +25,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
         CHK_ConstantDensity.CheckState = CheckState.Unchecked
 
         ' The variable-property note is shown only in usage type 1.
-        If mvarFormUsageType = 1 Then
+        If mvarFormUsageType = formusageEnum.formusageSystemProperties Then
             LBL_PropNote.Visible = True
             LBL_PropNote.Text = GetVariablePropertyNote(1)
         End If
@@ -39,7 +39,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
         ' The non-Newtonian K frame shows only in usage type 1, and only for models other than
         ' Newtonian, Wilson-Addie-Clift and SRC 2-layer.
-        If (mvarFormUsageType = 1) _
+        If (mvarFormUsageType = formusageEnum.formusageSystemProperties) _
             And (CMB_ViscModel.SelectedItem.Value <> viscModelConsts.viscNewtonian) _
             And (CMB_ViscModel.SelectedItem.Value <> viscModelConsts.viscWilsonAddieClift) _
             And (CMB_ViscModel.SelectedItem.Value <> viscModelConsts.viscSRC2Layer) Then
@@ -50,7 +50,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
         TXT_NewtonianOnlyWarning.Visible = False
 
         'ATKF temporarily
-        If mvarFormUsageType = 1 And ComplexityLevel < 100 Then
+        If mvarFormUsageType = formusageEnum.formusageSystemProperties And ComplexityLevel < 100 Then
             FRM_NSLFittings.Visible = True
             FRM_KNonNewtonian.Visible = True
         End If

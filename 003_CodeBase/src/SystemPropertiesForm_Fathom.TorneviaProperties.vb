@@ -548,7 +548,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 		
 		' Usage type 1 (the system dialog) always uses project fluid 1. Otherwise the pipe's fluid
 		' index is used for both arguments.
-		If mvarFormUsageType = 1 Then
+		If mvarFormUsageType = formusageEnum.formusageSystemProperties Then
 			FluidObjIndex = 1
 			numcols = 1
 			
@@ -588,7 +588,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 		
 		Dim DatabaseTypeCode As Integer
 		
-		mvarFormUsageType = 1
+		mvarFormUsageType = formusageEnum.formusageSystemProperties
 		
 		'Save original system data and unit settings (to be used if the original values need to be restored
 		SaveSystemData.CopyMeFrom(SystemData)

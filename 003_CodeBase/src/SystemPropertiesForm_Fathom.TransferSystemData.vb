@@ -505,7 +505,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 			'Check transfer mode and use appropriate transfer procedure for each mode
 			Select Case mvarFormUsageType
 				' Usage 1 edits the whole system, usage 2 a single pipe and usage 3 a pipe group.
-				Case 1
+				Case formusageEnum.formusageSystemProperties
 					FluidChanged = HasFluidChanged(1)
 					vpCurr = CType(GetOption(FRM_Constant, -1), fluidVariablePropertiesEnum)
 					' Read before VariableProperties is overwritten below, so the old and new
@@ -660,7 +660,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 						FORMMDI.AnalysisType = analysisTypeEnum.analysisTypeSteady
 					End If
 
-				Case 2, 3
+				Case formusageEnum.formusagePipeProperties, formusageEnum.formusageGroupProperties
 					'I think PSIndex is always 1 in these modes
 
 					If CurrentFluidObj.FluidType = FluidTypeEnum.fluidtypeUser Then
@@ -752,7 +752,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 						ElseIf LocalPipeObj.FluidName = SaveSystemData.ProjectFluid(PipeFluidObjectIndex).FluidName And LocalPipeObj.FluidType = SaveSystemData.ProjectFluid(PipeFluidObjectIndex).FluidType Then
 
 							'Handle thermal mixtures here
-							If LocalPipeObj.FluidType = FluidTypeEnum.fluidtypeThermalMixture And mvarFormUsageType = 2 Then
+							If LocalPipeObj.FluidType = FluidTypeEnum.fluidtypeThermalMixture And mvarFormUsageType = formusageEnum.formusagePipeProperties Then
 								If IsMixtureDifferent(SaveSystemData.ProjectFluid(PipeFluidObjectIndex), CurrentFluidObj) Then
 									NewFluidName = SaveSystemData.ProjectFluid(PipeFluidObjectIndex).FluidName
 									'checking mvarFormUsageType is 2, then NewFluidType = ProjectFluid(PipeFluidObjectIndex).FluidType should result in the same thing.
@@ -857,7 +857,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 							' When the old fluid is shared and the new fluid already exists
 							' elsewhere, the pipe reuses that fluid's index instead of adding a
 							' duplicate.
-							If IsFluidUsedInOtherPipes(NewFluidName, NewFluidType, LocalPipeObj.Number) And mvarFormUsageType = 2 Then
+							If IsFluidUsedInOtherPipes(NewFluidName, NewFluidType, LocalPipeObj.Number) And mvarFormUsageType = formusageEnum.formusagePipeProperties Then
 								If IsFluidUsedInOtherPipes(CurrentFluidObj.FluidName, CurrentFluidObj.FluidType, LocalPipeObj.Number) Then
 
 									'Set to the index of the existing fluid
@@ -883,7 +883,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 								NewFluidType = SaveSystemData.ProjectFluid(PipeFluidObjectIndex).FluidType
 								' Groups are matched by pipe Name, while single pipes are matched
 								' by Number.
-								If IsFluidUsedInOtherGroups(NewFluidName, NewFluidType, LocalPipeObj.Name) And mvarFormUsageType = 3 Then
+								If IsFluidUsedInOtherGroups(NewFluidName, NewFluidType, LocalPipeObj.Name) And mvarFormUsageType = formusageEnum.formusageGroupProperties Then
 									' check if we already to that group before: "IsFluidUsedInOtherPipes(.FluidName, Index)" has to return true
 									NewFluidName = CurrentFluidObj.FluidName
 									NewFluidType = CurrentFluidObj.FluidType
@@ -909,7 +909,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 									NewFluidType = CurrentFluidObj.FluidType
 									' The index must be above 1 so that the system fluid in slot 1
 									' is never removed.
-									If IsFluidUsedInOtherPipes(NewFluidName, NewFluidType, LocalPipeObj.Number) And mvarFormUsageType = 2 And PipeFluidObjectIndex > 1 Then 'FluidObj
+									If IsFluidUsedInOtherPipes(NewFluidName, NewFluidType, LocalPipeObj.Number) And mvarFormUsageType = formusageEnum.formusagePipeProperties And PipeFluidObjectIndex > 1 Then 'FluidObj
 										' if frmSystemData.Fluidname is used elsewhere, and mvarFormusagetype = 2 (column value by pipe), and PipeFluidObjectIndex > 1
 
 										'First remove the current object by putting the last one in the array at the current index
@@ -945,7 +945,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 									Else
 										NewFluidName = CurrentFluidObj.FluidName
 										NewFluidType = CurrentFluidObj.FluidType
-										If IsFluidUsedInOtherGroups(NewFluidName, NewFluidType, LocalPipeObj.Name) And mvarFormUsageType = 3 And PipeFluidObjectIndex > 1 Then
+										If IsFluidUsedInOtherGroups(NewFluidName, NewFluidType, LocalPipeObj.Name) And mvarFormUsageType = formusageEnum.formusageGroupProperties And PipeFluidObjectIndex > 1 Then
 											'FluidObj
 											Chk = FindProjectFluidIndex(SaveSystemData, SaveSystemData.ProjectFluid(PipeFluidObjectIndex).FluidName, SaveSystemData.ProjectFluid(PipeFluidObjectIndex).FluidType, 0)
 

@@ -44,7 +44,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
         ' Usage type 1 with option 3 or lower (PT, VT, VP) shows only project fluid 1, and higher
         ' options show all project fluids. Any other usage type shows only the fluid at
         ' PipeFluidObjectIndex.
-        If mvarFormUsageType = 1 Then
+        If mvarFormUsageType = formusageEnum.formusageSystemProperties Then
             If Common.GetOption(FRM_Constant, (-1)) <= 3 Then 'PT, VT, VP
                 StartingFluid = 1
                 EndingFluid = 1
@@ -136,7 +136,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
         Dim FluidNode As TreeNode
         Dim c As Integer
 
-        If mvarFormUsageType = 1 Then
+        If mvarFormUsageType = formusageEnum.formusageSystemProperties Then
             If Common.GetOption(FRM_Constant, (-1)) <= 3 Then 'PT, VT, VP
                 StartingFluid = 1
                 EndingFluid = 1

@@ -81,11 +81,11 @@ Partial Friend Class SystemPropertiesForm_Fathom
         If EXE_Mode Then On Error Resume Next
 
         Select Case mvarFormUsageType
-            Case 2
+            Case formusageEnum.formusagePipeProperties
                 Prompt = "Delete " & Me.TVW_ProjectFluids.SelectedNode.Text & " from pipe?"
-            Case 3
+            Case formusageEnum.formusageGroupProperties
                 Prompt = "Delete " & Me.TVW_ProjectFluids.SelectedNode.Text & " from group?"
-            Case 1
+            Case formusageEnum.formusageSystemProperties
                 Prompt = "Delete " & Me.TVW_ProjectFluids.SelectedNode.Text & " from model?"
         End Select
 
