@@ -155,17 +155,17 @@ Partial Friend Class SystemPropertiesForm_Fathom
         Else
             ' A phase option other than 0 or 1 makes no call, so the limits keep their previous
             ' values.
-            If AcctProp = 0 Then
+            If AcctProp = CP_LIQUID Then
                 TempMaxTemperature = Tornevia.AFTGetTorneviaPropertyPT(1, PropertyValue, 0, -1, ErrorCode, AcctProp, True, 1)
-            ElseIf AcctProp = 1 Then
+            ElseIf AcctProp = CP_GAS Then
                 TempMaxTemperature = Tornevia.AFTGetTorneviaPropertyPT(1, PropertyValue, 0, 1, ErrorCode, AcctProp, True, 1)
             End If
         End If
 
         'now calculate the min temperature
-        If AcctProp = 0 Then
+        If AcctProp = CP_LIQUID Then
             TempMinTemperature = Tornevia.AFTGetTorneviaPropertyPT(1, PropertyValue, 0, 2, ErrorCode, AcctProp, True, 1)
-        ElseIf AcctProp = 1 Then
+        ElseIf AcctProp = CP_GAS Then
             TempMinTemperature = Tornevia.AFTGetTorneviaPropertyPT(1, PropertyValue, 0, -1, ErrorCode, AcctProp, True, 1)
         End If
 
@@ -517,7 +517,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                 TXT_Pressure.BackColor = bgColor
                 ' With usage type 1 and phase option 1, the heat-transfer property-variation
                 ' options are turned off.
-                If mvarFormUsageType = formusageEnum.formusageSystemProperties And GetOption(FRM_TorneviaPhase, -1) = 1 Then
+                If mvarFormUsageType = formusageEnum.formusageSystemProperties And GetOption(FRM_TorneviaPhase, -1) = CP_GAS Then
                     OPT_PropertyVariation_HT.Enabled = False
                     OPT_PropertyVariation_HTMultFluid.Enabled = False
                 End If

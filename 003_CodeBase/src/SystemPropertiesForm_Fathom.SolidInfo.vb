@@ -459,7 +459,7 @@ Partial Class SystemPropertiesForm_Fathom
         If (HTModel(CurrentFluidObj) = 0 And GetFluidTypeFromForm() <= FluidTypeEnum.Fluid_Database) Then
             OPT_PropertyVariation_HT.Enabled = False
             OPT_PropertyVariation_HTMultFluid.Enabled = False
-        ElseIf ((GetOption(FRM_TorneviaPhase, -1) = 1) And (OPT_Database_Tornevia.Checked Or OPT_Database_ASMESteam.Checked)) Then
+        ElseIf ((GetOption(FRM_TorneviaPhase, -1) = CP_GAS) And (OPT_Database_Tornevia.Checked Or OPT_Database_ASMESteam.Checked)) Then
             OPT_PropertyVariation_HT.Enabled = False
             OPT_PropertyVariation_HTMultFluid.Enabled = False
             If OPT_PropertyVariation_HT.Checked = True Or OPT_PropertyVariation_HTMultFluid.Checked = True Then
