@@ -83,7 +83,7 @@ Partial Friend Class NSLScalingForm
                     .NSLScaleData.XUnits = COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_FLOW_RATE_VOL)
             End Select
             ' Counterx holds the flow parameter index chosen above here, not a loop count.
-            GRD_Data.TextMatrix(1, 1) = FlowParameterText(Counterx, 2)
+            GRD_Data.TextMatrix(DataRows.rowParameter, DataColumns.colFlow) = FlowParameterText(Counterx, 2)
 
             Select Case GetUnitFamilyIndexFromUnitName(.NSLScaleData.YUnits(1))
                 Case UNIT_TYPE_PRESSURE
@@ -99,9 +99,9 @@ Partial Friend Class NSLScalingForm
                     Countery = ParameterEnum.Pressure_Absolute
                     .NSLScaleData.YUnits(1) = COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_PRESSURE)
             End Select
-            GRD_Data.TextMatrix(1, 2) = PressureParameterText(Countery, 2, 2, False)
-            GRD_Data.TextMatrix(2, 1) = .NSLScaleData.XUnits
-            GRD_Data.TextMatrix(2, 2) = .NSLScaleData.YUnits(1)
+            GRD_Data.TextMatrix(DataRows.rowParameter, DataColumns.colPressureHead) = PressureParameterText(Countery, 2, 2, False)
+            GRD_Data.TextMatrix(DataRows.rowParameterUnits, DataColumns.colFlow) = .NSLScaleData.XUnits
+            GRD_Data.TextMatrix(DataRows.rowParameterUnits, DataColumns.colPressureHead) = .NSLScaleData.YUnits(1)
 
             ' All three start True so an empty material skips the lookups and produces no warning.
             NSLScaleDataIsValid = True

@@ -20,7 +20,7 @@ Partial Friend Class NSLScalingForm
 
         With GRD_Data
             For i As Int64 = startrow To .Rows - 1
-                .TextMatrix(i, 3) = "Laminar"
+                .TextMatrix(i, DataColumns.colFlowRegime) = "Laminar"
             Next i
         End With
 
@@ -259,7 +259,7 @@ Partial Friend Class NSLScalingForm
             End If
 
             'first line cells
-            If e.Col = CInt(DataColumns.colFlowRegime) And (e.Row = 1 Or e.Row = 2) Then
+            If e.Col = CInt(DataColumns.colFlowRegime) And (e.Row = DataRows.rowParameter Or e.Row = DataRows.rowParameterUnits) Then
                 CancelEdit = True
                 Return
             End If

@@ -63,11 +63,11 @@ Partial Friend Class NSLScalingForm
             ReDim Jm(.Rows - 3)
             For long_j = 3 To .Rows - 1
                 ' A row needs both flow and pressure text to count as a point.
-                If .TextMatrix(long_j, 1) <> vbNullString And .TextMatrix(long_j, 2) <> vbNullString Then
+                If .TextMatrix(long_j, DataColumns.colFlow) <> vbNullString And .TextMatrix(long_j, DataColumns.colPressureHead) <> vbNullString Then
                     Incr(NumPoints)
-                    x(NumPoints) = CSingle(.TextMatrix(long_j, 1), False, False)
-                    Y(NumPoints) = CSingle(.TextMatrix(long_j, 2), False, False)
-                    Select Case .TextMatrix(long_j, 3)
+                    x(NumPoints) = CSingle(.TextMatrix(long_j, DataColumns.colFlow), False, False)
+                    Y(NumPoints) = CSingle(.TextMatrix(long_j, DataColumns.colPressureHead), False, False)
+                    Select Case .TextMatrix(long_j, DataColumns.colFlowRegime)
                         Case "Laminar" : Regime(NumPoints) = 0
                         Case "Turbulent" : Regime(NumPoints) = 1
                         ' Any text other than "Turbulent" counts as laminar.
@@ -207,7 +207,7 @@ Partial Friend Class NSLScalingForm
         'We need to get umin and umax for these data points, in order to extrapolate
         'down to a velocity of zero.
         For j = 3 To GRD_Data.Rows - 1
-            If GRD_Data.TextMatrix(j, 1) <> vbNullString And GRD_Data.TextMatrix(j, 2) <> vbNullString Then
+            If GRD_Data.TextMatrix(j, DataColumns.colFlow) <> vbNullString And GRD_Data.TextMatrix(j, DataColumns.colPressureHead) <> vbNullString Then
                 uTemp = Calc8VDForUserDataPoint(j)
                 ' Only points with positive 8V/D are kept, because log10 is taken of x below.
                 If uTemp > 0 Then
@@ -313,7 +313,7 @@ Partial Friend Class NSLScalingForm
         'We need to get umin and umax for these data points, in order to extrapolate
         'down to a velocity of zero.
         For j = 3 To GRD_Data.Rows - 1
-            If GRD_Data.TextMatrix(j, 1) <> vbNullString And GRD_Data.TextMatrix(j, 2) <> vbNullString Then
+            If GRD_Data.TextMatrix(j, DataColumns.colFlow) <> vbNullString And GRD_Data.TextMatrix(j, DataColumns.colPressureHead) <> vbNullString Then
                 t1 = Calc8VDForUserDataPoint(j)
                 If t1 > 0 Then
                     Incr(NumPoints)
@@ -397,25 +397,25 @@ Partial Friend Class NSLScalingForm
         Dim temp As String
 
         With GRD_Data
-            temp = .TextMatrix(nRow, 1)
+            temp = .TextMatrix(nRow, DataColumns.colFlow)
             x = CSingle(temp, False, False)
             ' Input type and units are read from grid header rows 1 and 2, while the output
             ' functions use the combo boxes. This is what lets data entered in one set of units be
             ' plotted in another.
-            Select Case GetFlowTypeFromText(.TextMatrix(1, 1))
+            Select Case GetFlowTypeFromText(.TextMatrix(DataRows.rowParameter, DataColumns.colFlow))
                 Case ParameterEnum.MassFlowRate
-                    x *= Convert_To_lbm_s(.TextMatrix(2, 1))
+                    x *= Convert_To_lbm_s(.TextMatrix(DataRows.rowParameterUnits, DataColumns.colFlow))
                     'Use average velocity.
                     x = CSng(x / RhoSlurry / (0.785398175 * UnscaledPipeID ^ 2))
                 Case ParameterEnum.FlowVelocity
-                    x *= Convert_To_FPS(.TextMatrix(2, 1))
+                    x *= Convert_To_FPS(.TextMatrix(DataRows.rowParameterUnits, DataColumns.colFlow))
                     'Use average velocity.
                 Case ParameterEnum.VolumetricFlowrate
-                    x = CSng(x * Convert_To_CFS(.TextMatrix(2, 1)))
+                    x = CSng(x * Convert_To_CFS(.TextMatrix(DataRows.rowParameterUnits, DataColumns.colFlow)))
                     'Use average velocity.
                     x = CSng(x / (0.785398175 * UnscaledPipeID ^ 2))
                 Case ParameterEnum.ReducedVelocity
-                    x = CSng(x * Convert_To_inverseseconds(.TextMatrix(2, 1)))
+                    x = CSng(x * Convert_To_inverseseconds(.TextMatrix(DataRows.rowParameterUnits, DataColumns.colFlow)))
                     'Use average velocity.
                     x = x / 8.0! * UnscaledPipeID
             End Select
@@ -430,19 +430,19 @@ Partial Friend Class NSLScalingForm
         Dim temp As String
 
         With GRD_Data
-            temp = .TextMatrix(nRow, 2)
+            temp = .TextMatrix(nRow, DataColumns.colPressureHead)
             Y = CSingle(temp, False, False)
             ' An unrecognized pressure type returns the grid value unconverted.
-            Select Case GetPressureTypeFromText(.TextMatrix(1, 2))
+            Select Case GetPressureTypeFromText(.TextMatrix(DataRows.rowParameter, DataColumns.colPressureHead))
                 Case ParameterEnum.Head_Gradient
-                    Y *= Convert_To_FtPerFt(.TextMatrix(2, 2))
+                    Y *= Convert_To_FtPerFt(.TextMatrix(DataRows.rowParameterUnits, DataColumns.colPressureHead))
                 Case ParameterEnum.Pressure_Gradient
                     'we wish to keep the Y value in "feet of slurry per foot of pipe",
                     'so we get the deltaP first in terms of feet, rho in lbm/ft3.
-                    Y = Y * Convert_To_PsiaPerFt(.TextMatrix(2, 2))
+                    Y = Y * Convert_To_PsiaPerFt(.TextMatrix(DataRows.rowParameterUnits, DataColumns.colPressureHead))
                     Y = CSng(Y / RhoSlurry / 0.0069444438888889)
                 Case ParameterEnum.Pressure_Absolute
-                    Y = Y * GetConversionFactor(UNIT_TYPE_PRES_ABS, .TextMatrix(2, 2), "psia")
+                    Y = Y * GetConversionFactor(UNIT_TYPE_PRES_ABS, .TextMatrix(DataRows.rowParameterUnits, DataColumns.colPressureHead), "psia")
                     ' Sx is a wall stress, so 4*Sx/D turns it into a gradient. For example, 0.25
                     ' psia with D = 1 ft gives 1 psia per foot.
                     Y = (4 * Y) / UnscaledPipeID

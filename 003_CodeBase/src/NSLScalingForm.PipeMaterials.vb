@@ -425,8 +425,8 @@ Partial Friend Class NSLScalingForm
                 ' If no row matches, nothing changes.
                 For Row = 3 To .Rows - 1
                     If FoundTurbulent Then
-                        .TextMatrix(Row, 3) = "Turbulent"
-                    ElseIf .TextMatrix(Row, 3) = "Turbulent" Then
+                        .TextMatrix(Row, DataColumns.colFlowRegime) = "Turbulent"
+                    ElseIf .TextMatrix(Row, DataColumns.colFlowRegime) = "Turbulent" Then
                         FoundTurbulent = True
                     End If
                 Next Row
