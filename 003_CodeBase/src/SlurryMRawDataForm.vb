@@ -324,8 +324,8 @@ locExitRoutine:
 
         With GRD_Data
             For Row = 2 To .Rows - 1
-                If .Cell(CellPropertySettings.flexcpChecked, Row, 1, Row, 1) = CellCheckedSettings.flexUnchecked Then
-                    .TextMatrix(Row, 3) = "-" & .TextMatrix(Row, 3) ' Convert to negative values
+                If .Cell(CellPropertySettings.flexcpChecked, Row, SlurryMColumns.colApplied, Row, SlurryMColumns.colApplied) = CellCheckedSettings.flexUnchecked Then
+                    .TextMatrix(Row, SlurryMColumns.colHeadTerm) = "-" & .TextMatrix(Row, SlurryMColumns.colHeadTerm) ' Convert to negative values
                 End If
             Next Row
         End With
@@ -333,7 +333,7 @@ locExitRoutine:
             .TransferDataFromGrid(GRD_Data, 2, 1, 1, 0)
         End With
         ' The velocity units are read from the units row, column 2.
-        RawDataObj.XUnits = GRD_Data.TextMatrix(1, 2)
+        RawDataObj.XUnits = GRD_Data.TextMatrix(SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity)
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
@@ -468,8 +468,8 @@ locExitRoutine:
                 GRA_Curve.AxisY.Title.Text = "(im - if)/(Sm - Sf)"
             End If
             GRA_Curve.AxisY.Title.Visibility = DevExpress.Utils.DefaultBoolean.True
-            If Common.UnitsExist(GRD_Data.TextMatrix(1, 2)) Then
-                GRA_Curve.AxisX.Title.Text = "Velocity " & Common.AddParen((GRD_Data.TextMatrix(1, 2)), False)
+            If Common.UnitsExist(GRD_Data.TextMatrix(SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity)) Then
+                GRA_Curve.AxisX.Title.Text = "Velocity " & Common.AddParen((GRD_Data.TextMatrix(SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity)), False)
             Else
                 GRA_Curve.AxisX.Title.Text = "Velocity " & Common.AddParen(COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_VELOCITY), False)
             End If
@@ -603,8 +603,8 @@ locExitRoutine:
             Else
                 .AxisY.Title.Text = "(im - if)/(Sm - Sf)"
             End If
-            If Common.UnitsExist(GRD_Data.TextMatrix(1, 2)) Then
-                .AxisX.Title.Text = "Velocity " & Common.AddParen((GRD_Data.TextMatrix(1, 2)), False)
+            If Common.UnitsExist(GRD_Data.TextMatrix(SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity)) Then
+                .AxisX.Title.Text = "Velocity " & Common.AddParen((GRD_Data.TextMatrix(SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity)), False)
             Else
                 .AxisX.Title.Text = "Velocity " & Common.AddParen(COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_VELOCITY), False)
             End If
