@@ -370,9 +370,9 @@ Partial Friend Class WeirForm
         Me.LoadFlag = True
         With Me.CMB_WeirType
             .BindStart()
-            .AFTListAdd(GetWeirTypeText(WeirTypeEnum.RectangularSharp), 0)
-            .AFTListAdd(GetWeirTypeText(WeirTypeEnum.VNotchSharp), 1)
-            .AFTListAdd(GetWeirTypeText(WeirTypeEnum.Cipolletti), 2)
+            .AFTListAdd(GetWeirTypeText(WeirTypeEnum.RectangularSharp), WeirTypeEnum.RectangularSharp)
+            .AFTListAdd(GetWeirTypeText(WeirTypeEnum.VNotchSharp), WeirTypeEnum.VNotchSharp)
+            .AFTListAdd(GetWeirTypeText(WeirTypeEnum.Cipolletti), WeirTypeEnum.Cipolletti)
             .BindEnd()
         End With
         With Me.CMB_NumContractions
