@@ -47,7 +47,7 @@ Partial Friend Class StartupControl
         If OPT_Water.Checked Then
             ' Option 1 is water, 2 is a recent fluid and 0 is none, matching the three branches.
             FastTrackOptions.WorkingFluidOption = 1
-            FastTrackOptions.WorkingFluidDB = 4
+            FastTrackOptions.WorkingFluidDB = FluidPackageEnum.fldpkgSteamCalc
             FastTrackOptions.WorkingFluidName = "ASME '97 Water"
             FastTrackOptions.WorkingFluidIndex = 0
         ElseIf OPT_RecentFluid.Checked Then
@@ -208,7 +208,7 @@ Partial Friend Class StartupControl
 
                 ' This database carries no pressure, so any earlier value is blanked and its
                 ' controls are locked.
-                Case 1 'DB 1
+                Case FluidPackageEnum.fldpkgAFT
                     'NOTE: this database cannot/does not carry pressure, since it is simply at equilibrium with the atmosphere or whatever is around the pipe
                     LBL_FluidPressure.Enabled = False
                     Me.TXT_Pressure.Text = ""
