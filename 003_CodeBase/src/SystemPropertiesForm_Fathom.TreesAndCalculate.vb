@@ -211,7 +211,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
         ' Type 5 fluids always go through the naming dialog. Other types keep their name unless it
         ' clashes with the database.
-        If CurrentFluidObj.FluidType = 5 Then
+        If CurrentFluidObj.FluidType = FluidTypeEnum.fluidtypeBayer Then
 
             fluidname = ""
 
@@ -333,7 +333,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
             LoadFluidsIntoList(ThisFluidObj.FluidType, LVW_AvailableFluids, True)
 
             'if we're adding a custom fluid then remove it after it's added to the database so it doesn't become the 'current fluid again' when button is clicked again
-            If CurrentFluidObj.FluidType = 5 And Not UsingABayerSlurry Then
+            If CurrentFluidObj.FluidType = FluidTypeEnum.fluidtypeBayer And Not UsingABayerSlurry Then
 
                 RemoveFluid()
 
