@@ -525,7 +525,7 @@ Partial Friend Class NSLScalingForm
             ValidChange = Change_ComboBox_ListIndex(CMB_InnerDiameterUnits, Units, False, False, False)
 
         Else
-            Dim O As Integer
+            Dim EmptyListFlag As Integer
             Material = CMB_Material.SelectedItem.value
             LBL_Size.Enabled = True
             CMB_Size.Enabled = True
@@ -540,13 +540,13 @@ Partial Friend Class NSLScalingForm
 
             Load_User_PipeSizes(CMB_Material, CMB_Size)
 
-            ' O becomes -1 when either the size list or the type list is empty. In that case the
+            ' EmptyListFlag becomes -1 when either the size list or the type list is empty. In that case the
             ' material falls back to the user-specified entry.
-            O = 0
+            EmptyListFlag = 0
             If CMB_Size.AFTList.Count > 0 Then
                 CMB_Size.SelectedItem = CMB_Size.AFTList(0)
             Else
-                O = -1
+                EmptyListFlag = -1
             End If
 
             ' This check runs after the first size is selected.
@@ -555,10 +555,10 @@ Partial Friend Class NSLScalingForm
                 ' refreshed.
                 CMB_Type_SelectedIndexChanged(CMB_Type, New EventArgs())
             Else
-                O = -1
+                EmptyListFlag = -1
             End If
 
-            If O = -1 Then
+            If EmptyListFlag = -1 Then
                 CMB_Material.SelectedItem = CMB_Material.AFTListGetIndex("(User Specified)")
             End If
 

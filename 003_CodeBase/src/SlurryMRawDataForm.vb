@@ -227,12 +227,12 @@ Partial Friend Class SlurryMRawDataForm
         End With
     End Sub
     Private Sub BTN_ImportFile_Click()
-        Dim ALF As System.Windows.Forms.DialogResult
+        Dim Answer As System.Windows.Forms.DialogResult
         Dim UnitsSTR As String
         Dim SourceCol As Integer
 
-        ALF = COMMON.DisplayOpenFileDialog("Import File", "All (*.*)|*.*|" & "Text (*.txt)|*.txt|" & "Data (*.dat)|*.dat|" & "CSV (*.csv)|*.csv", "*.*", "*.*", Me, Nothing)
-        If ALF = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
+        Answer = COMMON.DisplayOpenFileDialog("Import File", "All (*.*)|*.*|" & "Text (*.txt)|*.txt|" & "Data (*.dat)|*.dat|" & "CSV (*.csv)|*.csv", "*.*", "*.*", Me, Nothing)
+        If Answer = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
         If Err.Number <> 0 Then
             Dim sb As New StringBuilder
             sb.AppendLine("The following error occurred while opening file:")
@@ -250,8 +250,8 @@ Partial Friend Class SlurryMRawDataForm
         UnitsSTR = "Use, " & JUNCTION.FlowParameterText(2, 1) & ", None"
         Dim Input As New DataFormatForm
         Input.ShowResistanceFormat(FileName, UnitsSTR)
-        ALF = Input.ShowDialog()
-        If ALF <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+        Answer = Input.ShowDialog()
+        If Answer <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         Dim SepChoice = Input.Separator
         Dim CheckHFirstLine = Input.IgnoreFirstLine
         ' NOTE: This import statement is background sensitive and assumes a constant grid setup

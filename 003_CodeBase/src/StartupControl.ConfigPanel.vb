@@ -248,7 +248,7 @@ Partial Friend Class StartupControl
         Dim WSNew As WorkspaceInfo
         Dim SomethingChanged As Boolean
         Dim LanggroupSelected As languageNames
-        Dim vb As Single
+        Dim AmbientPressure As Single
         Dim NewValue As Single
 
         Dim Result As Integer
@@ -361,12 +361,12 @@ Partial Friend Class StartupControl
             End If
 
             If TXT_AmbientPressure.Text.Trim.Length > 0 AndAlso IsNumeric(TXT_AmbientPressure.Text.Trim) Then
-                vb = Common.CSingle(TXT_AmbientPressure.Text.Trim)
+                AmbientPressure = Common.CSingle(TXT_AmbientPressure.Text.Trim)
                 ' The psia conversion is used only to reject non-positive pressures. The stored
                 ' value is the number as typed, together with the units chosen in the combo box.
-                NewValue = ConvertPressure(vb, CMB_AmbientPressureUnits.Text, "psia")
+                NewValue = ConvertPressure(AmbientPressure, CMB_AmbientPressureUnits.Text, "psia")
                 If NewValue > 0 Then
-                    GeneralPref.NFPAAmbientPressure = vb
+                    GeneralPref.NFPAAmbientPressure = AmbientPressure
                     GeneralPref.NFPAAmbientPressureUnits = CMB_AmbientPressureUnits.Text
                 End If
             End If
