@@ -30,7 +30,6 @@ Partial Friend Class NSLScalingForm
         SetFormStyles(Me, 0)
 
         Dim I As Integer
-        Dim S As Single = 315
         Dim J As Long
         With GRD_Data
             ' There are four columns: the row header, flow, pressure/head, and flow regime.

@@ -395,7 +395,6 @@ Partial Friend Class SystemPropertiesForm_Fathom
         ToggleHighlightTwice()
     End Sub
     Private Sub TXT_ViscModelValue_K_VisibleChanged(sender As Object, e As EventArgs) Handles TXT_ViscModelValue_K.VisibleChanged
-        Dim Temp As Integer = 0
     End Sub
     Private Sub OPT_ConstantAtmPressure_CheckedChanged(sender As Object, e As EventArgs) Handles OPT_ConstantAmbientPressure.CheckedChanged
         LBL_AmbientPressure.Enabled = True
