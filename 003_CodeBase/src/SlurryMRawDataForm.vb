@@ -187,7 +187,7 @@ Partial Friend Class SlurryMRawDataForm
                         eventArgs.Cancel = True
                     ElseIf eventArgs.Col = SlurryMColumns.colVelocity Then
                         ' *** Units
-                        .ComboList = UNITS.GetAllUnitString(3) ' Velocity
+                        .ComboList = UNITS.GetAllUnitString(UNIT_TYPE_VELOCITY) ' Velocity
 
                     End If
                     If eventArgs.Cancel = True Then
@@ -227,12 +227,12 @@ Partial Friend Class SlurryMRawDataForm
         End With
     End Sub
     Private Sub BTN_ImportFile_Click()
-        Dim ALF As System.Windows.Forms.DialogResult
+        Dim Answer As System.Windows.Forms.DialogResult
         Dim UnitsSTR As String
         Dim SourceCol As Integer
 
-        ALF = COMMON.DisplayOpenFileDialog("Import File", "All (*.*)|*.*|" & "Text (*.txt)|*.txt|" & "Data (*.dat)|*.dat|" & "CSV (*.csv)|*.csv", "*.*", "*.*", Me, Nothing)
-        If ALF = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
+        Answer = COMMON.DisplayOpenFileDialog("Import File", "All (*.*)|*.*|" & "Text (*.txt)|*.txt|" & "Data (*.dat)|*.dat|" & "CSV (*.csv)|*.csv", "*.*", "*.*", Me, Nothing)
+        If Answer = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
         If Err.Number <> 0 Then
             Dim sb As New StringBuilder
             sb.AppendLine("The following error occurred while opening file:")
@@ -250,8 +250,8 @@ Partial Friend Class SlurryMRawDataForm
         UnitsSTR = "Use, " & JUNCTION.FlowParameterText(2, 1) & ", None"
         Dim Input As New DataFormatForm
         Input.ShowResistanceFormat(FileName, UnitsSTR)
-        ALF = Input.ShowDialog()
-        If ALF <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+        Answer = Input.ShowDialog()
+        If Answer <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         Dim SepChoice = Input.Separator
         Dim CheckHFirstLine = Input.IgnoreFirstLine
         ' NOTE: This import statement is background sensitive and assumes a constant grid setup
@@ -324,8 +324,8 @@ locExitRoutine:
 
         With GRD_Data
             For Row = 2 To .Rows - 1
-                If .Cell(CellPropertySettings.flexcpChecked, Row, 1, Row, 1) = CellCheckedSettings.flexUnchecked Then
-                    .TextMatrix(Row, 3) = "-" & .TextMatrix(Row, 3) ' Convert to negative values
+                If .Cell(CellPropertySettings.flexcpChecked, Row, SlurryMColumns.colApplied, Row, SlurryMColumns.colApplied) = CellCheckedSettings.flexUnchecked Then
+                    .TextMatrix(Row, SlurryMColumns.colHeadTerm) = "-" & .TextMatrix(Row, SlurryMColumns.colHeadTerm) ' Convert to negative values
                 End If
             Next Row
         End With
@@ -333,7 +333,7 @@ locExitRoutine:
             .TransferDataFromGrid(GRD_Data, 2, 1, 1, 0)
         End With
         ' The velocity units are read from the units row, column 2.
-        RawDataObj.XUnits = GRD_Data.TextMatrix(1, 2)
+        RawDataObj.XUnits = GRD_Data.TextMatrix(SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity)
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
@@ -468,10 +468,10 @@ locExitRoutine:
                 GRA_Curve.AxisY.Title.Text = "(im - if)/(Sm - Sf)"
             End If
             GRA_Curve.AxisY.Title.Visibility = DevExpress.Utils.DefaultBoolean.True
-            If Common.UnitsExist(GRD_Data.TextMatrix(1, 2)) Then
-                GRA_Curve.AxisX.Title.Text = "Velocity " & Common.AddParen((GRD_Data.TextMatrix(1, 2)), False)
+            If Common.UnitsExist(GRD_Data.TextMatrix(SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity)) Then
+                GRA_Curve.AxisX.Title.Text = "Velocity " & Common.AddParen((GRD_Data.TextMatrix(SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity)), False)
             Else
-                GRA_Curve.AxisX.Title.Text = "Velocity " & Common.AddParen(COMPDATA.ParameterData.PreferredUnits(3), False)
+                GRA_Curve.AxisX.Title.Text = "Velocity " & Common.AddParen(COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_VELOCITY), False)
             End If
             GRA_Curve.AxisX.Title.Visibility = DevExpress.Utils.DefaultBoolean.True
         End If
@@ -540,7 +540,7 @@ locExitRoutine:
             If Common.UnitsExist(RawDataObj.XUnits) Then
                 GRD_Data.Cell(CellPropertySettings.flexcpText, SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity, SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity) = RawDataObj.XUnits
             Else
-                GRD_Data.Cell(CellPropertySettings.flexcpText, SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity, SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity) = COMPDATA.ParameterData.PreferredUnits(3)
+                GRD_Data.Cell(CellPropertySettings.flexcpText, SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity, SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity) = COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_VELOCITY)
             End If
             If IsWaterSlurry = True Then
                 GRD_Data.Cell(CellPropertySettings.flexcpText, SlurryMRows.rowFixed, SlurryMColumns.colHeadTerm, SlurryMRows.rowFixed, SlurryMColumns.colHeadTerm) = "(im-iw)/(Sm-Sw)"
@@ -603,10 +603,10 @@ locExitRoutine:
             Else
                 .AxisY.Title.Text = "(im - if)/(Sm - Sf)"
             End If
-            If Common.UnitsExist(GRD_Data.TextMatrix(1, 2)) Then
-                .AxisX.Title.Text = "Velocity " & Common.AddParen((GRD_Data.TextMatrix(1, 2)), False)
+            If Common.UnitsExist(GRD_Data.TextMatrix(SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity)) Then
+                .AxisX.Title.Text = "Velocity " & Common.AddParen((GRD_Data.TextMatrix(SlurryMRows.rowParameterUnits, SlurryMColumns.colVelocity)), False)
             Else
-                .AxisX.Title.Text = "Velocity " & Common.AddParen(COMPDATA.ParameterData.PreferredUnits(3), False)
+                .AxisX.Title.Text = "Velocity " & Common.AddParen(COMPDATA.ParameterData.PreferredUnits(UNIT_TYPE_VELOCITY), False)
             End If
         End With
         Call SizeGrid()

@@ -25,7 +25,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
         CHK_ConstantDensity.CheckState = CheckState.Unchecked
 
         ' The variable-property note is shown only in usage type 1.
-        If mvarFormUsageType = 1 Then
+        If mvarFormUsageType = formusageEnum.formusageSystemProperties Then
             LBL_PropNote.Visible = True
             LBL_PropNote.Text = GetVariablePropertyNote(1)
         End If
@@ -39,7 +39,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
         ' The non-Newtonian K frame shows only in usage type 1, and only for models other than
         ' Newtonian, Wilson-Addie-Clift and SRC 2-layer.
-        If (mvarFormUsageType = 1) _
+        If (mvarFormUsageType = formusageEnum.formusageSystemProperties) _
             And (CMB_ViscModel.SelectedItem.Value <> viscModelConsts.viscNewtonian) _
             And (CMB_ViscModel.SelectedItem.Value <> viscModelConsts.viscWilsonAddieClift) _
             And (CMB_ViscModel.SelectedItem.Value <> viscModelConsts.viscSRC2Layer) Then
@@ -50,7 +50,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
         TXT_NewtonianOnlyWarning.Visible = False
 
         'ATKF temporarily
-        If mvarFormUsageType = 1 And ComplexityLevel < 100 Then
+        If mvarFormUsageType = formusageEnum.formusageSystemProperties And ComplexityLevel < 100 Then
             FRM_NSLFittings.Visible = True
             FRM_KNonNewtonian.Visible = True
         End If
@@ -355,15 +355,15 @@ Partial Friend Class SystemPropertiesForm_Fathom
         Me.LVW_AvailableFluids.Sort()
     End Sub
     Private Sub FillVsmCalcMethodCombo()
-        Dim repo As AFTComboBox = CMB_VSMCalcMethod
-        repo.BindStart()
+        Dim Combo As AFTComboBox = CMB_VSMCalcMethod
+        Combo.BindStart()
         ' The order is fixed: the handlers below take index 2 as "User Specified".
-        repo.AFTListAdd("Nomograph - Equation Limited", -1)
-        repo.AFTListAdd("Equation Only", -1)
-        repo.AFTListAdd("User Specified", -1)
-        repo.BindEnd()
-        repo.SelectedIndex = 0
-        repo = Nothing
+        Combo.AFTListAdd("Nomograph - Equation Limited", -1)
+        Combo.AFTListAdd("Equation Only", -1)
+        Combo.AFTListAdd("User Specified", -1)
+        Combo.BindEnd()
+        Combo.SelectedIndex = 0
+        Combo = Nothing
     End Sub
     Private Sub CMB_VSMCalcMethod_Click(sender As Object, e As EventArgs) Handles CMB_VSMCalcMethod.Click
         'These two methods do the same thing.
@@ -395,7 +395,6 @@ Partial Friend Class SystemPropertiesForm_Fathom
         ToggleHighlightTwice()
     End Sub
     Private Sub TXT_ViscModelValue_K_VisibleChanged(sender As Object, e As EventArgs) Handles TXT_ViscModelValue_K.VisibleChanged
-        Dim Temp As Integer = 0
     End Sub
     Private Sub OPT_ConstantAtmPressure_CheckedChanged(sender As Object, e As EventArgs) Handles OPT_ConstantAmbientPressure.CheckedChanged
         LBL_AmbientPressure.Enabled = True
@@ -601,7 +600,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
     End Sub
     Private Sub CMB_SlurryBulkModulusUnits_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CMB_SlurryBulkModulusUnits.SelectedIndexChanged
-        Dim repo As AFTComboBox = CMB_SlurryBulkModulusUnits
+        Dim Combo As AFTComboBox = CMB_SlurryBulkModulusUnits
         Dim FromUnit As String
         Dim InValue As Single
 
@@ -609,18 +608,18 @@ Partial Friend Class SystemPropertiesForm_Fathom
         If FormDisplayMode = formmodeEnum.formmodeSimpleSlurry Then
             ' Both bulk moduli are converted only in simple-slurry mode, when the pure-fluid value
             ' is not empty, an item is chosen and the old units in Tag exist.
-            If Not String.IsNullOrEmpty(TXT_PureFluidBulkModulus.Text) And repo.SelectedIndex >= 0 And UnitsExist(repo.Tag) Then
-                FromUnit = repo.Tag
+            If Not String.IsNullOrEmpty(TXT_PureFluidBulkModulus.Text) And Combo.SelectedIndex >= 0 And UnitsExist(Combo.Tag) Then
+                FromUnit = Combo.Tag
                 InValue = CSingle(TXT_PureFluidBulkModulus.Text, False, False)
-                InValue = ConvertPressure(InValue, FromUnit, repo.Text, -1)
+                InValue = ConvertPressure(InValue, FromUnit, Combo.Text, -1)
                 TXT_PureFluidBulkModulus.Text = ToSTR(InValue)
                 InValue = CSingle(TXT_SlurryBulkModulus.Text, False, False)
-                InValue = ConvertPressure(InValue, FromUnit, repo.Text, -1)
+                InValue = ConvertPressure(InValue, FromUnit, Combo.Text, -1)
                 TXT_SlurryBulkModulus.Text = ToSTR(InValue)
             End If
         End If
         ' Tag is always updated, so the next change converts from the units now shown.
-        repo.Tag = repo.Text
+        Combo.Tag = Combo.Text
 
     End Sub
 

@@ -248,10 +248,10 @@ Partial Friend Class StartupControl
         Dim WSNew As WorkspaceInfo
         Dim SomethingChanged As Boolean
         Dim LanggroupSelected As languageNames
-        Dim vb As Single
+        Dim AmbientPressure As Single
         Dim NewValue As Single
 
-        Dim rchk As Integer
+        Dim Result As Integer
 
 
         ' This check only runs when the unit system or SI-default flag differs from the saved
@@ -299,13 +299,13 @@ Partial Friend Class StartupControl
                 Case -1
                     Exit Sub
                 Case 0
-                    ChangeOutputControl(False, False, False, 0, False, rchk)
+                    ChangeOutputControl(False, False, False, 0, False, Result)
                     Write_INI_OutputPref()
 
                     FillPressureUnits()
                     FillTemperatureUnits()
                 Case 1
-                    ChangeOutputControl(False, True, False, 0, False, rchk)
+                    ChangeOutputControl(False, True, False, 0, False, Result)
                     Write_INI_OutputPref()
 
                     FillPressureUnits()
@@ -361,12 +361,12 @@ Partial Friend Class StartupControl
             End If
 
             If TXT_AmbientPressure.Text.Trim.Length > 0 AndAlso IsNumeric(TXT_AmbientPressure.Text.Trim) Then
-                vb = Common.CSingle(TXT_AmbientPressure.Text.Trim)
+                AmbientPressure = Common.CSingle(TXT_AmbientPressure.Text.Trim)
                 ' The psia conversion is used only to reject non-positive pressures. The stored
                 ' value is the number as typed, together with the units chosen in the combo box.
-                NewValue = ConvertPressure(vb, CMB_AmbientPressureUnits.Text, "psia")
+                NewValue = ConvertPressure(AmbientPressure, CMB_AmbientPressureUnits.Text, "psia")
                 If NewValue > 0 Then
-                    GeneralPref.NFPAAmbientPressure = vb
+                    GeneralPref.NFPAAmbientPressure = AmbientPressure
                     GeneralPref.NFPAAmbientPressureUnits = CMB_AmbientPressureUnits.Text
                 End If
             End If

@@ -497,7 +497,7 @@ SkipDataOnCloseOKCall:
 
                 ' For usage types 2 and 3 every top-level node writes the same slot,
                 ' parentLocation. With several nodes, the last one wins.
-                If mvarFormUsageType = 2 Or mvarFormUsageType = 3 Then
+                If mvarFormUsageType = formusageEnum.formusagePipeProperties Or mvarFormUsageType = formusageEnum.formusageGroupProperties Then
                     Treenumber = parentLocation
                 End If
 
@@ -553,7 +553,7 @@ SkipDataOnCloseOKCall:
                     End Select
                     .MaxTemp = TempMaxTemperature
                     .MinTemp = TempMinTemperature
-                    .TemperatureUnits = ParameterData.PreferredUnits(7)
+                    .TemperatureUnits = ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE)
 
                 End With
 
@@ -611,7 +611,7 @@ SkipDataOnCloseOKCall:
             If iTreeNode.Parent Is Nothing Then
                 Treenumber = Treenumber + 1
 
-                If mvarFormUsageType = 2 Or mvarFormUsageType = 3 Then
+                If mvarFormUsageType = formusageEnum.formusagePipeProperties Or mvarFormUsageType = formusageEnum.formusageGroupProperties Then
                     Treenumber = parentLocation
                 End If
 
@@ -662,7 +662,7 @@ SkipDataOnCloseOKCall:
                     .RefPropComposition = CurrentFluidObj.RefPropComposition
                     .MaxTemp = TempMaxTemperature
                     .MinTemp = TempMinTemperature
-                    .TemperatureUnits = ParameterData.PreferredUnits(7)
+                    .TemperatureUnits = ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE)
 
                 End With
 

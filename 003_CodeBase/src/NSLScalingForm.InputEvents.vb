@@ -30,7 +30,6 @@ Partial Friend Class NSLScalingForm
         SetFormStyles(Me, 0)
 
         Dim I As Integer
-        Dim S As Single = 315
         Dim J As Long
         With GRD_Data
             ' There are four columns: the row header, flow, pressure/head, and flow regime.
@@ -496,7 +495,7 @@ Partial Friend Class NSLScalingForm
         Dim ValidChange As Boolean
         If CMB_Material.SelectedItem Is Nothing Then Exit Sub
 
-        If CStr(CMB_Material.Text) = "(User Specified)" Then
+        If CMB_Material.Text = "(User Specified)" Then
             ' A user-specified material has no sizes or types, so both lists are emptied and
             ' disabled. The diameter is then entered by hand.
             With CMB_Size
@@ -525,7 +524,7 @@ Partial Friend Class NSLScalingForm
             ValidChange = Change_ComboBox_ListIndex(CMB_InnerDiameterUnits, Units, False, False, False)
 
         Else
-            Dim O As Integer
+            Dim EmptyListFlag As Integer
             Material = CMB_Material.SelectedItem.value
             LBL_Size.Enabled = True
             CMB_Size.Enabled = True
@@ -540,13 +539,13 @@ Partial Friend Class NSLScalingForm
 
             Load_User_PipeSizes(CMB_Material, CMB_Size)
 
-            ' O becomes -1 when either the size list or the type list is empty. In that case the
+            ' EmptyListFlag becomes -1 when either the size list or the type list is empty. In that case the
             ' material falls back to the user-specified entry.
-            O = 0
+            EmptyListFlag = 0
             If CMB_Size.AFTList.Count > 0 Then
                 CMB_Size.SelectedItem = CMB_Size.AFTList(0)
             Else
-                O = -1
+                EmptyListFlag = -1
             End If
 
             ' This check runs after the first size is selected.
@@ -555,10 +554,10 @@ Partial Friend Class NSLScalingForm
                 ' refreshed.
                 CMB_Type_SelectedIndexChanged(CMB_Type, New EventArgs())
             Else
-                O = -1
+                EmptyListFlag = -1
             End If
 
-            If O = -1 Then
+            If EmptyListFlag = -1 Then
                 CMB_Material.SelectedItem = CMB_Material.AFTListGetIndex("(User Specified)")
             End If
 
