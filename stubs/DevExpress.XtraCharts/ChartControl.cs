@@ -273,21 +273,21 @@ namespace DevExpress.XtraCharts
 
         void DrawLegend(Graphics g, Rectangle plot)
         {
-            var names = new List<int>();
+            var named = new List<int>();
             float w = 0;
             for (int i = 0; i < Series.Count; i++)
-                if (!string.IsNullOrEmpty(Series[i].Name)) { names.Add(i); w = Math.Max(w, g.MeasureString(Series[i].Name, Font).Width); }
-            if (names.Count == 0) return;
+                if (!string.IsNullOrEmpty(Series[i].Name)) { named.Add(i); w = Math.Max(w, g.MeasureString(Series[i].Name, Font).Width); }
+            if (named.Count == 0) return;
             int rowH = Font.Height + 4;
-            var box = new RectangleF(plot.Right - w - 34, plot.Top + 6, w + 28, names.Count * rowH + 6);
+            var box = new RectangleF(plot.Right - w - 34, plot.Top + 6, w + 28, named.Count * rowH + 6);
             g.FillRectangle(Brushes.White, box);
             g.DrawRectangle(Pens.DarkGray, box.X, box.Y, box.Width, box.Height);
             using (var text = new SolidBrush(ForeColor))
-                for (int k = 0; k < names.Count; k++)
+                for (int k = 0; k < named.Count; k++)
                 {
                     float y = box.Y + 4 + k * rowH;
-                    using (var pen = new Pen(SeriesColor(names[k]), 3)) g.DrawLine(pen, box.X + 4, y + rowH / 2f, box.X + 18, y + rowH / 2f);
-                    g.DrawString(Series[names[k]].Name, Font, text, box.X + 22, y);
+                    using (var pen = new Pen(SeriesColor(named[k]), 3)) g.DrawLine(pen, box.X + 4, y + rowH / 2f, box.X + 18, y + rowH / 2f);
+                    g.DrawString(Series[named[k]].Name, Font, text, box.X + 22, y);
                 }
         }
 
@@ -309,8 +309,8 @@ namespace DevExpress.XtraCharts
                 g.DrawLine(pen, best.X, plot.Top, best.X, plot.Bottom);
                 g.DrawLine(pen, plot.Left, best.Y, plot.Right, best.Y);
             }
-            var s2 = Label(bestPoint.Argument) + ", " + Label(bestPoint.Values[0]);
-            using (var b = new SolidBrush(ForeColor)) g.DrawString(s2, Font, b, best.X + 4, best.Y - Font.Height - 2);
+            var label = Label(bestPoint.Argument) + ", " + Label(bestPoint.Values[0]);
+            using (var b = new SolidBrush(ForeColor)) g.DrawString(label, Font, b, best.X + 4, best.Y - Font.Height - 2);
         }
 
         protected override void OnPaint(PaintEventArgs e) { DrawChart(e.Graphics, ClientSize); }

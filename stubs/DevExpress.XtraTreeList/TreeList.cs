@@ -189,14 +189,14 @@ namespace DevExpress.XtraTreeList
             return list;
         }
 
-        int Left0 { get { return OptionsView.ShowIndicator ? IndicatorWidth : 0; } }
+        int ColumnsLeft { get { return OptionsView.ShowIndicator ? IndicatorWidth : 0; } }
 
         int[] ColumnWidths()
         {
             var w = new int[Columns.Count];
             int total = 0;
             for (int i = 0; i < w.Length; i++) { w[i] = Columns[i].Width; total += w[i]; }
-            int room = ClientSize.Width - scroll.Width - Left0;
+            int room = ClientSize.Width - scroll.Width - ColumnsLeft;
             if (OptionsView.AutoWidth && total > 0)
                 for (int i = 0; i < w.Length; i++) w[i] = w[i] * room / total;
             return w;
@@ -207,7 +207,7 @@ namespace DevExpress.XtraTreeList
             int row = (pt.Y - RowHeight) / RowHeight + scroll.Value;
             var rows = ShownRows();
             if (pt.Y < RowHeight || row < 0 || row >= rows.Count) return new TreeListHitInfo(HitInfoType.None, null, null);
-            int x = Left0; var w = ColumnWidths();
+            int x = ColumnsLeft; var w = ColumnWidths();
             for (int i = 0; i < w.Length; i++)
             {
                 if (pt.X >= x && pt.X < x + w[i]) return new TreeListHitInfo(HitInfoType.Cell, rows[row], Columns[i]);
@@ -223,7 +223,7 @@ namespace DevExpress.XtraTreeList
             int visible = Math.Max(1, (ClientSize.Height - rh) / rh);
             scroll.Maximum = Math.Max(0, rows.Count - 1); scroll.LargeChange = visible;
             // Column headers.
-            int x = Left0;
+            int x = ColumnsLeft;
             for (int i = 0; i < w.Length; i++)
             {
                 var r = new Rectangle(x, 0, w[i], rh);
@@ -236,7 +236,7 @@ namespace DevExpress.XtraTreeList
             {
                 var n = rows[k]; int y = rh + (k - scroll.Value) * rh;
                 if (OptionsView.ShowIndicator && n == focused) g.FillRectangle(SystemBrushes.Highlight, 2, y + rh / 2 - 3, 6, 6);
-                x = Left0;
+                x = ColumnsLeft;
                 for (int i = 0; i < w.Length; i++)
                 {
                     var args = new GetCustomNodeCellStyleEventArgs(n, Columns[i]);
@@ -268,7 +268,7 @@ namespace DevExpress.XtraTreeList
             if (hit.Node == null) return;
             focused = hit.Node;
             // A click on the +/- beside a node, or a double click, opens or folds it.
-            int ind = Left0 + hit.Node.Level * Indent;
+            int ind = ColumnsLeft + hit.Node.Level * Indent;
             if (hit.Node.Nodes.Count > 0 && ((e.X >= ind && e.X < ind + Indent) || e.Clicks > 1)) hit.Node.Expanded = !hit.Node.Expanded;
             Invalidate();
         }
