@@ -10,7 +10,7 @@ Public Class DiagnosticsNFPATests
         EMPTY_VALUE = "None"
         SetRegionalSettings()
         SetUpUnitArray()
-        ReDim ParameterData.PreferredUnits(37)
+        ReDim ParameterData.PreferredUnits(NUM_UNITS)
         LoadUnitPrefDefaults()
         SystemData = New SystemProperties With {.ViscosityData = New CViscosityModel, .ReTransLam = 2300, .ReTransTurb = 4000}
         ReDim PipeObj(2)

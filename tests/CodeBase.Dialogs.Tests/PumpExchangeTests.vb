@@ -6,7 +6,7 @@ Public Class PumpExchangeTests
     Private Shared Sub SetUpUnits()
         SetRegionalSettings()
         SetUpUnitArray()
-        ReDim ParameterData.PreferredUnits(37)
+        ReDim ParameterData.PreferredUnits(NUM_UNITS)
         LoadUnitPrefDefaults()
     End Sub
 

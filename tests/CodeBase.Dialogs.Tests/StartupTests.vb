@@ -23,7 +23,7 @@ Public Class StartupTests
         SetVersionInfo()
         SetRegionalSettings()
         SetUpUnitArray()
-        ReDim ParameterData.PreferredUnits(37)
+        ReDim ParameterData.PreferredUnits(NUM_UNITS)
         ParameterData.UnitSystem = Units.unitsystemEnum.unitsystemBoth
         ParameterData.SIDefault = False
         LoadUnitPrefDefaults()
@@ -93,7 +93,7 @@ Public Class StartupTests
     <Fact>
     Public Sub Preferences_Remember_WritesUnitsMaterialAndLanguageIntoTheSettings()
         StartHost()
-        Dim French = BuildFilePath("FRENCH.XML", 1, 0)
+        Dim French = BuildFilePath("FRENCH.XML", APP_DIR, 0)
         File.WriteAllText(French, "<Language><Phrase Group=""2"" English=""Units"">Unités</Phrase></Language>")
         Using Dialog As New StartupControl, Answer As Timer = CloseMessages()
             Dialog.Show()

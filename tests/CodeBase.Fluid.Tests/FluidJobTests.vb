@@ -123,7 +123,7 @@ Public Class FluidJobTests
     Public Sub BayerLiquorIsAddedAndEdited()
         Dim UserFile As String = OpenDatabases()
         ' A Bayer liquor model: the editor offers the liquor type.
-        SystemData.ProjectFluid = {Nothing, New CFluid With {.FluidType = 5}}
+        SystemData.ProjectFluid = {Nothing, New CFluid With {.FluidType = FLUIDDBBAYERLIQUOR}}
         Using Editor As New FluidEditListForm
             Editor.Show()
             Using Answer(Sub(Choice)

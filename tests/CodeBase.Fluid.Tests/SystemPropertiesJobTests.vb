@@ -11,7 +11,7 @@ Public Class SystemPropertiesJobTests
         SetVersionInfo()
         SetRegionalSettings()
         SetUpUnitArray()
-        ReDim ParameterData.PreferredUnits(37)
+        ReDim ParameterData.PreferredUnits(NUM_UNITS)
         LoadUnitPrefDefaults()
         CompData.NumCustomFluids = 0
         ReDim CompData.CustomFluidObj(0)

@@ -10,7 +10,7 @@ Public Class JunctionEditorTests
     Public Sub New()
         SetRegionalSettings()
         SetUpUnitArray()
-        ReDim ParameterData.PreferredUnits(37)
+        ReDim ParameterData.PreferredUnits(NUM_UNITS)
         LoadUnitPrefDefaults()
         ReDim PipeObj(2)
         PipeObj(1) = New CPipe With {.Number = 1, .UpstreamJctIndex = 2, .DownstreamJctIndex = 1}

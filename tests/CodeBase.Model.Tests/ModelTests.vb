@@ -7,7 +7,7 @@ Public Class ModelTests
     Public Sub New()
         SetRegionalSettings()
         SetUpUnitArray()
-        ReDim ParameterData.PreferredUnits(37)
+        ReDim ParameterData.PreferredUnits(NUM_UNITS)
         LoadUnitPrefDefaults()
     End Sub
 

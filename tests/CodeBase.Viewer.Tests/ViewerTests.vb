@@ -51,7 +51,7 @@ Public Class ViewerTests
         Viewer.Start()
         'A user's Control.aft (read before the one beside the program) with LF line ends and no end after its last line
         Dim DataFolder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Tornevia Data")
-        Dim UserControl As String = BuildFilePath("Control.aft", 8, 0).Replace("\", "/")
+        Dim UserControl As String = BuildFilePath("Control.aft", APP_DATA_DIR, 0).Replace("\", "/")
         File.WriteAllText(UserControl, "[CONTROL FLAGS]" & vbLf & "USBIdleTime=30" & vbLf & "[SEARCH PATHS]" & vbLf & "TorneviaDataPath=" & DataFolder)
         Try
             SetupGlobalPaths()
@@ -430,7 +430,7 @@ Public Class ViewerTests
     <Fact>
     Public Sub UserLog_HoldsTheCurrentUserUntilQuit()
         Viewer.Start()
-        Dim LogFile As String = BuildFilePath(AppName & "User.log", 5, CInt(ProtectionMode))
+        Dim LogFile As String = BuildFilePath(AppName & "User.log", LOG_DIR, CInt(ProtectionMode))
         AddCurrentUser(logfileTypeEnum.logfileApp, 1, 0)
         Dim Lines() As String = Viewer.ReadLines(LogFile)
         Assert.Contains("Number of Current Users=1", Lines)
@@ -444,7 +444,7 @@ Public Class ViewerTests
         File.WriteAllLines(LogFile.Replace("\", "/"), Lines.Select(Function(l) If(l = "Log All Usage=False", "Log All Usage=True", l)))
         AddCurrentUser(logfileTypeEnum.logfileApp, 1, 0)
         RemoveCurrentUser(logfileTypeEnum.logfileApp)
-        Dim UsageLog As String = BuildFilePath(AppName & " Usage " & Now.ToString("yyyy-MM") & ".Log ", 5, CInt(ProtectionMode))
+        Dim UsageLog As String = BuildFilePath(AppName & " Usage " & Now.ToString("yyyy-MM") & ".Log ", LOG_DIR, CInt(ProtectionMode))
         Dim Usage() As String = Viewer.ReadLines(UsageLog.Replace("\", "/"))
         Assert.EndsWith(" for " & Now.ToString("MMMM yyyy"), Usage(0))
         Dim Session() As String = Usage.Last(Function(l) l.StartsWith("User")).Split(","c).Select(Function(f) f.Trim()).ToArray()
