@@ -123,7 +123,7 @@ Public Class FluidJobTests
     Public Sub BayerLiquorIsAddedAndEdited()
         Dim UserFile As String = OpenDatabases()
         ' A Bayer liquor model: the editor offers the liquor type.
-        SystemData.ProjectFluid = {Nothing, New CFluid With {.FluidType = FLUIDDBBAYERLIQUOR}}
+        SystemData.ProjectFluid = {Nothing, New CFluid With {.FluidType = FluidTypeEnum.fluidtypeBayer}}
         Using Editor As New FluidEditListForm
             Editor.Show()
             Using Answer(Sub(Choice)
