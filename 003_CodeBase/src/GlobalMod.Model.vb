@@ -114,13 +114,12 @@ Partial Module GlobalMod
     ''' <summary>Gravitational acceleration, ft/s2, where the model has a variable gravity.</summary>
     Friend G As Single = 32.17404F
 
-    ''' <summary>How a transient's times are taken: relative, absolute, or from one or two events.</summary>
+    ''' <summary>How a transient starts: at its start time, or from one or two events (the weir editor's choices).</summary>
     Friend Enum AbsoluteTimeEnum As Integer
-        RelativeTime = 0
-        AbsoluteTime = 1
-        SingleEvent = 2
-        CyclicDualEvent = 3
-        SequentialDualEvent = 4
+        AbsoluteTime = 0
+        SingleEvent = 1
+        CyclicDualEvent = 2
+        SequentialDualEvent = 3
     End Enum
 
     Friend Enum TransientSpecialConditionEnum As Integer

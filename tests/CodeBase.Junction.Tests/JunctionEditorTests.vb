@@ -103,6 +103,17 @@ Public Class JunctionEditorTests
     End Sub
 
     <Fact>
+    Public Sub WeirEditor_OK_WritesTheTransientInitiationThatTheWeirsGridShows()
+        Using Editor As WeirForm = OpenEditor(Of WeirForm)(1), Closer As Timer = MessageBoxCloser()
+            Editor.OPT_StartTransient_Single.Checked = True
+            Editor.BTN_OK.PerformClick()
+        End Using
+        Dim Grid As New C1FlexGridClassic
+        JctObj(1).JWeir.FillJctTypeGrid(Grid, JctObj(1))
+        Assert.Contains("Single Event", From Row In Enumerable.Range(0, Grid.Rows) From Col In Enumerable.Range(0, Grid.Cols) Select Grid.TextMatrix(Row, Col))
+    End Sub
+
+    <Fact>
     Public Sub WeirEditor_AreaGridRefusesNonNumericText_AndTakesANumber()
         Using Editor As WeirForm = OpenEditor(Of WeirForm)(1), Closer As Timer = MessageBoxCloser()
             Editor.OPT_UpstreamArea_Variable.Checked = True
