@@ -31,11 +31,11 @@ Partial Friend Class AEXDataTransferForm
 					UnitStatus = GetUnitStatus(FamilyType, UnitIndex)
 					' A status other than 1 or 2 leaves Flag at its incoming value, yet LastUsed
 					' is still updated.
-					If UnitStatus = 2 Then
+					If UnitStatus = DISABLED_UNIT_STATUS Then
 						' The unit system is available but not active
 						Flag = 1
 						EnableUnits(FamilyType, UnitIndex, False)
-					ElseIf UnitStatus = 1 Then
+					ElseIf UnitStatus = NORMAL_UNIT_STATUS Then
 						' The unit system is active
 						Flag = 0
 					End If

@@ -206,7 +206,7 @@ Partial Friend Class AEXDataTransferForm
                         DataColor = System.Drawing.Color.Blue
                     End If
                     '**************************************************************************
-                    VaporPressureUnits = ConvertAEXUnitstoAFTUnits(3, VaporPressureUnits, VaporBasis)
+                    VaporPressureUnits = ConvertAEXUnitstoAFTUnits(AEXUnitTypesEnum.AEX_PRESSURE_UNITS, VaporPressureUnits, VaporBasis)
                     LBL_VaporPressureData.Text = Format(VaporPressure, "#0.0000") & " " & VaporPressureUnits
                     LBL_VaporPressureData.ForeColor = DataColor
 
@@ -224,7 +224,7 @@ Partial Friend Class AEXDataTransferForm
                     End If
                     ' This always converts, so the label shows a tool unit name or "Unknown"
                     ' rather than the raw file symbol.
-                    ViscosityUnits = ConvertAEXUnitstoAFTUnits(6, ViscosityUnits)
+                    ViscosityUnits = ConvertAEXUnitstoAFTUnits(AEXUnitTypesEnum.AEX_VISCOSITY_UNITS, ViscosityUnits)
                     LBL_ViscosityData.Text = Format(Viscosity, "#0.0000") & " " & ViscosityUnits
                     LBL_ViscosityData.ForeColor = DataColor
                     DataAvail = True
@@ -304,7 +304,7 @@ Partial Friend Class AEXDataTransferForm
                     End If
                     ' Type 1 is volumetric flow. Symbols outside the mapped set come back as
                     ' "Unknown".
-                    RatedCapacityUnits = ConvertAEXUnitstoAFTUnits(1, RatedCapacityUnits)
+                    RatedCapacityUnits = ConvertAEXUnitstoAFTUnits(AEXUnitTypesEnum.AEX_VOLUMETRICFLOW_UNITS, RatedCapacityUnits)
                     LBL_RatedCapacityData.Text = Format(RatedCapacity, "#0.0000") & " " & RatedCapacityUnits
                     LBL_RatedCapacityData.ForeColor = DataColor
                     DataAvail = True

@@ -40,7 +40,7 @@ Partial Friend Class AEXDataTransferForm
 				' A positive ShowStatus means the unit was added to the configuration, and a
 				' negative one means it is unknown (see the messages below). The second argument
 				' picks the unit category and the matching foundUnit slot.
-				CheckAndSetUnits(GlobalMod.ToSTR(DensityUnits), 8, foundUnit(8), ShowStatus)
+				CheckAndSetUnits(GlobalMod.ToSTR(DensityUnits), UNIT_TYPE_DENSITY, foundUnit(UNIT_TYPE_DENSITY), ShowStatus)
 				If ShowStatus > 0 Then
 					strUnitName = strUnitName & vbCrLf & "Density Units: " & DensityUnits
 				ElseIf ShowStatus < 0 Then
@@ -48,7 +48,7 @@ Partial Friend Class AEXDataTransferForm
 					strUnitName = strUnitName & vbCrLf & "Density Units"
 				End If
 
-				CheckAndSetUnits(GlobalMod.ToSTR(ViscosityUnits), 19, foundUnit(19), ShowStatus)
+				CheckAndSetUnits(GlobalMod.ToSTR(ViscosityUnits), UNIT_TYPE_VISCOSITY, foundUnit(UNIT_TYPE_VISCOSITY), ShowStatus)
 				If ShowStatus > 0 Then
 					strUnitName = strUnitName & vbCrLf & "Viscosity Units: " & ViscosityUnits
 				ElseIf ShowStatus < 0 Then
@@ -56,7 +56,7 @@ Partial Friend Class AEXDataTransferForm
 					strUnitName = strUnitName & vbCrLf & "Viscosity Units"
 				End If
 
-				CheckAndSetUnits(GlobalMod.ToSTR(VaporPressureUnits), 6, foundUnit(6), ShowStatus)
+				CheckAndSetUnits(GlobalMod.ToSTR(VaporPressureUnits), UNIT_TYPE_PRESSURE, foundUnit(UNIT_TYPE_PRESSURE), ShowStatus)
 				If ShowStatus > 0 Then
 					strUnitName = strUnitName & vbCrLf & "Vapor Pressure Units: " & VaporPressureUnits
 				ElseIf ShowStatus < 0 Then
@@ -64,7 +64,7 @@ Partial Friend Class AEXDataTransferForm
 					strUnitName = strUnitName & vbCrLf & "Vapor Pressure Units"
 				End If
 
-				CheckAndSetUnits(GlobalMod.ToSTR(RatedCapacityUnits), 4, foundUnit(4), ShowStatus)
+				CheckAndSetUnits(GlobalMod.ToSTR(RatedCapacityUnits), UNIT_TYPE_FLOW_RATE_VOL, foundUnit(UNIT_TYPE_FLOW_RATE_VOL), ShowStatus)
 				If ShowStatus > 0 Then
 					strUnitName = strUnitName & vbCrLf & "Rated Volumetric Flowrate Units: " & RatedCapacityUnits
 				ElseIf ShowStatus < 0 Then
@@ -75,7 +75,7 @@ Partial Friend Class AEXDataTransferForm
 				' Rated capacity and curve flow are both volumetric flow rates, so both use
 				' category 4. This call writes foundUnit(4) again, over the value from the rated
 				' capacity check.
-				CheckAndSetUnits(GlobalMod.ToSTR(RatedHeadCurveFlowUnits), 4, foundUnit(4), ShowStatus)
+				CheckAndSetUnits(GlobalMod.ToSTR(RatedHeadCurveFlowUnits), UNIT_TYPE_FLOW_RATE_VOL, foundUnit(UNIT_TYPE_FLOW_RATE_VOL), ShowStatus)
 				If ShowStatus > 0 Then
 					strUnitName = strUnitName & vbCrLf & "Volumetric Flowrate Units for Pump Curves: " & RatedHeadCurveFlowUnits
 				ElseIf ShowStatus < 0 Then
@@ -83,7 +83,7 @@ Partial Friend Class AEXDataTransferForm
 					strUnitName = strUnitName & vbCrLf & "Volumetric Flowrate Units for Pump Curves"
 				End If
 
-				CheckAndSetUnits(GlobalMod.ToSTR(RatedHeadCurveHeadUnits), 0, foundUnit(0), ShowStatus)
+				CheckAndSetUnits(GlobalMod.ToSTR(RatedHeadCurveHeadUnits), UNIT_TYPE_LENGTH, foundUnit(UNIT_TYPE_LENGTH), ShowStatus)
 				If ShowStatus > 0 Then
 					strUnitName = strUnitName & vbCrLf & "Head Units for Pump Head/NPSH Curves: " & RatedHeadCurveHeadUnits
 				ElseIf ShowStatus < 0 Then
@@ -91,7 +91,7 @@ Partial Friend Class AEXDataTransferForm
 					strUnitName = strUnitName & vbCrLf & "Head Units for Pump Head/NPSH Curves"
 				End If
 
-				CheckAndSetUnits(GlobalMod.ToSTR(RatedEffCurveEffUnits), 22, foundUnit(22), ShowStatus)
+				CheckAndSetUnits(GlobalMod.ToSTR(RatedEffCurveEffUnits), UNIT_TYPE_PERCENT, foundUnit(UNIT_TYPE_PERCENT), ShowStatus)
 				If ShowStatus > 0 Then
 					strUnitName = strUnitName & vbCrLf & "Efficiency Units for Pump Curves: " & RatedEffCurveEffUnits
 				ElseIf ShowStatus < 0 Then
@@ -227,7 +227,7 @@ Partial Friend Class AEXDataTransferForm
 					' "No Output Available" marks a rated output that has no value. Such outputs
 					' get no unit symbol in the file.
 					If LBL_RatedNPSHAData.Text <> "No Output Available" Then
-						ConvertAFTUnitstoAEXUnits(2, RatedNPSHAUnits, TransferBasisCode, 0)
+						ConvertAFTUnitstoAEXUnits(AEXUnitTypesEnum.AEX_LENGTH_UNITS, RatedNPSHAUnits, TransferBasisCode, 0)
 						errorCheck = False
 						ContinueSearching = False
 						ErrorIndex = 0
@@ -331,7 +331,7 @@ Partial Friend Class AEXDataTransferForm
 					If LBL_RatedDifferentialHeadData.Text <> "No Output Available" Then
 						' Differential head uses the same search and insert pattern, applied to
 						' eqRot:head under the rated condition.
-						ConvertAFTUnitstoAEXUnits(2, RatedDifferentialHeadUnits, TransferBasisCode, 0)
+						ConvertAFTUnitstoAEXUnits(AEXUnitTypesEnum.AEX_LENGTH_UNITS, RatedDifferentialHeadUnits, TransferBasisCode, 0)
 						errorCheck = False
 						ContinueSearching = False
 						ErrorIndex = 0
@@ -413,7 +413,7 @@ Partial Friend Class AEXDataTransferForm
 						' For pressures, the conversion also returns a basis: 0 maps to "absolute"
 						' and 1 maps to "gauge". Any other value leaves TransferBasisBack as it
 						' was.
-						ConvertAFTUnitstoAEXUnits(3, RatedSuctionPressureUnits, TransferBasisCode, TransferBasis)
+						ConvertAFTUnitstoAEXUnits(AEXUnitTypesEnum.AEX_PRESSURE_UNITS, RatedSuctionPressureUnits, TransferBasisCode, TransferBasis)
 						Select Case TransferBasis
 							Case 0
 								TransferBasisBack = "absolute"
@@ -501,7 +501,7 @@ Partial Friend Class AEXDataTransferForm
 					ErrorIndex = 0
 					If LBL_RatedHydraulicPowerData.Text <> "No Output Available" Then
 						'Rated Hydraulic Power
-						ConvertAFTUnitstoAEXUnits(4, RatedHydraulicPowerUnits, TransferBasisCode, 0)
+						ConvertAFTUnitstoAEXUnits(AEXUnitTypesEnum.AEX_POWER_UNITS, RatedHydraulicPowerUnits, TransferBasisCode, 0)
 						' find or add eqRot:performance
 						xmlElement = xmlDoc.GetElementsByTagName("eqRot:centrifugalPump/eqRot:performance").Item(ErrorIndex)
 						' When performance is missing, it is inserted before the first of
@@ -577,7 +577,7 @@ Partial Friend Class AEXDataTransferForm
 					' It targets the condition typed "MAXIMUM" rather than "RATED", and it uses
 					' the same inletP insertion order as the rated suction pressure.
 					If LBL_MaxSuctionPressureData.Text <> "Unspecified" Then
-						ConvertAFTUnitstoAEXUnits(3, MaxSuctionPressureUnits, TransferBasisCode, TransferBasis)
+						ConvertAFTUnitstoAEXUnits(AEXUnitTypesEnum.AEX_PRESSURE_UNITS, MaxSuctionPressureUnits, TransferBasisCode, TransferBasis)
 						Select Case TransferBasis
 							Case 0
 								TransferBasisBack = "absolute"
