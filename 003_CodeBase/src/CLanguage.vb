@@ -42,14 +42,14 @@ Friend Class CLanguage
     End Sub
 
     Private Function LanguageFile() As String
-        If OutputLanguage = languageNames.UserDefined Then Return If(UserFileName = "", "", Common.BuildFilePath(UserFileName, 1, 0))
+        If OutputLanguage = languageNames.UserDefined Then Return If(UserFileName = "", "", Common.BuildFilePath(UserFileName, APP_DIR, 0))
         If OutputLanguage < 1 Or OutputLanguage >= LanguageFiles.Length Then Return ""
-        Return Common.BuildFilePath(LanguageFiles(OutputLanguage), 1, 0)
+        Return Common.BuildFilePath(LanguageFiles(OutputLanguage), APP_DIR, 0)
     End Function
 
     ''' <summary>The name of the user's language: its file's Name attribute, or the file's name.</summary>
     Public Function GetUserLanguage() As String
-        Dim Name As String = CStr(XDocument.Load(Common.BuildFilePath(UserFileName, 1, 0)).Root.Attribute("Name"))
+        Dim Name As String = CStr(XDocument.Load(Common.BuildFilePath(UserFileName, APP_DIR, 0)).Root.Attribute("Name"))
         Return If(String.IsNullOrEmpty(Name), IO.Path.GetFileNameWithoutExtension(UserFileName), Name)
     End Function
 

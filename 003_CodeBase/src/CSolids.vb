@@ -9,11 +9,11 @@ Friend Class CSolids
     Public SolidName As String = ""
     Public CurveFitTemperatureUnits As String = "deg. F"
     Public DensityUnits As String = "lbm/ft3"
-    Public DensityCurveFitType As Integer = -3
+    Public DensityCurveFitType As Integer = GlobalMod.CodeBaseFluidPropertyOption
     Public NumDensityCurveFitConstants As Integer
     Public DensityConstant(5) As Single
     Public BulkModulusUnits As String = "psia"
-    Public BulkModulusCurveFitType As Integer = -3
+    Public BulkModulusCurveFitType As Integer = GlobalMod.CodeBaseFluidPropertyOption
     Public NumBulkModulusCurveFitConstants As Integer
     Public BulkModulusConstant(5) As Single
     Public SpecificHeatUnits As String = "Btu/lbm-R"
@@ -74,7 +74,7 @@ Friend Class CSolids
     End Function
 
     Private Shared Function Polynomial(ByVal FitType As Integer, ByVal Constants() As Single, ByVal NumConstants As Integer, ByVal T As Single) As Single
-        If FitType <> -3 Then Return 0
+        If FitType <> GlobalMod.CodeBaseFluidPropertyOption Then Return 0
         For i As Integer = 0 To NumConstants - 1
             Polynomial += CSng(Constants(i) * T ^ i)
         Next

@@ -27,7 +27,7 @@ Partial Module JUNCTION
             SetCheckBox(Form.cCHK_ElevationSame, Not .SecondElevationUsed)
             ' An initial head is given in length units, any other initial pressure in pressure units;
             ' checking the option loads its unit list.
-            If GetUnitIndex(0, .InitialPressureUnits) > 0 Then
+            If GetUnitIndex(UNIT_TYPE_LENGTH, .InitialPressureUnits) > 0 Then
                 Form.cOPT_InitialPressureHead.Checked = True
             Else
                 Form.cOPT_InitialPressurePressure.Checked = True
