@@ -241,7 +241,7 @@ Partial Friend Class AEXDataTransferForm
 								unitName = System.DBNull.Value
 								errorCheck = True
 							Else
-								unitName = GlobalMod.ToUpperAFT(CStr(xmlElement.InnerText))
+								unitName = GlobalMod.ToUpperAFT(xmlElement.InnerText)
 							End If
 							If unitName = "RATED" Then
 								xmlElement2 = xmlElement.ParentNode
@@ -341,7 +341,7 @@ Partial Friend Class AEXDataTransferForm
 								unitName = System.DBNull.Value
 								errorCheck = True
 							Else
-								unitName = GlobalMod.ToUpperAFT(CStr(xmlElement.InnerText))
+								unitName = GlobalMod.ToUpperAFT(xmlElement.InnerText)
 							End If
 							If unitName = "RATED" Then
 								xmlElement2 = xmlElement.ParentNode
@@ -429,7 +429,7 @@ Partial Friend Class AEXDataTransferForm
 								unitName = System.DBNull.Value
 								errorCheck = True
 							Else
-								unitName = GlobalMod.ToUpperAFT(CStr(xmlElement.InnerText))
+								unitName = GlobalMod.ToUpperAFT(xmlElement.InnerText)
 							End If
 							If unitName = "RATED" Then
 								xmlElement2 = xmlElement.ParentNode
@@ -593,7 +593,7 @@ Partial Friend Class AEXDataTransferForm
 								unitName = System.DBNull.Value
 								errorCheck = True
 							Else
-								unitName = GlobalMod.ToUpperAFT(CStr(xmlElement.InnerText))
+								unitName = GlobalMod.ToUpperAFT(xmlElement.InnerText)
 							End If
 							If unitName = "MAXIMUM" Then
 								xmlElement2 = xmlElement.ParentNode

@@ -2,12 +2,12 @@ Friend Class CJctVolBal
     Public Property TransientSpecialCondition As Integer
         Get
 
-            TransientSpecialCondition = CInt(mvarTransientSpecialCondition)
+            TransientSpecialCondition = mvarTransientSpecialCondition
 
         End Get
         Set(ByVal Value As Integer)
 
-            mvarTransientSpecialCondition = CInt(Value)
+            mvarTransientSpecialCondition = Value
 
             ' An index of 0 means no parent junction is linked, so the value is only stored
             ' locally.
@@ -27,7 +27,7 @@ Friend Class CJctVolBal
     Public ReadOnly Property NumMDParams() As Integer
 
         Get
-            NumMDParams = CInt(mvarNumMDParameters)
+            NumMDParams = mvarNumMDParameters
         End Get
     End Property
     Default Public ReadOnly Property MDParam(ByVal Index As Integer) As Integer

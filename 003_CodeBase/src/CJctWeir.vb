@@ -2908,7 +2908,7 @@ Friend Class CJctWeir
 	''' </summary>
 	Public Function ConvertI4MDParam(ByVal OldI4Param As Integer) As Integer
 		Dim Param As Integer
-		Param = CInt(OldI4Param)
+		Param = OldI4Param
 		ConvertI4MDParam = Param
 	End Function
 
