@@ -140,7 +140,7 @@ Partial Friend Class AEXDataTransferForm
         PumpDatasheetIsLoaded = False
         SpecifiedMaxSuctionScenario = False
 
-        JUNCTION.LoadJctsIntoCombo(CMB_SelectPump, 17, False, 0, False, False, True, False)
+        JUNCTION.LoadJctsIntoCombo(CMB_SelectPump, ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP, False, 0, False, False, True, False)
         ' Setting SelectedIndex raises SelectedIndexChanged, so the rated data can load here
         ' before SetControls runs. A combo with no items throws on index 0.
         CMB_SelectPump.SelectedIndex = 0

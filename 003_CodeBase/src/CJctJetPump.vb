@@ -820,9 +820,9 @@ Public Sub CopyJctTypeFrom(ByRef OtherJct As CJctCommon)
 'DESC:  This routine is used to copy all jet pump specific items to the current jet pump class
     If EXE_Mode Then On Error Resume Next
 
-    ' Type 18 is the same index used for JctTypeName in Class_Initialize_Renamed; other junction
+    ' JET_PUMP (18) is the same index used for JctTypeName in Class_Initialize_Renamed; other junction
     ' types leave this object unchanged. JctCostDBDesc is not copied.
-    If OtherJct.JctType = 18 Then
+    If OtherJct.JctType = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.JET_PUMP Then
         With OtherJct.JJetPump
             PRatioZeroFlowRatio = .PRatioZeroFlowRatio
             PRatioMaxFlowRatio = .PRatioMaxFlowRatio
@@ -1026,7 +1026,7 @@ End Sub
 Private Sub Class_Initialize_Renamed()
 
     'JCtTypename is pulled from the base enum list
-    JctTypeName = JunctionTypeText(18)
+    JctTypeName = JunctionTypeText(ArrowAPI.GlobalDeclarationsJunctionTypeEnum.JET_PUMP)
     ' This must agree with JctConnectionsOK, which accepts exactly two pipes.
     mvarMaxNumPipes = 2
     mvarNumMDParameters = 0

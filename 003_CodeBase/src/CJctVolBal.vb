@@ -345,8 +345,8 @@ Friend Class CJctVolBal
     Public Sub CopyJctTypeFrom(ByRef OtherJct As CJctCommon)
 
         If EXE_Mode Then On Error Resume Next
-        ' 19 is the same type index that Class_Initialize_Renamed uses for JctTypeName.
-        If OtherJct.JctType = 19 Then
+        ' VOLUME_BALANCE (19) is the same type index that Class_Initialize_Renamed uses for JctTypeName.
+        If OtherJct.JctType = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.VOLUME_BALANCE Then
 
         End If
 
@@ -477,7 +477,7 @@ Friend Class CJctVolBal
     End Enum
 
     Private Sub Class_Initialize_Renamed()
-        JctTypeName = COMPDATA.JunctionTypeText(19)
+        JctTypeName = COMPDATA.JunctionTypeText(ArrowAPI.GlobalDeclarationsJunctionTypeEnum.VOLUME_BALANCE)
         mvarMaxNumPipes = 2
         mvarNumMDParameters = 0
         JctTypeVerNum = 8

@@ -360,7 +360,7 @@ errHandler:
 		FormJctObj = New CJctCommon
 		FormJctObj.ThisIsATempObj = True
 		' Same type code that CopyOtherJct uses when it rebuilds slot 0.
-		Call FormJctObj.InitializeJctType(18)
+		Call FormJctObj.InitializeJctType(ArrowAPI.GlobalDeclarationsJunctionTypeEnum.JET_PUMP)
 	End Sub
 	
 	Private Sub UpdateStatusList()
@@ -671,7 +671,7 @@ errHandler:
 		If CurrentJctIndex > 0 Or JctObj(0) Is Nothing Then
 			JctObj(0) = Nothing
 			JctObj(0) = New CJctCommon
-			JctObj(0).InitializeJctType(18)
+			JctObj(0).InitializeJctType(ArrowAPI.GlobalDeclarationsJunctionTypeEnum.JET_PUMP)
 		End If
 		
 		' The current edits go into slot 0 first, so fields the user does not copy keep their

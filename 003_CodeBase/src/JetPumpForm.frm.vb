@@ -417,7 +417,7 @@ Private Sub New_JctLoad()
     Call LoadCustomData(Me.CMB_CustomList, 18)
     
 	' Load copy data into same as combo
-	Call LoadJctsIntoCombo(Me.CMB_SameAs, 18, False, FormJctObj.Number, False, False, True, False)
+	Call LoadJctsIntoCombo(Me.CMB_SameAs, ArrowAPI.GlobalDeclarationsJunctionTypeEnum.JET_PUMP, False, FormJctObj.Number, False, False, True, False)
     
 	' If current junction is a parent, set up copy data for parent scenario.
 	ParentIndex = ScenarioMgr.FindParentArrayIndex(1, JctObj(CurrentJctIndex).Number)
