@@ -178,7 +178,7 @@ Partial Public Module CompData
 
     ''' <summary>By default the non-Newtonian correction applies to every junction type of the list (types 1 to 29).</summary>
     Friend Function GetNonNewtonianJctApplyDefault() As Integer
-        Return (1 << 29) - 1
+        Return (1 << ArrowAPI.GlobalDeclarationsJunctionTypeEnum.MaxJctType) - 1
     End Function
 
     Partial Friend Structure SystemProperties
