@@ -64,7 +64,6 @@ Partial Friend Class CFluid
             Else
                 Dim s As String = ""
                 Dim UnitsStr As String
-                Dim DensityStr As String
                 Dim Density As Double
 
                 ' The fields are copied into Double locals and the locals are passed. The library
@@ -104,8 +103,7 @@ Partial Friend Class CFluid
 
                 ' Density is narrowed to Single through its ToSTR text and this CSingle overload,
                 ' not by a direct cast, so the result depends on both helpers' formatting.
-                DensityStr = ToSTR(Density)
-                CalcBayerDensity = CSingle(DensityStr, False, False)
+                CalcBayerDensity = CSingle(ToSTR(Density), False, False)
             End If
 
             ' This scaling covers both branches, so whatever BayerDensity_F returns is multiplied
@@ -252,8 +250,7 @@ Partial Friend Class CFluid
                 End If
 
                 ' Narrowed to Single through ToSTR text, as in CalcBayerDensity.
-                Dim VaporPressureStr = ToSTR(VaporPressure)
-                CalcBayerVaporPressure = CSingle(VaporPressureStr, False, False)
+                CalcBayerVaporPressure = CSingle(ToSTR(VaporPressure), False, False)
 
             End If
         Catch ex As Exception

@@ -993,8 +993,7 @@ Public Class HeatExchangerLinkManager_Cls
             Next
         Catch ex As Exception
             If ShowErrors Then
-                Dim Msg As String = "Could not retrieve Arrow's Heat Exchangers"
-                ShowMessage(Msg, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                ShowMessage("Could not retrieve Arrow's Heat Exchangers", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
             Return JctList
         End Try

@@ -427,8 +427,7 @@ Friend Class IntelliquipSearch
         dlg.FilterIndex = 0
         dlg.FileName = "*.iqx"
         dlg.Multiselect = True
-        Dim result As System.Windows.Forms.DialogResult = dlg.ShowDialog()
-        If result = System.Windows.Forms.DialogResult.OK Then
+        If dlg.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             ' Replaces any earlier array with one entry per selected file, in the order the dialog
             ' returns them.
             ReDim FileInfos(dlg.FileNames.Length - 1)

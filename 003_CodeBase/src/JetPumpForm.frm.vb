@@ -77,8 +77,7 @@ End Function
 	Private Sub CHK_DefaultIconSize_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CHK_DefaultIconSize.CheckStateChanged
 		LBL_IconSize.Enabled = Not CBoolean(ToSTR(CHK_DefaultIconSize.CheckState))
 		CMB_IconSize.Enabled = LBL_IconSize.Enabled
-		Dim unchecked As Boolean = CHK_DefaultIconSize.CheckState = CheckState.Unchecked
-		If unchecked Then
+		If CHK_DefaultIconSize.CheckState = CheckState.Unchecked Then
 			Try
 				' When the default icon size is not used, the workspace default is preselected.
 				' Any exception here leaves the current selection unchanged.
