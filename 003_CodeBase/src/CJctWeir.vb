@@ -2907,9 +2907,7 @@ Friend Class CJctWeir
 	''' Returns the parameter number unchanged, since weir MD ids need no mapping.
 	''' </summary>
 	Public Function ConvertI4MDParam(ByVal OldI4Param As Integer) As Integer
-		Dim Param As Integer
-		Param = OldI4Param
-		ConvertI4MDParam = Param
+		ConvertI4MDParam = OldI4Param
 	End Function
 
 
