@@ -336,7 +336,7 @@ Partial Friend Class CFluid
         Dim I As Integer
 
         ' Bayer liquor (type 5) always uses its own model and ignores DensityCurveFitType.
-        If FluidType = 5 Then
+        If FluidType = FluidTypeEnum.fluidtypeBayer Then
             GetDensityValue = CalcBayerDensity(Temperature)
         Else
             ' A fit type other than -3 or 2 leaves the result at 0.
@@ -369,7 +369,7 @@ Partial Friend Class CFluid
         Dim I As Integer
         Dim TempK As Single
 
-        If FluidType = 5 Then
+        If FluidType = FluidTypeEnum.fluidtypeBayer Then
             GetViscosityValue = CalcBayerViscosity(Temperature)
         Else
             Select Case ViscosityCurveFitType
@@ -410,7 +410,7 @@ Partial Friend Class CFluid
         If GlobalMod.EXE_Mode Then On Error Resume Next
 
         ' The Bayer model returns at once. Vapour pressure never gets a solids correction.
-        If FluidType = 5 Then
+        If FluidType = FluidTypeEnum.fluidtypeBayer Then
             GetVaporPressureValue = CalcBayerVaporPressure(Temperature)
             Exit Function
         End If
@@ -457,7 +457,7 @@ Partial Friend Class CFluid
 
         Dim I As Integer
 
-        If FluidType = 5 Then
+        If FluidType = FluidTypeEnum.fluidtypeBayer Then
             GetSpecificHeatValue = CalcBayerSpecificHeat(Temperature)
         Else
             Select Case SpecificHeatCurveFitType
@@ -482,7 +482,7 @@ Partial Friend Class CFluid
 
         Dim I As Integer
 
-        If FluidType = 5 Then
+        If FluidType = FluidTypeEnum.fluidtypeBayer Then
             GetThermalConductivityValue = CalcBayerThermalConductivity(Temperature)
         Else
             Select Case ThermalConductivityCurveFitType

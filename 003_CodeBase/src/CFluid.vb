@@ -216,7 +216,7 @@ Partial Friend Class CFluid
                     ' The override replaces the result outright, so neither the liquid viscosity
                     ' nor the temperature has any effect on it.
                     TempVal = NewViscosity * Convert_To_lbm_p_sec_ft(NewViscosityUnits) * Convert_From_lbm_p_sec_ft(LocalPropertyUnits)
-                ElseIf (SlurryMode() = slurrymodeEnum.slurrymodeJalbelia) Or (FluidType = 5) Then
+                ElseIf (SlurryMode() = slurrymodeEnum.slurrymodeJalbelia) Or (FluidType = FluidTypeEnum.fluidtypeBayer) Then
                     If SolidVolFraction > 0 And SolidVolFraction < 0.4 Then
                         ' Viscosity is multiplied by (0.46 + 0.1 phi) / (0.46 - phi). This factor
                         ' is 1 at phi = 0 and grows without limit as phi nears 0.46, and the 0.4

@@ -78,7 +78,7 @@ Partial Friend Class FluidEditListForm
             ' OptChosen 1 sets type 5, the Bayer liquor path below. Any other choice keeps the
             ' CFluid default type.
             If LocalGeneralOptionsForm.OptChosen = 1 Then
-                CurrentFluidObj.FluidType = 5
+                CurrentFluidObj.FluidType = FluidTypeEnum.fluidtypeBayer
             End If
 
         Else
