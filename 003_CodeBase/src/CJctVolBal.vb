@@ -2,12 +2,12 @@ Friend Class CJctVolBal
     Public Property TransientSpecialCondition As Integer
         Get
 
-            TransientSpecialCondition = CInt(mvarTransientSpecialCondition)
+            TransientSpecialCondition = mvarTransientSpecialCondition
 
         End Get
         Set(ByVal Value As Integer)
 
-            mvarTransientSpecialCondition = CInt(Value)
+            mvarTransientSpecialCondition = Value
 
             ' An index of 0 means no parent junction is linked, so the value is only stored
             ' locally.
@@ -27,7 +27,7 @@ Friend Class CJctVolBal
     Public ReadOnly Property NumMDParams() As Integer
 
         Get
-            NumMDParams = CInt(mvarNumMDParameters)
+            NumMDParams = mvarNumMDParameters
         End Get
     End Property
     Default Public ReadOnly Property MDParam(ByVal Index As Integer) As Integer
@@ -345,8 +345,8 @@ Friend Class CJctVolBal
     Public Sub CopyJctTypeFrom(ByRef OtherJct As CJctCommon)
 
         If EXE_Mode Then On Error Resume Next
-        ' 19 is the same type index that Class_Initialize_Renamed uses for JctTypeName.
-        If OtherJct.JctType = 19 Then
+        ' VOLUME_BALANCE (19) is the same type index that Class_Initialize_Renamed uses for JctTypeName.
+        If OtherJct.JctType = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.VOLUME_BALANCE Then
 
         End If
 
@@ -477,7 +477,7 @@ Friend Class CJctVolBal
     End Enum
 
     Private Sub Class_Initialize_Renamed()
-        JctTypeName = COMPDATA.JunctionTypeText(19)
+        JctTypeName = COMPDATA.JunctionTypeText(ArrowAPI.GlobalDeclarationsJunctionTypeEnum.VOLUME_BALANCE)
         mvarMaxNumPipes = 2
         mvarNumMDParameters = 0
         JctTypeVerNum = 8
