@@ -352,21 +352,19 @@ namespace Viewer.Generic.ChartLibrary
             int xCount = independentData[xIndex][0].Count;
             int zCount = independentData[zIndex][0].Count;
             XyzDataSeries3D<float> xyzDataSeries3D = new XyzDataSeries3D<float>();
-            // The loop variable names are swapped: zIndicie walks the X independent's values
-            // (xCount) and xIndicie walks the Z independent's values (zCount). Points are appended
-            // X-outer, Z-inner, so the series holds xCount * zCount points in that order, which
-            // UpdateXyzDataSeries3D relies on.
-            for (int zIndicie = 0; zIndicie < xCount; zIndicie++)
+            // Points are appended X-outer, Z-inner, so the series holds xCount * zCount points in
+            // that order, which UpdateXyzDataSeries3D relies on.
+            for (int xIndicie = 0; xIndicie < xCount; xIndicie++)
             {
-                for (int xIndicie = 0; xIndicie < zCount; xIndicie++)
+                for (int zIndicie = 0; zIndicie < zCount; zIndicie++)
                 {
                     // Only the X and Z slots of the copied slice are overwritten; every other
                     // independent keeps the value from the caller's slice, so the plotted plane is
                     // the one the slice fixes.
-                    indexList[xIndex] = zIndicie;
-                    indexList[zIndex] = xIndicie;
-                    float x = independentData[xIndex][0][zIndicie];
-                    float z = independentData[zIndex][0][xIndicie];
+                    indexList[xIndex] = xIndicie;
+                    indexList[zIndex] = zIndicie;
+                    float x = independentData[xIndex][0][xIndicie];
+                    float z = independentData[zIndex][0][zIndicie];
                     var point = dataModel.GetDependentPoint(indexList);
                     float y = point[yIndex];
                     if (seriesModel.SeriesType == SeriesModel.SeriesTypes.Bubble3D)
@@ -450,14 +448,14 @@ namespace Viewer.Generic.ChartLibrary
             int xCount = independentData[xIndex][0].Count;
             int zCount = independentData[zIndex][0].Count;
             int pointIndex = 0;
-            for (int zIndicie = 0; zIndicie < xCount; zIndicie++)
+            for (int xIndicie = 0; xIndicie < xCount; xIndicie++)
             {
-                for (int xIndicie = 0; xIndicie < zCount; xIndicie++)
+                for (int zIndicie = 0; zIndicie < zCount; zIndicie++)
                 {
-                    indexList[xIndex] = zIndicie;
-                    indexList[zIndex] = xIndicie;
-                    float x = independentData[xIndex][0][zIndicie];
-                    float z = independentData[zIndex][0][xIndicie];
+                    indexList[xIndex] = xIndicie;
+                    indexList[zIndex] = zIndicie;
+                    float x = independentData[xIndex][0][xIndicie];
+                    float z = independentData[zIndex][0][zIndicie];
                     var point = dataModel.GetDependentPoint(indexList);
                     float y = point[yIndex];
                     if (seriesModel.SeriesType == SeriesModel.SeriesTypes.Bubble3D)
@@ -504,17 +502,17 @@ namespace Viewer.Generic.ChartLibrary
             float[] xMapping = dataModel.GetCellBordersForIndependent(xDataSourceIndex).ToArray();
             float[] zMapping = dataModel.GetCellBordersForIndependent(zDataSourceIndex).ToArray();
             NonUniformGridDataSeries3D<float> nonUniformGridDataSeries3D = new NonUniformGridDataSeries3D<float>(xCount, zCount, x => xMapping[x], z => zMapping[z]);
-            for (int zIndicie = 0; zIndicie < xCount; zIndicie++)
+            for (int xIndicie = 0; xIndicie < xCount; xIndicie++)
             {
-                for (int xIndicie = 0; xIndicie < zCount; xIndicie++)
+                for (int zIndicie = 0; zIndicie < zCount; zIndicie++)
                 {
-                    indexList[xDataSourceIndex] = zIndicie;
-                    indexList[zDataSourceIndex] = xIndicie;
+                    indexList[xDataSourceIndex] = xIndicie;
+                    indexList[zDataSourceIndex] = zIndicie;
                     List<float> point = dataModel.GetDependentPoint(indexList);
                     // The grid is indexed as [Z position, X position], the reverse of the
                     // waterfall indexer below; only the Y dependent is stored, and the colour
                     // source index is accepted but not used.
-                    nonUniformGridDataSeries3D[xIndicie, zIndicie] = point[yDataSourceIndex];
+                    nonUniformGridDataSeries3D[zIndicie, xIndicie] = point[yDataSourceIndex];
                 }
             }
             return nonUniformGridDataSeries3D;
@@ -530,14 +528,14 @@ namespace Viewer.Generic.ChartLibrary
             var independentData = dataModel.RawData.IndependentData;
             int xCount = independentData[xDataSourceIndex][0].Count;
             int zCount = independentData[zDataSourceIndex][0].Count;
-            for (int zIndicie = 0; zIndicie < xCount; zIndicie++)
+            for (int xIndicie = 0; xIndicie < xCount; xIndicie++)
             {
-                for (int xIndicie = 0; xIndicie < zCount; xIndicie++)
+                for (int zIndicie = 0; zIndicie < zCount; zIndicie++)
                 {
-                    indexList[xDataSourceIndex] = zIndicie;
-                    indexList[zDataSourceIndex] = xIndicie;
+                    indexList[xDataSourceIndex] = xIndicie;
+                    indexList[zDataSourceIndex] = zIndicie;
                     List<float> point = dataModel.GetDependentPoint(indexList);
-                    nonUniformGridDataSeries3D[xIndicie, zIndicie] = point[yDataSourceIndex];
+                    nonUniformGridDataSeries3D[zIndicie, xIndicie] = point[yDataSourceIndex];
                 }
             }
         }
@@ -555,17 +553,17 @@ namespace Viewer.Generic.ChartLibrary
             float range;
             float[] zData = independentData[xDataSourceIndex][0].ToArray();
             WaterfallDataSeries3D<float> waterfallDataSeries3D = new WaterfallDataSeries3D<float>(zCount, zData);
-            for (int zIndicie = 0; zIndicie < xCount; zIndicie++)
+            for (int xIndicie = 0; xIndicie < xCount; xIndicie++)
             {
-                for (int xIndicie = 0; xIndicie < zCount; xIndicie++)
+                for (int zIndicie = 0; zIndicie < zCount; zIndicie++)
                 {
-                    indexList[xDataSourceIndex] = zIndicie;
-                    indexList[zDataSourceIndex] = xIndicie;
+                    indexList[xDataSourceIndex] = xIndicie;
+                    indexList[zDataSourceIndex] = zIndicie;
                     List<float> point = dataModel.GetDependentPoint(indexList);
                     range = point[yDataSourceIndex];
                     // The waterfall indexer takes [slice, point], so the X position selects the
                     // slice and the Z position the point within it.
-                    waterfallDataSeries3D[zIndicie, xIndicie] = range;
+                    waterfallDataSeries3D[xIndicie, zIndicie] = range;
                 }
             }
             return waterfallDataSeries3D;
@@ -581,14 +579,14 @@ namespace Viewer.Generic.ChartLibrary
             var independentData = dataModel.RawData.IndependentData;
             int xCount = independentData[xDataSourceIndex][0].Count;
             int zCount = independentData[zDataSourceIndex][0].Count;
-            for (int zIndicie = 0; zIndicie < xCount; zIndicie++)
+            for (int xIndicie = 0; xIndicie < xCount; xIndicie++)
             {
-                for (int xIndicie = 0; xIndicie < zCount; xIndicie++)
+                for (int zIndicie = 0; zIndicie < zCount; zIndicie++)
                 {
-                    indexList[xDataSourceIndex] = zIndicie;
-                    indexList[zDataSourceIndex] = xIndicie;
+                    indexList[xDataSourceIndex] = xIndicie;
+                    indexList[zDataSourceIndex] = zIndicie;
                     List<float> point = dataModel.GetDependentPoint(indexList);
-                    waterfallDataSeries3D[zIndicie, xIndicie] = point[yDataSourceIndex];
+                    waterfallDataSeries3D[xIndicie, zIndicie] = point[yDataSourceIndex];
                 }
             }
         }
