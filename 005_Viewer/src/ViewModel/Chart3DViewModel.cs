@@ -512,7 +512,7 @@ namespace Viewer.ViewModel
                 var viewModel = Series3DLibrary.Create3DViewModel(_chartModel.Series[targetSeriesKey]);
                 _seriesModelKeyToProjectionViewModels[targetSeriesKey].Add((BaseSciChartElementViewModel)viewModel);
 
-                RenderableSeries3DViewModels.Add((IRenderableSeries3DViewModel)viewModel);
+                RenderableSeries3DViewModels.Add(viewModel);
             }
         }
 

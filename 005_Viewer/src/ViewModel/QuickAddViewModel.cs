@@ -155,7 +155,7 @@ internal class QuickAddViewModel : ViewModelBase
     {
         get
         {
-            switch ((SeriesModel.SeriesTypes)QuickViewSeriesType)
+            switch (QuickViewSeriesType)
             {
                 case SeriesModel.SeriesTypes.Line:
                 case SeriesModel.SeriesTypes.Area:
