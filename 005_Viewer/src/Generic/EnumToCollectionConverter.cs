@@ -33,11 +33,9 @@ namespace Viewer.Generic
             // Materialised with ToList so the reflection runs once per call and bindings can
             // enumerate the result repeatedly. Members that share a numeric value appear once per
             // declared name.
-            IEnumerable<ValueDescription> vepair = Enum.GetValues(t).Cast<Enum>().Select(
+            return Enum.GetValues(t).Cast<Enum>().Select(
               (e) => new ValueDescription() { Value = e, Description = e.Description() }
              ).ToList();
-
-            return vepair;
         }
     }
 
