@@ -57,10 +57,10 @@ namespace Viewer.View
             {
                 // At 96 DPI one pixel equals one device-independent unit; sizes are truncated,
                 // e.g. 800.6 wide gives 800 pixels.
-                RenderTargetBitmap a = new((int)ActualWidth, (int)ActualHeight, 96, 96, PixelFormats.Pbgra32);
+                RenderTargetBitmap bitmap = new((int)ActualWidth, (int)ActualHeight, 96, 96, PixelFormats.Pbgra32);
                 // Renders the whole control, so the legend is part of the image.
-                a.Render(this);
-                _vm.Image = a;
+                bitmap.Render(this);
+                _vm.Image = bitmap;
             }
         }
 
