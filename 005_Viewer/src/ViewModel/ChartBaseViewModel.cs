@@ -92,7 +92,7 @@ namespace Viewer.ViewModel
 
         public void UpdateColormapLegends()
         {
-            ObservableCollection<GradientLegendViewModel> temp = new ObservableCollection<GradientLegendViewModel>();
+            ObservableCollection<GradientLegendViewModel> legends = new ObservableCollection<GradientLegendViewModel>();
             foreach (SeriesModel seriesModel in _chartModel.Series.Values)
             {
                 // A gradient legend only appears for colormap-coloured series that ask for one. The
@@ -119,10 +119,10 @@ namespace Viewer.ViewModel
                     }
                     newVM.DataSourceName = sourceName;
 
-                    temp.Add(newVM);
+                    legends.Add(newVM);
                 }
             }
-            BaseChartGradientLegends = temp;
+            BaseChartGradientLegends = legends;
         }
 
         // Base derivative constructor

@@ -852,7 +852,7 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
             GlobalMsgService!.ShowMessage(string.Join('\n', details), "Import Error", MessageButton.OK, MessageIcon.Error);
             return;
         }
-        ParametricStudyModel temp = ParametricStudyModel.ImportFromString(System.Windows.Clipboard.GetText(), out details);
+        ParametricStudyModel importedModel = ParametricStudyModel.ImportFromString(System.Windows.Clipboard.GetText(), out details);
         // Any message in details aborts the import, and all the messages are shown together one
         // per line.
         if (details.Count > 0)
@@ -862,11 +862,11 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
         }
         else
         {
-            temp.ProcessData();
+            importedModel.ProcessData();
             // The model is processed before assignment, because the setter's reload reads
             // ProcessedData through GlobalValidModelLoadedWithData. No path is stored, so Save
             // asks for one.
-            GlobalModel = temp;
+            GlobalModel = importedModel;
         }
     }
     /// <summary>
