@@ -37,7 +37,7 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
 
     private string? _globalRibbonSelectedPageName;
 
-    private ExplorerViewModel? _globalExplorerView;
+    private ExplorerViewModel? _globalExplorerViewModel;
 
     private QuickAddViewModel? _globalQuickAddViewModel;
 
@@ -182,10 +182,10 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
     /// </summary>
     public ExplorerViewModel? GlobalExplorerViewModel
     {
-        get { return _globalExplorerView; }
+        get { return _globalExplorerViewModel; }
         set
         {
-            _globalExplorerView = value;
+            _globalExplorerViewModel = value;
             RaisePropertyChanged(nameof(GlobalExplorerViewModel));
         }
     }
@@ -737,9 +737,9 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
         {
             // ToList takes a snapshot because closing a document removes it from Documents during
             // the loop.
-            foreach (var coll in GlobalDocService.Documents.ToList())
+            foreach (var document in GlobalDocService.Documents.ToList())
             {
-                coll.Close(true);
+                document.Close(true);
             }
         }
         // Cleared explicitly so nothing still points at a closed chart document.
