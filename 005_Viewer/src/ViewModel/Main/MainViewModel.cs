@@ -2655,30 +2655,30 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
         {
             return;
         }
-        System.Text.StringBuilder themeSb = new();
-        themeSb.AppendLine($"Chart Title:\t{SelectedChart.Title}");
-        themeSb.AppendLine($"Study Name:\t{GlobalModel.StudyInfo.StudyName}");
-        themeSb.AppendLine(string.Empty);
-        themeSb.AppendLine("Independent Values");
+        System.Text.StringBuilder chartDataSb = new();
+        chartDataSb.AppendLine($"Chart Title:\t{SelectedChart.Title}");
+        chartDataSb.AppendLine($"Study Name:\t{GlobalModel.StudyInfo.StudyName}");
+        chartDataSb.AppendLine(string.Empty);
+        chartDataSb.AppendLine("Independent Values");
         // One line per independent variable shows the value at its current index. Only the first
         // parameter of each collection is listed, because of [i][0].
         for (int i = 0; i < GlobalCurrentIndicies.Count; i++)
         {
             string varName = GlobalModel.RawData.IndependentParameterNames[i][0];
             float varValue = GlobalModel.RawData.IndependentData[i][0][GlobalCurrentIndicies[i]];
-            themeSb.AppendLine($"{varName}:\t{varValue}");
+            chartDataSb.AppendLine($"{varName}:\t{varValue}");
         }
-        themeSb.AppendLine(string.Empty);
+        chartDataSb.AppendLine(string.Empty);
         foreach (var series in SelectedChart.Series.Values)
         {
-            themeSb.AppendLine($"Series Title:\t{series.Title}");
+            chartDataSb.AppendLine($"Series Title:\t{series.Title}");
             // Each series writes its own data block at the current indices, followed by a blank
             // separator line.
-            themeSb.Append(series.GetTextRepresentation(GlobalModel, GlobalCurrentIndicies));
-            themeSb.AppendLine(string.Empty);
+            chartDataSb.Append(series.GetTextRepresentation(GlobalModel, GlobalCurrentIndicies));
+            chartDataSb.AppendLine(string.Empty);
         }
 
-        System.Windows.Clipboard.SetText(themeSb.ToString());
+        System.Windows.Clipboard.SetText(chartDataSb.ToString());
     }
     /// <summary>
     /// Command to add a new x axis to the chart.
