@@ -129,7 +129,7 @@ namespace Viewer.ViewModel
                 return;
 
             PlaneNormal normal;
-            float verticalPosition;
+            float position;
 
             switch (targetAxis.AxisType)
             {
@@ -137,13 +137,13 @@ namespace Viewer.ViewModel
                     normal = PlaneNormal.XAxis;
                     // X and Z planes sit at the currently selected value of an input parameter,
                     // taken from the first row of that independent data source.
-                    verticalPosition = _parametricStudyModel.RawData
+                    position = _parametricStudyModel.RawData
                         .IndependentData[targetDataSourceIndex][0][_currentIndices[targetDataSourceIndex]];
                     break;
 
                 case AxisModel.AxisTypes.Z:
                     normal = PlaneNormal.ZAxis;
-                    verticalPosition = _parametricStudyModel.RawData
+                    position = _parametricStudyModel.RawData
                         .IndependentData[targetDataSourceIndex][0][_currentIndices[targetDataSourceIndex]];
                     break;
 
@@ -152,7 +152,7 @@ namespace Viewer.ViewModel
                     // Y planes sit at the result value of the current selection, so the dependent
                     // point is evaluated for all current indices and the entry for this data
                     // source is used.
-                    verticalPosition = _parametricStudyModel.GetDependentPoint(_currentIndices)[targetDataSourceIndex];
+                    position = _parametricStudyModel.GetDependentPoint(_currentIndices)[targetDataSourceIndex];
                     break;
 
                 default:
@@ -170,7 +170,7 @@ namespace Viewer.ViewModel
                 ? _parametricStudyModel.ShowSlicersDependent[targetDataSourceIndex]
                 : _parametricStudyModel.ShowSlicersIndependent[targetDataSourceIndex];
 
-            var sectionPlane = new SciChartSectionPlaneViewModel(normal, verticalPosition, visible, color);
+            var sectionPlane = new SciChartSectionPlaneViewModel(normal, position, visible, color);
 
             _sectionPlanes.Add((targetDataSourceIndex, targetAxis.AxisKey), sectionPlane);
             SectionPlaneViewModels.Add(sectionPlane);
