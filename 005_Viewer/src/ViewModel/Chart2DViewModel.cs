@@ -198,7 +198,7 @@ namespace Viewer.ViewModel
             ParametricDataDotNetStandard.Model.AxisModel axisModel = new() { Title = axisTitle };
             _chartModel.AddAxis(axisModel, axisType);
 
-            NumericAxisViewModel temporaryAxisViewModel = new NumericAxisViewModel()
+            NumericAxisViewModel axisViewModel = new NumericAxisViewModel()
             {
                 AxisTitle = axisModel.Title,
                 FontSize = axisModel.FontSize,
@@ -211,22 +211,22 @@ namespace Viewer.ViewModel
 
             if (axisType == ParametricDataDotNetStandard.Model.AxisModel.AxisTypes.X)
             {
-                temporaryAxisViewModel.AxisAlignment = axisModel.UseFarAxisPosition ? AxisAlignment.Top : AxisAlignment.Bottom;
+                axisViewModel.AxisAlignment = axisModel.UseFarAxisPosition ? AxisAlignment.Top : AxisAlignment.Bottom;
                 // The Id must be the axis key as a string. Series, zero lines and slicers find
                 // their axis by this Id, and UpdateAxisLogBase finds the old view model the same
                 // way.
-                temporaryAxisViewModel.Id = axisModel.AxisKey.ToString();
+                axisViewModel.Id = axisModel.AxisKey.ToString();
 
-                _axisModelKeyToViewModel.Add(axisModel.AxisKey, temporaryAxisViewModel);
-                XAxisViewModels.Add(temporaryAxisViewModel);
+                _axisModelKeyToViewModel.Add(axisModel.AxisKey, axisViewModel);
+                XAxisViewModels.Add(axisViewModel);
             }
             else
             {
-                temporaryAxisViewModel.AxisAlignment = axisModel.UseFarAxisPosition ? AxisAlignment.Right : AxisAlignment.Left;
-                temporaryAxisViewModel.Id = axisModel.AxisKey.ToString();
+                axisViewModel.AxisAlignment = axisModel.UseFarAxisPosition ? AxisAlignment.Right : AxisAlignment.Left;
+                axisViewModel.Id = axisModel.AxisKey.ToString();
 
-                _axisModelKeyToViewModel.Add(axisModel.AxisKey, temporaryAxisViewModel);
-                YAxisViewModels.Add(temporaryAxisViewModel);
+                _axisModelKeyToViewModel.Add(axisModel.AxisKey, axisViewModel);
+                YAxisViewModels.Add(axisViewModel);
             }
 
             // Applies the model's styling and creates the zero line for the new axis.
