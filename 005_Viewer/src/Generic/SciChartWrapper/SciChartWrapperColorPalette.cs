@@ -25,8 +25,8 @@ internal class SciChartWrapperColorPalette(Colormaps colormap, float min, float 
 
 	public Brush OverrideFillBrush(SciChart.Charting.Visuals.RenderableSeries.IRenderableSeries rSeries, int index, SciChart.Charting.Model.DataSeries.IPointMetadata metadata)
 	{
-		Color? brush = OverrideStrokeColor(rSeries, index, metadata);
-		return brush is null ? null : new SolidColorBrush((Color)brush);
+		Color? color = OverrideStrokeColor(rSeries, index, metadata);
+		return color is null ? null : new SolidColorBrush((Color)color);
 	}
 
 	public PointPaletteInfo? OverridePointMarker(SciChart.Charting.Visuals.RenderableSeries.IRenderableSeries rSeries, int index, SciChart.Charting.Model.DataSeries.IPointMetadata metadata)
