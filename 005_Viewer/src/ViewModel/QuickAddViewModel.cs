@@ -694,7 +694,7 @@ internal class QuickAddViewModel : ViewModelBase
         // The new Y and X axes share this dictionary, so a duplicate name gets a numeric suffix
         // across both groups. For example, two Y rows named "A" become "A" and "A 2". Existing
         // axes keep their own titles and are not counted.
-        var yNames = new Dictionary<string, int>();
+        var newAxisNames = new Dictionary<string, int>();
         foreach (var yAxisRowViewModel in YDataSourceRowViewModelCollection)
         {
             if (yAxisRowViewModel.IsExistingAxis == false)
@@ -710,10 +710,10 @@ internal class QuickAddViewModel : ViewModelBase
                     yAxisRowViewModel.Name = String.Join("/", baseNames);
                 else
                     yAxisRowViewModel.Name = "Empty Y Axis";
-                if (!yNames.TryAdd(yAxisRowViewModel.Name, 1))
+                if (!newAxisNames.TryAdd(yAxisRowViewModel.Name, 1))
                 {
-                    yNames[yAxisRowViewModel.Name]++;
-                    yAxisRowViewModel.Name += " "+yNames[yAxisRowViewModel.Name];
+                    newAxisNames[yAxisRowViewModel.Name]++;
+                    yAxisRowViewModel.Name += " "+newAxisNames[yAxisRowViewModel.Name];
                 }
             }
         }
@@ -733,10 +733,10 @@ internal class QuickAddViewModel : ViewModelBase
                     xAxisRowViewModel.Name = String.Join("/", baseNames);
                 else
                     xAxisRowViewModel.Name = "Empty X Axis ";
-                if (!yNames.TryAdd(xAxisRowViewModel.Name, 1))
+                if (!newAxisNames.TryAdd(xAxisRowViewModel.Name, 1))
                 {
-                    yNames[xAxisRowViewModel.Name]++;
-                    xAxisRowViewModel.Name += " "+yNames[xAxisRowViewModel.Name];
+                    newAxisNames[xAxisRowViewModel.Name]++;
+                    xAxisRowViewModel.Name += " "+newAxisNames[xAxisRowViewModel.Name];
                 }            
             }
         }
