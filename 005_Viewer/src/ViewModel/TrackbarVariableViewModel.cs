@@ -48,8 +48,7 @@ internal class TrackbarVariableViewModel : ViewModelBase
             // The dependent value comes from the point at the current global indices, so it
             // reflects where the independent sliders sit.
             var defaultPoint = _mainViewModel.GlobalModel.GetDependentPoint(_mainViewModel.GlobalCurrentIndicies);
-            var defaultvalue = defaultPoint[DataSourceIndex];
-            CurrentValue = defaultvalue.ToString("+0.00E+00;-0.00E+00");
+            CurrentValue = defaultPoint[DataSourceIndex].ToString("+0.00E+00;-0.00E+00");
         }
         else
         {
