@@ -37,7 +37,7 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
 
     private string? _globalRibbonSelectedPageName;
 
-    private ExplorerViewModel? _globalExplorerView;
+    private ExplorerViewModel? _globalExplorerViewModel;
 
     private QuickAddViewModel? _globalQuickAddViewModel;
 
@@ -182,10 +182,10 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
     /// </summary>
     public ExplorerViewModel? GlobalExplorerViewModel
     {
-        get { return _globalExplorerView; }
+        get { return _globalExplorerViewModel; }
         set
         {
-            _globalExplorerView = value;
+            _globalExplorerViewModel = value;
             RaisePropertyChanged(nameof(GlobalExplorerViewModel));
         }
     }
@@ -737,9 +737,9 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
         {
             // ToList takes a snapshot because closing a document removes it from Documents during
             // the loop.
-            foreach (var coll in GlobalDocService.Documents.ToList())
+            foreach (var document in GlobalDocService.Documents.ToList())
             {
-                coll.Close(true);
+                document.Close(true);
             }
         }
         // Cleared explicitly so nothing still points at a closed chart document.
@@ -852,7 +852,7 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
             GlobalMsgService!.ShowMessage(string.Join('\n', details), "Import Error", MessageButton.OK, MessageIcon.Error);
             return;
         }
-        ParametricStudyModel temp = ParametricStudyModel.ImportFromString(System.Windows.Clipboard.GetText(), out details);
+        ParametricStudyModel importedModel = ParametricStudyModel.ImportFromString(System.Windows.Clipboard.GetText(), out details);
         // Any message in details aborts the import, and all the messages are shown together one
         // per line.
         if (details.Count > 0)
@@ -862,11 +862,11 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
         }
         else
         {
-            temp.ProcessData();
+            importedModel.ProcessData();
             // The model is processed before assignment, because the setter's reload reads
             // ProcessedData through GlobalValidModelLoadedWithData. No path is stored, so Save
             // asks for one.
-            GlobalModel = temp;
+            GlobalModel = importedModel;
         }
     }
     /// <summary>
@@ -2655,30 +2655,30 @@ internal partial class MainViewModel : Viewer.Generic.ViewModelBase
         {
             return;
         }
-        System.Text.StringBuilder themeSb = new();
-        themeSb.AppendLine($"Chart Title:\t{SelectedChart.Title}");
-        themeSb.AppendLine($"Study Name:\t{GlobalModel.StudyInfo.StudyName}");
-        themeSb.AppendLine(string.Empty);
-        themeSb.AppendLine("Independent Values");
+        System.Text.StringBuilder chartDataSb = new();
+        chartDataSb.AppendLine($"Chart Title:\t{SelectedChart.Title}");
+        chartDataSb.AppendLine($"Study Name:\t{GlobalModel.StudyInfo.StudyName}");
+        chartDataSb.AppendLine(string.Empty);
+        chartDataSb.AppendLine("Independent Values");
         // One line per independent variable shows the value at its current index. Only the first
         // parameter of each collection is listed, because of [i][0].
         for (int i = 0; i < GlobalCurrentIndicies.Count; i++)
         {
             string varName = GlobalModel.RawData.IndependentParameterNames[i][0];
             float varValue = GlobalModel.RawData.IndependentData[i][0][GlobalCurrentIndicies[i]];
-            themeSb.AppendLine($"{varName}:\t{varValue}");
+            chartDataSb.AppendLine($"{varName}:\t{varValue}");
         }
-        themeSb.AppendLine(string.Empty);
+        chartDataSb.AppendLine(string.Empty);
         foreach (var series in SelectedChart.Series.Values)
         {
-            themeSb.AppendLine($"Series Title:\t{series.Title}");
+            chartDataSb.AppendLine($"Series Title:\t{series.Title}");
             // Each series writes its own data block at the current indices, followed by a blank
             // separator line.
-            themeSb.Append(series.GetTextRepresentation(GlobalModel, GlobalCurrentIndicies));
-            themeSb.AppendLine(string.Empty);
+            chartDataSb.Append(series.GetTextRepresentation(GlobalModel, GlobalCurrentIndicies));
+            chartDataSb.AppendLine(string.Empty);
         }
 
-        System.Windows.Clipboard.SetText(themeSb.ToString());
+        System.Windows.Clipboard.SetText(chartDataSb.ToString());
     }
     /// <summary>
     /// Command to add a new x axis to the chart.
