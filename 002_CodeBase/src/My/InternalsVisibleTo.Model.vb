@@ -1,3 +1,3 @@
-' The test assembly of the pipe-network model (issue 7) and the host example that opens 003's dialogs.
+' The test assembly of the pipe-network model and the host example that opens 003's dialogs.
 <Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("CodeBase.Model.Tests")>
 <Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("HostExample")>

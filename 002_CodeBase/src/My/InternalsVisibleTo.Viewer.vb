@@ -1,2 +1,2 @@
-' The test assembly of the viewer's jobs (issue 6).
+' The test assembly of the viewer's jobs.
 <Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("CodeBase.Viewer.Tests")>
