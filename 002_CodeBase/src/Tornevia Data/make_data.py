@@ -4,7 +4,7 @@
 # Fluid constants and saturated-liquid, ideal-gas and dilute-gas values come from the public
 # reference formulations that python3-iapws implements (IAPWS-95 and its transport and surface
 # tension releases for water; Lemmon's pseudo-pure air for air). The Lee-Kesler tables CP11,
-# CP12, CP14, CP15 are solved from the Lee-Kesler equation with the constants in CPWCOMP.2.vb's
+# CP12, CP14, CP15 are solved from the Lee-Kesler equation with the constants in CPWCOMP.SetUp.vb's
 # SetUp, on the grids SetUp sets. Water uses the engine's water reference term (JPL2 = 1): its
 # tables CP13 (vapour Z) and CP16 (liquid reduced volume) are solved from IAPWS-95 (CP16's TR 0.35
 # row fitted, below), and the constants of the term's equation (Q's 70 coefficients on tau = 1000/T
@@ -21,7 +21,7 @@ from iapws.humidAir import Air
 HERE = os.path.dirname(os.path.abspath(__file__))
 R0 = 8314.39
 
-# Lee-Kesler constants (the same as CPWCOMP.2.vb SetUp): simple fluid [0], reference fluid [1].
+# Lee-Kesler constants (the same as CPWCOMP.SetUp.vb SetUp): simple fluid [0], reference fluid [1].
 LK = dict(b1=(0.1181193, 0.2026579), b2=(0.265728, 0.331511), b3=(0.15479, 0.027655),
           b4=(0.030323, 0.203488), c1=(0.0236744, 0.0313385), c2=(0.0186984, 0.0503618),
           c3=(0.0, 0.016901), c4=(0.042724, 0.041577), d1=(0.0000155488, 0.000048736),
