@@ -34,7 +34,7 @@ Friend Module CPViewWork
     Dim strFullPath As String
     Dim strTempPath As String
     Dim blnOK As Boolean
-    With PathObj(4)    'path type
+    With PathObj(gTorneviaPath)    'path type
       strFullPath = .FileName
       strPrompt = "The Tornevia data files were not found. Would you like to browse to where they are located?"
       intMsgVal = MsgBox(strPrompt, MsgBoxStyle.Critical Or MsgBoxStyle.YesNo, AFTAppName)
@@ -64,7 +64,7 @@ Friend Module CPViewWork
 
         If blnOK = False And strTempPath <> "" Then
           Dim strMsg As String
-          With PathObj(4)
+          With PathObj(gTorneviaPath)
             ' FullPathString is a comma-separated list, and the new path is added at the end.
             If Len(.FullPathString) > 0 Then
               .FullPathString = .FullPathString & ", " & Trim(strTempPath)
@@ -1787,7 +1787,7 @@ Friend Module CPViewWork
         Call TreeNodeClicked(thisTreeNode)
       End If
 
-      .TemperatureUnits = ParameterData.PreferredUnits(7)
+      .TemperatureUnits = ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE)
     End With 'WorkingFluidObj
 
   End Sub

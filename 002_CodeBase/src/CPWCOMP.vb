@@ -251,7 +251,7 @@ Partial Module CPWCOMP
     ''' This is evaluated once, when the module is first touched. A later change to the path object
     ''' is not seen by ReadDataFile or the debug writer.
     ''' </summary>
-    Public DataPath As String = GlobalMod.PathObj(4).CurrentPath & "\"
+    Public DataPath As String = GlobalMod.PathObj(gTorneviaPath).CurrentPath & "\"
 
     Friend Sub CP_Setup()
 

@@ -31,7 +31,7 @@ Module IOFiles
         ' the result. The close also runs when the open failed.
         On Error Resume Next
 
-        pathName = BuildFilePath("support.fil", 1, 0)
+        pathName = BuildFilePath("support.fil", APP_DIR, 0)
         fileNum = FreeFile()
         FileOpen(fileNum, pathName, OpenMode.Input)
 
@@ -390,7 +390,7 @@ InPropErr:
 
         ' Every INI writer in this module uses this same temporary file name, so two of them must
         ' not run at once.
-        tempFileName = BuildFilePath("fthmtemp.fil", 8, 0)
+        tempFileName = BuildFilePath("fthmtemp.fil", APP_DATA_DIR, 0)
         outfileNum = FreeFile()
         FileOpen(outfileNum, tempFileName, OpenMode.Output)
 
@@ -1217,7 +1217,7 @@ ReadOutputPrefErr:
         On Error GoTo Write_INI_UnitPrefErr
 
 
-        tempFileName = BuildFilePath("fthmtemp.fil", 8, 0)
+        tempFileName = BuildFilePath("fthmtemp.fil", APP_DATA_DIR, 0)
         outfileNum = FreeFile()
         FileOpen(outfileNum, tempFileName, OpenMode.Output)
 
@@ -1617,7 +1617,7 @@ Read_INI_UnitPref_Err:
 
         On Error GoTo Write_INI_LastFilesErr
 
-        tempFileName = BuildFilePath("fthmtemp.fil", 8, 0)
+        tempFileName = BuildFilePath("fthmtemp.fil", APP_DATA_DIR, 0)
         outfileNum = FreeFile()
         FileOpen(outfileNum, tempFileName, OpenMode.Output)
 
@@ -1743,7 +1743,7 @@ Write_INI_LastFilesErr:
 
         On Error GoTo Write_INI_OutputPrefErr
 
-        tempFileName = BuildFilePath("fthmtemp.fil", 8, 0)
+        tempFileName = BuildFilePath("fthmtemp.fil", APP_DATA_DIR, 0)
         outfileNum = FreeFile()
         FileOpen(outfileNum, tempFileName, OpenMode.Output)
 
@@ -2541,7 +2541,7 @@ BuildFileOpenErr:
 
         On Error GoTo Write_INI_RecentFluidsErr
 
-        tempFileName = BuildFilePath("fthmtemp.fil", 8, 0)
+        tempFileName = BuildFilePath("fthmtemp.fil", APP_DATA_DIR, 0)
         newFileNum = FreeFile()
         FileOpen(newFileNum, tempFileName, OpenMode.Output)
 

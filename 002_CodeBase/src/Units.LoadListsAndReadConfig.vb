@@ -108,128 +108,128 @@ Partial Module Units
     End Function
 
     Friend Sub Load_Area_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 1)
+        LoadUnitsInControl(Combo, UNIT_TYPE_AREA)
     End Sub
 
     Friend Sub Load_Conductivity_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 15)
+        LoadUnitsInControl(Combo, UNIT_TYPE_CONDUCTIVITY)
     End Sub
 
     Friend Sub Load_ConvectionCoefficent_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 17)
+        LoadUnitsInControl(Combo, UNIT_TYPE_CONV_COEFF)
     End Sub
     Friend Sub Load_Density_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 8)
+        LoadUnitsInControl(Combo, UNIT_TYPE_DENSITY)
     End Sub
     Friend Sub Load_Diameter_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 10)
+        LoadUnitsInControl(Combo, UNIT_TYPE_DIAMETER)
     End Sub
     Friend Sub Load_Power_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 9)
+        LoadUnitsInControl(Combo, UNIT_TYPE_POWER)
     End Sub
     Friend Sub Load_HeatRate_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 29)
+        LoadUnitsInControl(Combo, UNIT_TYPE_HEAT_RATE)
     End Sub
     Friend Sub Load_Enthalpy_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 21)
+        LoadUnitsInControl(Combo, UNIT_TYPE_ENTHALPY)
     End Sub
     Friend Sub Load_HeatFlux_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 14)
+        LoadUnitsInControl(Combo, UNIT_TYPE_HEAT_FLUX)
     End Sub
     Friend Sub Load_Length_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 0)
+        LoadUnitsInControl(Combo, UNIT_TYPE_LENGTH)
     End Sub
     Friend Sub Load_MassFlowRate_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 5)
+        LoadUnitsInControl(Combo, UNIT_TYPE_FLOW_RATE_MASS)
     End Sub
     Friend Sub Load_Monetary_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 20)
+        LoadUnitsInControl(Combo, UNIT_TYPE_CURRENCY)
     End Sub
     Friend Sub Load_Percent_Units(Combo As AFTComboBox, Optional ByVal PercentOnly As Boolean = False)
         If Not PercentOnly Then
-            LoadUnitsInControl(Combo, 22)
+            LoadUnitsInControl(Combo, UNIT_TYPE_PERCENT)
             Return
         End If
         With Combo
             .BindStart()
             ' The single "Percent" entry still carries its real index in family 22, so callers
             ' read the same item data as for a full list.
-            .AFTListAdd("Percent", GetUnitIndex(22, "Percent"))
+            .AFTListAdd("Percent", GetUnitIndex(UNIT_TYPE_PERCENT, "Percent"))
             .BindEnd()
             .SelectedIndex = 0
         End With
     End Sub
     Friend Sub Load_Pressure_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 6)
+        LoadUnitsInControl(Combo, UNIT_TYPE_PRESSURE)
     End Sub
     Friend Sub Load_Kinematic_Viscosity_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 26)
+        LoadUnitsInControl(Combo, UNIT_TYPE_KINE_VISC)
     End Sub
     Friend Sub Load_SurfaceTension_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 27)
+        LoadUnitsInControl(Combo, UNIT_TYPE_SURFAC_TENS)
     End Sub
     Friend Sub Load_PressureDifferential_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 11)
+        LoadUnitsInControl(Combo, UNIT_TYPE_PRES_DIFF)
     End Sub
     Friend Sub Load_PressureGradient_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 13)
+        LoadUnitsInControl(Combo, UNIT_TYPE_DP_DL)
     End Sub
     Friend Sub Load_Resistance_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 18)
+        LoadUnitsInControl(Combo, UNIT_TYPE_RESIST_COEFF)
     End Sub
 
     Friend Sub Load_SpecificHeat_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 16)
+        LoadUnitsInControl(Combo, UNIT_TYPE_SPEC_HEAT)
     End Sub
 
     Friend Sub Load_Temperature_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 7)
+        LoadUnitsInControl(Combo, UNIT_TYPE_TEMPERATURE)
     End Sub
 
     Friend Sub Load_TemperatureDiff_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 30)
+        LoadUnitsInControl(Combo, UNIT_TYPE_TEMP_DIFF)
     End Sub
     Friend Sub Load_ThermalResistance_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 23)
+        LoadUnitsInControl(Combo, UNIT_TYPE_THERM_RES)
     End Sub
     Friend Sub Load_Velocity_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 3)
+        LoadUnitsInControl(Combo, UNIT_TYPE_VELOCITY)
     End Sub
     Friend Sub Load_Viscosity_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 19)
+        LoadUnitsInControl(Combo, UNIT_TYPE_VISCOSITY)
     End Sub
     Friend Sub Load_Volume_Units(Combo As ComboBox)
-        LoadUnitsInControl(Combo, 2)
+        LoadUnitsInControl(Combo, UNIT_TYPE_VOLUME)
     End Sub
     Friend Sub Load_VolumetricFlowRate_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 4)
+        LoadUnitsInControl(Combo, UNIT_TYPE_FLOW_RATE_VOL)
     End Sub
     Friend Sub Load_PressureAbsolute_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 12)
+        LoadUnitsInControl(Combo, UNIT_TYPE_PRES_ABS)
     End Sub
     Friend Sub Load_SpecificVolume_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 25)
+        LoadUnitsInControl(Combo, UNIT_TYPE_SPECIFIC_VOLUME)
     End Sub
     Friend Sub Load_Beta_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 28)
+        LoadUnitsInControl(Combo, UNIT_TYPE_BETA)
     End Sub
     Friend Sub Load_WeightPerLength_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 31)
+        LoadUnitsInControl(Combo, UNIT_TYPE_WT_PER_LENGTH)
     End Sub
     Friend Sub Load_Time_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 24)
+        LoadUnitsInControl(Combo, UNIT_TYPE_TIME)
     End Sub
     Friend Sub Load_Energy_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 33)
+        LoadUnitsInControl(Combo, UNIT_TYPE_ENERGY)
     End Sub
     Friend Sub Load_Mass_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 32)
+        LoadUnitsInControl(Combo, UNIT_TYPE_MASS)
     End Sub
     Friend Sub Load_HeadGradient_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 34)
+        LoadUnitsInControl(Combo, UNIT_TYPE_HEAD_GRADIENT)
     End Sub
     Friend Sub Load_Cv_Units(Combo As Control)
-        LoadUnitsInControl(Combo, 35)
+        LoadUnitsInControl(Combo, UNIT_TYPE_VALVE_CV)
     End Sub
 
     Friend Sub LoadUnitsInControl(LocalList As Control, UnitType As Integer)
