@@ -10,7 +10,7 @@ Partial Module Common
 
     ''' <summary>Whether the English units are the default (unit system 0 both or 1 English; 2 is metric).</summary>
     Friend Function IsEnglishDefaultUnits() As Boolean
-        Return ParameterData.UnitSystem <> 2
+        Return ParameterData.UnitSystem <> unitsystemEnum.unitsystemMetric
     End Function
 
     ''' <summary>Notes in the trace log that the calling routine met an unexpected state.</summary>

@@ -26,8 +26,8 @@ Partial Module Units
     ''' <summary>The factor that turns a value in Units into 1/sec, e.g. 60 1/min is 1 1/sec.</summary>
     Friend Function Convert_To_inverseseconds(ByVal Units As String) As Double
         Select Case Trim(Units)
-            Case "1/min" : Return 1 / 60
-            Case "1/hr" : Return 1 / 3600
+            Case "1/min" : Return 1 / MIN_TO_SEC
+            Case "1/hr" : Return 1 / HR_TO_SEC
             Case Else : Return 1
         End Select
     End Function
