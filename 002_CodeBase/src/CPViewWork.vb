@@ -1497,8 +1497,7 @@ Friend Module CPViewWork
     Dim FluidType As Fluid.FluidTypes = MainForm.FluidType
 
     If FluidType = 0 Then
-      Dim str As String = "You must first select a fluid before calculating properties."
-      MsgBox(str, MsgBoxStyle.Information, AFTAppName)
+      MsgBox("You must first select a fluid before calculating properties.", MsgBoxStyle.Information, AFTAppName)
       Return False
     End If
 

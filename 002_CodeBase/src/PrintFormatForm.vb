@@ -283,8 +283,7 @@ ErrExit:
                     FontItalic = .Font.Italic
                     ShowFont()
                 Case Else
-                    Dim ErrMsg As String = "An error occurred while retrieving your font."
-                    MsgBox(ErrMsg, MsgBoxStyle.Critical, AFTAppName)
+                    MsgBox("An error occurred while retrieving your font.", MsgBoxStyle.Critical, AFTAppName)
             End Select
         End With
 

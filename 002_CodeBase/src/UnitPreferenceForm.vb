@@ -251,8 +251,7 @@ Public Class UnitPreferenceForm
                     Exit Sub
                 Case Windows.Forms.DialogResult.OK
                 Case Else
-                    Dim message As String = "An error occurred while saving your preferences."
-                    MsgBox(message, vbCritical, AFTAppName)
+                    MsgBox("An error occurred while saving your preferences.", vbCritical, AFTAppName)
                     Exit Sub
             End Select
         End With
@@ -437,8 +436,7 @@ Public Class UnitPreferenceForm
             Exit Sub
         End If
 
-        Dim msg As String = "Could not find user defaults."
-        MsgBox(msg, vbExclamation, AFTAppName)
+        MsgBox("Could not find user defaults.", vbExclamation, AFTAppName)
     End Sub
     Private Sub CheckAndSetUnits(ByVal units As String, ByVal familyType As Integer, ByVal lastUsed As String, ByVal flag As Integer)
         Dim unitIndex As Integer
