@@ -199,9 +199,9 @@ Friend Module CPViewWork
   Friend Function MixString(Optional includeBasis As Boolean = True) As String
     If includeBasis = True Then
       Select Case MixtureBasis
-        Case 1
+        Case DB_FLUID_FRACTION_MASS
           Return "(mixture by mass fraction)"
-        Case 2
+        Case DB_FLUID_FRACTION_MOLE
           Return "(mixture by mole fraction)"
       End Select
     End If
@@ -908,7 +908,7 @@ Friend Module CPViewWork
     Dim i As Integer
     Dim inputmode As inputmodeEnum = MainForm.InputMode
     Dim index As Integer = -1
-    If inputmode = 0 Then
+    If inputmode = inputmodeEnum.inputmodeSingle Then
       index = 0
     Else
       index = 1
@@ -973,7 +973,7 @@ Friend Module CPViewWork
     ' rows and each point or range step gets its own column; otherwise the layout is transposed.
     For i = 1 To OutputData.ShownParameters.Length - 1
       Dim propertyindex As Integer = OutputData.ShownParameters(i).PropertyIndex
-      If rowcol = 0 Then
+      If rowcol = rowcolEnum.rowcolColData Then
         RowIndex = i
         ColIndex = RangeSetNum
       Else
@@ -1000,7 +1000,7 @@ Friend Module CPViewWork
       AFTCalcSpecialProps(quality_value, LDB_Fluid)
       For i = 1 To OutputData.ShownParameters.Length - 1
         Dim propertyindex As Integer = OutputData.ShownParameters(i).PropertyIndex
-        If rowcol = 0 Then
+        If rowcol = rowcolEnum.rowcolColData Then
           RowIndex = i
           ColIndex = RangeSetNum
         Else
@@ -1161,7 +1161,7 @@ Friend Module CPViewWork
     For i = 1 To OutputData.ShownParameters.Length - 1
       Dim propertyindex As Integer = OutputData.ShownParameters(i).PropertyIndex
       ' RowColOrder(1) is the same entry CalcOutputProps uses for any input mode other than 0.
-      If OutputData.RowColOrder(1) = 0 Then
+      If OutputData.RowColOrder(1) = rowcolEnum.rowcolColData Then
         If PropOutputParams(propertyindex).TextOnlyOutput = True Then
           ResultsMatrix(i, 3) = GetSpecialOutputFlags(3, False)
         Else
@@ -1496,7 +1496,7 @@ Friend Module CPViewWork
 
     Dim FluidType As Fluid.FluidTypes = MainForm.FluidType
 
-    If FluidType = 0 Then
+    If FluidType = Fluid.FluidTypes.None Then
       MsgBox("You must first select a fluid before calculating properties.", MsgBoxStyle.Information, AFTAppName)
       Return False
     End If

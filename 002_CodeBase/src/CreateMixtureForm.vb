@@ -657,12 +657,12 @@ Friend Class CreateMixtureForm
         ' Accepts the word or its number: 1 or "Mass", 2 or "Mole". Comparison is case-insensitive
         ' under Option Compare Text. Any other value leaves the current basis unchanged.
         If OFDImportMixtureBasis = "Mass" OrElse (Integer.TryParse(OFDImportMixtureBasis, GetInt) AndAlso GetInt = 1) Then
-            MixtureBasis = 1
+            MixtureBasis = DB_FLUID_FRACTION_MASS
             OPT_MixtureBasis_Mass.Checked = True
             GRD_Composition.Item(2, 0).Value = "Mass Fraction (%)"
             LBL_Fraction.Text = "Mass &Fraction:"
         ElseIf OFDImportMixtureBasis = "Mole" OrElse (Integer.TryParse(OFDImportMixtureBasis, GetInt) AndAlso GetInt = 2) Then
-            MixtureBasis = 2
+            MixtureBasis = DB_FLUID_FRACTION_MOLE
             OPT_MixtureBasis_Mole.Checked = True
             GRD_Composition.Item(2, 0).Value = "Mole Fraction (%)"
             LBL_Fraction.Text = "Mole &Fraction:"
@@ -826,9 +826,9 @@ Friend Class CreateMixtureForm
                 End If
 
                 If OPT_MixtureBasis_Mass.Checked Then
-                    MixtureBasis = 1
+                    MixtureBasis = DB_FLUID_FRACTION_MASS
                 Else
-                    MixtureBasis = 2
+                    MixtureBasis = DB_FLUID_FRACTION_MOLE
                 End If
 
                 With TempMixFluid

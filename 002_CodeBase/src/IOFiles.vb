@@ -1155,7 +1155,7 @@ ReadOutputPrefErr:
         MainForm.InputMode = CInt(inputString)
 
         'Get Input Basis.
-        MixtureBasis = 1
+        MixtureBasis = DB_FLUID_FRACTION_MASS
         GetInputLine("Mixture Basis", currentLine, inputString, ErrLocation)
         ' MixtureBasis defaults to 1. A missing key is not reported, because its error is cleared.
         If Len(ErrLocation) = 0 Then

@@ -77,7 +77,7 @@ Friend Class UnitChangeForm
 
         ' InputMode picks which of the two layout settings (index 0 or 1) is used for order, short
         ' names and header wrapping.
-        If MainForm.InputMode = 0 Then
+        If MainForm.InputMode = inputmodeEnum.inputmodeSingle Then
             CurCol = 0
         Else
             CurCol = 1

@@ -83,7 +83,7 @@ Public Class UnitPreferenceForm
     Private Sub BTN_AppDefaults_Click(sender As System.Object, e As System.EventArgs) Handles BTN_AppDefaults.Click
         If EXE_Mode Then On Error Resume Next
 
-        ParameterData.UnitSystem = 0
+        ParameterData.UnitSystem = unitsystemEnum.unitsystemBoth
         OPT_UnitSystem0.Checked = True 'Both English & Metric
 
         SetUpUnitArray()
