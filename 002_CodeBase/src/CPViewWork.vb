@@ -1049,7 +1049,7 @@ Friend Module CPViewWork
   Private Function GetResultsInUserUnits(ByVal PropertyValue As Double, ByVal PropertyType As propertyEnum, ByVal PropertyUnits As String) As Double
     ' Results below the flag threshold are flag values and are returned unconverted, so a flag is
     ' never scaled into a number that looks like a real result.
-    If PropertyValue < GetSpecialOutputFlags(0, False) Then Return PropertyValue
+    If PropertyValue < GetSpecialOutputFlags(OutputType.Generic, False) Then Return PropertyValue
     Select Case PropertyType
       Case propertyEnum.propertyPressure, propertyEnum.propertyBulkModulus, propertyEnum.propertyVaporPressure, propertyEnum.propertyCriticalPressure
         Return ConvertPressure(PropertyValue, "", PropertyUnits)
@@ -1165,7 +1165,7 @@ Friend Module CPViewWork
         If PropOutputParams(propertyindex).TextOnlyOutput = True Then
           ResultsMatrix(i, 3) = GetSpecialOutputFlags(3, False)
         Else
-          If ResultsMatrix(i, 1) > GetSpecialOutputFlags(0, True) And ResultsMatrix(i, 2) > GetSpecialOutputFlags(0, True) Then
+          If ResultsMatrix(i, 1) > GetSpecialOutputFlags(OutputType.Generic, True) And ResultsMatrix(i, 2) > GetSpecialOutputFlags(OutputType.Generic, True) Then
             ResultsMatrix(i, 3) = ResultsMatrix(i, 2) - ResultsMatrix(i, 1)
           Else
             ResultsMatrix(i, 3) = GetSpecialOutputFlags(3, False)
@@ -1175,7 +1175,7 @@ Friend Module CPViewWork
         If PropOutputParams(propertyindex).TextOnlyOutput Then
           ResultsMatrix(3, i) = GetSpecialOutputFlags(3, False)
         Else
-          If ResultsMatrix(1, i) > GetSpecialOutputFlags(0, True) And ResultsMatrix(2, i) > GetSpecialOutputFlags(0, True) Then
+          If ResultsMatrix(1, i) > GetSpecialOutputFlags(OutputType.Generic, True) And ResultsMatrix(2, i) > GetSpecialOutputFlags(OutputType.Generic, True) Then
             ResultsMatrix(3, i) = ResultsMatrix(2, i) - ResultsMatrix(1, i)
           Else
             ResultsMatrix(3, i) = GetSpecialOutputFlags(3, False)
