@@ -2212,17 +2212,17 @@ Read_INI_Control_Err:
 
         'Open the control file...
         filenum = FreeFile()
-        controlPath = BuildFilePath("Control.aft", 8, 0)
+        controlPath = BuildFilePath("Control.aft", APP_DATA_DIR, 0)
         'If that doesn't exist, look in the other search path.
         If Not FileExists(controlPath) Then
-            controlPath = BuildFilePath("Control.aft", 1, 0)
+            controlPath = BuildFilePath("Control.aft", APP_DIR, 0)
         End If
 
         'File doesn't exist...create it...
         If Not FileExists(controlPath) Then
             ' If neither location has the file, an empty one is created in search location 1 so
             ' the profile write has a file to update.
-            controlPath = BuildFilePath("Control.aft", 1, 0)
+            controlPath = BuildFilePath("Control.aft", APP_DIR, 0)
             FileOpen(filenum, controlPath, OpenMode.Output)
             FileClose(filenum)
         End If
