@@ -34,7 +34,7 @@ Friend Module CPViewWork
     Dim strFullPath As String
     Dim strTempPath As String
     Dim blnOK As Boolean
-    With PathObj(4)    'path type
+    With PathObj(gTorneviaPath)    'path type
       strFullPath = .FileName
       strPrompt = "The Tornevia data files were not found. Would you like to browse to where they are located?"
       intMsgVal = MsgBox(strPrompt, MsgBoxStyle.Critical Or MsgBoxStyle.YesNo, AFTAppName)
@@ -64,7 +64,7 @@ Friend Module CPViewWork
 
         If blnOK = False And strTempPath <> "" Then
           Dim strMsg As String
-          With PathObj(4)
+          With PathObj(gTorneviaPath)
             ' FullPathString is a comma-separated list, and the new path is added at the end.
             If Len(.FullPathString) > 0 Then
               .FullPathString = .FullPathString & ", " & Trim(strTempPath)
@@ -199,9 +199,9 @@ Friend Module CPViewWork
   Friend Function MixString(Optional includeBasis As Boolean = True) As String
     If includeBasis = True Then
       Select Case MixtureBasis
-        Case 1
+        Case DB_FLUID_FRACTION_MASS
           Return "(mixture by mass fraction)"
-        Case 2
+        Case DB_FLUID_FRACTION_MOLE
           Return "(mixture by mole fraction)"
       End Select
     End If
@@ -908,7 +908,7 @@ Friend Module CPViewWork
     Dim i As Integer
     Dim inputmode As inputmodeEnum = MainForm.InputMode
     Dim index As Integer = -1
-    If inputmode = 0 Then
+    If inputmode = inputmodeEnum.inputmodeSingle Then
       index = 0
     Else
       index = 1
@@ -973,7 +973,7 @@ Friend Module CPViewWork
     ' rows and each point or range step gets its own column; otherwise the layout is transposed.
     For i = 1 To OutputData.ShownParameters.Length - 1
       Dim propertyindex As Integer = OutputData.ShownParameters(i).PropertyIndex
-      If rowcol = 0 Then
+      If rowcol = rowcolEnum.rowcolColData Then
         RowIndex = i
         ColIndex = RangeSetNum
       Else
@@ -1000,7 +1000,7 @@ Friend Module CPViewWork
       AFTCalcSpecialProps(quality_value, LDB_Fluid)
       For i = 1 To OutputData.ShownParameters.Length - 1
         Dim propertyindex As Integer = OutputData.ShownParameters(i).PropertyIndex
-        If rowcol = 0 Then
+        If rowcol = rowcolEnum.rowcolColData Then
           RowIndex = i
           ColIndex = RangeSetNum
         Else
@@ -1049,7 +1049,7 @@ Friend Module CPViewWork
   Private Function GetResultsInUserUnits(ByVal PropertyValue As Double, ByVal PropertyType As propertyEnum, ByVal PropertyUnits As String) As Double
     ' Results below the flag threshold are flag values and are returned unconverted, so a flag is
     ' never scaled into a number that looks like a real result.
-    If PropertyValue < GetSpecialOutputFlags(0, False) Then Return PropertyValue
+    If PropertyValue < GetSpecialOutputFlags(OutputType.Generic, False) Then Return PropertyValue
     Select Case PropertyType
       Case propertyEnum.propertyPressure, propertyEnum.propertyBulkModulus, propertyEnum.propertyVaporPressure, propertyEnum.propertyCriticalPressure
         Return ConvertPressure(PropertyValue, "", PropertyUnits)
@@ -1161,11 +1161,11 @@ Friend Module CPViewWork
     For i = 1 To OutputData.ShownParameters.Length - 1
       Dim propertyindex As Integer = OutputData.ShownParameters(i).PropertyIndex
       ' RowColOrder(1) is the same entry CalcOutputProps uses for any input mode other than 0.
-      If OutputData.RowColOrder(1) = 0 Then
+      If OutputData.RowColOrder(1) = rowcolEnum.rowcolColData Then
         If PropOutputParams(propertyindex).TextOnlyOutput = True Then
           ResultsMatrix(i, 3) = GetSpecialOutputFlags(3, False)
         Else
-          If ResultsMatrix(i, 1) > GetSpecialOutputFlags(0, True) And ResultsMatrix(i, 2) > GetSpecialOutputFlags(0, True) Then
+          If ResultsMatrix(i, 1) > GetSpecialOutputFlags(OutputType.Generic, True) And ResultsMatrix(i, 2) > GetSpecialOutputFlags(OutputType.Generic, True) Then
             ResultsMatrix(i, 3) = ResultsMatrix(i, 2) - ResultsMatrix(i, 1)
           Else
             ResultsMatrix(i, 3) = GetSpecialOutputFlags(3, False)
@@ -1175,7 +1175,7 @@ Friend Module CPViewWork
         If PropOutputParams(propertyindex).TextOnlyOutput Then
           ResultsMatrix(3, i) = GetSpecialOutputFlags(3, False)
         Else
-          If ResultsMatrix(1, i) > GetSpecialOutputFlags(0, True) And ResultsMatrix(2, i) > GetSpecialOutputFlags(0, True) Then
+          If ResultsMatrix(1, i) > GetSpecialOutputFlags(OutputType.Generic, True) And ResultsMatrix(2, i) > GetSpecialOutputFlags(OutputType.Generic, True) Then
             ResultsMatrix(3, i) = ResultsMatrix(2, i) - ResultsMatrix(1, i)
           Else
             ResultsMatrix(3, i) = GetSpecialOutputFlags(3, False)
@@ -1496,9 +1496,8 @@ Friend Module CPViewWork
 
     Dim FluidType As Fluid.FluidTypes = MainForm.FluidType
 
-    If FluidType = 0 Then
-      Dim str As String = "You must first select a fluid before calculating properties."
-      MsgBox(str, MsgBoxStyle.Information, AFTAppName)
+    If FluidType = Fluid.FluidTypes.None Then
+      MsgBox("You must first select a fluid before calculating properties.", MsgBoxStyle.Information, AFTAppName)
       Return False
     End If
 
@@ -1787,7 +1786,7 @@ Friend Module CPViewWork
         Call TreeNodeClicked(thisTreeNode)
       End If
 
-      .TemperatureUnits = ParameterData.PreferredUnits(7)
+      .TemperatureUnits = ParameterData.PreferredUnits(UNIT_TYPE_TEMPERATURE)
     End With 'WorkingFluidObj
 
   End Sub

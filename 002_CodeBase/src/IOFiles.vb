@@ -31,7 +31,7 @@ Module IOFiles
         ' the result. The close also runs when the open failed.
         On Error Resume Next
 
-        pathName = BuildFilePath("support.fil", 1, 0)
+        pathName = BuildFilePath("support.fil", APP_DIR, 0)
         fileNum = FreeFile()
         FileOpen(fileNum, pathName, OpenMode.Input)
 
@@ -390,7 +390,7 @@ InPropErr:
 
         ' Every INI writer in this module uses this same temporary file name, so two of them must
         ' not run at once.
-        tempFileName = BuildFilePath("fthmtemp.fil", 8, 0)
+        tempFileName = BuildFilePath("fthmtemp.fil", APP_DATA_DIR, 0)
         outfileNum = FreeFile()
         FileOpen(outfileNum, tempFileName, OpenMode.Output)
 
@@ -1155,7 +1155,7 @@ ReadOutputPrefErr:
         MainForm.InputMode = CInt(inputString)
 
         'Get Input Basis.
-        MixtureBasis = 1
+        MixtureBasis = DB_FLUID_FRACTION_MASS
         GetInputLine("Mixture Basis", currentLine, inputString, ErrLocation)
         ' MixtureBasis defaults to 1. A missing key is not reported, because its error is cleared.
         If Len(ErrLocation) = 0 Then
@@ -1217,7 +1217,7 @@ ReadOutputPrefErr:
         On Error GoTo Write_INI_UnitPrefErr
 
 
-        tempFileName = BuildFilePath("fthmtemp.fil", 8, 0)
+        tempFileName = BuildFilePath("fthmtemp.fil", APP_DATA_DIR, 0)
         outfileNum = FreeFile()
         FileOpen(outfileNum, tempFileName, OpenMode.Output)
 
@@ -1617,7 +1617,7 @@ Read_INI_UnitPref_Err:
 
         On Error GoTo Write_INI_LastFilesErr
 
-        tempFileName = BuildFilePath("fthmtemp.fil", 8, 0)
+        tempFileName = BuildFilePath("fthmtemp.fil", APP_DATA_DIR, 0)
         outfileNum = FreeFile()
         FileOpen(outfileNum, tempFileName, OpenMode.Output)
 
@@ -1743,7 +1743,7 @@ Write_INI_LastFilesErr:
 
         On Error GoTo Write_INI_OutputPrefErr
 
-        tempFileName = BuildFilePath("fthmtemp.fil", 8, 0)
+        tempFileName = BuildFilePath("fthmtemp.fil", APP_DATA_DIR, 0)
         outfileNum = FreeFile()
         FileOpen(outfileNum, tempFileName, OpenMode.Output)
 
@@ -2212,17 +2212,17 @@ Read_INI_Control_Err:
 
         'Open the control file...
         filenum = FreeFile()
-        controlPath = BuildFilePath("Control.aft", 8, 0)
+        controlPath = BuildFilePath("Control.aft", APP_DATA_DIR, 0)
         'If that doesn't exist, look in the other search path.
         If Not FileExists(controlPath) Then
-            controlPath = BuildFilePath("Control.aft", 1, 0)
+            controlPath = BuildFilePath("Control.aft", APP_DIR, 0)
         End If
 
         'File doesn't exist...create it...
         If Not FileExists(controlPath) Then
             ' If neither location has the file, an empty one is created in search location 1 so
             ' the profile write has a file to update.
-            controlPath = BuildFilePath("Control.aft", 1, 0)
+            controlPath = BuildFilePath("Control.aft", APP_DIR, 0)
             FileOpen(filenum, controlPath, OpenMode.Output)
             FileClose(filenum)
         End If
@@ -2541,7 +2541,7 @@ BuildFileOpenErr:
 
         On Error GoTo Write_INI_RecentFluidsErr
 
-        tempFileName = BuildFilePath("fthmtemp.fil", 8, 0)
+        tempFileName = BuildFilePath("fthmtemp.fil", APP_DATA_DIR, 0)
         newFileNum = FreeFile()
         FileOpen(newFileNum, tempFileName, OpenMode.Output)
 
