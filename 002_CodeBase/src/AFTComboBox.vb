@@ -35,30 +35,30 @@ Friend Class AFTComboBoxCustomDraw
 
                 If Mousedover Then
 
-                    ButtonRenderer.DrawButton(Me.CreateGraphics, New Rectangle(Me.ClientRectangle.X - 1, Me.ClientRectangle.Y - 1, Me.ClientRectangle.Width + 2, Me.ClientRectangle.Height + 2), System.Windows.Forms.VisualStyles.PushButtonState.Hot)
+                    ButtonRenderer.DrawButton(e.Graphics, New Rectangle(Me.ClientRectangle.X - 1, Me.ClientRectangle.Y - 1, Me.ClientRectangle.Width + 2, Me.ClientRectangle.Height + 2), System.Windows.Forms.VisualStyles.PushButtonState.Hot)
 
-                    ComboBoxRenderer.DrawDropDownButton(Me.CreateGraphics, New Rectangle(Me.ClientRectangle.Width - 18, Me.ClientRectangle.Y, 18, Me.ClientRectangle.Height), System.Windows.Forms.VisualStyles.ComboBoxState.Hot)
+                    ComboBoxRenderer.DrawDropDownButton(e.Graphics, New Rectangle(Me.ClientRectangle.Width - 18, Me.ClientRectangle.Y, 18, Me.ClientRectangle.Height), System.Windows.Forms.VisualStyles.ComboBoxState.Hot)
 
                 Else
 
-                    ButtonRenderer.DrawButton(Me.CreateGraphics, New Rectangle(Me.ClientRectangle.X - 1, Me.ClientRectangle.Y - 1, Me.ClientRectangle.Width + 2, Me.ClientRectangle.Height + 2), System.Windows.Forms.VisualStyles.PushButtonState.Pressed)
+                    ButtonRenderer.DrawButton(e.Graphics, New Rectangle(Me.ClientRectangle.X - 1, Me.ClientRectangle.Y - 1, Me.ClientRectangle.Width + 2, Me.ClientRectangle.Height + 2), System.Windows.Forms.VisualStyles.PushButtonState.Pressed)
 
-                    ComboBoxRenderer.DrawDropDownButton(Me.CreateGraphics, New Rectangle(Me.ClientRectangle.Width - 18, Me.ClientRectangle.Y, 18, Me.ClientRectangle.Height), System.Windows.Forms.VisualStyles.ComboBoxState.Pressed)
+                    ComboBoxRenderer.DrawDropDownButton(e.Graphics, New Rectangle(Me.ClientRectangle.Width - 18, Me.ClientRectangle.Y, 18, Me.ClientRectangle.Height), System.Windows.Forms.VisualStyles.ComboBoxState.Pressed)
 
                 End If
 
             Else
                 If Mousedover Then
 
-                    ButtonRenderer.DrawButton(Me.CreateGraphics, New Rectangle(Me.ClientRectangle.X - 1, Me.ClientRectangle.Y - 1, Me.ClientRectangle.Width + 2, Me.ClientRectangle.Height + 2), System.Windows.Forms.VisualStyles.PushButtonState.Hot)
+                    ButtonRenderer.DrawButton(e.Graphics, New Rectangle(Me.ClientRectangle.X - 1, Me.ClientRectangle.Y - 1, Me.ClientRectangle.Width + 2, Me.ClientRectangle.Height + 2), System.Windows.Forms.VisualStyles.PushButtonState.Hot)
 
-                    ComboBoxRenderer.DrawDropDownButton(Me.CreateGraphics, New Rectangle(Me.ClientRectangle.Width - 18, Me.ClientRectangle.Y, 18, Me.ClientRectangle.Height), System.Windows.Forms.VisualStyles.ComboBoxState.Hot)
+                    ComboBoxRenderer.DrawDropDownButton(e.Graphics, New Rectangle(Me.ClientRectangle.Width - 18, Me.ClientRectangle.Y, 18, Me.ClientRectangle.Height), System.Windows.Forms.VisualStyles.ComboBoxState.Hot)
 
                 Else
 
-                    ButtonRenderer.DrawButton(Me.CreateGraphics, New Rectangle(Me.ClientRectangle.X - 1, Me.ClientRectangle.Y - 1, Me.ClientRectangle.Width + 2, Me.ClientRectangle.Height + 2), System.Windows.Forms.VisualStyles.PushButtonState.Normal)
+                    ButtonRenderer.DrawButton(e.Graphics, New Rectangle(Me.ClientRectangle.X - 1, Me.ClientRectangle.Y - 1, Me.ClientRectangle.Width + 2, Me.ClientRectangle.Height + 2), System.Windows.Forms.VisualStyles.PushButtonState.Normal)
 
-                    ComboBoxRenderer.DrawDropDownButton(Me.CreateGraphics, New Rectangle(Me.ClientRectangle.Width - 18, Me.ClientRectangle.Y, 18, Me.ClientRectangle.Height), System.Windows.Forms.VisualStyles.ComboBoxState.Normal)
+                    ComboBoxRenderer.DrawDropDownButton(e.Graphics, New Rectangle(Me.ClientRectangle.Width - 18, Me.ClientRectangle.Y, 18, Me.ClientRectangle.Height), System.Windows.Forms.VisualStyles.ComboBoxState.Normal)
 
                 End If
             End If
