@@ -21,8 +21,8 @@ Friend Class AboutForm
 
         Me.PIC_AppIcon.Image = My.Resources.TorneviaIcon_PNG
 
-        ' AppVersion is indexed by character, so it needs at least six characters: "ab1234" shows
-        ' as "1.2.34".
+        ' AppVersion is indexed by character: the application number, two version digits, the
+        ' minor digit and the build, so "120301204" shows as "3.0.1204", as on the splash screen.
         Me.LBL_AppTitle.Text = AFTAppName & " " & AppVersion(3) _
             & "." & AppVersion(4) & "." & AppVersion.Substring(5) _
             & " " & VersionDate
@@ -49,7 +49,8 @@ Friend Class AboutForm
         ' Display system information as inquired by user
         Try
             ' If the tool cannot start, the user gets a message instead of an unhandled exception.
-            System.Diagnostics.Process.Start("MSINFO32.EXE")
+            Using proc As System.Diagnostics.Process = System.Diagnostics.Process.Start("MSINFO32.EXE")
+            End Using
         Catch
             MsgBox("Failed to load system information.", vbInformation, AFTAppName)
         End Try
