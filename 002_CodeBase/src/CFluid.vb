@@ -245,8 +245,8 @@ Public Class CFluid
         GetIntegerData(dataString, iPos, Separator, NumFluids, nData)
 
         ' A record takes the single-fluid path only when its mixture number is 0 and its count is
-        ' 1. Any other record, including one built by a new object whose mixture number is 1, is
-        ' read as a component list.
+        ' 1. Any other record is read as a component list; a one-entry list with no trailing
+        ' fraction type is then taken back as a single fluid.
         If ((NumFluids = 1) And (CPMixtureNumber = 0)) Then
             mvarCPNumFluidsInMixture = 0
             ' This first field is the component name, which repeats the top-level name and is
@@ -288,6 +288,12 @@ Public Class CFluid
             ' read is 0, the fraction type falls back to 1.
             If (nData = 0) Then
                 MixtureFractionType = iData
+            ElseIf (NumFluids = 1) Then
+                ' A single-fluid record has no fraction type; its one entry holds this fluid's
+                ' alias and IR.
+                FluidNameAlias = mvarCPMixture(0).FluidNameAlias
+                CPFluidIR = mvarCPMixture(0).FluidIR
+                ClearAllMixtures()
             End If
             If Not (nData = 0) Or (Me.MixtureFractionType = 0) Then
                 MixtureFractionType = 1
