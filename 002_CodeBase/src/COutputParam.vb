@@ -27,7 +27,7 @@ Public Class COutputParam
     Private mOutputCtrlNameEnglish As String 'Used to provide a consistent internal error/log file outpuCtrlName
     Private mHeaderTextENGLISH As String    'Used to provide a consistent internal error/log file header text
     Private mVRTextENGLISH As String    'Used to provide a consistent internal error/log file variable report text
-    Private mUsesUnits As String ' uses_units
+    Private mUsesUnits As Boolean ' uses_units
     Private mUnits As String
     Private mUnitType As Integer  'unit type number, see UnitsConv_dll
     Private mTempUnits As String 'Temperary place to hold units
@@ -281,7 +281,7 @@ Public Class COutputParam
 
             ' Also excludes a zero-length Units string, which HeaderText and HeaderText1Line do
             ' not check.
-            If UsesUnits AndAlso Units.Length > 0 AndAlso Units <> EMPTY_VALUE Then
+            If UsesUnits AndAlso Len(Units) > 0 AndAlso Units <> EMPTY_VALUE Then
                 HeaderText2LineFeeds = vbCrLf & mvarHeaderText & vbCrLf & "(" & Units & ")"
             Else
                 HeaderText2LineFeeds = vbCrLf & mvarHeaderText
