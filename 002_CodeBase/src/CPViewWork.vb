@@ -318,7 +318,7 @@ Friend Module CPViewWork
         Var1Calc(key_prop_value(2), 0, -1)
         prop_value(2) = AFTGetPropertyResults(KnownStateType, i8, False)
         currentpropvalue = prop_value(2)
-      Loop While (k8 <= icount) AndAlso ((Math.Abs((KnownValue - currentpropvalue) / KnownValue) >= delta_key_prop) Or _
+      Loop While (k8 <= icount) AndAlso ((KnownValue <> 0 AndAlso Math.Abs((KnownValue - currentpropvalue) / KnownValue) >= delta_key_prop) Or _
                                      (Math.Abs((key_param_value_prev - currentkeyvalue) / key_param_value_prev) >= delta_key_prop))
       If k8 > icount Then
         'iteration did not converge
@@ -536,7 +536,7 @@ Friend Module CPViewWork
         currentpropvalue = prop_value(2)
 
       Loop While ((k5 <= icount) AndAlso _
-                   ((Math.Abs((KnownValue - currentpropvalue) / KnownValue) >= delta_key_prop) Or _
+                   ((KnownValue <> 0 AndAlso Math.Abs((KnownValue - currentpropvalue) / KnownValue) >= delta_key_prop) Or _
                      (Math.Abs((key_param_value_prev - currentkeyvalue) / key_param_value_prev) >= delta_key_prop)))
       If k5 >= icount Then
         ErrorFlag = -1
@@ -733,7 +733,7 @@ Friend Module CPViewWork
         prop_value(2) = AFTGetPropertyResults(KnownStateType, i4, False)
         currentpropvalue = prop_value(2)
       Loop While ((k4 <= icount) AndAlso _
-                  ((Math.Abs((KnownValue - currentpropvalue) / KnownValue) >= delta_key_prop) Or _
+                  ((KnownValue <> 0 AndAlso Math.Abs((KnownValue - currentpropvalue) / KnownValue) >= delta_key_prop) Or _
                    (Math.Abs((key_param_value_prev - currentkeyvalue) / key_param_value_prev) >= delta_key_prop)))
       If k4 >= icount Then
         ErrorFlag = -1
@@ -822,7 +822,7 @@ Friend Module CPViewWork
         currentpropvalue = key_prop_value(2)
 
       Loop While (k4 <= icount) AndAlso _
-            ((Math.Abs((KnownValue - currentpropvalue) / KnownValue) >= delta_key_prop) Or _
+            ((KnownValue <> 0 AndAlso Math.Abs((KnownValue - currentpropvalue) / KnownValue) >= delta_key_prop) Or _
              (Math.Abs((key_param_value_prev - currentkeyvalue) / key_param_value_prev) >= delta_key_prop))
       If k4 >= icount Then
         ErrorFlag = True
@@ -1074,7 +1074,7 @@ Friend Module CPViewWork
       Case propertyEnum.propertySurfaceTension
         Return PropertyValue * Convert_From_Dynes_p_cm(PropertyUnits)
       Case propertyEnum.propertyBeta
-        Return PropertyValue / ConvertTemperature(1.0#, "", ChangeBetaUnitsToTemperature(PropertyUnits), False)
+        Return PropertyValue / ConvertTemperature(1.0#, "", ChangeBetaUnitsToTemperature(PropertyUnits), True)
       Case propertyEnum.propertyTSuperSub
         Return PropertyValue * ConvertTemperature(1.0#, "", PropertyUnits, True)
       Case Else
@@ -1117,6 +1117,7 @@ Friend Module CPViewWork
                                        ByVal Property2Type As propertyEnum, ByVal Property2Value1 As Double, ByVal Property2Value2 As Double, ByVal Property2Units As String, _
                                        ByRef CancelOp As Boolean)
     CalculateOutput_SinglePoint(FluidType, Property1Type, Property1Value1, Property1Units, Property2Type, Property2Value1, Property2Units, CancelOp)
+    If CancelOp = True Then Return
     ' The engine is initialized again before the second point so no state from the first point
     ' carries over.
     If FluidType = Fluid.FluidTypes.Pure Then
