@@ -683,9 +683,9 @@ L0:
             JFM = 2
             Exit Sub
         End If
-        ' DN is floor(log10(DM) + 3). For example, DM = 50 gives 4.70, so DN = 4 and JFM = 3. A DN
+        ' DN is floor(3 - log10(DM)). For example, DM = 50 gives 1.30, so DN = 1 and JFM = 2. A DN
         ' outside 0..7 falls back to JFM = 1.
-        DN = Int(0.4342946 * Log(DM) + 3.0)
+        DN = Int(3.0 - 0.4342946 * Log(DM))
         If DN < 0 Or DN > 7 Then
             DN = 0.0#
         End If
@@ -900,7 +900,7 @@ L0:
 L3:
         'Polar liquid Kessler equation case
         ESTABLE()
-        If JZERO = JNP - 1 Then JZERO = JNP - 2
+        If JZERO > JNP - 3 Then JZERO = JNP - 3
         ESREAD("CP14.DTR")
         ESINTERP(V1L)
         ESREAD("CP15.DTR")
@@ -2799,6 +2799,11 @@ L0:
     Public Sub PROPMIXREAD()
         'Reads the critical constants used later by the vapor viscosity
         'and conductivity calculations.
+        ' CP21 is read on first use, by a polar fluid (category 16), the only kind that needs it;
+        ' a database without such fluids need not hold the file.
+        If Not TorneviaFileData.ContainsKey("CP21.DTR") Then
+            TorneviaFileData.Add("CP21.DTR", ReadDataFile("CP21.DTR", 4, GetType(Single)))
+        End If
         Dim Data = TorneviaFileData("CP21.DTR")
         ' The CP21 records for these fluids are numbered from IC16, 20 values per fluid.
         I1 = 20 * ((IR - IC16) - 1)
