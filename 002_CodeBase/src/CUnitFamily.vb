@@ -113,7 +113,9 @@ Friend Class CUnitFamily
         ReDim Preserve mvarUnitType(mvarNumUnits)
         'update Default index
         For I = 0 To 2
-            If mvarDefaultUnitIndex(I) > DeleteIndex Then
+            If mvarDefaultUnitIndex(I) = DeleteIndex Then
+                mvarDefaultUnitIndex(I) = 0
+            ElseIf mvarDefaultUnitIndex(I) > DeleteIndex Then
                 mvarDefaultUnitIndex(I) -= 1
             End If
         Next I
@@ -144,9 +146,9 @@ Friend Class CUnitFamily
         If EXE_Mode Then
             On Error Resume Next
         End If
-        OldDefaults(0) = mvarUnitType(mvarDefaultUnitIndex(0)).Name
-        OldDefaults(1) = mvarUnitType(mvarDefaultUnitIndex(1)).Name
-        OldDefaults(2) = mvarUnitType(mvarDefaultUnitIndex(2)).Name
+        OldDefaults(0) = Me.DefaultUnits(0)
+        OldDefaults(1) = Me.DefaultUnits(1)
+        OldDefaults(2) = Me.DefaultUnits(2)
         'delete custom units
 
         Num = 0
