@@ -417,7 +417,7 @@ Friend Class CreateMixtureForm
 
         SetupMixtureName()
 
-        Cursor.Current = Cursors.WaitCursor
+        Cursor.Current = Cursors.Default
         Loading = 0
     End Sub
 
@@ -546,7 +546,7 @@ Friend Class CreateMixtureForm
 
         ' Line layout: name, basis ("Mass" or "Mole"), fluid count, then name, IR and fraction for
         ' each fluid.
-        SFDExportMixture = TXT_NewMixtureName.Text & "," & SFDExportMassMole & "," & TempMixFluid.CPNumFluidsInMixture
+        SFDExportMixture = RemoveFluidComma(TXT_NewMixtureName.Text, ChrW(21)) & "," & SFDExportMassMole & "," & TempMixFluid.CPNumFluidsInMixture
 
         With TempMixFluid
             Dim i As Integer
@@ -640,6 +640,7 @@ Friend Class CreateMixtureForm
 
         FinNum = FreeFile()                                   'Read in mixture from file
         FileOpen(FinNum, FoutOFD.FileName, OpenMode.Input)
+        If Not EXE_Mode Then On Error GoTo ImportFileError
         OFDImportMixture = LineInput(FinNum)
         pStart = 1
         OFDImportFluidName = ""
@@ -675,6 +676,7 @@ Friend Class CreateMixtureForm
         For i = 1 To OFDImportNumberOfFluids
             OFDImportFluidName = ""
             GetStringData(OFDImportMixture, pStart, 0, OFDImportFluidName, GetStrg_FileError)
+            OFDImportFluidName = AddFluidComma(OFDImportFluidName)
             OFDImportFluidIR = 0
             GetIntegerData(OFDImportMixture, pStart, 0, OFDImportFluidIR, GetStrg_FileError)
             ' A fluid not found in the list by IR and name aborts the whole import and empties the
@@ -715,6 +717,11 @@ Friend Class CreateMixtureForm
         End If
 
         FileClose(FinNum)
+        Exit Sub
+
+ImportFileError:
+        FileClose(FinNum)
+        Throw Err.GetException()
     End Sub
 
     Private Sub BTN_RemoveComponent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTN_RemoveComponent.Click
@@ -799,6 +806,12 @@ Friend Class CreateMixtureForm
                 Dim MKey As String
                 Dim node As System.Windows.Forms.TreeNode 
                 
+                If LVW_AvailableFluids.SelectedItems.Count = 0 Then
+                    Cursor.Current = Cursors.Default
+                    Beep()
+                    Exit Sub
+                End If
+
                 i = 0
                 Do
                     Err.Number = 0
@@ -914,7 +927,7 @@ Friend Class CreateMixtureForm
                 initialColumn = .CurrentCell.ColumnIndex
 
                 ' Set fluid number to 1.
-                For i = 1 To .Rows.Count - 1
+                For i = 1 To .Rows.Count - 2
                     .CurrentCell = .Item(1, i)
                     If .CurrentCell.Value Is Nothing Then Exit For
                     fluidcount = fluidcount + 1
@@ -962,7 +975,8 @@ Friend Class CreateMixtureForm
         With GRD_Composition
             If .CurrentCell.Value Is Nothing OrElse _
                .CurrentCell.ColumnIndex = 0 OrElse _
-               .CurrentCell.RowIndex = 0 Then
+               .CurrentCell.RowIndex = 0 OrElse _
+               .CurrentCell.RowIndex >= .Rows.Count - 1 Then
                 Beep()
                 Exit Sub
             End If
@@ -1133,10 +1147,10 @@ Friend Class CreateMixtureForm
                 Dim res As Boolean = True
                 CheckParameterMagnitude(TXT_Check, "Mixture Fraction", 0.0#, 1, 100.0#, 0, res)
                 If Not res Then
-                    ' A rejected entry is overwritten with 1, and the handler returns before the
-                    ' total and TempMixFluid are updated.
+                    ' A rejected entry is overwritten with 1, and that value then goes into the
+                    ' total and TempMixFluid below.
                     .CurrentCell.Value = oldFraction
-                    Exit Sub
+                    newFraction = oldFraction
                 End If
             End If
 
