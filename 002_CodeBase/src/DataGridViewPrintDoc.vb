@@ -176,6 +176,8 @@ Class DataGridViewPrintDoc
         e.Graphics.DrawString(Text, Title, Brushes.Black, CurrentPoint)
         CurrentPoint.Y += e.Graphics.MeasureString(Text, Title).Height
 
+        Title.Dispose()
+
         Text = "Calculation performed on " & CurrentDate.ToLongDateString & " at " & CurrentDate.ToLongTimeString & "."
         Text += vbNewLine & "Application Version: " & AFTAppName & " " & AppVersion(3) & "." & AppVersion(4) & "." & AppVersion.Substring(5) & " " & VersionDate
         ' The input file line appears only when a project path is set.
@@ -274,6 +276,8 @@ Class DataGridViewPrintDoc
         e.Graphics.DrawString(Text, Title, Brushes.Black, CurrentPoint)
         CurrentPoint.Y += e.Graphics.MeasureString(Text, Title).Height
 
+        Title.Dispose()
+
         ' A quarter-line gap between the title and the grid.
         CurrentPoint.Y += e.Graphics.MeasureString("string", PageFont).Height / 4
         PrintedResults = True
@@ -371,8 +375,7 @@ Class DataGridViewPrintDoc
         Return True
     End Function
     Private Sub PrintGridColumnHeaders(ByVal e As PrintPageEventArgs, ByVal StartIndex As Integer, ByVal EndIndex As Integer)
-        ' Prints nothing for an empty or out-of-range block, such as when FindMaxColumn returned 0
-        ' or StartIndex - 1.
+        ' Prints nothing for an empty or out-of-range block, such as when FindMaxColumn returned 0.
         If StartIndex < 1 Then Exit Sub
         If StartIndex > EndIndex Then Exit Sub
         If EndIndex >= Grid.Columns.Count Then Exit Sub
@@ -429,6 +432,7 @@ Class DataGridViewPrintDoc
         Dim DrawRect As Rectangle = New Rectangle(Location.X, Location.Y, Cell.Size.Width + CellWidthPadding, Cell.Size.Height)
         e.Graphics.FillRectangle(FillBrush, DrawRect)
         e.Graphics.DrawRectangle(Pens.Black, DrawRect)
+        FillBrush.Dispose()
 
         If Cell.Value IsNot Nothing AndAlso Cell.Value.ToString.Length > 0 Then
             Dim Font As Font = Cell.InheritedStyle.Font
@@ -452,11 +456,13 @@ Class DataGridViewPrintDoc
                 TextLocation.X = TextLocation.X + CellTextPadding
             End If
             e.Graphics.DrawString(Value, Font, ForeBrush, TextLocation, stf)
+            ForeBrush.Dispose()
         End If
 
     End Sub
     ''' <summary>
-    ''' Returns the last data column that fits, or StartIndex - 1 when none fits. TooWide reports
+    ''' Returns the last data column that fits, and at least StartIndex even when that column alone
+    ''' is too wide. TooWide reports
     ''' whether columns remain. For example, if columns 1 to 3 fit and 4 does not, it returns 3 with
     ''' TooWide True.
     ''' </summary>
@@ -466,11 +472,11 @@ Class DataGridViewPrintDoc
         If StartIndex < 1 OrElse StartIndex > Grid.Columns.Count - 1 Then Return 0
 
         Dim MaxColumn As Integer = StartIndex - 1
-        Dim MaxWidth As Integer = WorkspaceBounds.Width - WorkspaceMargin
-        Dim TotalWidth As Integer = CurrentPoint.X + Grid(0, 0).Size.Width
+        Dim MaxWidth As Integer = WorkspaceBounds.Right
+        Dim TotalWidth As Integer = CurrentPoint.X + Grid(0, 0).Size.Width + CellWidthPadding
         For i As Integer = StartIndex To Grid.Columns.Count - 1
-            TotalWidth += Grid(i, 0).Size.Width
-            If TotalWidth > MaxWidth Then
+            TotalWidth += Grid(i, 0).Size.Width + CellWidthPadding
+            If TotalWidth > MaxWidth AndAlso i > StartIndex Then
                 TooWide = True
                 Return MaxColumn
             Else
