@@ -132,6 +132,7 @@ Module GlobalMod
             ' The result is a new array holding the same CPathObj references. Replacing an element
             ' in it leaves PathObj alone, but changing an element's fields changes the shared
             ' object.
+            If PathObj Is Nothing Then Return Nothing
             Return PathObj.Cast(Of Object)().ToArray()
         End Get
         Set(value As Object)
