@@ -252,6 +252,7 @@ Friend Class GraphCustomizationForm
         Dim g As System.Drawing.Graphics = Me.CreateGraphics
         ' Widens the drop-down to the longest label plus two W's of margin.
         comboBox.DropDownWidth = g.MeasureString("Star (10-pointed)WW", comboBox.Font).Width
+        g.Dispose()
 
     End Sub
 
@@ -273,6 +274,11 @@ Friend Class GraphCustomizationForm
             XAxis.Minimum = ParseMinimum(XAxis, TXT_XAxis_Minimum)
             XAxis.Maximum = ParseMaximum(XAxis, TXT_XAxis_Maximum)
             XAxis.Interval = ParseXAxisMajor()
+        End If
+        If UsingStackedGraph Then
+            XAxis2.Minimum = XAxis.Minimum
+            XAxis2.Maximum = XAxis.Maximum
+            XAxis2.Interval = XAxis.Interval
         End If
     End Sub
 
@@ -479,6 +485,7 @@ Friend Class GraphCustomizationForm
         TB_PrimaryYAxis_MarkerSize.Value = DefaultPrimarySeries.MarkerSize
         LBL_PrimaryYAxis_MarkerSize.Text = TB_PrimaryYAxis_MarkerSize.Value.ToString()
         CHK_PrimaryYAxis_AutoScale.Checked = True
+        If SameDependentProperties Then CHK_YAxis_AutoScale.Checked = True
         EnableTextBoxes(ChartPropertyEnum.PrimaryYAxis, False)
 
         '' Reset secondary controls:
@@ -661,13 +668,13 @@ Friend Class GraphCustomizationForm
 
         CalculateAxisNumberFormat(PrimaryYAxis)
         ' With shared properties, the secondary bounds follow the primary through
-        ' ConversionFactor. Otherwise only the secondary interval is rederived, so both axes keep
-        ' the same division count.
-        If SameDependentProperties Then
+        ' ConversionFactor. Otherwise an auto secondary on the same area has only its interval
+        ' rederived, so both axes keep the same division count.
+        If SameDependentProperties AndAlso UsingSecondaryAxis Then
             ConvertYAxisMinimum(ChartPropertyEnum.SecondaryYAxis)
             ConvertYAxisInterval(ChartPropertyEnum.SecondaryYAxis)
             CalculateAxisNumberFormat(SecondaryYAxis)
-        Else
+        ElseIf UsingSecondaryAxis AndAlso Not UsingStackedGraph AndAlso CHK_SecondaryYAxis_AutoScale.Checked Then
             UpdateYAxisInterval(ChartPropertyEnum.SecondaryYAxis)
         End If
     End Sub
@@ -679,11 +686,11 @@ Friend Class GraphCustomizationForm
         PrimaryYAxis.Interval = ParsePrimaryYAxisMajor()
 
         CalculateAxisNumberFormat(PrimaryYAxis)
-        If SameDependentProperties Then
+        If SameDependentProperties AndAlso UsingSecondaryAxis Then
             ConvertYAxisMaximum(ChartPropertyEnum.SecondaryYAxis)
             ConvertYAxisInterval(ChartPropertyEnum.SecondaryYAxis)
             CalculateAxisNumberFormat(SecondaryYAxis)
-        Else
+        ElseIf UsingSecondaryAxis AndAlso Not UsingStackedGraph AndAlso CHK_SecondaryYAxis_AutoScale.Checked Then
             UpdateYAxisInterval(ChartPropertyEnum.SecondaryYAxis)
         End If
     End Sub
@@ -695,10 +702,10 @@ Friend Class GraphCustomizationForm
         PrimaryYAxis.Maximum = ParseMaximum(PrimaryYAxis, TXT_PrimaryYAxis_Maximum)
 
         CalculateAxisNumberFormat(PrimaryYAxis)
-        If SameDependentProperties Then
+        If SameDependentProperties AndAlso UsingSecondaryAxis Then
             ConvertYAxisInterval(ChartPropertyEnum.SecondaryYAxis)
             CalculateAxisNumberFormat(SecondaryYAxis)
-        Else
+        ElseIf UsingSecondaryAxis AndAlso Not UsingStackedGraph AndAlso CHK_SecondaryYAxis_AutoScale.Checked Then
             UpdateYAxisInterval(ChartPropertyEnum.SecondaryYAxis)
         End If
     End Sub
@@ -710,13 +717,14 @@ Friend Class GraphCustomizationForm
         SecondaryYAxis.Interval = ParseSecondaryYAxisMajor()
 
         ' Mirror of the primary handlers: with shared properties the primary bounds follow the
-        ' secondary through ConversionFactor. Otherwise only the primary interval is rederived.
+        ' secondary through ConversionFactor. Otherwise an auto primary on the same area has only
+        ' its interval rederived.
         CalculateAxisNumberFormat(SecondaryYAxis)
         If SameDependentProperties Then
             ConvertYAxisMinimum(ChartPropertyEnum.PrimaryYAxis)
             ConvertYAxisInterval(ChartPropertyEnum.PrimaryYAxis)
             CalculateAxisNumberFormat(PrimaryYAxis)
-        Else
+        ElseIf Not UsingStackedGraph AndAlso CHK_PrimaryYAxis_AutoScale.Checked Then
             UpdateYAxisInterval(ChartPropertyEnum.PrimaryYAxis)
         End If
     End Sub
@@ -732,7 +740,7 @@ Friend Class GraphCustomizationForm
             ConvertYAxisMaximum(ChartPropertyEnum.PrimaryYAxis)
             ConvertYAxisInterval(ChartPropertyEnum.PrimaryYAxis)
             CalculateAxisNumberFormat(PrimaryYAxis)
-        Else
+        ElseIf Not UsingStackedGraph AndAlso CHK_PrimaryYAxis_AutoScale.Checked Then
             UpdateYAxisInterval(ChartPropertyEnum.PrimaryYAxis)
         End If
     End Sub
@@ -747,7 +755,7 @@ Friend Class GraphCustomizationForm
         If SameDependentProperties Then
             ConvertYAxisInterval(ChartPropertyEnum.PrimaryYAxis)
             CalculateAxisNumberFormat(PrimaryYAxis)
-        Else
+        ElseIf Not UsingStackedGraph AndAlso CHK_PrimaryYAxis_AutoScale.Checked Then
             UpdateYAxisInterval(ChartPropertyEnum.PrimaryYAxis)
         End If
     End Sub
@@ -820,7 +828,7 @@ Friend Class GraphCustomizationForm
     ''' which the size sliders control. The dialog opens on the chart title's font.
     ''' </summary>
     Private Sub BTN_Font_Click(sender As Object, e As EventArgs) Handles BTN_SelectFont.Click
-        Dim fontDialog As New System.Windows.Forms.FontDialog
+        Using fontDialog As New System.Windows.Forms.FontDialog
         fontDialog.Font = Title.Font
         Select Case fontDialog.ShowDialog
             Case Windows.Forms.DialogResult.Cancel
@@ -840,6 +848,7 @@ Friend Class GraphCustomizationForm
                 MsgBox("An error occurred while setting your font.", MsgBoxStyle.Exclamation, AFTAppName)
                 Exit Sub
         End Select
+        End Using
     End Sub
 
     ''' <summary>
@@ -912,7 +921,7 @@ Friend Class GraphCustomizationForm
     ''' caller leaves the chart unchanged.
     ''' </summary>
     Private Function SelectColor(ByVal oldColor As System.Drawing.Color, ByRef newColor As System.Drawing.Color) As Boolean
-        Dim colorDialog As New ColorDialog
+        Using colorDialog As New ColorDialog
         colorDialog.Color = oldColor
         If colorDialog.ShowDialog = DialogResult.OK Then
             newColor = colorDialog.Color
@@ -921,6 +930,7 @@ Friend Class GraphCustomizationForm
             newColor = Nothing
             Return False
         End If
+        End Using
     End Function
 
 #End Region
