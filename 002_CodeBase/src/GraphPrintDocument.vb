@@ -103,8 +103,10 @@ Public Class GraphPrintDocument
         Graph.SaveImage(mstream, System.Drawing.Imaging.ImageFormat.Bmp)
         Dim m_i As Bitmap = New Bitmap(mstream)
         ' For example, margin bounds at X 50, 1000 wide and 750 tall put the image at X 80, 935
-        ' wide and 635 tall.
-        e.Graphics.DrawImage(m_i, New Rectangle(CurrentPoint.X + WorkspaceMargin, CurrentPoint.Y + WorkspaceMargin, RealMarginBounds.Width - CurrentPoint.X, RealMarginBounds.Height - (CurrentPoint.X * 2) + WorkspaceMargin))
+        ' wide, ending 15 above the bottom margin.
+        e.Graphics.DrawImage(m_i, New Rectangle(CurrentPoint.X + WorkspaceMargin, CurrentPoint.Y + WorkspaceMargin, RealMarginBounds.Width - CurrentPoint.X, RealMarginBounds.Y + RealMarginBounds.Height - CurrentPoint.Y - (WorkspaceMargin * 2)))
+        m_i.Dispose()
+        mstream.Dispose()
 
         ' Always a single page.
         e.HasMorePages = False
