@@ -124,9 +124,9 @@ Friend Class GraphPropertiesForm
 
                 SeriesSecondary = GRA_Curve.Series("Secondary")
 
-                ' The secondary axis is taken from the "Secondary" area when UseStackedGraph is
-                ' set, and from AxisY2 of the primary area otherwise.
-                If UseStackedGraph Then
+                ' The secondary axis is taken from the "Secondary" area when the existing chart
+                ' has one, and from AxisY2 of the primary area otherwise.
+                If GRA_Curve.ChartAreas.IndexOf("Secondary") >= 0 Then
                     SecondaryYAxis = GRA_Curve.ChartAreas("Secondary").AxisY
                 Else
                     SecondaryYAxis = GRA_Curve.ChartAreas("Primary").AxisY2
@@ -171,6 +171,7 @@ Friend Class GraphPropertiesForm
         GraphPrintDocument = New GraphPrintDocument(GRA_Curve)
         PrintPreview = New PrintPreviewForm(GraphPrintDocument)
         PrintPreview.ShowDialog()
+        PrintPreview.Dispose()
 
     End Sub
 
@@ -223,6 +224,7 @@ Friend Class GraphPropertiesForm
 
         ' The format follows the file name's extension, compared in lower case, not the selected
         ' filter. An unrecognized extension writes nothing.
+        Err.Clear()
         Select Case IO.Path.GetExtension(OutputFileDialog.FileName).ToLower
 
             Case ".bmp", ".dib"
@@ -245,6 +247,8 @@ Friend Class GraphPropertiesForm
         End Select
 
         Cursor.Current = Cursors.Default
+
+        If Err.Number <> 0 Then MsgBox("An error occurred while saving to file.", vbExclamation, AFTAppName)
 
     End Sub
 
@@ -380,6 +384,7 @@ Friend Class GraphPropertiesForm
         EnableButtons(True)
 
         'Create graph customization form.  This form is hidden until user chooses to customize the graph.
+        If FormatForm IsNot Nothing Then FormatForm.Dispose()
         FormatForm = New GraphCustomizationForm(GRA_Curve, PlottedSecondary, UseStackedGraph, SameParameters, ParameterRatio)
 
     End Sub
@@ -421,10 +426,10 @@ Friend Class GraphPropertiesForm
         PrimaryAxisX.TitleFont = New Font(UserFontName, UserXAxisFontSize, UserFontStyle)
 
         PrimaryAxisX.IsStartedFromZero = False
-        ' CInt rounds the converted range ends to whole numbers, half to even, so 12.5 becomes 12
-        ' and 13.5 becomes 14. A stacked secondary area copies these rounded limits.
-        PrimaryAxisX.Minimum = CInt(ConvertValue(MainForm.Property2Value1, PropOutputParams(MainForm.Property2Type).UnitType, MainForm.Property2Units, IndependentProperty.Units))
-        PrimaryAxisX.Maximum = CInt(ConvertValue(MainForm.Property2Value2, PropOutputParams(MainForm.Property2Type).UnitType, MainForm.Property2Units, IndependentProperty.Units))
+        ' The converted range ends are used as they are, without rounding. A stacked secondary
+        ' area copies these limits.
+        PrimaryAxisX.Minimum = ConvertValue(MainForm.Property2Value1, PropOutputParams(MainForm.Property2Type).UnitType, MainForm.Property2Units, IndependentProperty.Units)
+        PrimaryAxisX.Maximum = ConvertValue(MainForm.Property2Value2, PropOutputParams(MainForm.Property2Type).UnitType, MainForm.Property2Units, IndependentProperty.Units)
         SetAxisInterval(PrimaryAxisX)
 
         PrimaryAxisX.LabelStyle.IsEndLabelVisible = True
@@ -542,8 +547,8 @@ Friend Class GraphPropertiesForm
             ' A flat line would give a zero range. Widening by a quarter of the value each way
             ' gives 6 to 10 for a constant 8.
             If PrimaryYMin = PrimaryYMax Then
-                PrimaryYMin -= PrimaryYMin / 4
-                PrimaryYMax += PrimaryYMax / 4
+                PrimaryYMin -= Abs(PrimaryYMin) / 4
+                PrimaryYMax += Abs(PrimaryYMax) / 4
                 ' For a constant zero the quarter is also zero. A fixed ±0.25 gives the axis a
                 ' non-empty span before SetMinMaxVals takes powers of ten of both bounds.
                 If PrimaryYMin = 0 AndAlso PrimaryYMax = 0 Then
@@ -625,7 +630,7 @@ Friend Class GraphPropertiesForm
             AreaPrimary = GRA_Curve.ChartAreas("Primary")
 
             ' The limits and interval set a few lines above are replaced by the primary area's.
-            ' This gives both X axes the same rounded range and tick spacing.
+            ' This gives both X axes the same range and tick spacing.
             SecondaryAxisX.Minimum = AreaPrimary.AxisX.Minimum
             SecondaryAxisX.Maximum = AreaPrimary.AxisX.Maximum
             SecondaryAxisX.Interval = AreaPrimary.AxisX.Interval
@@ -780,8 +785,12 @@ Friend Class GraphPropertiesForm
 
                 ' A flat line gets the same quarter widening as on the primary axis.
                 If SecondaryYMin = SecondaryYMax Then
-                    SecondaryYMin -= SecondaryYMin / 4
-                    SecondaryYMax += SecondaryYMax / 4
+                    SecondaryYMin -= Abs(SecondaryYMin) / 4
+                    SecondaryYMax += Abs(SecondaryYMax) / 4
+                    If SecondaryYMin = 0 AndAlso SecondaryYMax = 0 Then
+                        SecondaryYMin -= 0.25
+                        SecondaryYMax += 0.25
+                    End If
                 End If
 
                 SecondaryAxisY.Minimum = SecondaryYMin
@@ -1811,6 +1820,10 @@ Friend Class GraphPropertiesForm
 
         'Draw secondary axis if using.
         If CHK_UseSecondaryAxis.Checked Then FormGraphics.DrawLine(GraphPen, PrimaryEnd, SecondaryEnd)
+
+        FormGraphics.Dispose()
+        GraphPen.Dispose()
+        SecondaryPen.Dispose()
 
     End Sub
 

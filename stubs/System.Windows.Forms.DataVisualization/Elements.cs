@@ -147,6 +147,7 @@ namespace System.Windows.Forms.DataVisualization.Charting
         public int Count { get { return items.Count; } }
         public T this[int index] { get { return items[index]; } }
         internal int IndexOf(T item) { return items.IndexOf(item); }
+        public int IndexOf(string name) { return items.FindIndex(item => NameOf(item) == name); }
 
         public T this[string name]
         {
