@@ -2295,8 +2295,8 @@ UpdateControlAFTErr:
             Exit Sub
         End If
 
-        Dim CurrentVersion As Double = Val(buildNumString.Substring(InStrRev(buildNumString, "Version") + 1, AppVer.Length))
-        Dim thisVersion As Integer = Val(AppVersion(4))
+        Dim CurrentVersion As Double = Val(buildNumString.Substring(InStrRev(buildNumString, "VERSION") + 7, AppVer.Length))
+        Dim thisVersion As Integer = Val(AppVer)
 
         ' Older files are refused. Newer files open only if the user does not answer No or Cancel.
         If CurrentVersion < thisVersion Then
