@@ -15,7 +15,7 @@ Module OutputMod
         If ShortName Then
             HeadName = PropOutputParams(Index).VRText
             'For shortnames wrapping check units
-            If UseUnits AndAlso WrapHeader Then
+            If UseUnits AndAlso WrapHeader AndAlso Units <> EMPTY_VALUE Then
                 HeadName = HeadName & vbNewLine
             Else
                 HeadName = HeadName & " "
