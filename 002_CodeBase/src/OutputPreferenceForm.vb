@@ -150,6 +150,10 @@ Friend Class OutputPreferenceForm
 			tempParam = Nothing
 		Next i
 
+		' New arrays, so that a copy of OutputData taken before this keeps its own.
+		ReDim OutputData.ShortNames(1)
+		ReDim OutputData.WrapHeaders(1)
+		ReDim OutputData.RowColOrder(1)
 		With OutputData
 			.Digits = Val(CMB_MinimumDigits.Text)
 			.Exponential = CHK_UseExpNotation.CheckState
@@ -462,7 +466,7 @@ Friend Class OutputPreferenceForm
 		LST_UnitsForm = New ApplyUnitsForm
 		With LST_UnitsForm.LST_Units
 			.BindStart()
-			For i = 1 To 37
+			For i = 1 To 38
 				OldUnitType = FamilyVals(i)
 				' Only families with FamilyStatus 1 are offered.
 				If UnitFamily(OldUnitType).FamilyStatus = 1 Then _
