@@ -86,6 +86,7 @@ Friend Class PrintPreviewForm
 
     Private Sub FirstPage()
         Loading = True
+        TXT_Page.BackColor = TextBoxNormalColor
         TXT_Page.Text = "1"
         PVW_PrintPreview.StartPage = 0
         Loading = False
@@ -93,6 +94,7 @@ Friend Class PrintPreviewForm
 
     Private Sub LastPage()
         Loading = True
+        TXT_Page.BackColor = TextBoxNormalColor
         TXT_Page.Text = PrintDocument.PageCount.ToString
         PVW_PrintPreview.StartPage = CInt(PrintDocument.PageCount - 1)
         Loading = False
@@ -104,6 +106,7 @@ Friend Class PrintPreviewForm
             ' Shows the new zero-based index plus one; e.g. StartPage 3 moves to index 2 and shows
             ' "3".
             TXT_Page.Text = (PVW_PrintPreview.StartPage - 1 + 1).ToString
+            TXT_Page.BackColor = TextBoxNormalColor
             PVW_PrintPreview.StartPage -= 1
             Loading = False
         End If
@@ -114,6 +117,7 @@ Friend Class PrintPreviewForm
             Loading = True
             ' E.g. StartPage 3 moves to index 4 and shows "5".
             TXT_Page.Text = (PVW_PrintPreview.StartPage + 1 + 1).ToString
+            TXT_Page.BackColor = TextBoxNormalColor
             PVW_PrintPreview.StartPage += 1
             Loading = False
         End If
