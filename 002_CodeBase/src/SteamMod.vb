@@ -63,6 +63,7 @@ Module SteamMod
             StmProp(ISat, Iter, Pres, Temp, Enth, Rho, Entrop, Energy, Qual, Gibbs, Cp, Cv, Sound, TCond, DVisc, EnthL, RhoL, EntL, EnrgL, CpL, CvL, SoundL, TCondL, DViscL, Err)
         Catch ex As Exception
             ShowErrorMessage(ex, "SteamMod", "CalcSteamProps")
+            CancelOp = True
         End Try
 
         If Err <> 0 Then
