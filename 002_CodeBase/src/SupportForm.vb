@@ -32,7 +32,7 @@ Friend Class SupportForm
             Me.Height = Me.Height - 176
         Else
             ' Text that starts with a web address has its leading lines removed before display.
-            If text.Substring(0, 7) = "http://" Then
+            If text.StartsWith("http://", StringComparison.Ordinal) Then
                 Dim pos As Integer
                 ' Get rid of the line 'http://www.contoso.com/numbers.htm'.
                 pos = GetPosOfNthCharacter(text, vbCrLf, 3)
