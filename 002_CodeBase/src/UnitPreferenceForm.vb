@@ -91,9 +91,11 @@ Public Class UnitPreferenceForm
         Dim i As Integer
         ' Only the units shown for the selected family are unchecked. Clearing the family
         ' selection afterwards empties that list.
+        Loading = True
         For i = 0 To LST_UnitsUsed.Items.Count - 1
             LST_UnitsUsed.SetItemChecked(i, False)
         Next i
+        Loading = False
         SetPreferredDefaults()
 
         LST_UnitFamily.SelectedItems.Clear()
@@ -258,8 +260,10 @@ Public Class UnitPreferenceForm
         Cursor.Current = Cursors.WaitCursor
 
         ' The dialog state is pushed into ParameterData only so SaveUnitPref writes it.
-        ' Reassigning from ParamBak afterwards leaves the session as it was until OK.
+        ' The dialog keeps showing it, and reassigning from ParamBak afterwards leaves the
+        ' session as it was until OK.
         ParamBak = ParameterData
+        ParamBak.PreferredUnits = CType(ParameterData.PreferredUnits.Clone(), String())
         Transfer_ParameterData(False)
 
         unitFile = FreeFile()
@@ -273,8 +277,8 @@ Public Class UnitPreferenceForm
 
         FileClose(unitFile)
 
-        ParameterData = ParamBak
         LoadUnits()
+        ParameterData = ParamBak
         BTN_OK.Focus()
         Cursor.Current = Cursors.Default
 
@@ -296,8 +300,9 @@ Public Class UnitPreferenceForm
 
         Cursor.Current = Cursors.WaitCursor
 
-        ' UnitSystem and PreferredUnits are kept here so that writing the INI does not change them
-        ' for the open session.
+        ' UnitSystem, PreferredUnits and the atmospheric pressure fields are kept here so that
+        ' writing the INI does not change them for the open session.
+        Dim priorParam As ParameterSpecs = ParameterData
         unitSys = ParameterData.UnitSystem
         For i = 0 To 37
             priorPreferredUnits(i) = ParameterData.PreferredUnits(i)
@@ -311,6 +316,9 @@ Public Class UnitPreferenceForm
         For i = 0 To 37
             ParameterData.PreferredUnits(i) = priorPreferredUnits(i)
         Next i
+        ParameterData.AtmosphericPressure = priorParam.AtmosphericPressure
+        ParameterData.AtmosphericPressureUnits = priorParam.AtmosphericPressureUnits
+        ParameterData.PAtmPSIA = priorParam.PAtmPSIA
         Cursor.Current = Cursors.Default
 
         BTN_OK.Focus()
@@ -560,7 +568,7 @@ Public Class UnitPreferenceForm
                 ' and "atm" is added if the list lacks it.
                 TXT_AtmosphericPressure.Text = "1"
                 If Not Change_ComboBox_ListIndex(CMB_AtmosphericPressureUnits, "atm") Then
-                    CMB_AtmosphericPressureUnits.Items.Add("atm")
+                    CMB_AtmosphericPressureUnits.SelectedIndex = CMB_AtmosphericPressureUnits.Items.Add("atm")
                 End If
             End If
 
