@@ -73,7 +73,7 @@ Partial Module Units
             Case "N/m"
                 Sigma_c = 0.001!
             Case "N/cm"
-                Sigma_c = 0.1!
+                Sigma_c = 0.00001!
             Case "lbf/ft"
                 ' This is 1/14593.903, the reciprocal of the lbf/ft factor in
                 ' Convert_To_Dynes_p_cm. For example, 72 dyn/cm gives about 0.00493 lbf/ft.
@@ -91,7 +91,6 @@ Partial Module Units
                             & " Unknown units are:" _
                             & vbNewLine & vbNewLine & Space(6) & Units
                 Beep()
-                MsgBox(MSG, MsgBoxStyle.Exclamation, AFTAppName)
                 MsgBox(MSG, MsgBoxStyle.Exclamation, AFTAppName)
                 ' Always use a good conversion factor for dynes/cm so that subsequent
                 ' results can be read and checked
@@ -132,7 +131,7 @@ Partial Module Units
             Case "N/m"
                 Sigma_c = 1000
             Case "N/cm"
-                Sigma_c = 10
+                Sigma_c = 100000
             Case "lbf/ft"
                 Sigma_c = 14593.903!
             Case "lbf/in"
@@ -145,11 +144,9 @@ Partial Module Units
                             & " Unknown units are:" _
                             & vbNewLine & vbNewLine & Space(6) & Units
                 Beep()
-                MsgBox(MSG, MsgBoxStyle.Exclamation, AFTAppName)
                 ' Always use a good conversion factor for dyn/cm so that subsequent
                 ' results can be read and checked either in the viewer or any other program
-                MsgBox(MSG, MsgBoxStyle.Exclamation _
-                              Or MsgBoxStyle.OkCancel, AFTAppName)
+                MsgBox(MSG, MsgBoxStyle.Exclamation, AFTAppName)
                 Sigma_c = 1 ' Assume dyn_cm
         End Select
 
