@@ -330,7 +330,7 @@ Partial Module Units
 				Convert_From_Feet = 304.7999902464003
 
 			Case "microinches"
-				Convert_From_Feet = 12.00000048000002
+				Convert_From_Feet = 12.00000048000002E+06
 
 			Case Else
 				Dim OutString As Object = "An incorrect set of units was passed to the length" & " conversion routine. Subsequent processing may be in error. Unknown units are:" & vbCrLf & vbCrLf & Space(6) & Units
@@ -505,10 +505,10 @@ Partial Module Units
 				Convert_From_hr_R_p_Btu = 3600
 
 			Case "K/kW"
-				Convert_From_hr_R_p_Btu = 0.00014636598765432098
+				Convert_From_hr_R_p_Btu = 3600 * TPH_TO_LBMPS * 1000 / 1054.3500585586023
 
 			Case "K/W"
-				Convert_From_hr_R_p_Btu = 1.46365987654321E-07
+				Convert_From_hr_R_p_Btu = 3600 * TPH_TO_LBMPS / 1054.3500585586023
 
 			Case Else
 				Dim OutString As Object = "An incorrect set of units was passed to the thermal resistance" & " conversion routine. Subsequent processing may be in error. Unknown units are:" & vbCrLf & vbCrLf & Space(6) & Units

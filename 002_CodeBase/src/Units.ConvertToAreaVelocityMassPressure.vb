@@ -144,11 +144,11 @@ Partial Module Units
 			Case "s-R/Btu"
 				Convert_To_hr_R_p_Btu = 1 / 3600
 			Case "K/kW"
-				Convert_To_hr_R_p_Btu = 6832.188379459743
+				Convert_To_hr_R_p_Btu = 1054.3500585586023 / (3600 * TPH_TO_LBMPS * 1000)
 			Case "K/W"
 				' K/W is 1000 times K/kW, since the same temperature drop per smaller power unit
 				' is a larger resistance.
-				Convert_To_hr_R_p_Btu = 6832188.379459742
+				Convert_To_hr_R_p_Btu = 1054.3500585586023 / (3600 * TPH_TO_LBMPS)
 			Case Else
 				Beep()
 				MsgBox("An incorrect set of " & "units was passed to the thermal resistance conversion routine." & " Subsequent processing may be in error. " & "Unknown units are:" & vbCrLf & vbCrLf & Space(6) & Units, MsgBoxStyle.Exclamation, AFTAppName)
