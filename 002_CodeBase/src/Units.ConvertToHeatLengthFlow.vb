@@ -407,7 +407,7 @@ Partial Module Units
             Case "feet"
                 Convert_To_Feet = 1.0
             Case "inches"
-                Convert_To_Feet = 0.08333333 ' same as microinches
+                Convert_To_Feet = 0.08333333 ' microinches use a millionth of this
             Case "km"
                 Convert_To_Feet = 3280.84
             Case "meters"
@@ -417,7 +417,7 @@ Partial Module Units
             Case "mm"
                 Convert_To_Feet = MM_TO_FT
             Case "microinches"
-                Convert_To_Feet = 0.08333333
+                Convert_To_Feet = 0.08333333 * 0.000001
             Case Else
                 Beep()
                 MsgBox("An incorrect set of units was passed to the length" &
