@@ -453,7 +453,7 @@ Partial Module Units
     '                    before the user interface will allow you 
     '                    to continue.
     '
-    Friend Sub GetBaseArea(ByVal DiaUnits As String, ByVal BaseArea As Double, ByVal BaseAreaUnits As String)
+    Friend Sub GetBaseArea(ByVal DiaUnits As String, ByRef BaseArea As Double, ByRef BaseAreaUnits As String)
         If EXE_Mode Then On Error Resume Next
         Dim SUnit As String 'name of one system of units
 
@@ -644,7 +644,7 @@ Partial Module Units
             Case "MPa" : IsPressAbsolute = -1
             Case "Pascals" : IsPressAbsolute = -1
                 'This is default case.
-            Case "psia", "psfa", "psid", "psfd", "psi" : IsPressAbsolute = -1
+            Case "psia", "psfa", "psid", "psfd", "psi", "psf" : IsPressAbsolute = -1
             Case EMPTY_VALUE : IsPressAbsolute = -1
             ' Any unit not listed, including the "(g)" forms, barG, psig and psfg, returns 0.
             ' ConvertPressure treats it as gauge and applies the atmospheric offset.
