@@ -391,7 +391,6 @@ Partial Module Units
             For x = 1 To .NumUnits
                 If .UnitType(x).Status = 2 Then
                     index = List.Items.Add(.UnitType(x).Name)
-                    List.Items(index) = x
                 End If
             Next x
         End With
