@@ -590,8 +590,8 @@ Partial Module Units
             .AddUnitType("centistokes", UNIT_OPTION_NONE, 1, "Centitokes", DIR_STD)
             .AddUnitType("stokes", UNIT_OPTION_NONE, 1, "Stokes", DIR_STD)
 
-            .SetDefaultUnitType("centistoke", -1)
-            .SetDefaultUnitType("centistoke", UNIT_OPTION_METRIC)
+            .SetDefaultUnitType("centistokes", -1)
+            .SetDefaultUnitType("centistokes", UNIT_OPTION_METRIC)
         End With
 
 
