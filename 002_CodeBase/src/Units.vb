@@ -32,7 +32,7 @@ Partial Module Units
     Friend Const MM_TO_FT As Double = 0.00328084
     Friend Const IN_TO_FT As Double = 0.08333333
     Friend Const MI_TO_FT As Double = 5280
-    Private Const MICROIN_TO_FT As Double = 0.08333333 / 1000
+    Private Const MICROIN_TO_FT As Double = 0.08333333 / 1000000
 #End Region
 
 #Region "Unit Conversion Values for Volume to ft^3"
@@ -234,7 +234,7 @@ Partial Module Units
 #End Region
 
 #Region "Unit Conversions from to Stoke to 1e6 * cSt"
-    Private Const STOKE_TO_CSTOKE As Double = 1 / 100
+    Private Const STOKE_TO_CSTOKE As Double = 100
     ''' <summary>
     ''' One m^2/s is 1E+06 cSt, and one cm^2/s is 100 cSt.
     ''' </summary>
@@ -249,7 +249,7 @@ Partial Module Units
     Private Const FT2PS_TO_CSTOKE As Double = 92903.03405420571
     Private Const FT2PM_TO_CSTOKE As Double = FT2PS_TO_CSTOKE / 60
     Private Const FT2PHR_TO_CSTOKE As Double = FT2PS_TO_CSTOKE / 3600
-    Private Const IN2PS_TO_CSTOKE As Double = 13378036.903805623
+    Private Const IN2PS_TO_CSTOKE As Double = FT2PS_TO_CSTOKE / 144
     Private Const IN2PM_TO_CSTOKE As Double = IN2PS_TO_CSTOKE / 60
     Private Const IN2PHR_TO_CSTOKE As Double = IN2PS_TO_CSTOKE / 3600
 
@@ -306,7 +306,7 @@ Partial Module Units
 #End Region
 
 #Region "Unit Conversion Values to lbm/(ft-s)"
-    Private Const NPCM_TO_DYNPCM As Double = 10
+    Private Const NPCM_TO_DYNPCM As Double = 100000
     Private Const LBFPFT_TO_DYNPCM As Double = 14593.903354144
     Private Const LBFPIN_TO_DYNPCM As Double = 175126.840249728
 #End Region
@@ -489,7 +489,7 @@ Partial Module Units
     ''' Absolute units pass through as they are. Gauge units are mapped to an absolute unit, and
     ''' ConvertPressure then applies the conversion.
     ''' </summary>
-    Friend Sub CnvToAbsPress(ByVal OldValue As Double, ByVal oldUnits As String, ByVal NewValue As Double, ByVal NewUnits As String)
+    Friend Sub CnvToAbsPress(ByVal OldValue As Double, ByVal oldUnits As String, ByRef NewValue As Double, ByRef NewUnits As String)
         Dim Pos As Integer
 
         If IsPressAbsolute(oldUnits) Then
