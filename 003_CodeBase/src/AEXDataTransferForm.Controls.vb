@@ -293,6 +293,7 @@ Partial Friend Class AEXDataTransferForm
 			txtMsg(NumberOfMessages) = "Unable to find Maximum Suction Pressure. Errors reading scenario outputs. Please check the scenario results."
 		End If
 		If DisplayErrors Then
+			OldCursor = Windows.Forms.Cursor.Current
 			Windows.Forms.Cursor.Current = Cursors.Default
 			InfoDialog = New InfoForm
 			With InfoDialog
