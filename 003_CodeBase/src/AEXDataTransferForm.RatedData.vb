@@ -143,7 +143,9 @@ Partial Friend Class AEXDataTransferForm
         JUNCTION.LoadJctsIntoCombo(CMB_SelectPump, ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP, False, 0, False, False, True, False)
         ' Setting SelectedIndex raises SelectedIndexChanged, so the rated data can load here
         ' before SetControls runs. A combo with no items throws on index 0.
-        CMB_SelectPump.SelectedIndex = 0
+        If CMB_SelectPump.Items.Count > 0 Then
+            CMB_SelectPump.SelectedIndex = 0
+        End If
         SystemData_found = SetControls()
 
         SetDefaultAEXUnits(UnitSetEnum.USENGINEERING_UNITS)
