@@ -257,6 +257,7 @@ Partial Friend Class CFluid
                 End If
 
             Case fluidPropertyTypeEnum.fluidPropertyBulkModulus
+                TempVal = NoSolidPropertyValue
                 If UnitsExist(mvarFluidSolid.BulkModulusUnits) Then
                     TempSolidDens = mvarFluidSolid.GetBulkModulusValue(SolidTemperature)
                     If TempSolidDens > 0 Then
