@@ -111,7 +111,7 @@ Public Sub GetPropertyDefinedString(ByRef PrevLineNumber As Integer, ByRef Retur
       PrevLineNumber = i
       Exit For
       End If
-    ElseIf i = mvarNumPropDefs Then
+    ElseIf i = mvarNumPropDefs And PrevLineNumber >= 0 Then
       'Tell the calling function that all data has been found
       PrevLineNumber = 0
       DefinedString = ""
@@ -296,6 +296,8 @@ Public Sub FillJctTypeMDGrid(ByRef ParentObj As CJctCommon, ByRef LocalGrid As C
                 Else
                     ClipString = ClipString & vbTab & "None"
                 End If
+            Case jctjetpumplistItems.jctjetpumplistCostDBDesc
+                ClipString = ClipString & vbTab & .JctCostDBDesc
         End Select
     End With
 End Sub
