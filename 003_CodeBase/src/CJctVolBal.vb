@@ -138,7 +138,7 @@ Friend Class CJctVolBal
                             PrevLineNumber = Pos
                             Exit For
                         End If
-                    Else : If Pos = mvarNumPropDefs Then PrevLineNumber = 0 : DefinedString = ""
+                    Else : If Pos = mvarNumPropDefs And PrevLineNumber >= 0 Then PrevLineNumber = 0 : DefinedString = ""
                     End If
 
                 Next Pos
