@@ -434,7 +434,7 @@ Friend Class CJctWeir
 		grd = GEGrid
 
 		'Remove the pipe elevation changes
-		For CtrlIndex = 0 To grd.Rows - 1
+		For CtrlIndex = grd.Rows - 1 To 0 Step -1
 			' Weir grids show a single junction elevation, so the common "Inlet Elevation" row is
 			' relabelled and the "Outlet Elevation" row is removed.
 			If grd.Cell(CellPropertySettings.flexcpText, CtrlIndex, 3) = "Inlet Elevation" Then
@@ -493,7 +493,7 @@ Friend Class CJctWeir
 			Selected = AddCheckBoxGridRow(GEGrid, "Contractions", CStr(NumContractions), 0, 109, "", False, "")
 		End If
 
-		If UnitsExist(NotchElevationUnits) Then
+		If UnitsExist(UpstreamBottomElevationUnits) Then
 			Selected = AddCheckBoxGridRow(GEGrid, "Upstream Bottom Elevation", CStr(UpstreamBottomElevation) & " " & UpstreamBottomElevationUnits, 0, 113, "", False, "")
 		Else
 			Selected = AddCheckBoxGridRow(GEGrid, "Upstream Bottom Elevation", NullStringCurrent, 0, 113, "", False, "")
@@ -517,7 +517,7 @@ Friend Class CJctWeir
 			End If
 		End If
 
-		If UnitsExist(NotchElevationUnits) Then
+		If UnitsExist(DownstreamBottomElevationUnits) Then
 			Selected = AddCheckBoxGridRow(GEGrid, "Downstream Bottom Elevation", CStr(DownstreamBottomElevation) & " " & DownstreamBottomElevationUnits, 0, 117, "", False, "")
 		Else
 			Selected = AddCheckBoxGridRow(GEGrid, "Downstream Bottom Elevation", NullStringCurrent, 0, 117, "", False, "")
@@ -784,7 +784,11 @@ Friend Class CJctWeir
 		SurfacePressureSolver = ConvertPressure(SurfacePressure, SurfacePressureUnits, "", -1)
 
 		' If this is entered with no units by user, then set it to zero.
-		UpstreamAreaFt2 = UpstreamArea * Convert_To_Feet_Squared(UpstreamAreaUnits)
+		If Not UnitsExist(UpstreamAreaUnits) Or (UseUpstreamAreaData <> 0) Then
+			UpstreamAreaFt2 = 0
+		Else
+			UpstreamAreaFt2 = UpstreamArea * Convert_To_Feet_Squared(UpstreamAreaUnits)
+		End If
 
 		If Not UnitsExist(DownstreamAreaUnits) Then
 			' If this is entered with no units by user, then set it to zero.
@@ -919,7 +923,7 @@ Friend Class CJctWeir
 						PrevLineNumber = LineIndex
 						Exit For
 					End If
-				ElseIf LineIndex = mvarNumPropDefs Then
+				ElseIf LineIndex = mvarNumPropDefs And PrevLineNumber >= 0 Then
 					PrevLineNumber = 0
 					DefinedString = ""
 				End If
@@ -1288,6 +1292,8 @@ Friend Class CJctWeir
 				Else
 					ClipString = ClipString & vbTab & "None"
 				End If
+			Case jctweirlistItems.jctweirlistCostDBDesc
+				ClipString = ClipString & vbTab & JctCostDBDesc
 
 		End Select
 
@@ -1870,14 +1876,6 @@ Friend Class CJctWeir
 				Strings(NumJctTypePopUpLines) = "Surface Pressure = None"
 			End If
 
-			If UnitsExist(SurfacePressureUnits) Then
-				NumJctTypePopUpLines = NumJctTypePopUpLines + 1
-				Strings(NumJctTypePopUpLines) = "Surface Pressure= " & SurfacePressure & " " & SurfacePressureUnits
-			ElseIf (TypeFlag = 2) Then
-				NumJctTypePopUpLines = NumJctTypePopUpLines + 1
-				Strings(NumJctTypePopUpLines) = "Surface Pressure = None"
-			End If
-
 			If UnitsExist(UpstreamWeirHeightUnits) Then
 				NumJctTypePopUpLines = NumJctTypePopUpLines + 1
 				Strings(NumJctTypePopUpLines) = "Weir Height= " & UpstreamWeirHeight & " " & UpstreamWeirHeightUnits
@@ -2114,9 +2112,9 @@ Friend Class CJctWeir
 
 					If AbsoluteTime = AbsoluteTimeEnum.AbsoluteTime Then
 						TransientStartTime = COMPDATA.TransientControl.StartTimeSeconds * GetConversionFactor(24, "seconds", ParameterData.PreferredUnits(24))
-						If (TransientStartTime <> TransientData(0).XValue(0)) And (TransientStartTime <> 0) Then
+						If (TransientStartTime <> TransientData(0).XValue(1)) And (TransientStartTime <> 0) Then
 							' This is informational.
-							ErrorMessage = ErrorMessage & vbCrLf & "Note: The junction transient start time (" & TransientData(0).XValue(0).ToString() & " " & ParameterData.PreferredUnits(24) & ") is different than simulation start time (" & TransientStartTime.ToString() & " " & ParameterData.PreferredUnits(24) & ")."
+							ErrorMessage = ErrorMessage & vbCrLf & "Note: The junction transient start time (" & TransientData(0).XValue(1).ToString() & " " & ParameterData.PreferredUnits(24) & ") is different than simulation start time (" & TransientStartTime.ToString() & " " & ParameterData.PreferredUnits(24) & ")."
 						End If
 					End If
 				Else
@@ -2848,7 +2846,7 @@ Friend Class CJctWeir
 									GetTransientTextData = GetTransientTextData & " outlet"
 								End If
 								GetTransientTextData = GetTransientTextData & vbCrLf & vbTab & "Event Second Location: Pipe " & mvarEventSecondObject(TransientCounter)
-								If mvarEventSecondLocation(TransientCounter) = 0 Then
+								If mvarEventSecondLocation(TransientCounter) = 1 Then
 									GetTransientTextData = GetTransientTextData & " inlet"
 								Else
 									GetTransientTextData = GetTransientTextData & " outlet"
