@@ -266,8 +266,8 @@ Friend Class CRawDataManager
             
         End If
                 
-        ' Nothing is moved or copied unless the new key names an existing set.
-        If RawDataNewIndex = 0 Then Exit Sub
+        ' Nothing is moved or copied unless both the old and the new key name existing sets.
+        If RawDataNewIndex = 0 Or RawDataIndex = 0 Then Exit Sub
         
         If CurrentObjType = OT_JUNCTION Then
             
