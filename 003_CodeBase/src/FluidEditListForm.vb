@@ -1146,13 +1146,13 @@ SkipFluid:
 
     Private Sub DeleteAwkData()
         With CurrentFluidObj
-            ' Resets each property to polynomial with an empty equation, in CurrentFluidObj only.
-            ' The database changes only if the following edit is saved.
-            .DensityCurveFitType = CT_Polynomial : .DensityEquation = "" '-3 Polynomial
-            .ViscosityCurveFitType = CT_Polynomial : .ViscosityEquation = ""
-            .VaporPressureCurveFitType = CT_Polynomial : .VaporPressureEquation = ""
-            .SpecificHeatCurveFitType = CT_Polynomial : .SpecificHeatEquation = ""
-            .ThermalConductivityCurveFitType = CT_Polynomial : .ThermalConductivityEquation = ""
+            ' Resets each property with fit type 1 to polynomial with an empty equation, in
+            ' CurrentFluidObj only. The database changes only if the following edit is saved.
+            If .DensityCurveFitType = 1 Then .DensityCurveFitType = CT_Polynomial : .DensityEquation = "" '-3 Polynomial
+            If .ViscosityCurveFitType = 1 Then .ViscosityCurveFitType = CT_Polynomial : .ViscosityEquation = ""
+            If .VaporPressureCurveFitType = 1 Then .VaporPressureCurveFitType = CT_Polynomial : .VaporPressureEquation = ""
+            If .SpecificHeatCurveFitType = 1 Then .SpecificHeatCurveFitType = CT_Polynomial : .SpecificHeatEquation = ""
+            If .ThermalConductivityCurveFitType = 1 Then .ThermalConductivityCurveFitType = CT_Polynomial : .ThermalConductivityEquation = ""
         End With
     End Sub
 
