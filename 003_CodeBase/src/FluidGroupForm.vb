@@ -276,6 +276,7 @@ Friend Class FluidGroupForm
         NewForm = New SystemPropertiesForm_Fathom
         Call NewForm.ShowGroupFluid(FormPipeObj)
         ReturnVal = NewForm.ShowDialog
+        Call NewForm.Dispose()
         ' Any result other than Cancel is accepted and written straight into the workspace group.
         ' Cancel on this form reverts it.
         If Not ReturnVal = DialogResult.Cancel Then
