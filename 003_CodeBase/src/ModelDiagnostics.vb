@@ -25,7 +25,8 @@ Public Class ModelDiagnostics
     ''' CloseTransFile closes the output file only while this flag is True. OpenTransFile sets it
     ''' whenever it opens the file itself.
     ''' </summary>
-    Private Property OutFileWasClosed As Boolean = True
+    Private Property OutFileWasClosed As Boolean = False
+    Private CloseRequested As Boolean = False
 
 #End Region
 
@@ -144,6 +145,9 @@ Public Class ModelDiagnostics
     Private Sub RunTestsBackgroundWorkder_RunWorkerCompleted() Handles RunTestsBackgroundWorker.RunWorkerCompleted
         FormatTreeView()
         ProgressPanel1.Hide()
+        If CloseRequested Then
+            Me.Close()
+        End If
     End Sub
 
 #End Region
@@ -888,10 +892,11 @@ Public Class ModelDiagnostics
     ''' Run_Diagnostic, in the pipe or junction loop, or per main node while loading.
     ''' </summary>
     Private Sub ModelDiagnostics_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        If RunTestsBackgroundWorker IsNot Nothing Then
+        If RunTestsBackgroundWorker IsNot Nothing AndAlso RunTestsBackgroundWorker.IsBusy Then
             RunTestsBackgroundWorker.CancelAsync()
+            CloseRequested = True
+            e.Cancel = True
         End If
-        Me.Close()
     End Sub
 #End Region
 
