@@ -558,7 +558,7 @@ Partial Friend Class NSLScalingForm
             End If
 
             If EmptyListFlag = -1 Then
-                CMB_Material.SelectedItem = CMB_Material.AFTListGetIndex("(User Specified)")
+                Change_ComboBox_ListIndex(CMB_Material, "(User Specified)", False, False, False)
             End If
 
         End If
