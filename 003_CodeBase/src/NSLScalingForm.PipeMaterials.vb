@@ -92,7 +92,7 @@ Partial Friend Class NSLScalingForm
         '    if nothing is available to pick (empty Pipe Size suites), drop back to "User Specified"
         If Index = -1 Then
             ' If no size or type was found, the material falls back to "(User Specified)".
-            CMB_GraphPipeMaterial.SelectedItem = CMB_GraphPipeMaterial.AFTListGetIndex("(User Specified)")
+            CMB_GraphPipeMaterial.SelectedItem = CMB_GraphPipeMaterial.AFTList(CMB_GraphPipeMaterial.AFTListGetIndex("(User Specified)"))
         End If
     End Sub
 
