@@ -418,9 +418,9 @@ Partial Friend Class NSLScalingForm
         ' one that gets named.
         CorrelationCurve = GRA_Curve.Series.Count - 1
 
-        If OPT_CrossPlotCorrelation_Power.Checked Then
+        If CHK_CrossPlotCorrelation.Checked And OPT_CrossPlotCorrelation_Power.Checked Then
             GRA_Curve.Series(CorrelationCurve).Name = "Power Law"
-        ElseIf OPT_CrossPlotCorrelation_Bingham.Checked Then
+        ElseIf CHK_CrossPlotCorrelation.Checked And OPT_CrossPlotCorrelation_Bingham.Checked Then
             Call CalculateBinghamPlasticGraphPoints(NumElements, RawXPoints, RawYPoints)
             GRA_Curve.Series(CorrelationCurve).Name = "Bingham Plastic"
         End If
