@@ -6,11 +6,13 @@ Partial Module CommonNumbers
     End Sub
 
     ''' <summary>
-    ''' Orders X(1..Size) from the lowest value up, as the points were entered, and moves the indexes
-    ''' in Order along with them, so Order(i) tells where X(i) stood before.
+    ''' Orders X(1..Size) from the highest value down and moves the indexes in Order along with
+    ''' them, so Order(i) tells where X(i) stood before.
     ''' </summary>
     Friend Sub SortSingleArrayWithIntegerDescending(ByVal X() As Single, ByVal Order() As Integer, ByVal Size As Integer)
         Array.Sort(X, Order, 1, Size)
+        Array.Reverse(X, 1, Size)
+        Array.Reverse(Order, 1, Size)
     End Sub
 
     ''' <summary>

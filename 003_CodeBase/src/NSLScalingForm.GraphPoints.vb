@@ -11,7 +11,7 @@ Partial Friend Class NSLScalingForm
 
     ''' <summary>
     ''' Builds a 1-based list of distinct pipe IDs, leaving index 0 unused. IDs near UnscaledPipeID
-    ''' are never added.
+    ''' and pipes without a diameter (zero or less) are never added.
     ''' </summary>
     Private Sub SetupUniqueDiameters()
         NumUniqueDiameters = 0
@@ -20,7 +20,7 @@ Partial Friend Class NSLScalingForm
             Dim Found = False
             Dim idTemp As Single
             idTemp = CSng(PipeObj(nPipes).IDFeet(diaChangeEnum.diaSolverReduced))
-            If PipeObj(nPipes).IDFeet(diaChangeEnum.diaSolverReduced) > 0 And NearRealNumbers(PipeObj(nPipes).IDFeet(diaChangeEnum.diaSolverReduced), UnscaledPipeID, 0.99999) Then
+            If PipeObj(nPipes).IDFeet(diaChangeEnum.diaSolverReduced) <= 0 OrElse NearRealNumbers(PipeObj(nPipes).IDFeet(diaChangeEnum.diaSolverReduced), UnscaledPipeID, 0.99999) Then
                 Found = True
             Else
                 For i = 1 To NumUniqueDiameters
@@ -106,9 +106,13 @@ Partial Friend Class NSLScalingForm
             Dim iSort(NumPoints) As Integer
             For i = 1 To NumPoints
                 iSort(i) = i
+                x(i) = -x(i)
             Next i
             'We sort x for getting rid of duplicate values.
             SortSingleArrayWithIntegerDescending(x, iSort, NumPoints)
+            For i = 1 To NumPoints
+                x(i) = -x(i)
+            Next i
 
             Dim uTemp(NumPoints) As Single
             For i = 1 To NumPoints
@@ -166,7 +170,7 @@ Partial Friend Class NSLScalingForm
                     Exit For
                 End If
             Next
-            ' Since x is sorted largest first, this forces every point after the first turbulent
+            ' Since x is sorted smallest first, this forces every point after the first turbulent
             ' one in array order to turbulent. The message appears once for each laminar point
             ' that gets overridden.
             For i = StartRow + 1 To NumPoints
