@@ -44,13 +44,13 @@ Friend Class PumpGraphForm
 
     'Get Runout Flow in valid units
     Dim RunoutFlow As Single
-    ' The fit data is in the pump's own flow units, so runout flow and the X maximum are converted
-    ' to the preferred flow units before plotting.
-    RunoutFlow = LocalConfig.RunoutFlow * UNITS.GetConversionFactor(GlobalParameterEnum.FlowParameter, LocalPump.FlowUnits, COMPDATA.ParameterData.PreferredUnits(GlobalParameterEnum.FlowParameter))
+    ' The fit data is in the pump's own flow units, so runout flow and the X maximum are kept
+    ' in those same units for plotting.
+    RunoutFlow = LocalConfig.RunoutFlow
 
     'Set Maximum X to the input maximum
     Dim MaxXUsed As Single
-    MaxXUsed = LocalConfig.MaxGraphX * UNITS.GetConversionFactor(GlobalParameterEnum.FlowParameter, LocalPump.FlowUnits, COMPDATA.ParameterData.PreferredUnits(GlobalParameterEnum.FlowParameter))
+    MaxXUsed = LocalConfig.MaxGraphX
 
     Dim Consts() As Single
 
