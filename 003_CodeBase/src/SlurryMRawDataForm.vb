@@ -178,8 +178,8 @@ Partial Friend Class SlurryMRawDataForm
                 eventArgs.Cancel = True
                 Exit Sub
             End If
-            ' The Use column returns here, before the units-row checks run.
-            If eventArgs.Col = SlurryMColumns.colApplied Then Exit Sub
+            ' The Use column returns here for data rows. Its units-row cell goes on to the checks below.
+            If eventArgs.Col = SlurryMColumns.colApplied And eventArgs.Row <> SlurryMRows.rowParameterUnits Then Exit Sub
             Select Case eventArgs.Row
                 Case SlurryMRows.rowParameterUnits
                     If eventArgs.Col = SlurryMColumns.colApplied Or eventArgs.Col = SlurryMColumns.colHeadTerm Then
@@ -281,7 +281,7 @@ Partial Friend Class SlurryMRawDataForm
             If firstRowCount >= .Cols - 1 Then
                 iMinCol = SlurryMColumns.colVelocity
                 iMaxCol = .Cols - 1
-            ElseIf firstRowCount > 0 And .Col + (firstRowCount + 1) <= .Cols - 1 Then
+            ElseIf firstRowCount > 0 And .Col + firstRowCount - 1 <= .Cols - 1 Then
                 iMinCol = .Col
                 iMaxCol = .Col + firstRowCount - 1
             ElseIf firstRowCount > 0 Then
