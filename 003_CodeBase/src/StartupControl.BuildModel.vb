@@ -58,7 +58,7 @@ Partial Friend Class StartupControl
             Dim RecentFluidIndex As Integer = CMB_RecentFluids.SelectedIndex + 1
             If RecentFluidIndex > 0 Then
                 FastTrackOptions.WorkingFluidDB = RecentFluidList(RecentFluidIndex).FluidDBType
-                FastTrackOptions.WorkingFluidName = CMB_RecentFluids.SelectedIndex.ToString
+                FastTrackOptions.WorkingFluidName = RecentFluidList(RecentFluidIndex).Name
                 FastTrackOptions.WorkingFluidIndex = RecentFluidIndex
             Else
                 ' A recent-fluid choice with nothing selected is stored exactly like the no-fluid
