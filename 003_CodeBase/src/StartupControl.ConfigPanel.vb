@@ -275,8 +275,8 @@ Partial Friend Class StartupControl
                 ShowQuestion = -1
             End If
 
-            If Me.LST_DefaultMaterial.AFTListSelectedValue = -1 And ParameterData.DefaultMaterial = "(User Specified)" Then
-                ShowQuestion = -1
+            If Me.LST_DefaultMaterial.AFTListSelectedValue = -1 Then
+                If ParameterData.DefaultMaterial <> "(User Specified)" Then ShowQuestion = -1
             ElseIf ParameterData.DefaultMaterial <> Me.LST_DefaultMaterial.AFTListSelectedNameText Then
                 ShowQuestion = -1
             End If
@@ -502,6 +502,7 @@ Partial Friend Class StartupControl
             e.Graphics.DrawString(e.Node.Text, TVW_SampleUnits.Font, Brushes.Black, _
             NodeOffset, e.Node.Bounds.Top + 1)
         End If
+        HeaderFont.Dispose()
 
     End Sub
 End Class
