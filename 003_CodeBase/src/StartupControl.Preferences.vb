@@ -112,6 +112,12 @@ Partial Friend Class StartupControl
             CHK_UnitsSlurry.Checked = False
         End If
 
+        If COMPDATA.ParameterData.UnitIndustries.Contains(5) Then
+            CHK_UnitCompressedAir.Checked = True
+        Else
+            CHK_UnitCompressedAir.Checked = False
+        End If
+
         BTN_ShowSampleUnit.Checked = False 'So that it always comes up unchecked
 
         ' Add language options to List
@@ -437,6 +443,7 @@ Partial Friend Class StartupControl
             If COMPDATA.ParameterData.UnitIndustries.Contains(0) Then
                 COMPDATA.ParameterData.UnitIndustries.Remove(0)
                 UNITS.FilterUnits(COMPDATA.ParameterData.UnitFilter)
+                UNITS.AddIndustryUnitTypes(COMPDATA.ParameterData.UnitIndustries)
             End If
         End If
     End Sub
@@ -451,6 +458,7 @@ Partial Friend Class StartupControl
             If COMPDATA.ParameterData.UnitIndustries.Contains(1) Then
                 COMPDATA.ParameterData.UnitIndustries.Remove(1)
                 UNITS.FilterUnits(COMPDATA.ParameterData.UnitFilter)
+                UNITS.AddIndustryUnitTypes(COMPDATA.ParameterData.UnitIndustries)
             End If
         End If
     End Sub
@@ -464,6 +472,7 @@ Partial Friend Class StartupControl
             If COMPDATA.ParameterData.UnitIndustries.Contains(5) Then
                 COMPDATA.ParameterData.UnitIndustries.Remove(5)
                 UNITS.FilterUnits(COMPDATA.ParameterData.UnitFilter)
+                UNITS.AddIndustryUnitTypes(COMPDATA.ParameterData.UnitIndustries)
             End If
         End If
     End Sub
@@ -477,6 +486,7 @@ Partial Friend Class StartupControl
             If COMPDATA.ParameterData.UnitIndustries.Contains(2) Then
                 COMPDATA.ParameterData.UnitIndustries.Remove(2)
                 UNITS.FilterUnits(COMPDATA.ParameterData.UnitFilter)
+                UNITS.AddIndustryUnitTypes(COMPDATA.ParameterData.UnitIndustries)
             End If
         End If
     End Sub
@@ -491,6 +501,7 @@ Partial Friend Class StartupControl
             If COMPDATA.ParameterData.UnitIndustries.Contains(3) Then
                 COMPDATA.ParameterData.UnitIndustries.Remove(3)
                 UNITS.FilterUnits(COMPDATA.ParameterData.UnitFilter)
+                UNITS.AddIndustryUnitTypes(COMPDATA.ParameterData.UnitIndustries)
             End If
         End If
     End Sub
@@ -505,6 +516,7 @@ Partial Friend Class StartupControl
             If COMPDATA.ParameterData.UnitIndustries.Contains(4) Then
                 COMPDATA.ParameterData.UnitIndustries.Remove(4)
                 UNITS.FilterUnits(COMPDATA.ParameterData.UnitFilter)
+                UNITS.AddIndustryUnitTypes(COMPDATA.ParameterData.UnitIndustries)
             End If
         End If
     End Sub
@@ -634,6 +646,8 @@ Partial Friend Class StartupControl
             CheckForOutputControlUnitChange = -1
         End If
 
+        frmGO.Dispose()
+
 
     End Function
 
@@ -684,7 +698,9 @@ Partial Friend Class StartupControl
     Sub ShowToolTip()
         ' The arrow image is recoloured each time it is shown, from the form's Shown event and
         ' from mouse entry on CHK_ANS.
+        Dim oldImage As Image = picAlert.Image
         picAlert.Image = AFTJunctionImages.ReplaceColor(My.Resources.guideleftarrowyellow, Color.Green)
+        If oldImage IsNot Nothing Then oldImage.Dispose()
     End Sub
 
     Private Sub PNL_FastTrack_VisibleChanged(sender As Object, e As EventArgs) Handles PNL_FastTrack.VisibleChanged
