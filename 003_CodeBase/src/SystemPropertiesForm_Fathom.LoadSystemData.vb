@@ -128,9 +128,9 @@ Partial Friend Class SystemPropertiesForm_Fathom
                 'Retrieve current fluid by searching for fluid name in available fluids listview
                 Select Case .FluidType
                     Case FLUIDDBAFTSTANDARD
-                        ' ListView.FindItemWithText matches items whose text begins with the given
-                        ' string, ignoring case.
-                        Dim item As System.Windows.Forms.ListViewItem = LVW_AvailableFluids.FindItemWithText(.FluidName)
+                        ' Only an item whose whole text equals the name, ignoring case, is found.
+                        Dim item As System.Windows.Forms.ListViewItem
+                        If LVW_AvailableFluids.Items.Count > 0 Then item = LVW_AvailableFluids.FindItemWithText(.FluidName, True, 0, False)
                         If item Is Nothing Then
                             ' When the alias equals the name, the name is printed once. Otherwise
                             ' both are shown.
@@ -147,7 +147,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                             ' Gives the user a chance to add the fluid, then searches again. If it
                             ' is still missing, item stays Nothing and no tree node is built.
                             BTN_AddToDatabase_Click(BTN_AddToDatabase, New EventArgs)
-                            item = LVW_AvailableFluids.FindItemWithText(.FluidName)
+                            If LVW_AvailableFluids.Items.Count > 0 Then item = LVW_AvailableFluids.FindItemWithText(.FluidName, True, 0, False)
                         End If
                         If item IsNot Nothing Then
                             item.Selected = True
@@ -334,13 +334,13 @@ Partial Friend Class SystemPropertiesForm_Fathom
                             LoadBayerFluidInfo()
                             item = LVW_AvailableFluids.FindItemWithText("(User Specified Bayer Liquor)")
                         Else
-                            item = LVW_AvailableFluids.FindItemWithText(.FluidName)
+                            item = LVW_AvailableFluids.FindItemWithText(.FluidName, True, 0, False)
                             If item Is Nothing Then
                                 AlertText = "Could not find custom Bayer fluid '" & .FluidName & "' in user database. You cannot use this fluid unless it is added to a fluid database."
                                 Cursor.Current = Cursors.Default
                                 COMMON.ShowMessage(AlertText, MessageBoxButtons.OK, MessageBoxIcon.Warning, Me, , , )
                                 BTN_AddToDatabase_Click(BTN_AddToDatabase, New EventArgs)
-                                item = LVW_AvailableFluids.FindItemWithText(.FluidName)
+                                item = LVW_AvailableFluids.FindItemWithText(.FluidName, True, 0, False)
                             End If
                         End If
                         If item IsNot Nothing Then

@@ -93,8 +93,8 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
             ' Pressure goes first here too, then temperature, both narrowed to Single.
             TransferSolidsInfo(CSng(outsca), CSng(insca))
-            DensVal = CSng(CurrentFluidObj.GetSolidEffect(fluidPropertyTypeEnum.fluidPropertyDensity, DensVal, "lbm/ft3", insca, "deg. R"))
-            LiquidViscVal = CSng(CurrentFluidObj.GetSolidEffect(fluidPropertyTypeEnum.fluidPropertyViscosity, LiquidViscVal, "lbm/s-ft", insca, "deg. R"))
+            DensVal = CSng(CurrentFluidObj.GetSolidEffect(fluidPropertyTypeEnum.fluidPropertyDensity, CSng(DensVal / UNITS.Convert_From_lbm_ft3(DensUnitsStr)), "lbm/ft3", insca, "deg. R"))
+            LiquidViscVal = CSng(CurrentFluidObj.GetSolidEffect(fluidPropertyTypeEnum.fluidPropertyViscosity, CSng(LiquidViscVal / UNITS.Convert_From_lbm_p_sec_ft(LiquidViscUnitsStr)), "lbm/s-ft", insca, "deg. R"))
 
             TXT_SlurryDensityAdv.Text = ToSTR(DensVal * UNITS.Convert_From_lbm_ft3(CMB_DensityUnits.Text))
             TXT_SlurryViscosityAdv.Text = ToSTR(LiquidViscVal * UNITS.Convert_From_lbm_p_sec_ft(CMB_ViscosityUnits.Text))
@@ -176,9 +176,10 @@ Partial Friend Class SystemPropertiesForm_Fathom
 
             LoadFluidsIntoList(FluidTypeEnum.Fluid_Database, LVW_AvailableFluids, SelectAlsoFlag)
 
-            ' FindItemWithText matches any item whose text begins with FluidName, so a longer name
-            ' with the same start counts as found.
-            Selectedfluid = LVW_AvailableFluids.FindItemWithText(FluidName)
+            ' FindItemWithText matches only an item whose whole text equals FluidName.
+            If LVW_AvailableFluids.Items.Count > 0 Then
+                Selectedfluid = LVW_AvailableFluids.FindItemWithText(FluidName, True, 0, False)
+            End If
 
             If Selectedfluid Is Nothing Then 'fluid not in list so deselect it in the SYSTEM data
 
@@ -244,14 +245,16 @@ Partial Friend Class SystemPropertiesForm_Fathom
                 ' Check to see if the named refprops fluid is in the refprops database
 
                 For Each RefPropIndex In RefProp.FluidIRsNotFound
-                    ' Index stays 0, so each IR in FluidIRsNotFound is tested only against the
-                    ' first tree node. The test is a substring match on the node name, and any hit
-                    ' keeps the dialog open.
-                    If TVW_ProjectFluids.Nodes.Item(index).Name.Contains(RefPropIndex) Then
-                        StrMSg = AFTAppName & " cannot find the fluid """ & TVW_ProjectFluids.Nodes.Item(index).Text & """ in the REFPROP fluid directory. Either the fluid file is corrupt, missing, or the data in the file has changed. Please remove and reselect the fluids."
-                        ShowMessage(StrMSg, MessageBoxButtons.OK, MessageBoxIcon.Error, Me)
-                        FluidNotFoundFlag = True
-                    End If
+                    ' Each IR in FluidIRsNotFound is tested against every top-level tree node.
+                    ' The test is a substring match on the node name, and any hit keeps the
+                    ' dialog open.
+                    For index = 0 To TVW_ProjectFluids.Nodes.Count - 1
+                        If TVW_ProjectFluids.Nodes.Item(index).Name.Contains(RefPropIndex) Then
+                            StrMSg = AFTAppName & " cannot find the fluid """ & TVW_ProjectFluids.Nodes.Item(index).Text & """ in the REFPROP fluid directory. Either the fluid file is corrupt, missing, or the data in the file has changed. Please remove and reselect the fluids."
+                            ShowMessage(StrMSg, MessageBoxButtons.OK, MessageBoxIcon.Error, Me)
+                            FluidNotFoundFlag = True
+                        End If
+                    Next
                 Next
                 If FluidNotFoundFlag Then Exit Sub
         End Select
@@ -292,7 +295,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                     ' No is the default button, so pressing Enter keeps the dialog open. The empty
                     ' box gets focus and nothing is saved.
                     If ShowMessage(strMsg, MessageBoxButtons.YesNo, MessageBoxIcon.Warning, Me, -1, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then
-                        If String.IsNullOrEmpty(TXT_Pressure.Text) Then
+                        If String.IsNullOrEmpty(TXT_Pressure.Text) And Not Me.IsLDBFluid() Then
                             With TXT_Pressure
                                 If .Enabled And .Visible Then .Focus()
                             End With
