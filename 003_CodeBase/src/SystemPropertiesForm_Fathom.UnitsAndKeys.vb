@@ -68,9 +68,9 @@ Partial Friend Class SystemPropertiesForm_Fathom
         Dim NodeIndex As Integer
         Dim Prompt As String
 
-        NodeIndex = Me.TVW_ProjectFluids.SelectedNode.Index
+        If Me.TVW_ProjectFluids.SelectedNode IsNot Nothing Then NodeIndex = Me.TVW_ProjectFluids.SelectedNode.Index
 
-        If Err.Number > 0 Then
+        If Me.TVW_ProjectFluids.SelectedNode Is Nothing Then
             Prompt = "No fluid is selected. Cannot remove."
             ShowMessage(Prompt, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Me, -1, MessageBoxDefaultButton.Button1, Nothing)
             Exit Sub
