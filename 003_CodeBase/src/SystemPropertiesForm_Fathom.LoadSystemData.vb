@@ -492,7 +492,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
             ElseIf .FluidType = FLUIDDBUNSPECIFIED Then
                 'Finite difference code can zero these out (LIS_FiniteDifference.vb).
                 '  Make safe(r).
-                If String.IsNullOrEmpty(.FluidName) Or .FluidNameAlias = "None" Then .FluidName = "User Specified"
+                If String.IsNullOrEmpty(.FluidName) Or .FluidName = "None" Then .FluidName = "User Specified"
                 If String.IsNullOrEmpty(.FluidNameAlias) Or .FluidNameAlias = "None" Then .FluidNameAlias = "User Specified"
                 Call SetAliasName(.FluidName, .FluidNameAlias)
                 ' The alias is read back under .FluidName here, but under .FluidNameAlias for
