@@ -428,7 +428,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                         FluidItem = New ListViewItem
                         FluidItem.Text = cFluidObj.FluidName
                         FluidItem.Tag = cFluidObj.DBSourceNum
-                        FluidItem.Tag = "n" & ToSTR(LocalListView.Items.Count - 1)
+                        FluidItem.Tag = "n" & ToSTR(LocalListView.Items.Count)
                         LocalListView.Items.Add(FluidItem)
                     End If
 
