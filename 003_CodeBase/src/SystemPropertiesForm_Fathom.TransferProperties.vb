@@ -127,6 +127,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 		
 		'Show Form
 		TempCreateMixForm.ShowDialog()
+		TempCreateMixForm.Dispose()
 		
 		'Determine which fluid should be initially selected
 		If TVW_ProjectFluids.Nodes.Count = 0 Then
@@ -180,6 +181,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 		
 		System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 		TempCreateMixForm.ShowDialog()
+		TempCreateMixForm.Dispose()
 		
 		TorneviaInitializedFlag = False
 
