@@ -423,6 +423,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 		DensityLb_Ft3 = CSng(Tornevia.AFTGetTorneviaPropertyPT(2, PressureFPSA, TemperatureFPSA, 0, ErrorCounter, FluidIndex, False, 1))
 		If ErrorCounter > 0 Then
 			TorneviaError(ErrorCounter, "", True)
+			SystemData.InterpolationAccuracy = TempAccuracy
 			System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 			Exit Sub
 		End If
