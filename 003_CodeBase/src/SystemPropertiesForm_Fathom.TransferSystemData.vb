@@ -789,6 +789,8 @@ Partial Friend Class SystemPropertiesForm_Fathom
 											' at the end.
 											If Result = DialogResult.Cancel Or .OptChosen = 2 Then
 												CancelXfer = True
+												.Dispose()
+												NameForm.Dispose()
 												Exit Sub
 											End If
 
@@ -810,6 +812,8 @@ Partial Friend Class SystemPropertiesForm_Fathom
 													NameForm.CharsNotAllowed = ""
 													Result = NameForm.ShowDialog()
 													If Result = DialogResult.Cancel Then
+														NameForm.Dispose()
+														GOForm.Dispose()
 														BTN_Cancel_Click(BTN_Cancel, New EventArgs())
 														Exit Sub
 													End If
@@ -844,6 +848,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 												COMPDATA.SystemData.ProjectFluid(PipeFluidObjectIndex) = CurrentFluidObj
 											End If
 										End With
+										GOForm.Dispose()
 									Else    'Otherwise simply replace the old thermal mixture properties with the new ones
 										COMPDATA.SystemData.ProjectFluid(PipeFluidObjectIndex) = CurrentFluidObj
 									End If    'IsFluidUsedInOtherPipes
@@ -1030,6 +1035,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 		'FluidObj
 		CurrentFluidObj = Nothing
 		LocalPipeObj = Nothing
+		NameForm.Dispose()
 
 	End Sub
 
