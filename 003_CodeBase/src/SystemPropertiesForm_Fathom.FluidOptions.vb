@@ -61,8 +61,10 @@ Partial Friend Class SystemPropertiesForm_Fathom
                 ' Declining returns before the tree is cleared and before LastDatabaseChoice is
                 ' set, so the mixture and the recorded choice stay as they were.
                 If ans = DialogResult.No Then
-                    OPT_Database_Tornevia.Checked = True
-                    If OPT_Database_Tornevia.Enabled = True And OPT_Database_Tornevia.Visible = True Then OPT_Database_Tornevia.Focus()
+                    RemoveHandler OPT_Database_RefProp.CheckedChanged, AddressOf OPT_Database_RefProp_CheckedChanged
+                    OPT_Database_RefProp.Checked = True
+                    AddHandler OPT_Database_RefProp.CheckedChanged, AddressOf OPT_Database_RefProp_CheckedChanged
+                    If OPT_Database_RefProp.Enabled = True And OPT_Database_RefProp.Visible = True Then OPT_Database_RefProp.Focus()
                     Exit Sub
                 End If
             End If
