@@ -34,7 +34,7 @@ Partial Class SystemPropertiesForm_Fathom
             Select Case .FluidSolidSource
                 Case solidsourceEnum.solidsourceNone
                     OPT_SolidSource_NoSolids.Checked = True
-                    CMB_VSMCalcMethod.SelectedItem = 0
+                    CMB_VSMCalcMethod.SelectedIndex = 0
 
                 Case solidsourceEnum.solidsourceUser
                     Solid = .FluidSolid
