@@ -60,6 +60,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                         .OverrideD50 = 0
                         .OverrideD85 = 0
                         .NewD50Value = 0
+                        .NewD85Value = 0
                         With .FluidSolid
                             .d50 = 0
                             .d85 = 0
@@ -90,7 +91,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
                             End With
                         Else
                             .OverrideD85 = 0
-                            .NewD50Value = 0
+                            .NewD85Value = 0
                             With .FluidSolid
                                 .d85 = 0
                                 .OverrideD85 = 0
