@@ -339,10 +339,10 @@ Module VERSION
     'Display a wait cursor
     System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
     Dim Form As New ShowDBForm
-    ShowDBForm.LBL_DBFileName.Text = GetDBFileName(FileDescr)
-    ShowDBForm.LBL_DBName.Text = FileDescr
-    ShowDBForm.BTN_Show.Enabled = True
-    ShowDBForm.BTN_Print.Enabled = True
+    Form.LBL_DBFileName.Text = GetDBFileName(FileDescr)
+    Form.LBL_DBName.Text = FileDescr
+    Form.BTN_Show.Enabled = True
+    Form.BTN_Print.Enabled = True
     Form.ShowDialog()
 
   End Sub
