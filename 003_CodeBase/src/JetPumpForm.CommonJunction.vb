@@ -559,6 +559,7 @@ errHandler:
 			End If
 			
 		End If
+		frmFindMe.Dispose()
 	End Sub
 	
 	Private Sub BTN_OK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BTN_OK.Click

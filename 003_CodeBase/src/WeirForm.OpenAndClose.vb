@@ -73,6 +73,7 @@ Partial Friend Class WeirForm
                 Me.Close()
             End If
         End If
+        TempForm.Dispose()
     End Sub
     Private Sub BTN_ChangeIcon_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BTN_ChangeIcon.Click
         ChangeJctIcon(Me.IMG_Icon, FormJctObj)
