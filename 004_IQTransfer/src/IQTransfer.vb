@@ -22,8 +22,9 @@ Module IQTransfer
                     ' Clearing the resolver keeps DTDs and external entities in the product file
                     ' from being fetched while loading.
                     xdoc.XmlResolver = Nothing
-                    Dim tr As TextReader = New StreamReader(sourceFile.FullName)
-                    xdoc.LoadXml(tr.ReadToEnd())
+                    Using tr As TextReader = New StreamReader(sourceFile.FullName)
+                        xdoc.LoadXml(tr.ReadToEnd())
+                    End Using
                     Dim thisSize = ""
                     Try
                         ' With no productSize element the indexer yields Nothing, so InnerText
