@@ -96,6 +96,24 @@ Public Class CalculateTests
     End Sub
 
     <Fact>
+    Public Sub Calculate_Steam_ShowsItsExpansivityPerDegreeCelsius()
+        'The volume expansivity, shown as Output Control adds it, in units of an offset scale
+        ReDim Preserve OutputData.ShownParameters(OutputData.ShownParameters.Length)
+        OutputData.ShownParameters(OutputData.ShownParameters.Length - 1).PropertyIndex = propertyEnum.propertyBeta
+        Dim Expansivity As Integer = Viewer.OutputRow(propertyEnum.propertyBeta, "1/deg. C")
+        Viewer.SetInputs(inputmodeEnum.inputmodeSingle, propertyEnum.propertyPressure, {"1"},
+                         propertyEnum.propertyTemperature, {"300"})
+        MainForm.CMB_Property1Units.Text = "MPa"
+        MainForm.CMB_Property2Units.Text = "deg. C"
+        Viewer.Calculate()
+
+        'Steam at 1 MPa, 300 C: (1/v)(dv/dT) from the steam table's volumes at 250 and 350 C,
+        '0.0019 per degree (per kelvin as per degree Celsius)
+        Assert.InRange(CDbl(MainForm.GRD_Output.Item(1, Expansivity).Value), 0.0017, 0.0021)
+        LoadOutputPrefDefaults()
+    End Sub
+
+    <Fact>
     Public Sub Calculate_WaterAirMixture_FillsTheGridWithTheMixtureProperties()
         'The mixture as the mixture dialog puts it in the tree: a parent and its components, each
         'with its fraction in the tag, on a mole basis (2, as the dialog sets it)
