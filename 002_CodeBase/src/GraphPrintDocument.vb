@@ -87,7 +87,6 @@ Public Class GraphPrintDocument
         Text = CurrentDate.ToString
         stf = New StringFormat
         stf.Alignment = StringAlignment.Far
-        Dim W As Single = e.Graphics.MeasureString(Text, Font).Width
         e.Graphics.DrawString(Text, Font, Brushes.Black, New Point(RealMarginBounds.X + RealMarginBounds.Width - WorkspaceMargin, CurrentPoint.Y), stf)
 
         Dim H As Single = e.Graphics.MeasureString(Text, Font).Height
@@ -101,11 +100,11 @@ Public Class GraphPrintDocument
         ' into a rectangle.
         Dim mstream As System.IO.MemoryStream = New System.IO.MemoryStream
         Graph.SaveImage(mstream, System.Drawing.Imaging.ImageFormat.Bmp)
-        Dim m_i As Bitmap = New Bitmap(mstream)
+        Dim ChartImage As Bitmap = New Bitmap(mstream)
         ' For example, margin bounds at X 50, 1000 wide and 750 tall put the image at X 80, 935
         ' wide, ending 15 above the bottom margin.
-        e.Graphics.DrawImage(m_i, New Rectangle(CurrentPoint.X + WorkspaceMargin, CurrentPoint.Y + WorkspaceMargin, RealMarginBounds.Width - CurrentPoint.X, RealMarginBounds.Y + RealMarginBounds.Height - CurrentPoint.Y - (WorkspaceMargin * 2)))
-        m_i.Dispose()
+        e.Graphics.DrawImage(ChartImage, New Rectangle(CurrentPoint.X + WorkspaceMargin, CurrentPoint.Y + WorkspaceMargin, RealMarginBounds.Width - CurrentPoint.X, RealMarginBounds.Y + RealMarginBounds.Height - CurrentPoint.Y - (WorkspaceMargin * 2)))
+        ChartImage.Dispose()
         mstream.Dispose()
 
         ' Always a single page.
