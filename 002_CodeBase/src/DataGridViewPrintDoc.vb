@@ -153,7 +153,6 @@ Class DataGridViewPrintDoc
         Text = CurrentDate.ToString
         stf = New StringFormat
         stf.Alignment = StringAlignment.Far
-        Dim W As Single = e.Graphics.MeasureString(Text, PageFont).Width
         e.Graphics.DrawString(Text, PageFont, Brushes.Black, New Point(RealMarginBounds.X + RealMarginBounds.Width - WorkspaceMargin, CurrentPoint.Y), stf)
 
         Dim H As Single = e.Graphics.MeasureString(Text, PageFont).Height
