@@ -789,20 +789,20 @@ Friend Class GraphCustomizationForm
         If Loading Then Exit Sub
         Select Case LabelType
             Case ChartPropertyEnum.Title
-                Title.Font = New Drawing.Font(Title.Font.Name, CType(TB_Title_FontSize.Value, Single))
+                Title.Font = New Drawing.Font(Title.Font.Name, TB_Title_FontSize.Value)
                 LBL_Title_FontSize.Text = TB_Title_FontSize.Value.ToString()
             Case ChartPropertyEnum.XAxis
                 If UsingStackedGraph Then
-                    XAxis2.TitleFont = New Drawing.Font(XAxis2.TitleFont.Name, CType(TB_XAxis_Title_FontSize.Value, Single))
+                    XAxis2.TitleFont = New Drawing.Font(XAxis2.TitleFont.Name, TB_XAxis_Title_FontSize.Value)
                 Else
-                    XAxis.TitleFont = New Drawing.Font(XAxis.TitleFont.Name, CType(TB_XAxis_Title_FontSize.Value, Single))
+                    XAxis.TitleFont = New Drawing.Font(XAxis.TitleFont.Name, TB_XAxis_Title_FontSize.Value)
                 End If
                 LBL_XAxis_Title_FontSize.Text = TB_XAxis_Title_FontSize.Value.ToString()
             Case ChartPropertyEnum.PrimaryYAxis
-                PrimaryYAxis.TitleFont = New Drawing.Font(PrimaryYAxis.TitleFont.Name, CType(TB_PrimaryYAxis_Title_FontSize.Value, Single))
+                PrimaryYAxis.TitleFont = New Drawing.Font(PrimaryYAxis.TitleFont.Name, TB_PrimaryYAxis_Title_FontSize.Value)
                 LBL_PrimaryYAxis_Title_FontSize.Text = TB_PrimaryYAxis_Title_FontSize.Value.ToString()
             Case ChartPropertyEnum.SecondaryYAxis
-                SecondaryYAxis.TitleFont = New Drawing.Font(SecondaryYAxis.TitleFont.Name, CType(TB_SecondaryYAxis_Title_FontSize.Value, Single))
+                SecondaryYAxis.TitleFont = New Drawing.Font(SecondaryYAxis.TitleFont.Name, TB_SecondaryYAxis_Title_FontSize.Value)
                 LBL_SecondaryYAxis_Title_FontSize.Text = TB_SecondaryYAxis_Title_FontSize.Value.ToString()
         End Select
     End Sub
