@@ -190,6 +190,10 @@ Public Class ViewerTests
         Assert.Equal(14.696, ConvertValue(1, UnitType.PressureUnit, "atm", "psia"), 3)
         Assert.Equal(1000.0, ConvertValue(1, UnitType.DensityUnit, "gram/cm3", "kg/m3"), 3)
         Assert.Equal(3.28084, GetConversionFactor(UNIT_LENGTH, "meters", "feet"), 5)
+        Assert.Equal(1000000.0, ConvertValue(1, UNIT_LENGTH, "inches", "microinches"), 0)
+        Assert.Equal(1000000.0, Convert_To_Feet("inches") * Convert_From_Feet("microinches"), 0)
+        'The viewer's output in N/cm: 72 dyn/cm is 0.072 N/m
+        Assert.Equal(0.00072, 72 * Convert_From_Dynes_p_cm("N/cm"), 9)
         Assert.Equal("feet", GetDefaultUnits(UNIT_TYPE_LENGTH, UNIT_OPTION_ENG))
         Assert.Equal("meters", GetDefaultUnits(UNIT_TYPE_LENGTH, UNIT_OPTION_METRIC))
     End Sub
