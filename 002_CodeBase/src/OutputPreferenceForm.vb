@@ -506,7 +506,7 @@ Friend Class OutputPreferenceForm
 	Private Sub BTN_UserDefaults_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTN_UserDefaults.Click
 		Dim ok As Boolean
 		Dim msg As String
-		Dim noErrors As Boolean
+		Dim checkFailed As Boolean
 		Dim tempData As OutputStyle
 
 		On Error Resume Next
@@ -515,8 +515,8 @@ Friend Class OutputPreferenceForm
 		' assigned back at the end, so only OK commits.
 		tempData = OutputData
 
-		CheckINIFile(noErrors)
-		If noErrors Then Exit Sub
+		CheckINIFile(checkFailed)
+		If checkFailed Then Exit Sub
 
 		Cursor.Current = Cursors.WaitCursor
 
