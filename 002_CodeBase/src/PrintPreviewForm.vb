@@ -39,12 +39,12 @@ Friend Class PrintPreviewForm
         BTN_NextPage.Left = TXT_Page.Left + TXT_Page.Width + 7
         CMB_Zoom.BindStart()
         ' -1 stands for automatic zoom; other values are percentages.
-        CMB_Zoom.AFTListAdd("Auto", CInt(-1))
-        CMB_Zoom.AFTListAdd("500%", CInt(500))
-        CMB_Zoom.AFTListAdd("200%", CInt(200))
-        CMB_Zoom.AFTListAdd("100%", CInt(100))
-        CMB_Zoom.AFTListAdd("50%", CInt(50))
-        CMB_Zoom.AFTListAdd("25%", CInt(25))
+        CMB_Zoom.AFTListAdd("Auto", -1)
+        CMB_Zoom.AFTListAdd("500%", 500)
+        CMB_Zoom.AFTListAdd("200%", 200)
+        CMB_Zoom.AFTListAdd("100%", 100)
+        CMB_Zoom.AFTListAdd("50%", 50)
+        CMB_Zoom.AFTListAdd("25%", 25)
         CMB_Zoom.BindEnd()
         ' Selects Auto to match AutoZoom being on.
         CMB_Zoom.AFTListSetSelectedItem(-1)
