@@ -380,7 +380,7 @@ Partial Module Units
             On Error Resume Next
         End If
 
-        Dim index, x As Integer
+        Dim x As Integer
 
         'Loads the specified listboxes with the list of unused
         'units obtained from the data file.
@@ -390,7 +390,7 @@ Partial Module Units
         With UnitFamily(UnitType)
             For x = 1 To .NumUnits
                 If .UnitType(x).Status = 2 Then
-                    index = List.Items.Add(.UnitType(x).Name)
+                    List.Items.Add(.UnitType(x).Name)
                 End If
             Next x
         End With
