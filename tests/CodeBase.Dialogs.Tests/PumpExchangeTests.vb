@@ -123,6 +123,18 @@ Public Class PumpExchangeTests
         End Using
     End Sub
 
+    ' A model without a pump junction: the export dialog still opens and sets itself up, with no
+    ' pump to pick and no output to show.
+    <Fact>
+    Public Sub ExportDialogOpensOnAModelWithoutAPump()
+        NewPumpModel()
+        JctObj(3) = New CJctCommon With {.JctIndex = 3}
+        Using Dialog As New AEXDataTransferForm
+            Dialog.ShowExportPump()
+            Assert.Equal({"0", "No Output Available"}, {CStr(Dialog.CMB_SelectPump.Items.Count), Dialog.LBL_RatedSuctionPressureData.Text})
+        End Using
+    End Sub
+
     Private Shared Function PumpData() As String
         With JctObj(3).JPump
             Dim Curves = Enumerable.Range(0, 3).Select(Function(k) .PumpConfig(1).CurveFitConstant(k) & "/" & .PumpConfig(1).EffCurveFitConstant(k) & "/" & .PumpConfig(1)(k))
