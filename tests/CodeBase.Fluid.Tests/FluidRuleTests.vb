@@ -1,7 +1,7 @@
 ''' <summary>
 ''' The rules the fluid dialogs' jobs rest on that are already in the build: the non-Newtonian
-''' friction factors the NSL scaling dialog draws its fitted curves with, and the import format
-''' dialog of the NSL and slurry raw-data imports.
+''' friction factors the NSL scaling dialog draws its fitted curves with, the import format
+''' dialog of the NSL and slurry raw-data imports, and a slurry's mixed properties.
 ''' </summary>
 Public Class FluidRuleTests
 
@@ -39,6 +39,13 @@ Public Class FluidRuleTests
             Assert.True(Dialog.IgnoreFirstLine)
         End Using
         File.Delete(FileName)
+    End Sub
+
+    ' A slurry whose solid has no bulk modulus data keeps the liquid's bulk modulus.
+    <Fact>
+    Public Sub SlurryKeepsTheLiquidsBulkModulusWhenItsSolidHasNone()
+        Dim Slurry As New CFluid With {.NumSolidsAdded = 1, .SolidMassFraction = 0.3, .SolidVolFraction = 0.1, .FluidSolid = New CSolids}
+        Assert.Equal(300000.0, Slurry.GetSolidEffect(fluidPropertyTypeEnum.fluidPropertyBulkModulus, 300000.0, "psia", 60.0, "deg. F"))
     End Sub
 
 End Class
