@@ -915,9 +915,9 @@ Friend Class CJctWeir
 							DefinedString = mvarPropDefString(LineIndex)
 						Else
 							If mvarPropDefStatus(LineIndex) = 0 Then
-								DefinedString = CStr(mvarPropDefString(LineIndex)) & " = Undefined"
+								DefinedString = mvarPropDefString(LineIndex) & " = Undefined"
 							Else
-								DefinedString = CStr(mvarPropDefString(LineIndex)) & " = Defined"
+								DefinedString = mvarPropDefString(LineIndex) & " = Defined"
 							End If
 						End If
 						PrevLineNumber = LineIndex
@@ -1965,18 +1965,18 @@ Friend Class CJctWeir
 				NumJctTypePopUpLines = NumJctTypePopUpLines + 1
 				Strings(NumJctTypePopUpLines) = "First Transient Data"
 				If mvarTransientData(0).YDataVaries(1) Then
-					Strings(NumJctTypePopUpLines) = CStr(Strings(NumJctTypePopUpLines)) & " = Exists"
+					Strings(NumJctTypePopUpLines) = Strings(NumJctTypePopUpLines) & " = Exists"
 				Else
-					Strings(NumJctTypePopUpLines) = CStr(Strings(NumJctTypePopUpLines)) & " = Unspecified"
+					Strings(NumJctTypePopUpLines) = Strings(NumJctTypePopUpLines) & " = Unspecified"
 				End If
 
 				If (AbsoluteTime >= AbsoluteTimeEnum.CyclicDualEvent) Or (TypeFlag = 2) Then
 					NumJctTypePopUpLines = NumJctTypePopUpLines + 1
 					Strings(NumJctTypePopUpLines) = "Second Transient Data"
 					If (mvarTransientData(1).YDataVaries(1)) Then
-						Strings(NumJctTypePopUpLines) = CStr(Strings(NumJctTypePopUpLines)) & " = Exists"
+						Strings(NumJctTypePopUpLines) = Strings(NumJctTypePopUpLines) & " = Exists"
 					Else
-						Strings(NumJctTypePopUpLines) = CStr(Strings(NumJctTypePopUpLines)) & " = Unspecified"
+						Strings(NumJctTypePopUpLines) = Strings(NumJctTypePopUpLines) & " = Unspecified"
 					End If
 				End If
 
@@ -1984,9 +1984,9 @@ Friend Class CJctWeir
 					NumJctTypePopUpLines = NumJctTypePopUpLines + 1
 					Strings(NumJctTypePopUpLines) = "Repeat Transient= "
 					If mvarRepeatTransient(0) Or mvarRepeatTransient(1) Then
-						Strings(NumJctTypePopUpLines) = CStr(Strings(NumJctTypePopUpLines)) & "Yes"
+						Strings(NumJctTypePopUpLines) = Strings(NumJctTypePopUpLines) & "Yes"
 					Else
-						Strings(NumJctTypePopUpLines) = CStr(Strings(NumJctTypePopUpLines)) & "No"
+						Strings(NumJctTypePopUpLines) = Strings(NumJctTypePopUpLines) & "No"
 					End If
 				End If
 
@@ -2030,7 +2030,7 @@ Friend Class CJctWeir
 				NumJctTypePopUpLines = NumJctTypePopUpLines + 1
 				Strings(NumJctTypePopUpLines) = "# Design Requirements= " & ToSTR(mvarNumConstraints)
 				If NumConstraints = 1 Then
-					Strings(NumJctTypePopUpLines) = CStr(Strings(NumJctTypePopUpLines)) & " (" & mvarConstraintName(1) & ")"
+					Strings(NumJctTypePopUpLines) = Strings(NumJctTypePopUpLines) & " (" & mvarConstraintName(1) & ")"
 				End If
 			ElseIf ShowFullCostInfo() Then
 				Select Case mvarOptimizeFlag
@@ -3053,8 +3053,8 @@ Friend Class CJctWeir
 					Else
 						mvarPipeElevFt(2) = mvarPipeElevFt(1)
 					End If
-					mvarPipeDepthFt(1) = CDbl(Me.LiquidUpElevationFt - mvarPipeElevFt(1))
-					mvarPipeDepthFt(2) = CDbl(Me.LiquidDownElevationFt - mvarPipeElevFt(2))
+					mvarPipeDepthFt(1) = Me.LiquidUpElevationFt - mvarPipeElevFt(1)
+					mvarPipeDepthFt(2) = Me.LiquidDownElevationFt - mvarPipeElevFt(2)
 					' This expression must stay identical to the one in UpdatePipeDepthData. A
 					' pipe above the liquid surface has a negative depth, and its pressure is
 					' clamped to 0.
@@ -3123,12 +3123,12 @@ Friend Class CJctWeir
 	Public Sub UpdatePipeDepthData()
 		' Uses the current liquid elevations with the pipe elevations from the last
 		' SetInitialElevationData, and clamps negative pressures to 0 in the same way.
-		mvarPipeDepthFt(1) = CDbl(Me.LiquidUpElevationFt - mvarPipeElevFt(1))
+		mvarPipeDepthFt(1) = Me.LiquidUpElevationFt - mvarPipeElevFt(1)
 		mvarPipeHydroPressurePsid(1) = TankDensity * mvarPipeDepthFt(1) * GlobalMod.G * 0.0069444438888889 / 32.17404
 		If (mvarPipeHydroPressurePsid(1) < 0.0) Then
 			mvarPipeHydroPressurePsid(1) = 0.0
 		End If
-		mvarPipeDepthFt(2) = CDbl(Me.LiquidDownElevationFt - mvarPipeElevFt(2))
+		mvarPipeDepthFt(2) = Me.LiquidDownElevationFt - mvarPipeElevFt(2)
 		mvarPipeHydroPressurePsid(2) = TankDensity * mvarPipeDepthFt(2) * GlobalMod.G * 0.0069444438888889 / 32.17404
 		If (mvarPipeHydroPressurePsid(2) < 0.0) Then
 			mvarPipeHydroPressurePsid(2) = 0.0
