@@ -19,7 +19,7 @@ Partial Friend Class NSLScalingForm
         For nPipes = 1 To MaxPipeIndex
             Dim Found = False
             Dim idTemp As Single
-            idTemp = CSng(PipeObj(nPipes).IDFeet(diaChangeEnum.diaSolverReduced))
+            idTemp = PipeObj(nPipes).IDFeet(diaChangeEnum.diaSolverReduced)
             If PipeObj(nPipes).IDFeet(diaChangeEnum.diaSolverReduced) <= 0 OrElse NearRealNumbers(PipeObj(nPipes).IDFeet(diaChangeEnum.diaSolverReduced), UnscaledPipeID, 0.99999) Then
                 Found = True
             Else
