@@ -270,7 +270,7 @@ Partial Friend Class AEXDataTransferForm
 			LBL_SelectSearchScenarios.Text = ScenarioMgr.Scenario(Scenario).FullPath
 			LBL_SelectSearchScenarios.ForeColor = Color.Blue
 			' Four decimals, so 123.45678 shows as "123.4568" and 5 as "5.0000".
-			LBL_MaxSuctionPressureData.Text = Format(MaxSuctionPressure, "#0.0000") & " " & CStr(ParameterData.PreferredUnits(ParameterTypeEnum.PressureParameter))
+			LBL_MaxSuctionPressureData.Text = Format(MaxSuctionPressure, "#0.0000") & " " & ParameterData.PreferredUnits(ParameterTypeEnum.PressureParameter)
 			LBL_MaxSuctionPressureData.ForeColor = Color.Blue
 			If DisplayErrors Then
 				NumberOfMessages = NumberOfMessages + 1
