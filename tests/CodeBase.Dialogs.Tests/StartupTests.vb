@@ -67,8 +67,8 @@ Public Class StartupTests
             With Dialog.FastTrackOptions
                 Assert.Equal(UnitTypeFlagEnum.UseMetric, CType(.UnitType, UnitTypeFlagEnum))
                 Assert.True(.MetricDefaults)
-                Assert.Equal(Of Object)({2, FLUIDDBASMESTEAM, 1, 1.0F, "atm", 70.0F, "deg. F", True},
-                    {.WorkingFluidOption, .WorkingFluidDB, .WorkingFluidIndex, .FluidPressure, .FluidPressureUnits, .FluidTemperature, .FluidTemperatureUnits, .ModelHeatTransfer})
+                Assert.Equal(Of Object)({2, FLUIDDBASMESTEAM, 1, "Water", 1.0F, "atm", 70.0F, "deg. F", True},
+                    {.WorkingFluidOption, .WorkingFluidDB, .WorkingFluidIndex, .WorkingFluidName, .FluidPressure, .FluidPressureUnits, .FluidTemperature, .FluidTemperatureUnits, .ModelHeatTransfer})
             End With
         End Using
     End Sub
@@ -184,6 +184,23 @@ Public Class StartupTests
         AddIndustryUnitTypes(New List(Of Integer) From {1})
         Assert.Contains("miles", Shown(UNIT_TYPE_LENGTH))
         Assert.Equal({UnitFamily(UNIT_TYPE_AREA).DefaultUnits(1)}, Shown(UNIT_TYPE_AREA))
+    End Sub
+
+    ' Common units plus two industries: leaving one keeps the other's units shown.
+    <Fact>
+    Public Sub Preferences_UncheckingAnIndustry_KeepsTheOtherIndustrysUnits()
+        StartHost()
+        Using Dialog As New StartupControl
+            Dialog.Show()
+            Dialog.BTN_Modify.PerformClick()
+            Dialog.OPT_UnitsCommonPlusIndustry.Checked = True
+            Dialog.CHK_UnitsCivil.Checked = True
+            Dialog.CHK_UnitsSlurry.Checked = True
+            Dialog.CHK_UnitsSlurry.Checked = False
+        End Using
+        Dim Miles As Integer = UnitFamily(UNIT_TYPE_LENGTH).GetCustomIndex("miles")
+        Assert.Equal(NORMAL_UNIT_STATUS, UnitFamily(UNIT_TYPE_LENGTH).UnitType(Miles).Status)
+        Assert.Equal({1}, ParameterData.UnitIndustries)
     End Sub
 
     ' Closes the message boxes the dialog shows while a test runs (as a user pressing OK).
