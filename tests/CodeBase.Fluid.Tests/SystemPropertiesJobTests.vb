@@ -363,4 +363,29 @@ Public Class SystemPropertiesJobTests
         End Using
     End Sub
 
+    ''' <summary>A single column pasted into the head-term column lands there, beside the velocities pasted before it.</summary>
+    <Fact>
+    Public Sub SlurryRawDataColumnIsPastedIntoTheChosenColumn()
+        NewModel()
+        Dim Rows As New List(Of String)
+        Using Owner As New SystemPropertiesForm_Fathom, Dialog As New SlurryMRawDataForm
+            Dialog.IsWaterSlurry = True
+            Dialog.ShowSlurryForm(Owner)
+            AddHandler Dialog.Shown,
+                Sub()
+                    For Each Column As String() In {({"2", "1", "2"}), ({"3", "10", "3.5"})}
+                        Clipboard.SetText(Column(1) & vbCrLf & Column(2))
+                        Dialog.GRD_Data.Select(2, CInt(Column(0)))
+                        GetType(SlurryMRawDataForm).GetMethod("mEditGrid_ItemClicked", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Dialog, {Dialog.mEditGrid, New ToolStripItemClickedEventArgs(Dialog.mPaste)})
+                    Next
+                    For Row As Integer = 2 To 3
+                        Rows.Add(Dialog.GRD_Data.get_TextMatrix(Row, 2) & " " & Dialog.GRD_Data.get_TextMatrix(Row, 3))
+                    Next
+                    Dialog.BTN_Cancel.PerformClick()
+                End Sub
+            Dialog.ShowDialog()
+        End Using
+        Assert.Equal({"1 10", "2 3.5"}, Rows)
+    End Sub
+
 End Class
