@@ -141,7 +141,7 @@ Partial Friend Class StartupControl
     End Sub
     Private Sub ArrangeFormForConfigPanel(ByVal ShowConfig As Boolean)
 
-        Dim S1, D1, S2, D2, I1, I2, I3 As Integer
+        Dim StartLeft, EndLeft, StartWidth, EndWidth, Direction, PanelLeft, PanelWidth As Integer
         Dim MinimumSeen As Boolean
         Dim aGroup As DevExpress.XtraNavBar.NavBarGroup
 
@@ -150,30 +150,30 @@ Partial Friend Class StartupControl
             PNL_OpenModelContainer.Visible = False
             BTN_Modify.Visible = False
 
-            S1 = PNL_FastTrackContainer.Left
-            S2 = PNL_FastTrackContainer.Width
+            StartLeft = PNL_FastTrackContainer.Left
+            StartWidth = PNL_FastTrackContainer.Width
 
-            D1 = 18
-            D2 = 318
-            I1 = -1
+            EndLeft = 18
+            EndWidth = 318
+            Direction = -1
 
 
             Me.TVW_SampleUnits.SuspendLayout()
             ' This slides the panel left one pixel per step until Left reaches 18. If it already
             ' starts at or left of 18, the loop body never runs.
-            For I2 = S1 To D1 Step I1
-                PNL_FastTrackContainer.SetBounds(I2, PNL_FastTrackContainer.Top, S2, PNL_FastTrackContainer.Height)
+            For PanelLeft = StartLeft To EndLeft Step Direction
+                PNL_FastTrackContainer.SetBounds(PanelLeft, PNL_FastTrackContainer.Top, StartWidth, PNL_FastTrackContainer.Height)
                 ' The Double result of / is rounded when assigned to Left. For example, a width of
                 ' 318 and a 100 px button gives 159 - 50 = 109.
                 BTN_BuildModel.Left = PNL_FastTrackContainer.Width / 2 - (BTN_BuildModel.Width / 2)
-            Next I2
+            Next PanelLeft
             ' The width changes by 4 px per step and stops at the last value not below 318. For
             ' example, a start width of 400 ends at 320, not 318.
-            For I3 = S2 To D2 Step I1 * 4
-                PNL_FastTrackContainer.SetBounds(PNL_FastTrackContainer.Left, PNL_FastTrackContainer.Top, I3, PNL_FastTrackContainer.Height)
+            For PanelWidth = StartWidth To EndWidth Step Direction * 4
+                PNL_FastTrackContainer.SetBounds(PNL_FastTrackContainer.Left, PNL_FastTrackContainer.Top, PanelWidth, PNL_FastTrackContainer.Height)
                 BTN_BuildModel.Left = PNL_FastTrackContainer.Width / 2 - (BTN_BuildModel.Width / 2)
                 Me.Invalidate()
-            Next I3
+            Next PanelWidth
             Me.TVW_SampleUnits.ResumeLayout()
 
             ' At least one nav group must be open when the panel appears. The units group is
@@ -208,26 +208,26 @@ Partial Friend Class StartupControl
             Me.PNL_ModelingPrefContainer.Visible = False
             'Start the larger animation from the top
 
-            S1 = PNL_FastTrackContainer.Left
-            S2 = PNL_FastTrackContainer.Width
+            StartLeft = PNL_FastTrackContainer.Left
+            StartWidth = PNL_FastTrackContainer.Width
 
-            D1 = 309
-            D2 = 400
-            I1 = 1
+            EndLeft = 309
+            EndWidth = 400
+            Direction = 1
 
-            For I2 = S1 To D1 Step I1
-                PNL_FastTrackContainer.SetBounds(I2, PNL_FastTrackContainer.Top, S2, PNL_FastTrackContainer.Height)
+            For PanelLeft = StartLeft To EndLeft Step Direction
+                PNL_FastTrackContainer.SetBounds(PanelLeft, PNL_FastTrackContainer.Top, StartWidth, PNL_FastTrackContainer.Height)
                 BTN_BuildModel.Left = PNL_FastTrackContainer.Width / 2 - (BTN_BuildModel.Width / 2)
-            Next I2
+            Next PanelLeft
 
             ' Growing back in steps of 4 reaches exactly 400 when the start width is a multiple of
             ' 4 below it, such as 320 to 400.
-            For I3 = S2 To D2 Step I1 * 4
-                PNL_FastTrackContainer.SetBounds(PNL_FastTrackContainer.Left, PNL_FastTrackContainer.Top, I3, PNL_FastTrackContainer.Height)
+            For PanelWidth = StartWidth To EndWidth Step Direction * 4
+                PNL_FastTrackContainer.SetBounds(PNL_FastTrackContainer.Left, PNL_FastTrackContainer.Top, PanelWidth, PNL_FastTrackContainer.Height)
                 BTN_BuildModel.Left = PNL_FastTrackContainer.Width / 2 - (BTN_BuildModel.Width / 2)
 
                 Me.Invalidate()
-            Next I3
+            Next PanelWidth
 
             ' These restore the wide layout widths that go with the 400 px panel.
             LBL_ModulesHeader.Width = 368
