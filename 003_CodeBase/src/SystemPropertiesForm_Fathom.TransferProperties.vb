@@ -219,13 +219,13 @@ Partial Friend Class SystemPropertiesForm_Fathom
 		
 		Dim TestValue As Single
 		Dim TestStr As String
-		Dim X As Integer
+		Dim ErrorCode As Integer
 		
 		Select Case GetFluidTypeFromForm
 			Case FluidTypeEnum.FluidTypeCustom
 				' The custom fluid is taken from the first project node.
 				TestStr = TVW_ProjectFluids.Nodes(0).Text
-				SetUpCustomFluidData(TestStr, CurrentFluidObj, 0, X)
+				SetUpCustomFluidData(TestStr, CurrentFluidObj, 0, ErrorCode)
 				
 				' For percent mass or volume the entry box holds a percentage, so its value is
 				' used raw with no unit conversion.
@@ -287,7 +287,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 		Dim CalcDensity As Single
 		Dim CalcViscosity As Single
 		Dim CalcVaporPres As Single
-		Dim X As Integer
+		Dim ErrorCode As Integer
 		Dim AbsTemperature As Single
 		
 		
@@ -310,7 +310,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 		TempName = CurrentFluidObj.FluidNameAlias
 		
 		'Load Current Fluid FROM FORM
-		SetUpCustomFluidData((TVW_ProjectFluids.Nodes(0).Text), CurrentFluidObj, 0, X)
+		SetUpCustomFluidData((TVW_ProjectFluids.Nodes(0).Text), CurrentFluidObj, 0, ErrorCode)
 		
 		CurrentFluidObj.FluidNameAlias = TempName
 		
@@ -507,7 +507,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 		Dim CalcDensity As Single
 		Dim CalcViscosity As Single
 		Dim CalcVaporPres As Single
-		Dim X As Integer
+		Dim ErrorCode As Integer
 		Dim AbsTemperature As Single
 		
 		Dim TempUnitString As String
@@ -521,7 +521,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 		CloseFormFlag = True
 		
 		'Load Current Fluid FROM DATABASE
-		SetUpCustomFluidData("Water at 1 atm", CurrentFluidObj, 0, X)
+		SetUpCustomFluidData("Water at 1 atm", CurrentFluidObj, 0, ErrorCode)
 		
 		CurrentFluidObj.FluidNameAlias = TXT_SlurryAlias.Text
 		
