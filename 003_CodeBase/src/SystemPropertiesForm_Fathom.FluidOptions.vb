@@ -174,8 +174,8 @@ ExitPoint:
         Dim txtWhite As Boolean
 
 		Dim Units As String
-		Dim Units2 As String
-		Dim Units3 As String
+		Dim VaporPressureUnits As String
+		Dim ViscosityUnits As String
 
 		Dim StandardColor As System.Drawing.Color
 
@@ -279,13 +279,13 @@ ExitPoint:
             Call Load_Density_Units(CMB_DensityUnits)
             txtWhite = Change_ComboBox_ListIndex(CMB_DensityUnits, Units.Trim(), False, False, False)
 
-            Units3 = CMB_ViscosityUnits.Text
+            ViscosityUnits = CMB_ViscosityUnits.Text
             Call Load_Viscosity_Units(CMB_ViscosityUnits)
-            txtWhite = Change_ComboBox_ListIndex(CMB_ViscosityUnits, Units3.Trim(), False, False, False)
+            txtWhite = Change_ComboBox_ListIndex(CMB_ViscosityUnits, ViscosityUnits.Trim(), False, False, False)
 
-            Units2 = CMB_VaporPressureUnits.Text
+            VaporPressureUnits = CMB_VaporPressureUnits.Text
             Call Load_Pressure_Units(CMB_VaporPressureUnits)
-            txtWhite = Change_ComboBox_ListIndex(CMB_VaporPressureUnits, Units2.Trim(), False, False, False)
+            txtWhite = Change_ComboBox_ListIndex(CMB_VaporPressureUnits, VaporPressureUnits.Trim(), False, False, False)
 			' User-entered values are constant only. Checking Constant raises its handler when the
 			' value changes, and the heat-transfer options are locked out.
 			SystemData.HeatXferAvailable = 0
