@@ -65,10 +65,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
 	Private Sub BTN_Remove_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BTN_Remove.Click
 
 		Dim result As System.Windows.Forms.DialogResult
-        Dim NodeIndex As Integer
         Dim Prompt As String
-
-        If Me.TVW_ProjectFluids.SelectedNode IsNot Nothing Then NodeIndex = Me.TVW_ProjectFluids.SelectedNode.Index
 
         If Me.TVW_ProjectFluids.SelectedNode Is Nothing Then
             Prompt = "No fluid is selected. Cannot remove."
