@@ -16,7 +16,7 @@ Partial Friend Class SystemPropertiesForm_Fathom
         Dim TempstrValue As String
 
         Dim DensUnitsStr, PressUnitsStr, TempUnitsStr, LiquidViscUnitsStr, VaporPressureUnitsStr As String
-        Dim insca, outsca As Double
+        Dim TemperatureR, PressurePsia As Double
 
         Dim TempSingle, DensVal, LiquidViscVal, VaporPressureVal, PressVAlue As Single
         Dim PhaseOption As Integer
@@ -33,10 +33,9 @@ Partial Friend Class SystemPropertiesForm_Fathom
         LiquidViscUnitsStr = CMB_ViscosityUnits.AFTListSelectedNameText
         VaporPressureUnitsStr = CMB_VaporPressureUnits.AFTListSelectedNameText
 
-        ' insca holds the temperature in deg. R and outsca the pressure in psia. The REFPROP calls
-        ' below take pressure first, then temperature.
-        insca = UNITS.ConvertTemperature(TempSingle, TempUnitsStr, "deg. R")
-        outsca = UNITS.ConvertPressure(CDbl(PressVAlue), PressUnitsStr, "psia")
+        ' The REFPROP calls below take pressure first, then temperature.
+        TemperatureR = UNITS.ConvertTemperature(TempSingle, TempUnitsStr, "deg. R")
+        PressurePsia = UNITS.ConvertPressure(CDbl(PressVAlue), PressUnitsStr, "psia")
 
 
         Cursor.Current = Cursors.WaitCursor
@@ -66,11 +65,11 @@ Partial Friend Class SystemPropertiesForm_Fathom
         ConfigureProjectFluidCompositionArrays()
 
 
-        DensVal = CSng(RefProp.GetProperty_FromPT(RefProp.DynamicPropertyEnum.Density, CDbl(outsca), insca, CurrentFluidObj.RefPropComposition, PhaseOption) * UNITS.Convert_From_lbm_ft3(DensUnitsStr))
+        DensVal = CSng(RefProp.GetProperty_FromPT(RefProp.DynamicPropertyEnum.Density, PressurePsia, TemperatureR, CurrentFluidObj.RefPropComposition, PhaseOption) * UNITS.Convert_From_lbm_ft3(DensUnitsStr))
 
-        LiquidViscVal = CSng(RefProp.GetProperty_FromPT(RefProp.DynamicPropertyEnum.Viscosity, CDbl(outsca), insca, CurrentFluidObj.RefPropComposition, PhaseOption) * UNITS.Convert_From_lbm_p_sec_ft(LiquidViscUnitsStr))
+        LiquidViscVal = CSng(RefProp.GetProperty_FromPT(RefProp.DynamicPropertyEnum.Viscosity, PressurePsia, TemperatureR, CurrentFluidObj.RefPropComposition, PhaseOption) * UNITS.Convert_From_lbm_p_sec_ft(LiquidViscUnitsStr))
 
-        VaporPressureVal = CSng(RefProp.GetVaporPressure_FromT(insca, CurrentFluidObj.RefPropComposition))
+        VaporPressureVal = CSng(RefProp.GetVaporPressure_FromT(TemperatureR, CurrentFluidObj.RefPropComposition))
         VaporPressureVal = UNITS.ConvertPressure(VaporPressureVal, "", CMB_VaporPressureUnits.Text)
 
         TXT_Density.Text = DensVal.ToString
@@ -92,9 +91,9 @@ Partial Friend Class SystemPropertiesForm_Fathom
         ElseIf FormDisplayMode = formmodeEnum.formmodeAdvancedSlurry Then
 
             ' Pressure goes first here too, then temperature, both narrowed to Single.
-            TransferSolidsInfo(CSng(outsca), CSng(insca))
-            DensVal = CSng(CurrentFluidObj.GetSolidEffect(fluidPropertyTypeEnum.fluidPropertyDensity, CSng(DensVal / UNITS.Convert_From_lbm_ft3(DensUnitsStr)), "lbm/ft3", insca, "deg. R"))
-            LiquidViscVal = CSng(CurrentFluidObj.GetSolidEffect(fluidPropertyTypeEnum.fluidPropertyViscosity, CSng(LiquidViscVal / UNITS.Convert_From_lbm_p_sec_ft(LiquidViscUnitsStr)), "lbm/s-ft", insca, "deg. R"))
+            TransferSolidsInfo(CSng(PressurePsia), CSng(TemperatureR))
+            DensVal = CSng(CurrentFluidObj.GetSolidEffect(fluidPropertyTypeEnum.fluidPropertyDensity, CSng(DensVal / UNITS.Convert_From_lbm_ft3(DensUnitsStr)), "lbm/ft3", TemperatureR, "deg. R"))
+            LiquidViscVal = CSng(CurrentFluidObj.GetSolidEffect(fluidPropertyTypeEnum.fluidPropertyViscosity, CSng(LiquidViscVal / UNITS.Convert_From_lbm_p_sec_ft(LiquidViscUnitsStr)), "lbm/s-ft", TemperatureR, "deg. R"))
 
             TXT_SlurryDensityAdv.Text = ToSTR(DensVal * UNITS.Convert_From_lbm_ft3(CMB_DensityUnits.Text))
             TXT_SlurryViscosityAdv.Text = ToSTR(LiquidViscVal * UNITS.Convert_From_lbm_p_sec_ft(CMB_ViscosityUnits.Text))
