@@ -97,11 +97,13 @@ Partial Module GlobalMod
     ''' Bound types of Common.CheckParameterMagnitude, under the names the dialogs use: 0 makes the
     ''' bound inclusive, 1 exclusive, 2 turns it off. GreaterThan is the weir editor's upper-bound
     ''' type for dimensions that "must be 0 or greater" (WeirForm DataOnCloseOK): no upper bound.
+    ''' notMoreThan is the upper-bound type of concentrations that have no maximum (grams per litre,
+    ''' solids ratio: SystemPropertiesForm_Fathom IsConcentrationOK); notLessThan an inclusive bound.
     ''' </summary>
     Friend Enum magnitudeValueTypeEnum As Integer
         GreaterThanOrEqualTo = 0
         notLessThan = 0
-        notMoreThan = 0
+        notMoreThan = 2
         magnitudeValueGreaterThanOrEqualToTypeEnum = 0
         magnitudeValueLessThanOrEqualToTypeEnum = 0
         GreaterThan = 2
