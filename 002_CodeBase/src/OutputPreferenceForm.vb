@@ -150,6 +150,10 @@ Friend Class OutputPreferenceForm
 			tempParam = Nothing
 		Next i
 
+		' New arrays, so that a copy of OutputData taken before this keeps its own.
+		ReDim OutputData.ShortNames(1)
+		ReDim OutputData.WrapHeaders(1)
+		ReDim OutputData.RowColOrder(1)
 		With OutputData
 			.Digits = Val(CMB_MinimumDigits.Text)
 			.Exponential = CHK_UseExpNotation.CheckState
@@ -462,7 +466,7 @@ Friend Class OutputPreferenceForm
 		LST_UnitsForm = New ApplyUnitsForm
 		With LST_UnitsForm.LST_Units
 			.BindStart()
-			For i = 1 To 37
+			For i = 1 To 38
 				OldUnitType = FamilyVals(i)
 				' Only families with FamilyStatus 1 are offered.
 				If UnitFamily(OldUnitType).FamilyStatus = 1 Then _
@@ -502,7 +506,7 @@ Friend Class OutputPreferenceForm
 	Private Sub BTN_UserDefaults_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTN_UserDefaults.Click
 		Dim ok As Boolean
 		Dim msg As String
-		Dim noErrors As Boolean
+		Dim checkFailed As Boolean
 		Dim tempData As OutputStyle
 
 		On Error Resume Next
@@ -511,8 +515,8 @@ Friend Class OutputPreferenceForm
 		' assigned back at the end, so only OK commits.
 		tempData = OutputData
 
-		CheckINIFile(noErrors)
-		If noErrors Then Exit Sub
+		CheckINIFile(checkFailed)
+		If checkFailed Then Exit Sub
 
 		Cursor.Current = Cursors.WaitCursor
 

@@ -39,12 +39,12 @@ Friend Class PrintPreviewForm
         BTN_NextPage.Left = TXT_Page.Left + TXT_Page.Width + 7
         CMB_Zoom.BindStart()
         ' -1 stands for automatic zoom; other values are percentages.
-        CMB_Zoom.AFTListAdd("Auto", CInt(-1))
-        CMB_Zoom.AFTListAdd("500%", CInt(500))
-        CMB_Zoom.AFTListAdd("200%", CInt(200))
-        CMB_Zoom.AFTListAdd("100%", CInt(100))
-        CMB_Zoom.AFTListAdd("50%", CInt(50))
-        CMB_Zoom.AFTListAdd("25%", CInt(25))
+        CMB_Zoom.AFTListAdd("Auto", -1)
+        CMB_Zoom.AFTListAdd("500%", 500)
+        CMB_Zoom.AFTListAdd("200%", 200)
+        CMB_Zoom.AFTListAdd("100%", 100)
+        CMB_Zoom.AFTListAdd("50%", 50)
+        CMB_Zoom.AFTListAdd("25%", 25)
         CMB_Zoom.BindEnd()
         ' Selects Auto to match AutoZoom being on.
         CMB_Zoom.AFTListSetSelectedItem(-1)
@@ -86,6 +86,7 @@ Friend Class PrintPreviewForm
 
     Private Sub FirstPage()
         Loading = True
+        TXT_Page.BackColor = TextBoxNormalColor
         TXT_Page.Text = "1"
         PVW_PrintPreview.StartPage = 0
         Loading = False
@@ -93,6 +94,7 @@ Friend Class PrintPreviewForm
 
     Private Sub LastPage()
         Loading = True
+        TXT_Page.BackColor = TextBoxNormalColor
         TXT_Page.Text = PrintDocument.PageCount.ToString
         PVW_PrintPreview.StartPage = CInt(PrintDocument.PageCount - 1)
         Loading = False
@@ -104,6 +106,7 @@ Friend Class PrintPreviewForm
             ' Shows the new zero-based index plus one; e.g. StartPage 3 moves to index 2 and shows
             ' "3".
             TXT_Page.Text = (PVW_PrintPreview.StartPage - 1 + 1).ToString
+            TXT_Page.BackColor = TextBoxNormalColor
             PVW_PrintPreview.StartPage -= 1
             Loading = False
         End If
@@ -114,6 +117,7 @@ Friend Class PrintPreviewForm
             Loading = True
             ' E.g. StartPage 3 moves to index 4 and shows "5".
             TXT_Page.Text = (PVW_PrintPreview.StartPage + 1 + 1).ToString
+            TXT_Page.BackColor = TextBoxNormalColor
             PVW_PrintPreview.StartPage += 1
             Loading = False
         End If

@@ -434,7 +434,7 @@ Friend Class CJctWeir
 		grd = GEGrid
 
 		'Remove the pipe elevation changes
-		For CtrlIndex = 0 To grd.Rows - 1
+		For CtrlIndex = grd.Rows - 1 To 0 Step -1
 			' Weir grids show a single junction elevation, so the common "Inlet Elevation" row is
 			' relabelled and the "Outlet Elevation" row is removed.
 			If grd.Cell(CellPropertySettings.flexcpText, CtrlIndex, 3) = "Inlet Elevation" Then
@@ -493,7 +493,7 @@ Friend Class CJctWeir
 			Selected = AddCheckBoxGridRow(GEGrid, "Contractions", CStr(NumContractions), 0, 109, "", False, "")
 		End If
 
-		If UnitsExist(NotchElevationUnits) Then
+		If UnitsExist(UpstreamBottomElevationUnits) Then
 			Selected = AddCheckBoxGridRow(GEGrid, "Upstream Bottom Elevation", CStr(UpstreamBottomElevation) & " " & UpstreamBottomElevationUnits, 0, 113, "", False, "")
 		Else
 			Selected = AddCheckBoxGridRow(GEGrid, "Upstream Bottom Elevation", NullStringCurrent, 0, 113, "", False, "")
@@ -517,7 +517,7 @@ Friend Class CJctWeir
 			End If
 		End If
 
-		If UnitsExist(NotchElevationUnits) Then
+		If UnitsExist(DownstreamBottomElevationUnits) Then
 			Selected = AddCheckBoxGridRow(GEGrid, "Downstream Bottom Elevation", CStr(DownstreamBottomElevation) & " " & DownstreamBottomElevationUnits, 0, 117, "", False, "")
 		Else
 			Selected = AddCheckBoxGridRow(GEGrid, "Downstream Bottom Elevation", NullStringCurrent, 0, 117, "", False, "")
@@ -784,7 +784,11 @@ Friend Class CJctWeir
 		SurfacePressureSolver = ConvertPressure(SurfacePressure, SurfacePressureUnits, "", -1)
 
 		' If this is entered with no units by user, then set it to zero.
-		UpstreamAreaFt2 = UpstreamArea * Convert_To_Feet_Squared(UpstreamAreaUnits)
+		If Not UnitsExist(UpstreamAreaUnits) Or (UseUpstreamAreaData <> 0) Then
+			UpstreamAreaFt2 = 0
+		Else
+			UpstreamAreaFt2 = UpstreamArea * Convert_To_Feet_Squared(UpstreamAreaUnits)
+		End If
 
 		If Not UnitsExist(DownstreamAreaUnits) Then
 			' If this is entered with no units by user, then set it to zero.
@@ -911,15 +915,15 @@ Friend Class CJctWeir
 							DefinedString = mvarPropDefString(LineIndex)
 						Else
 							If mvarPropDefStatus(LineIndex) = 0 Then
-								DefinedString = CStr(mvarPropDefString(LineIndex)) & " = Undefined"
+								DefinedString = mvarPropDefString(LineIndex) & " = Undefined"
 							Else
-								DefinedString = CStr(mvarPropDefString(LineIndex)) & " = Defined"
+								DefinedString = mvarPropDefString(LineIndex) & " = Defined"
 							End If
 						End If
 						PrevLineNumber = LineIndex
 						Exit For
 					End If
-				ElseIf LineIndex = mvarNumPropDefs Then
+				ElseIf LineIndex = mvarNumPropDefs And PrevLineNumber >= 0 Then
 					PrevLineNumber = 0
 					DefinedString = ""
 				End If
@@ -1288,6 +1292,8 @@ Friend Class CJctWeir
 				Else
 					ClipString = ClipString & vbTab & "None"
 				End If
+			Case jctweirlistItems.jctweirlistCostDBDesc
+				ClipString = ClipString & vbTab & JctCostDBDesc
 
 		End Select
 
@@ -1870,14 +1876,6 @@ Friend Class CJctWeir
 				Strings(NumJctTypePopUpLines) = "Surface Pressure = None"
 			End If
 
-			If UnitsExist(SurfacePressureUnits) Then
-				NumJctTypePopUpLines = NumJctTypePopUpLines + 1
-				Strings(NumJctTypePopUpLines) = "Surface Pressure= " & SurfacePressure & " " & SurfacePressureUnits
-			ElseIf (TypeFlag = 2) Then
-				NumJctTypePopUpLines = NumJctTypePopUpLines + 1
-				Strings(NumJctTypePopUpLines) = "Surface Pressure = None"
-			End If
-
 			If UnitsExist(UpstreamWeirHeightUnits) Then
 				NumJctTypePopUpLines = NumJctTypePopUpLines + 1
 				Strings(NumJctTypePopUpLines) = "Weir Height= " & UpstreamWeirHeight & " " & UpstreamWeirHeightUnits
@@ -1967,18 +1965,18 @@ Friend Class CJctWeir
 				NumJctTypePopUpLines = NumJctTypePopUpLines + 1
 				Strings(NumJctTypePopUpLines) = "First Transient Data"
 				If mvarTransientData(0).YDataVaries(1) Then
-					Strings(NumJctTypePopUpLines) = CStr(Strings(NumJctTypePopUpLines)) & " = Exists"
+					Strings(NumJctTypePopUpLines) = Strings(NumJctTypePopUpLines) & " = Exists"
 				Else
-					Strings(NumJctTypePopUpLines) = CStr(Strings(NumJctTypePopUpLines)) & " = Unspecified"
+					Strings(NumJctTypePopUpLines) = Strings(NumJctTypePopUpLines) & " = Unspecified"
 				End If
 
 				If (AbsoluteTime >= AbsoluteTimeEnum.CyclicDualEvent) Or (TypeFlag = 2) Then
 					NumJctTypePopUpLines = NumJctTypePopUpLines + 1
 					Strings(NumJctTypePopUpLines) = "Second Transient Data"
 					If (mvarTransientData(1).YDataVaries(1)) Then
-						Strings(NumJctTypePopUpLines) = CStr(Strings(NumJctTypePopUpLines)) & " = Exists"
+						Strings(NumJctTypePopUpLines) = Strings(NumJctTypePopUpLines) & " = Exists"
 					Else
-						Strings(NumJctTypePopUpLines) = CStr(Strings(NumJctTypePopUpLines)) & " = Unspecified"
+						Strings(NumJctTypePopUpLines) = Strings(NumJctTypePopUpLines) & " = Unspecified"
 					End If
 				End If
 
@@ -1986,9 +1984,9 @@ Friend Class CJctWeir
 					NumJctTypePopUpLines = NumJctTypePopUpLines + 1
 					Strings(NumJctTypePopUpLines) = "Repeat Transient= "
 					If mvarRepeatTransient(0) Or mvarRepeatTransient(1) Then
-						Strings(NumJctTypePopUpLines) = CStr(Strings(NumJctTypePopUpLines)) & "Yes"
+						Strings(NumJctTypePopUpLines) = Strings(NumJctTypePopUpLines) & "Yes"
 					Else
-						Strings(NumJctTypePopUpLines) = CStr(Strings(NumJctTypePopUpLines)) & "No"
+						Strings(NumJctTypePopUpLines) = Strings(NumJctTypePopUpLines) & "No"
 					End If
 				End If
 
@@ -2032,7 +2030,7 @@ Friend Class CJctWeir
 				NumJctTypePopUpLines = NumJctTypePopUpLines + 1
 				Strings(NumJctTypePopUpLines) = "# Design Requirements= " & ToSTR(mvarNumConstraints)
 				If NumConstraints = 1 Then
-					Strings(NumJctTypePopUpLines) = CStr(Strings(NumJctTypePopUpLines)) & " (" & mvarConstraintName(1) & ")"
+					Strings(NumJctTypePopUpLines) = Strings(NumJctTypePopUpLines) & " (" & mvarConstraintName(1) & ")"
 				End If
 			ElseIf ShowFullCostInfo() Then
 				Select Case mvarOptimizeFlag
@@ -2114,9 +2112,9 @@ Friend Class CJctWeir
 
 					If AbsoluteTime = AbsoluteTimeEnum.AbsoluteTime Then
 						TransientStartTime = COMPDATA.TransientControl.StartTimeSeconds * GetConversionFactor(24, "seconds", ParameterData.PreferredUnits(24))
-						If (TransientStartTime <> TransientData(0).XValue(0)) And (TransientStartTime <> 0) Then
+						If (TransientStartTime <> TransientData(0).XValue(1)) And (TransientStartTime <> 0) Then
 							' This is informational.
-							ErrorMessage = ErrorMessage & vbCrLf & "Note: The junction transient start time (" & TransientData(0).XValue(0).ToString() & " " & ParameterData.PreferredUnits(24) & ") is different than simulation start time (" & TransientStartTime.ToString() & " " & ParameterData.PreferredUnits(24) & ")."
+							ErrorMessage = ErrorMessage & vbCrLf & "Note: The junction transient start time (" & TransientData(0).XValue(1).ToString() & " " & ParameterData.PreferredUnits(24) & ") is different than simulation start time (" & TransientStartTime.ToString() & " " & ParameterData.PreferredUnits(24) & ")."
 						End If
 					End If
 				Else
@@ -2848,7 +2846,7 @@ Friend Class CJctWeir
 									GetTransientTextData = GetTransientTextData & " outlet"
 								End If
 								GetTransientTextData = GetTransientTextData & vbCrLf & vbTab & "Event Second Location: Pipe " & mvarEventSecondObject(TransientCounter)
-								If mvarEventSecondLocation(TransientCounter) = 0 Then
+								If mvarEventSecondLocation(TransientCounter) = 1 Then
 									GetTransientTextData = GetTransientTextData & " inlet"
 								Else
 									GetTransientTextData = GetTransientTextData & " outlet"
@@ -3055,8 +3053,8 @@ Friend Class CJctWeir
 					Else
 						mvarPipeElevFt(2) = mvarPipeElevFt(1)
 					End If
-					mvarPipeDepthFt(1) = CDbl(Me.LiquidUpElevationFt - mvarPipeElevFt(1))
-					mvarPipeDepthFt(2) = CDbl(Me.LiquidDownElevationFt - mvarPipeElevFt(2))
+					mvarPipeDepthFt(1) = Me.LiquidUpElevationFt - mvarPipeElevFt(1)
+					mvarPipeDepthFt(2) = Me.LiquidDownElevationFt - mvarPipeElevFt(2)
 					' This expression must stay identical to the one in UpdatePipeDepthData. A
 					' pipe above the liquid surface has a negative depth, and its pressure is
 					' clamped to 0.
@@ -3125,12 +3123,12 @@ Friend Class CJctWeir
 	Public Sub UpdatePipeDepthData()
 		' Uses the current liquid elevations with the pipe elevations from the last
 		' SetInitialElevationData, and clamps negative pressures to 0 in the same way.
-		mvarPipeDepthFt(1) = CDbl(Me.LiquidUpElevationFt - mvarPipeElevFt(1))
+		mvarPipeDepthFt(1) = Me.LiquidUpElevationFt - mvarPipeElevFt(1)
 		mvarPipeHydroPressurePsid(1) = TankDensity * mvarPipeDepthFt(1) * GlobalMod.G * 0.0069444438888889 / 32.17404
 		If (mvarPipeHydroPressurePsid(1) < 0.0) Then
 			mvarPipeHydroPressurePsid(1) = 0.0
 		End If
-		mvarPipeDepthFt(2) = CDbl(Me.LiquidDownElevationFt - mvarPipeElevFt(2))
+		mvarPipeDepthFt(2) = Me.LiquidDownElevationFt - mvarPipeElevFt(2)
 		mvarPipeHydroPressurePsid(2) = TankDensity * mvarPipeDepthFt(2) * GlobalMod.G * 0.0069444438888889 / 32.17404
 		If (mvarPipeHydroPressurePsid(2) < 0.0) Then
 			mvarPipeHydroPressurePsid(2) = 0.0

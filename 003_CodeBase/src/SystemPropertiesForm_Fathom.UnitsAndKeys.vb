@@ -65,12 +65,9 @@ Partial Friend Class SystemPropertiesForm_Fathom
 	Private Sub BTN_Remove_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BTN_Remove.Click
 
 		Dim result As System.Windows.Forms.DialogResult
-        Dim NodeIndex As Integer
         Dim Prompt As String
 
-        NodeIndex = Me.TVW_ProjectFluids.SelectedNode.Index
-
-        If Err.Number > 0 Then
+        If Me.TVW_ProjectFluids.SelectedNode Is Nothing Then
             Prompt = "No fluid is selected. Cannot remove."
             ShowMessage(Prompt, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Me, -1, MessageBoxDefaultButton.Button1, Nothing)
             Exit Sub
