@@ -153,8 +153,8 @@ Partial Module GlobalMod
 
     Friend Enum solidsourceEnum As Integer
         solidsourceNone = 0
-        solidsourceDatabase = 1
-        solidsourceUser = 2
+        solidsourceDatabase = 2
+        solidsourceUser = 1
     End Enum
 
     Friend Enum analysisTypeEnum As Integer
