@@ -74,7 +74,8 @@ Friend Class CSolids
     End Function
 
     Private Shared Function Polynomial(ByVal FitType As Integer, ByVal Constants() As Single, ByVal NumConstants As Integer, ByVal T As Single) As Single
-        If FitType <> GlobalMod.CodeBaseFluidPropertyOption Then Return 0
+        ' 1 is the older code of a polynomial (FluidEditListForm), which a user solid still gets.
+        If FitType <> GlobalMod.CodeBaseFluidPropertyOption AndAlso FitType <> 1 Then Return 0
         For i As Integer = 0 To NumConstants - 1
             Polynomial += CSng(Constants(i) * T ^ i)
         Next
