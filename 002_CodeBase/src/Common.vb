@@ -591,10 +591,13 @@ Module Common
 
     ''' <summary>
     ''' The form 003's dialogs call: the same check, with ErrorFlag set to True on rejection (and
-    ''' left unchanged on success). The last argument is not used.
+    ''' left unchanged on success). The last argument is not used. A maximum that is not above the
+    ''' minimum is no maximum: the dialogs pass 0, 0 for quantities that have none (a solid's density,
+    ''' d50 or M, a concentration in grams per litre).
     ''' </summary>
     Friend Sub CheckParameterMagnitude(TXT_Parameter As Control, Description As String, MinValue As Double, MinValueType As Integer, MaxValue As Double, MaxValueType As Integer, ByRef ErrorFlag As Boolean, Unused As Boolean)
         Dim Accepted As Boolean = True
+        If MaxValue <= MinValue Then MaxValueType = NOCOMPARISON
         CheckParameterMagnitude(TXT_Parameter, Description, MinValue, MinValueType, MaxValue, MaxValueType, Accepted)
         If Not Accepted Then ErrorFlag = True
     End Sub
