@@ -388,4 +388,47 @@ Public Class SystemPropertiesJobTests
         Assert.Equal({"1 10", "2 3.5"}, Rows)
     End Sub
 
+    ''' <summary>
+    ''' A simple settling slurry (the module's licence checked out): water with 50 g/L of solids of
+    ''' 2650 kg/m3 at 20 deg. C. The concentration is accepted, with no message, and the slurry's
+    ''' density calculated. Message boxes are closed as a user pressing OK.
+    ''' </summary>
+    <Fact>
+    Public Sub SlurryConcentrationInGramsPerLitreIsAccepted()
+        NewModel()
+        SSLEnabled = True
+        SystemData.SlurryType = slrSlurryTypeEnum.slurrytypeSimple
+        Dim Refused As Integer, Density As String = ""
+        Using Dialog As New SystemPropertiesForm_Fathom, Answer As New Timer With {.Interval = 200}
+            AddHandler Answer.Tick, Sub()
+                                        For Each Open As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                            If Open.GetType().Name.Contains("MessageBox") Then Open.Close() : Refused += 1
+                                        Next
+                                    End Sub
+            AddHandler Dialog.Shown, Sub()
+                                         Answer.Start()
+                                         Dialog.SSTab.SelectedTabPage = Dialog.SSTab_SlurryData
+                                         Dialog.OPT_SolidSource_User.Checked = True
+                                         Dialog.OPT_SlurryCalcMethod_Simplified.Checked = True
+                                         Dialog.TXT_SolidD50.Text = "0.2"
+                                         Dialog.CMB_SolidD50Units.AFTListSetSelectedItem("mm")
+                                         Dialog.OPT_SolidMCalc_User.Checked = True
+                                         Dialog.TXT_SolidM.Text = "1.7"
+                                         Dialog.TXT_SolidDensity.Text = "2650"
+                                         Dialog.CMB_SolidDensityUnits.AFTListSetSelectedItem("kg/m3")
+                                         Dialog.CMB_SlurryConcType.AFTListSetSelectedItem("Grams per Liter of Mixture")
+                                         Dialog.TXT_SolidAmount.Text = "50"
+                                         Dialog.TXT_SimpleTemperature.Text = "20"
+                                         Dialog.BTN_CalcSlurryProps.PerformClick()
+                                         Density = Dialog.TXT_SlurryDensity.Text
+                                         Dialog.BTN_Cancel.PerformClick()
+                                     End Sub
+            Dialog.ShowSystemData()
+        End Using
+        SSLEnabled = False
+        Assert.Equal(0, Refused)
+        ' 998.2 kg/m3 of water, 50 g/L of solids displacing 50/2650 of it: 1029.4 kg/m3
+        Assert.Equal(1029.4, CDbl(Density), 0)
+    End Sub
+
 End Class
