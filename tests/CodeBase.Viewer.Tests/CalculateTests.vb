@@ -16,6 +16,10 @@ Public Class CalculateTests
         Dim Density As Integer = Viewer.OutputRow(propertyEnum.propertyDensity, "kg/m3")
         Dim SatPressure As Integer = Viewer.OutputRow(propertyEnum.propertyVaporPressure, "MPa")
         Dim Superheat As Integer = Viewer.OutputRow(propertyEnum.propertyTSuperSub, "deg. C")
+        'The volume expansivity, shown as Output Control adds it, in units of an offset scale
+        ReDim Preserve OutputData.ShownParameters(OutputData.ShownParameters.Length)
+        OutputData.ShownParameters(OutputData.ShownParameters.Length - 1).PropertyIndex = propertyEnum.propertyBeta
+        Dim Expansivity As Integer = Viewer.OutputRow(propertyEnum.propertyBeta, "1/deg. C")
         Viewer.SetInputs(inputmodeEnum.inputmodeSingle, propertyEnum.propertyPressure, {"1"},
                          propertyEnum.propertyTemperature, {"300"})
         MainForm.CMB_Property1Units.Text = "MPa"
@@ -27,6 +31,8 @@ Public Class CalculateTests
             Assert.Equal(3.876, CDbl(.Item(1, Density).Value), 1)        'steam at 1 MPa, 300 C
             Assert.Equal(8.588, CDbl(.Item(1, SatPressure).Value), 1)    'saturation at 300 C
             Assert.Equal(300 - 179.88, CDbl(.Item(1, Superheat).Value), 0) 'saturation at 1 MPa
+            '(1/v)(dv/dT) from the steam table's volumes at 250 and 350 C: 0.0019 per degree
+            Assert.InRange(CDbl(.Item(1, Expansivity).Value), 0.0017, 0.0021)
         End With
     End Sub
 
@@ -92,24 +98,6 @@ Public Class CalculateTests
             Assert.InRange(CDbl(.Item(Enthalpy, 3).Value), 583.6, 595.4)  '632.50 - 43.00 kJ/kg
             Assert.InRange(CDbl(.Item(BulkModulus, 1).Value), 2078, 2120) 'rho c^2, 2099 MPa
         End With
-        LoadOutputPrefDefaults()
-    End Sub
-
-    <Fact>
-    Public Sub Calculate_Steam_ShowsItsExpansivityPerDegreeCelsius()
-        'The volume expansivity, shown as Output Control adds it, in units of an offset scale
-        ReDim Preserve OutputData.ShownParameters(OutputData.ShownParameters.Length)
-        OutputData.ShownParameters(OutputData.ShownParameters.Length - 1).PropertyIndex = propertyEnum.propertyBeta
-        Dim Expansivity As Integer = Viewer.OutputRow(propertyEnum.propertyBeta, "1/deg. C")
-        Viewer.SetInputs(inputmodeEnum.inputmodeSingle, propertyEnum.propertyPressure, {"1"},
-                         propertyEnum.propertyTemperature, {"300"})
-        MainForm.CMB_Property1Units.Text = "MPa"
-        MainForm.CMB_Property2Units.Text = "deg. C"
-        Viewer.Calculate()
-
-        'Steam at 1 MPa, 300 C: (1/v)(dv/dT) from the steam table's volumes at 250 and 350 C,
-        '0.0019 per degree (per kelvin as per degree Celsius)
-        Assert.InRange(CDbl(MainForm.GRD_Output.Item(1, Expansivity).Value), 0.0017, 0.0021)
         LoadOutputPrefDefaults()
     End Sub
 
