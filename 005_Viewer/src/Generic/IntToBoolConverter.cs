@@ -17,10 +17,10 @@ namespace Viewer.Generic
 
         public object ConvertBack(object value, Type targetType, object parameter, System.Globalization.CultureInfo culture)
         {
-            // This sends the parameter back unchanged, including when a button becomes unchecked,
-            // and it stays a string. An int target property therefore depends on the binding's own
-            // conversion of that string.
-            return parameter;
+            // A checked button sends its parameter back unchanged, and it stays a string. An int
+            // target property therefore depends on the binding's own conversion of that string. A
+            // button that becomes unchecked sends nothing, so it cannot undo its neighbour's choice.
+            return (bool)value ? parameter : Binding.DoNothing;
         }
 
         public override object ProvideValue(IServiceProvider serviceProvider)
