@@ -218,7 +218,7 @@ internal class QuickAddViewModel : ViewModelBase
     /// <summary>
     /// Rebuilds all source rows: one fresh X, Y and Z row for a new chart, or one row per axis of
     /// the selected chart otherwise. _buildingData blocks QuickViewStateChanged until the rows are
-    /// complete.
+    /// complete; the state is then checked once through UpdateConfiguration.
     /// </summary>
     public void BuildData()
     {
@@ -259,8 +259,8 @@ internal class QuickAddViewModel : ViewModelBase
         ColormapDataSourceRowViewModel = QuickAddDataSourceRowViewModel.CreateNonAxisRow(this, true, _mainViewModel.GlobalDependentNames);
         ProjectionDataSourceRowViewModel = QuickAddDataSourceRowViewModel.CreateNonAxisRow(this, false, _mainViewModel.GlobalIndependentCollectionNames);
 
-        UpdateConfiguration?.Execute(null);
         _buildingData = false;
+        UpdateConfiguration?.Execute(null);
     }
 
     private RelayCommand _updateConfiguration;
