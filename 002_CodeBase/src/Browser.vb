@@ -6,16 +6,16 @@ Module Browser
     Private mstrStartPath As String
 
     Private Structure BROWSEINFO
-        Public hwndOwner As Long
-        Public pidlRoot As Long
+        Public hwndOwner As IntPtr
+        Public pidlRoot As IntPtr
         Public strDisplayName As String
         Public strTitle As String
-        Public ulFlags As Long
+        Public ulFlags As Integer
         Public lpfn As CallBackDelegate
-        Public lParam As Long
-        Public iImage As Long
+        Public lParam As IntPtr
+        Public iImage As Integer
     End Structure
-    Private Delegate Function CallBackDelegate(ByVal hWnd As Long, ByVal lngMsg As Long, ByVal lngParam As Long, ByVal lngData As Long) As Long
+    Private Delegate Function CallBackDelegate(ByVal hWnd As IntPtr, ByVal lngMsg As Integer, ByVal lngParam As IntPtr, ByVal lngData As IntPtr) As Integer
 
     Private Const conNoError = 0&
     Private Const conMaxPath = 260
@@ -167,7 +167,7 @@ Module Browser
         End Select
     End Function
 
-    Private Function CallBackFunction(ByVal hWnd As Long, ByVal lngMsg As Long, ByVal lngParam As Long, ByVal lngData As Long) As Long
+    Private Function CallBackFunction(ByVal hWnd As IntPtr, ByVal lngMsg As Integer, ByVal lngParam As IntPtr, ByVal lngData As IntPtr) As Integer
         Dim strBuffer As String
         Select Case lngMsg
 
