@@ -57,17 +57,17 @@ Module Browser
     Private Const CSIDL_APPDATA = &H1A
     Private Const CSIDL_PRINTHOOD = &H1B
 
-    Friend Declare Function SHGetSpecialFolderLocation Lib "Shell32.DLL" (ByVal hwndOwner As Long, ByVal Folder As Long, ByRef idl As Long) As Long
+    Friend Declare Function SHGetSpecialFolderLocation Lib "Shell32.DLL" (ByVal hwndOwner As IntPtr, ByVal Folder As Integer, ByRef idl As IntPtr) As Integer
 
-    Private Declare Function SHGetPathFromIDList Lib "Shell32.DLL" (ByVal idl As Long, ByVal Path As String) As Long
+    Private Declare Function SHGetPathFromIDList Lib "Shell32.DLL" (ByVal idl As IntPtr, ByVal Path As String) As Integer
 
-    Private Declare Function SHBrowseForFolder Lib "Shell32.DLL" (ByRef bi As BROWSEINFO) As Long
+    Private Declare Function SHBrowseForFolder Lib "Shell32.DLL" (ByRef bi As BROWSEINFO) As IntPtr
 
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hWnd As Long, ByVal wMsg As Long, ByVal wParam As Long, ByVal lParam As Long) As Long
+    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hWnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As IntPtr
 
-    Private Declare Function SendMessageStr Lib "user32" Alias "SendMessageA" (ByVal hWnd As Long, ByVal wMsg As Long, ByVal wParam As Long, ByVal lParam As String) As Long
+    Private Declare Function SendMessageStr Lib "user32" Alias "SendMessageA" (ByVal hWnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As IntPtr, ByVal lParam As String) As IntPtr
 
-    Private Declare Function GlobalFree Lib "kernel32" (ByVal hMem As Long) As Long
+    Private Declare Function GlobalFree Lib "kernel32" (ByVal hMem As IntPtr) As IntPtr
 
     Friend Function BrowseForFolder(ByVal lngCSIdl As Long, ByVal lngBifFlags As Long,
                                     ByRef strFolder As String,

@@ -312,17 +312,17 @@ static int folder_path(long csidl, char *out, size_t n)
 }
 
 /* An item ID list is kept as the folder's path in allocated memory; GlobalFree releases it. */
-long SHGetSpecialFolderLocation(long owner, long csidl, long *idl)
+int SHGetSpecialFolderLocation(long owner, int csidl, long *idl)
 {
     (void)owner;
     char p[PATH_MAX];
-    if (!idl) return 0x80070057L;
-    if (!folder_path(csidl, p, sizeof p)) { *idl = 0; return 0x80070057L; }
+    if (!idl) return (int)0x80070057;
+    if (!folder_path(csidl, p, sizeof p)) { *idl = 0; return (int)0x80070057; }
     *idl = (long)strdup(p);
     return 0;
 }
 
-long SHGetPathFromIDList(long idl, char *path)
+int SHGetPathFromIDList(long idl, char *path)
 {
     if (!idl || !path) return 0;
     snprintf(path, 260, "%s", (const char *)idl);
