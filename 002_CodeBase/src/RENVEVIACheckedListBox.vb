@@ -313,7 +313,7 @@ Friend Class RENVEVIACheckedListBox
             ' Removing from the last copied index downward means each removal only shifts items
             ' after it. The smaller indices still to come keep pointing at the same items.
             For n As Integer = y.Length - 1 To 0 Step -1
-                Items.RemoveAt(y(n))
+                RENVEVIAList.RemoveAt(y(n))
             Next
             BindEnd()
         End If
@@ -329,7 +329,7 @@ Friend Class RENVEVIACheckedListBox
             Dim y(CheckedIndices.Count - 1) As Integer
             CheckedIndices.CopyTo(y, 0)
             For n As Integer = y.Length - 1 To 0 Step -1
-                Items.RemoveAt(y(n))
+                RENVEVIAList.RemoveAt(y(n))
             Next
             BindEnd()
         End If

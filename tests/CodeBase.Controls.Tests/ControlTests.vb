@@ -68,6 +68,27 @@ Public Class ControlTests
     End Sub
 
     <Fact>
+    Public Sub TheCheckedListDeletesItsSelectedAndCheckedItemsOnceBound()
+        Using Owner As New Form, List As New RENVEVIACheckedListBox
+            Owner.Controls.Add(List)
+            Owner.Show()
+            List.BindStart()
+            List.RENVEVIAListAdd("psia", 1)
+            List.RENVEVIAListAdd("bar", 2)
+            List.RENVEVIAListAdd("kPa", 3)
+            List.BindEnd()
+            List.SelectedIndex = 1
+            List.RENVEVIADeleteSelectedItems()
+            List.RENVEVIAListAdd("MPa", 4)
+            Assert.Equal({"psia", "kPa", "MPa"}, List.Items.Cast(Of RENVEVIAListItem).Select(Function(Item) Item.Name))
+            List.RENVEVIAListSetCheckedItem(1, True)
+            List.RENVEVIADeleteCheckedItems()
+            List.RENVEVIAListAdd("bar", 2)
+            Assert.Equal({"kPa", "MPa", "bar"}, List.Items.Cast(Of RENVEVIAListItem).Select(Function(Item) Item.Name))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ExpandAllPanelsOpensTheFoldedPanelsOfAContainer()
         Using Container As New Panel
             Dim Outer As New RENVEVIAPanelXpand With {.Height = 120}
