@@ -668,7 +668,7 @@ Partial Module Units
 
     ''' <summary>
     ''' InUnits is not trimmed and is matched without regard to case. Any string other than the four
-    ''' beta forms, including one that is already a plain temperature unit, returns "deg. R".
+    ''' beta forms, including one that is already a plain temperature unit, is returned as given.
     ''' </summary>
     Friend Function ChangeBetaUnitsToTemperature(ByVal InUnits As String) As String
         'When given temperature-beta units, will return the regular temperature
@@ -685,7 +685,7 @@ Partial Module Units
             Case "1/deg. R"
                 ChangeBetaUnitsToTemperature = "deg. R"
             Case Else
-                ChangeBetaUnitsToTemperature = "deg. R"
+                ChangeBetaUnitsToTemperature = InUnits
         End Select
 
     End Function
