@@ -122,7 +122,7 @@ Module SteamMod
                     End If
                 Case 9, 10  'Sat. Vapor/Liquid Phase selector
                     ResultValue = 0
-                Case 11 'Logarithm of the Pressure
+                Case 11 'Phase, given by the quality
                     ResultValue = Qual
                 Case 12  'ThermalConductivity
                     ResultValue = TCondL
@@ -166,7 +166,7 @@ Module SteamMod
                     End If
                 Case 9, 10   'Sat. Vapor/Liquid Phase selector
                     ResultValue = 0
-                Case 11 'Logarithm of the Pressure
+                Case 11 'Phase, given by the quality
                     ResultValue = Qual
                 Case 12 'ThermalConductivity
                     ResultValue = TCond
