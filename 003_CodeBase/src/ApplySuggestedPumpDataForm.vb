@@ -111,7 +111,7 @@ Friend Class ApplySuggestedPumpDataForm
             With LST_SuggestedPumpsForDatabase
                 For i = 0 To .RENVEVIAList.Count - 1
                     If .GetItemChecked(i) = True Then
-                        JLUnused = GetCustomCompIndex(CStr(LST_SuggestedPumpsForDatabase.RENVEVIAList.Item(i).Value))
+                        JLUnused = GetCustomCompIndex(LST_SuggestedPumpsForDatabase.RENVEVIAList.Item(i).Name)
                         ' A pump already present is reported and skipped, so it is not counted in
                         ' AddedToDBCount.
                         If JLUnused > 0 Then

@@ -180,6 +180,43 @@ Public Class PumpExchangeTests
         End With
     End Sub
 
+    ' A suggested pump ticked for the user database under a name that is already a custom pump
+    ' there is reported and not added a second time.
+    <Fact>
+    Public Sub SuggestedPumpAlreadyInTheDatabaseIsNotAddedAgain()
+        NewPumpModel()
+        CUSTOM.OpenCustomFluidDatabase(Path.Combine(Path.GetTempPath(), "UserDatabase.dat"), 0)
+        NumCustomJcts = 1
+        ReDim CustomJctObj(1)
+        CustomJctObj(1) = New CCustomJct With {.CustomName = "4x3-10", .JctType = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP}
+        Dim Suggested As New CJctCommon
+        Suggested.InitializeJctType(ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP)
+        Dim Suggest As New PumpSuggestForm
+        Suggest.Suggestions.Add(New CCustomJct With {.CustomName = "4x3-10", .JctType = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP, .JctData = Suggested})
+        Suggest.ValidRowTempIndex.Add(1)
+        Suggest.GRD_Pumps.Rows = 2 : Suggest.GRD_Pumps.Cols = 2
+        Suggest.GRD_Pumps.set_TextMatrix(1, 1, "4x3-10")
+        Dim Messages As New List(Of String)
+        Dim Answer As New Timer With {.Interval = 200}
+        AddHandler Answer.Tick, Sub()
+                                    For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name.Contains("MessageBox")).ToList()
+                                        Messages.Add(CStr(Box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box)))
+                                        Box.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                    Next
+                                End Sub
+        Answer.Start()
+        Using Apply As New ApplySuggestedPumpDataForm
+            Apply.ShowApplyForm(Suggest)
+            Apply.Show()
+            Apply.CHK_Database.CheckState = CheckState.Checked
+            Apply.LST_SuggestedPumpsForDatabase.SetItemChecked(0, True)
+            Apply.BTN_OK.PerformClick()
+        End Using
+        Answer.Dispose()
+        Assert.Equal(1, NumCustomJcts)
+        Assert.Contains(Messages, Function(m) m.Contains("(4x3-10) is already in the database"))
+    End Sub
+
     ' Export writes the loaded datasheet, with the model's rated results (none here: no solver),
     ' to the file named in the save dialog; importing that file gives the pump the same data, in
     ' the rated and the verification case, as the datasheet it came from.
