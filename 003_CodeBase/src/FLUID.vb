@@ -898,9 +898,8 @@ Partial Friend Module FLUID
                 ElseIf .SolidConcentrationUnits <> NewFluid.SolidConcentrationUnits Then
                     LocalValue = True
                 End If
-                If Not .OverrideSolidDensity And Not NewFluid.OverrideSolidDensity Then
-                    LocalValue = True
-                ElseIf .OverrideSolidDensity <> NewFluid.OverrideSolidDensity Then
+                ' The solid's density is compared, its override where both fluids set one.
+                If .OverrideSolidDensity <> NewFluid.OverrideSolidDensity Then
                     LocalValue = True
                 Else
                     If UnitsExist(.FluidSolid.DensityUnits) And UnitsExist(NewFluid.FluidSolid.DensityUnits) Then

@@ -431,4 +431,22 @@ Public Class SystemPropertiesJobTests
         Assert.Equal(1029.4, CDbl(Density), 0)
     End Sub
 
+    ''' <summary>
+    ''' In a settling slurry, a fluid whose solid and its density are unchanged, with no density
+    ''' override, has no solid change; a user solid typed with another density has one.
+    ''' </summary>
+    <Fact>
+    Public Sub SlurrySolidChangesOnlyWhenItsDensityDiffers()
+        NewModel()
+        SSLEnabled = True
+        Dim Sand = Function(Density As Single) As CFluid
+                       Dim Fluid As New CFluid With {.NumSolidsAdded = 1, .FluidSolid = New CSolids With {.SolidName = "Sand", .DensityUnits = "kg/m3", .DensityCurveFitType = 1, .NumDensityCurveFitConstants = 1}}
+                       Fluid.FluidSolid.DensityConstant(0) = Density
+                       Return Fluid
+                   End Function
+        Dim Unchanged As Boolean = HasSolidInfoChanged(Sand(2650), Sand(2650)), Changed As Boolean = HasSolidInfoChanged(Sand(2650), Sand(2500))
+        SSLEnabled = False
+        Assert.Equal({False, True}, {Unchanged, Changed})
+    End Sub
+
 End Class
