@@ -169,10 +169,11 @@ Partial Friend Class SystemPropertiesForm_Fathom
             TempMinTemperature = Tornevia.AFTGetTorneviaPropertyPT(1, PropertyValue, 0, -1, ErrorCode, AcctProp, True, 1)
         End If
 
-        ' A positive ErrorCode reports the error, restores the cursor and leaves without
-        ' converting or displaying a range.
+        ' A positive ErrorCode reports the error, restores the interpolation accuracy and the
+        ' cursor and leaves without converting or displaying a range.
         If ErrorCode > 0 Then
             Solver3.TorneviaError(ErrorCode, "", True)
+            COMPDATA.SystemData.InterpolationAccuracy = i
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 
             'set focus
