@@ -91,6 +91,7 @@ Partial Friend Class NSLScalingForm
 
         End With
 
+        Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
 
 	End Sub

@@ -229,7 +229,8 @@ Partial Friend Class SystemPropertiesForm_Fathom
         With Frm
             .SetupFormBeforeLoad()
             .ShowData(CurrentFluidObj, Me)
-            .ShowDialog()
+            ' Cancel, or closing the dialog, keeps the fluid's scale data as it was.
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
 
             ' The old scale data is cleared before the grid is read back, so afterwards it holds
             ' only the rows now in the grid.

@@ -282,6 +282,42 @@ Public Class SystemPropertiesJobTests
         Assert.Equal(Test(4).Values(0) * 2 ^ -1.25, Scaled(2).Values(0), 0)
     End Sub
 
+    ''' <summary>The NSL dialog opened from the system dialog's scaled data button: Cancel keeps the fluid's scale data, OK stores the test.</summary>
+    <Fact>
+    Public Sub NSLDataFromTheSystemDialogIsStoredOnOKOnly()
+        NewModel()
+        Dim Points As New List(Of Integer), Answer As String = "Cancel"
+        Dim Driver As New Timer With {.Interval = 50}
+        AddHandler Driver.Tick, Sub()
+                                    For Each Open As Form In Application.OpenForms
+                                        Dim NSL As NSLScalingForm = TryCast(Open, NSLScalingForm)
+                                        If NSL Is Nothing OrElse Not NSL.Visible Then Continue For
+                                        Driver.Stop()
+                                        NSL.TXT_InnerDiameter.Text = "6"
+                                        Clipboard.SetText(String.Join(vbCrLf, NSLTest))
+                                        NSL.GRD_Data.Select(3, 1)
+                                        NSL.mPaste.PerformClick()
+                                        If Answer = "OK" Then NSL.BTN_OK.PerformClick() Else NSL.BTN_Cancel.PerformClick()
+                                        Exit For
+                                    Next
+                                End Sub
+        Using Dialog As New SystemPropertiesForm_Fathom
+            AddHandler Dialog.Shown, Sub()
+                                         Dialog.SSTab.SelectedTabPage = Dialog.SSTab_ViscosityModel
+                                         Dialog.CMB_ViscModel.AFTListSetSelectedItem("Scaled Data")
+                                         For Each Answer In {"Cancel", "OK"}
+                                             Driver.Start()
+                                             Dialog.BTN_EnterScaledData.PerformClick()
+                                             Points.Add(SystemData.ProjectFluid(1).NSLScaleData.NumDataPoints)
+                                         Next
+                                         Dialog.BTN_Cancel.PerformClick()
+                                     End Sub
+            Dialog.ShowSystemData()
+        End Using
+        Driver.Dispose()
+        Assert.Equal({0, 6}, Points)
+    End Sub
+
     <Fact>
     Public Sub NSLDataIsImportedFromAFileAndCleared()
         NewModel()
