@@ -28,6 +28,8 @@ Module HostExample
 
     ''' <summary>The model: units, the system fluid, two pipes, a weir and a jet pump, a group.</summary>
     Sub BuildModel()
+        ' The host runs as a program (EXE_Mode), so its dialogs go through the program's licence checks.
+        EXE_Mode = True
         EMPTY_VALUE = "None"
         SetVersionInfo()
         SetRegionalSettings()
@@ -174,12 +176,10 @@ Module HostExample
     ''' empty when missing, so the dialog opens on its preferences) and the preferences it remembers
     ''' (a new user's: all units, no industries, no default pipe material), a pipe material library
     ''' of one material, the recently used fluid
-    ''' (the system's water). The host runs as a
-    ''' program (EXE_Mode), so the module enables go through the program's licence checks. Prints
-    ''' how the dialog closed, what it returned and the preferences as they now stand.
+    ''' (the system's water). Prints how the dialog closed, what it returned and the preferences as
+    ''' they now stand.
     ''' </summary>
     Private Function ShowStartup() As DialogResult
-        EXE_Mode = True
         EMPTY_VALUE = "None"
         INI_FileName = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "RENVEVIA", "HostExample", "HostExample.ini")
         INIFileNotFound = Not IO.File.Exists(INI_FileName)
