@@ -238,8 +238,8 @@ End Enum
 Friend Enum FluidDatabaseType
     eDatabaseType_UserSpecified = 0
     eDatabaseType_Custom = 1
-    eDatabaseType_Tornevia = 2
-    eDatabaseType_BuiltInTornevia = 3
+    eDatabaseType_BuiltInTornevia = 2
+    eDatabaseType_Tornevia = 3
     eDatabaseType_BayerLiquor = 5
     eDatabaseType_RefProp = 6
     eDatabaseType_SimFluid = 9
