@@ -18,6 +18,8 @@ Friend Module Tornevia
     Friend Sub TorneviaInitialize(ByVal FluidObjIndex As Integer, ByVal Unused As Integer)
         Dim IR As Integer = CInt(COMPDATA.SystemData.ProjectFluid(FluidObjIndex).CPFluid_IR)
         IsLDB = IR >= 600 And IR <= 755
+        ' The engine reads its data files and sets its constants once, as the viewer's main window does.
+        If TorneviaFileData Is Nothing Then CPWCOMP.CP_Setup()
         CPWCOMP.AFTInitialize(IR, IsLDB)
     End Sub
 
