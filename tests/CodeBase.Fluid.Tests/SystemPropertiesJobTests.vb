@@ -168,6 +168,52 @@ Public Class SystemPropertiesJobTests
         Assert.Equal(0.327, SystemData.Density * Convert_To_lbm_ft3(SystemData.DensityUnits), 3)
     End Sub
 
+    ''' <summary>
+    ''' The Tornevia database behind its data licence (refused here; the list filled and Add enabled
+    ''' as a passed check leaves them): the shipped data's water added to the model, a pressure
+    ''' entered and left, a temperature, Calculate. The data folder is the one the Control.aft beside
+    ''' the program names, as the program's start reads it.
+    ''' </summary>
+    <Fact>
+    Public Sub TorneviaWaterIsAddedAndItsDensityCalculated()
+        NewModel()
+        SetupGlobalPaths()
+        Dim Added As String = "", Density As String = ""
+        Using Dialog As New SystemPropertiesForm_Fathom, Answer As New Timer With {.Interval = 200}
+            AddHandler Answer.Tick, Sub()
+                                        For Each Open As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                            If Open.GetType().Name.Contains("MessageBox") Then Open.Close()
+                                        Next
+                                    End Sub
+            AddHandler Dialog.Shown,
+                Sub()
+                    Answer.Start()
+                    Dialog.OPT_Database_Tornevia.Checked = True
+                    TorneviaStatus = 1
+                    GetType(SystemPropertiesForm_Fathom).GetMethod("LoadFluidsIntoList", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Dialog, {2, Dialog.LVW_AvailableFluids, True})
+                    Dialog.BTN_Add.Enabled = True
+                    Dialog.LVW_AvailableFluids.FindItemWithText("WATER").Selected = True
+                    Dialog.BTN_Add.PerformClick()
+                    Added = String.Join(",", Dialog.TVW_ProjectFluids.Nodes.Cast(Of TreeNode).Select(Function(Node) Node.Text))
+                    Dialog.CMB_PressureUnits.AFTListSetSelectedItem("psia")
+                    Dialog.CMB_TemperatureUnits.AFTListSetSelectedItem("deg. F")
+                    Dialog.CMB_DensityUnits.AFTListSetSelectedItem("lbm/ft3")
+                    Dialog.TXT_Pressure.Focus()
+                    Dialog.TXT_Pressure.Text = "100"
+                    Dialog.TXT_Temperature.Focus()
+                    Dialog.TXT_Temperature.Text = "70"
+                    Dialog.BTN_Calculate.PerformClick()
+                    Density = Dialog.TXT_Density.Text
+                    Dialog.BTN_Cancel.PerformClick()
+                End Sub
+            Dialog.ShowSystemData()
+        End Using
+        TorneviaStatus = 0
+        Assert.Equal("WATER", Added)
+        ' Steam tables: water at 100 psia and 70 deg. F, 0.016046 ft3/lbm
+        Assert.Equal(62.3, CDbl(Density), 0)
+    End Sub
+
     ''' <summary>A viscosity model picked from the list shows its own page; the scaled data model shows the button to the NSL dialog.</summary>
     <Fact>
     Public Sub ViscosityModelShowsItsPage()
