@@ -286,10 +286,11 @@ Friend Enum ATKFMethodEnum
     atkfImproved
 End Enum
 
+''' <summary>The system dialog's uses as its usage type holds them: the system (the file's initial load), a pipe, a group.</summary>
 Friend Enum formUsageTypeEnum
-    forminitialLoad
-    formaddPipeLoad
-    formChangeFluidLoad
+    forminitialLoad = 1
+    formaddPipeLoad = 2
+    formChangeFluidLoad = 3
 End Enum
 
 Friend Enum StateVariableEnum

@@ -211,7 +211,7 @@ Public Class SystemPropertiesJobTests
         TorneviaStatus = 0
         Assert.Equal("WATER", Added)
         ' Steam tables: water at 100 psia and 70 deg. F, 0.016046 ft3/lbm
-        Assert.Equal(62.3, CDbl(Density), 0)
+        Assert.Equal(62.3, CDbl(Density), 1)
     End Sub
 
     ''' <summary>A viscosity model picked from the list shows its own page; the scaled data model shows the button to the NSL dialog.</summary>
