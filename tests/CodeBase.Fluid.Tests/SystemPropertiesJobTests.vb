@@ -169,20 +169,21 @@ Public Class SystemPropertiesJobTests
     End Sub
 
     ''' <summary>
-    ''' The Tornevia database behind its data licence (refused here; the list filled and Add enabled
-    ''' as a passed check leaves them): the shipped data's water added to the model, a pressure
-    ''' entered and left, a temperature, Calculate. The data folder is the one the Control.aft beside
-    ''' the program names, as the program's start reads it.
+    ''' The Tornevia database behind its data licence (the test runs outside EXE mode, where the
+    ''' program skips the check; the list filled and Add enabled as a passed check leaves them): the
+    ''' shipped data's water added to the model, a pressure entered and left, a temperature,
+    ''' Calculate, with no error message. The data folder is the one the Control.aft beside the
+    ''' program names, as the program's start reads it.
     ''' </summary>
     <Fact>
     Public Sub TorneviaWaterIsAddedAndItsDensityCalculated()
         NewModel()
         SetupGlobalPaths()
-        Dim Added As String = "", Density As String = ""
+        Dim Added As String = "", Density As String = "", Messages As Integer
         Using Dialog As New SystemPropertiesForm_Fathom, Answer As New Timer With {.Interval = 200}
             AddHandler Answer.Tick, Sub()
                                         For Each Open As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                            If Open.GetType().Name.Contains("MessageBox") Then Open.Close()
+                                            If Open.GetType().Name.Contains("MessageBox") Then Open.Close() : Messages += 1
                                         Next
                                     End Sub
             AddHandler Dialog.Shown,
@@ -212,6 +213,7 @@ Public Class SystemPropertiesJobTests
         Assert.Equal("WATER", Added)
         ' Steam tables: water at 100 psia and 70 deg. F, 0.016046 ft3/lbm
         Assert.Equal(62.3, CDbl(Density), 1)
+        Assert.Equal(0, Messages)
     End Sub
 
     ''' <summary>A viscosity model picked from the list shows its own page; the scaled data model shows the button to the NSL dialog.</summary>
