@@ -171,15 +171,16 @@ Public Class SystemPropertiesJobTests
     ''' <summary>
     ''' The Tornevia database behind its data licence (the test runs outside EXE mode, where the
     ''' program skips the check; the list filled and Add enabled as a passed check leaves them): the
-    ''' shipped data's water added to the model, a pressure entered and left, a temperature,
-    ''' Calculate, with no error message. The data folder is the one the Control.aft beside the
+    ''' shipped data's water added to the model, a gas pressure above its data refused, a pressure
+    ''' entered and left, a temperature, Calculate, with no error message. The data folder is the one the Control.aft beside the
     ''' program names, as the program's start reads it.
     ''' </summary>
     <Fact>
     Public Sub TorneviaWaterIsAddedAndItsDensityCalculated()
         NewModel()
         SetupGlobalPaths()
-        Dim Added As String = "", Density As String = "", Messages As Integer
+        Dim Added As String = "", Density As String = "", Messages As Integer, Refused As Integer, Accuracy As Integer
+        Dim StoredAccuracy As Integer = SystemData.InterpolationAccuracy
         Using Dialog As New SystemPropertiesForm_Fathom, Answer As New Timer With {.Interval = 200}
             AddHandler Answer.Tick, Sub()
                                         For Each Open As Form In Application.OpenForms.Cast(Of Form).ToList()
@@ -199,6 +200,15 @@ Public Class SystemPropertiesJobTests
                     Dialog.CMB_PressureUnits.AFTListSetSelectedItem("psia")
                     Dialog.CMB_TemperatureUnits.AFTListSetSelectedItem("deg. F")
                     Dialog.CMB_DensityUnits.AFTListSetSelectedItem("lbm/ft3")
+                    ' A gas above the data's pressures is refused, and the accuracy picked on the form is not kept.
+                    Dialog.OPT_PropertyAccuracy_High.Checked = True
+                    Dialog.OPT_Phase_Gas.Checked = True
+                    Dialog.TXT_Pressure.Focus()
+                    Dialog.TXT_Pressure.Text = "100000"
+                    Dialog.TXT_Temperature.Focus()
+                    Refused = Messages : Messages = 0
+                    Accuracy = SystemData.InterpolationAccuracy
+                    Dialog.OPT_Phase_Liquid.Checked = True
                     Dialog.TXT_Pressure.Focus()
                     Dialog.TXT_Pressure.Text = "100"
                     Dialog.TXT_Temperature.Focus()
@@ -214,6 +224,8 @@ Public Class SystemPropertiesJobTests
         ' Steam tables: water at 100 psia and 70 deg. F, 0.016046 ft3/lbm
         Assert.Equal(62.3, CDbl(Density), 1)
         Assert.Equal(0, Messages)
+        Assert.Equal(1, Refused)
+        Assert.Equal(StoredAccuracy, Accuracy)
     End Sub
 
     ''' <summary>A viscosity model picked from the list shows its own page; the scaled data model shows the button to the NSL dialog.</summary>
