@@ -143,6 +143,15 @@ Public Class PumpExchangeTests
         End With
     End Function
 
+    ' The suggest form as it leaves its one suggestion, the pump "4x3-10" with Suggested's data, in its grid.
+    Private Function SuggestFormOf(ByVal Suggested As CJctCommon) As PumpSuggestForm
+        SuggestFormOf = New PumpSuggestForm
+        SuggestFormOf.Suggestions.Add(New CCustomJct With {.CustomName = "4x3-10", .JctType = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP, .JctData = Suggested})
+        SuggestFormOf.ValidRowTempIndex.Add(1)
+        SuggestFormOf.GRD_Pumps.Rows = 2 : SuggestFormOf.GRD_Pumps.Cols = 2
+        SuggestFormOf.GRD_Pumps.set_TextMatrix(1, 1, "4x3-10")
+    End Function
+
     ' A suggested pump applied to the model's pump junction (Change Junctions to Use Data, the
     ' junction ticked, OK and Yes): the junction takes the suggested pump's configuration and units.
     <Fact>
@@ -155,11 +164,7 @@ Public Class PumpExchangeTests
         Suggested.JPump.AddConfig().RawDataFileName = "4x3-10 curve"
         ' The host has a user database open, which the dialog offers to add the pump to.
         CUSTOM.OpenCustomFluidDatabase(Path.Combine(Path.GetTempPath(), "UserDatabase.dat"), 0)
-        Dim Suggest As New PumpSuggestForm
-        Suggest.Suggestions.Add(New CCustomJct With {.CustomName = "4x3-10", .JctType = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP, .JctData = Suggested})
-        Suggest.ValidRowTempIndex.Add(1)
-        Suggest.GRD_Pumps.Rows = 2 : Suggest.GRD_Pumps.Cols = 2
-        Suggest.GRD_Pumps.set_TextMatrix(1, 1, "4x3-10")
+        Dim Suggest As PumpSuggestForm = SuggestFormOf(Suggested)
         Dim Answer As New Timer With {.Interval = 200}
         AddHandler Answer.Tick, Sub()
                                     For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name.Contains("MessageBox")).ToList()
@@ -191,11 +196,7 @@ Public Class PumpExchangeTests
         CustomJctObj(1) = New CCustomJct With {.CustomName = "4x3-10", .JctType = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP}
         Dim Suggested As New CJctCommon
         Suggested.InitializeJctType(ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP)
-        Dim Suggest As New PumpSuggestForm
-        Suggest.Suggestions.Add(New CCustomJct With {.CustomName = "4x3-10", .JctType = ArrowAPI.GlobalDeclarationsJunctionTypeEnum.PUMP, .JctData = Suggested})
-        Suggest.ValidRowTempIndex.Add(1)
-        Suggest.GRD_Pumps.Rows = 2 : Suggest.GRD_Pumps.Cols = 2
-        Suggest.GRD_Pumps.set_TextMatrix(1, 1, "4x3-10")
+        Dim Suggest As PumpSuggestForm = SuggestFormOf(Suggested)
         Dim Messages As New List(Of String)
         Dim Answer As New Timer With {.Interval = 200}
         AddHandler Answer.Tick, Sub()
