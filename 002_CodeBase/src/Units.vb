@@ -269,7 +269,7 @@ Partial Module Units
     Private Const CAL_TO_KWHR As Double = 13.54857140736
     Private Const KCAL_TO_KWHR As Double = CAL_TO_KWHR * 1000
     Private Const KJ_TO_KWHR As Double = 3600
-    Private Const MJ_TO_KWHR As Double = 1000 * KJ_TO_KWHR
+    Private Const MJ_TO_KWHR As Double = KJ_TO_KWHR / 1000
     Private Const MWHR_TO_KWHR As Integer = 1000
     Private Const WHR_TO_KWHR As Double = 1 / 1000
     Private Const HPHR_TO_KWHR As Double = 8689250.6200368

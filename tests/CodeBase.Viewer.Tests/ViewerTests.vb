@@ -194,6 +194,8 @@ Public Class ViewerTests
         Assert.Equal(1000000.0, Convert_To_Feet("inches") * Convert_From_Feet("microinches"), 0)
         'The viewer's output in N/cm: 72 dyn/cm is 0.072 N/m
         Assert.Equal(0.00072, 72 * Convert_From_Dynes_p_cm("N/cm"), 9)
+        '1 kW-hr is 3600 kJ, so 3.6 MJ
+        Assert.Equal(3.6, Convert_To_kW_hr("MJ"), 9)
         Assert.Equal("deg. C", ChangeBetaUnitsToTemperature("deg. C"))
         Assert.Equal("feet", GetDefaultUnits(UNIT_TYPE_LENGTH, UNIT_OPTION_ENG))
         Assert.Equal("meters", GetDefaultUnits(UNIT_TYPE_LENGTH, UNIT_OPTION_METRIC))
