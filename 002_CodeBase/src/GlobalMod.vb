@@ -592,7 +592,7 @@ Module GlobalMod
 
     Friend DebugCheckTime As Boolean
 
-    Public Declare Function SetCurrentDirectory Lib "kernel32" Alias "SetCurrentDirectoryA" (ByVal lpPathName As String) As Long
+    Public Declare Function SetCurrentDirectory Lib "kernel32" Alias "SetCurrentDirectoryA" (ByVal lpPathName As String) As Integer
     Friend Enum sepTypeEnum
         sepTypeComma = 0
         septypeBlank = 1
