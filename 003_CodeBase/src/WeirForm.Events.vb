@@ -167,6 +167,12 @@ Partial Friend Class WeirForm
         CMB_DownstreamAreaUnits.Enabled = True
         EnableGrid(GRD_DownstreamArea, False, False)
         BTN_EditDownstreamAreaGrid.Enabled = False
+        ' A finite area gives the elevation check box and the downstream pipe back, which an
+        ' infinite area takes.
+        CHK_ElevationSame.Enabled = True
+        If CurrentJctIndex > 0 Then
+            SetConnectedPipeLabels()
+        End If
 
         If LoadFlag = False Then
             With TXT_DownstreamArea
@@ -186,6 +192,10 @@ Partial Friend Class WeirForm
         CMB_DownstreamAreaUnits.Enabled = True
         EnableGrid(GRD_DownstreamArea, True, False)
         BTN_EditDownstreamAreaGrid.Enabled = True
+        CHK_ElevationSame.Enabled = True
+        If CurrentJctIndex > 0 Then
+            SetConnectedPipeLabels()
+        End If
 
         If LoadFlag = False Then
             With GRD_DownstreamArea

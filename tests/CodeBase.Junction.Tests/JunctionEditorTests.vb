@@ -150,6 +150,20 @@ Public Class JunctionEditorTests
         End Using
     End Sub
 
+    ' An infinite downstream area forces the elevations the same and has no downstream pipe; a
+    ' finite area chosen after it gives both back.
+    <Fact>
+    Public Sub WeirEditor_FiniteDownstreamAreaAfterInfinite_EnablesTheElevationCheckAndShowsTheDownstreamPipe()
+        Using Editor As WeirForm = OpenEditor(Of WeirForm)(1)
+            Editor.OPT_DownstreamArea_Infinite.Checked = True
+            Assert.False(Editor.CHK_ElevationSame.Enabled)
+            Assert.Equal("None", Editor.LBL_ConnectedPipe_Downstream.Text)
+            Editor.OPT_DownstreamArea_Constant.Checked = True
+            Assert.True(Editor.CHK_ElevationSame.Enabled)
+            Assert.Equal("2", Editor.LBL_ConnectedPipe_Downstream.Text)
+        End Using
+    End Sub
+
     ' A weir with one pipe and a downstream area lacks a pipe connection.
     <Fact>
     Public Sub WeirEditor_StatusTab_ListsTheUndefinedItems()
