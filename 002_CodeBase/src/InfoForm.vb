@@ -173,9 +173,9 @@ Friend Class InfoForm
         Dim objCursor As Cursor
         objCursor = Cursor.Current
         Cursor.Current = Cursors.Default
-        ' Show is modeless, so this returns before the user answers. The answer is the
-        ' DialogResult that the Yes, No and OK handlers set before closing.
-        Show()
+        ' ShowDialog returns once the user answers. The answer is the DialogResult that the Yes,
+        ' No and OK handlers set before closing.
+        ShowDialog()
         Cursor.Current = objCursor
     End Sub
 
@@ -253,8 +253,9 @@ Friend Class InfoForm
         BTN_No.Left = TitleStartCell - (BTN_No.Width / 2)
         BTN_Cancel.Left = TitleStartCell + (BTN_No.Width / 2) + HeightDelta
 
-        ' This mode applies no SizeInfo growth and does no cursor handling before Show.
-        Show()
+        ' This mode applies no SizeInfo growth and does no cursor handling before ShowDialog,
+        ' which returns once the user answers.
+        ShowDialog()
     End Sub
 
     '******************************************************************************
