@@ -427,8 +427,8 @@ Friend Class InfoForm
         ' scrollbar can reach long lines.
         Call SendMessage(LST_Info.Handle, LB_SETHORIZONTALEXTENT, CType(1800L, IntPtr), CType(0L, IntPtr))
 
-        ' Load overwrites any HelpTopic or SizeInfo that was assigned before it runs.
-        HelpTopic = 0
+        ' Load overwrites any SizeInfo that was assigned before it runs. HelpTopic keeps the topic
+        ' that the caller set before showing the form.
         mvarSizeInfo = 0
     End Sub
 
@@ -471,8 +471,8 @@ Friend Class InfoForm
     Private Sub BTN_File_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTN_File.Click
 
 
-        ' Here errors are always resumed, regardless of EXE_Mode.
-        On Error Resume Next
+        ' An open or write failure closes the file and is reported, regardless of EXE_Mode.
+        On Error GoTo Trap_File
 
 
         Dim ButtonNumber As MsgBoxResult
@@ -528,6 +528,13 @@ Friend Class InfoForm
 
         End Select
 
+        Exit Sub
+
+Trap_File:
+
+        FileClose(FileNum)
+        Cursor.Current = Cursors.Default
+        ButtonNumber = MsgBox("An error occurred while saving the log:" & vbCrLf & vbCrLf & Space(6) & Err.Description, MsgBoxStyle.Critical, AFTAppName)
     End Sub
 
     Private Sub BTN_Copy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTN_Copy.Click

@@ -135,6 +135,48 @@ Public Class PumpExchangeTests
         End Using
     End Sub
 
+    ' Find Max Suction with no scenario selected lists the search status in the information window,
+    ' under the dialog's help topic; sending that list to a file that another program holds open
+    ' reports the failure.
+    <Fact>
+    Public Sub MaxSuctionSearchStatusReportsAFileThatCannotBeWritten()
+        NewPumpModel()
+        Dim Locked = Path.Combine(Path.GetTempPath(), "status" & Guid.NewGuid().ToString("N") & ".txt")
+        Dim Topic As Long = -1, Messages As New List(Of String)
+        Dim Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        Dim Answer As New Timer With {.Interval = 200}
+        AddHandler Answer.Tick, Sub()
+                                    Dim Open = Application.OpenForms.Cast(Of Form).ToList()
+                                    Dim Box = Open.FirstOrDefault(Function(f) f.GetType().Name.Contains("MessageBox"))
+                                    Dim Owner = Open.Select(Function(f) TryCast(f.GetType().GetField("owner", Flags)?.GetValue(f), FileDialog)).FirstOrDefault(Function(d) d IsNot Nothing)
+                                    Dim Info = Open.OfType(Of InfoForm).FirstOrDefault()
+                                    If Box IsNot Nothing Then
+                                        Messages.Add(CStr(Box.GetType().GetField("msgbox_text", Flags).GetValue(Box)))
+                                        Box.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Yes" OrElse b.Text = "OK").PerformClick()
+                                    ElseIf Owner IsNot Nothing Then
+                                        CType(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(Owner), ComboBox).Text = Locked
+                                        Dim Save = CType(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(Owner), Button)
+                                        Save.BeginInvoke(Sub() Save.PerformClick())
+                                    ElseIf Open.OfType(Of SelectScenarioForm).Any() Then
+                                        Open.OfType(Of SelectScenarioForm).First().AcceptButton.PerformClick()
+                                    ElseIf Info IsNot Nothing AndAlso Topic = -1 Then
+                                        Topic = Info.HelpTopic
+                                        Info.BeginInvoke(Sub() Info.BTN_File.PerformClick())
+                                    ElseIf Info IsNot Nothing AndAlso Messages.Count > 0 Then
+                                        Info.BTN_Close.PerformClick()
+                                    End If
+                                End Sub
+        Using Hold As New FileStream(Locked, FileMode.Create, FileAccess.ReadWrite, FileShare.None), Dialog As New AEXDataTransferForm
+            Dialog.ShowExportPump()
+            Answer.Start()
+            Dialog.BTN_FindMaxSuction.PerformClick()
+            Answer.Dispose()
+        End Using
+        Assert.Equal(521, Topic)
+        Assert.Contains(Messages, Function(m) m.StartsWith("An error occurred while saving the log:"))
+        Assert.Equal(0L, New FileInfo(Locked).Length)
+    End Sub
+
     Private Shared Function PumpData() As String
         With JctObj(3).JPump
             Dim Curves = Enumerable.Range(0, 3).Select(Function(k) .PumpConfig(1).CurveFitConstant(k) & "/" & .PumpConfig(1).EffCurveFitConstant(k) & "/" & .PumpConfig(1)(k))
