@@ -603,7 +603,7 @@ Message:
 
 
         With CMB_GraphIDUnits
-            If Not String.IsNullOrEmpty(TXT_InnerDiameter.Text) Then
+            If Not String.IsNullOrEmpty(TXT_GraphID.Text) Then
                 If IsMSTSelected(CMB_GraphIDUnits) Then
                     ToUnits = .Text
                     FromUnits = CStr(.Tag)

@@ -321,12 +321,15 @@ Public Class SystemPropertiesJobTests
     <Fact>
     Public Sub NSLScalingDataIsPastedGraphedAndScaledUp()
         Dim Series As New List(Of DevExpress.XtraCharts.Series)
-        WithPastedNSLData(NSLTest, "6", "inches",
+        WithPastedNSLData(NSLTest, "", "inches",
             Sub(Dialog)
                 Dialog.CHK_ScaleupPlots.Checked = True
                 Dialog.OPT_PlotScaleUp_Single.Checked = True
+                ' The scale-up diameter is typed in feet and shown in inches before the test pipe's diameter is entered.
+                Dialog.CMB_GraphIDUnits.AFTListSetSelectedItem("feet")
+                Dialog.TXT_GraphID.Text = "1"
                 Dialog.CMB_GraphIDUnits.AFTListSetSelectedItem("inches")
-                Dialog.TXT_GraphID.Text = "12"
+                Dialog.TXT_InnerDiameter.Text = "6"
                 Dialog.BTN_Graph.PerformClick()
                 Series.AddRange(Dialog.GRA_Curve.Series)
                 Dialog.BTN_OK.PerformClick()
