@@ -622,10 +622,11 @@ Partial Friend Module FLUID
         ReDim TorneviaFluid(NumTorneviaFluids)
 
         If GeneralDebugFlag = gendebugEnum.gendebugCPLoad Then WriteDebugLineToFile("Opening CPFluidInfoFilename = " + CPFluidInfoFilename, 0, "", 1, 0, False)
+        On Error Resume Next
         FNum0 = FreeFile()
         ' The info file has 40-byte records, one text field per record, and they match the
         ' 40-byte buffers above.
-        FileOpen(FNum0, CPFluidInfoFilename, OpenMode.Random, , , 40)
+        If IO.File.Exists(CPFluidInfoFilename) Then FileOpen(FNum0, CPFluidInfoFilename, OpenMode.Random, , , 40) Else Err.Raise(53)
 
         If Err.Number > 0 Then
             ErrMessage = "Cannot find Tornevia data file " + CPFluidInfoFilename + ". Tornevia fluids cannot be loaded."
@@ -637,7 +638,7 @@ Partial Friend Module FLUID
         If GeneralDebugFlag = gendebugEnum.gendebugCPLoad Then WriteDebugLineToFile("Opening CPConstantsFilename = " + CPConstantsFilename, 0, "", 1, 0, False)
         FNum = FreeFile()
         ' The constants file has 2-byte records, each read into a Short.
-        FileOpen(FNum, CPConstantsFilename, OpenMode.Random, , , 2)
+        If IO.File.Exists(CPConstantsFilename) Then FileOpen(FNum, CPConstantsFilename, OpenMode.Random, , , 2) Else Err.Raise(53)
 
         If Err.Number > 0 Then
             ErrMessage = "Cannot find Tornevia data file " + CPConstantsFilename + ". Tornevia fluids cannot be loaded."
@@ -645,6 +646,7 @@ Partial Friend Module FLUID
             NumTorneviaFluids = 0
             Exit Sub
         End If
+        On Error GoTo 0
 
         For i As Integer = 1 To NumTorneviaFluids
 

@@ -179,7 +179,8 @@ Public Class SystemPropertiesJobTests
     Public Sub TorneviaWaterIsAddedAndItsDensityCalculated()
         NewModel()
         SetupGlobalPaths()
-        Dim Added As String = "", Density As String = "", Messages As Integer, Refused As Integer, Accuracy As Integer
+        Dim Added As String = "", Density As String = "", Messages As Integer, Refused As Integer, Accuracy As Integer, Missing As String = ""
+        Dim InfoFile As String = PathObj(gTorneviaPath).CurrentPath & "\CP18.DTR"
         Dim StoredAccuracy As Integer = SystemData.InterpolationAccuracy
         Using Dialog As New SystemPropertiesForm_Fathom, Answer As New Timer With {.Interval = 200}
             AddHandler Answer.Tick, Sub()
@@ -190,7 +191,14 @@ Public Class SystemPropertiesJobTests
             AddHandler Dialog.Shown,
                 Sub()
                     Answer.Start()
-                    Dialog.OPT_Database_Tornevia.Checked = True
+                    ' A data file missing from the data folder is reported, and no fluid is loaded.
+                    File.Move(InfoFile, InfoFile & ".moved")
+                    Try
+                        Dialog.OPT_Database_Tornevia.Checked = True
+                    Finally
+                        File.Delete(InfoFile) : File.Move(InfoFile & ".moved", InfoFile)
+                    End Try
+                    Missing = Messages & " " & NumTorneviaFluids : Messages = 0
                     TorneviaStatus = 1
                     GetType(SystemPropertiesForm_Fathom).GetMethod("LoadFluidsIntoList", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Dialog, {2, Dialog.LVW_AvailableFluids, True})
                     Dialog.BTN_Add.Enabled = True
@@ -220,6 +228,7 @@ Public Class SystemPropertiesJobTests
             Dialog.ShowSystemData()
         End Using
         TorneviaStatus = 0
+        Assert.Equal("1 0", Missing)
         Assert.Equal("WATER", Added)
         ' Steam tables: water at 100 psia and 70 deg. F, 0.016046 ft3/lbm
         Assert.Equal(62.3, CDbl(Density), 1)
