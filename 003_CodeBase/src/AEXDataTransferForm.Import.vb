@@ -132,7 +132,7 @@ Partial Friend Class AEXDataTransferForm
                 Else
                     temp = GlobalMod.ToUpperAFT(xmlElement.InnerText)
                 End If
-                If temp = "RATED" Then
+                If Not LastValue AndAlso temp = "RATED" Then
                     xmlElement = xmlDoc.GetElementsByTagName("uo:materialStream/mtrl:materialProperty/mtrl:property/mtrl:t").Item(RatedConditionIndex)
                     If xmlElement Is Nothing Then
                     Else
@@ -268,7 +268,7 @@ Partial Friend Class AEXDataTransferForm
             DataAvail = False
             ' RatedConditionIndex is reused below to pick the head, efficiency and NPSH
             ' coefficient lists. The nth list is therefore paired with the nth operating
-            ' condition. If no condition is "RATED", the index ends at the number of conditions,
+            ' condition. If no condition is "RATED", the index ends one past the last condition,
             ' Item returns Nothing, and all three curves show as Unavailable.
             RatedConditionIndex = 0
 
@@ -280,13 +280,14 @@ Partial Friend Class AEXDataTransferForm
                     LastValue = True
                     ' End of all the cases
                     DataColor = System.Drawing.Color.Red
+                    RatedCapacity = "Unspecified"
                     LBL_RatedCapacityData.Text = "Unspecified"
                     LBL_RatedCapacityData.ForeColor = DataColor
                 Else
                     temp = GlobalMod.ToUpperAFT(xmlElement.InnerText)
 
                 End If
-                If temp = "RATED" Then
+                If Not LastValue AndAlso temp = "RATED" Then
                     xmlElement = xmlDoc.GetElementsByTagName("eqRot:centrifugalPump/eqRot:operatingCondition/eqRot:condition/eqRot:volumetricFlow").Item(RatedConditionIndex)
                     If xmlElement Is Nothing Then
                         RatedCapacity = "Unspecified"

@@ -123,6 +123,19 @@ Public Class PumpExchangeTests
         End Using
     End Sub
 
+    ' A datasheet whose fluid and operating conditions hold no rated entry: the rated case names
+    ' the pump and marks its design flow unspecified, and the verification case, with the curves
+    ' unavailable, leaves the pump's configurations as they were.
+    <Fact>
+    Public Sub DatasheetWithoutARatedConditionLeavesTheRatedDataUnspecified()
+        Dim Original = Path.Combine(Path.GetTempPath(), "aex" & Guid.NewGuid().ToString("N") & ".xml")
+        File.WriteAllText(Original, Datasheet.Replace(">Rated<", ">Normal<"))
+        NewPumpModel()
+        Import(Original, False)
+        Import(Original, True)
+        Assert.Equal({"P-101A", "None", "0"}, {JctObj(3).Name, JctObj(3).JPump.DesignFlowHeadUnits, CStr(JctObj(3).JPump.NumConfigs)})
+    End Sub
+
     ' A model without a pump junction: the export dialog still opens and sets itself up, with no
     ' pump to pick and no output to show.
     <Fact>
