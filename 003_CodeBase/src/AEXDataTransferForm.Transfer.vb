@@ -243,7 +243,7 @@ Partial Friend Class AEXDataTransferForm
 							Else
 								unitName = GlobalMod.ToUpperAFT(xmlElement.InnerText)
 							End If
-							If unitName = "RATED" Then
+							If Not errorCheck AndAlso unitName = "RATED" Then
 								xmlElement2 = xmlElement.ParentNode
 								i = 0
 								' First pass: if the condition already has the element, only its
@@ -343,7 +343,7 @@ Partial Friend Class AEXDataTransferForm
 							Else
 								unitName = GlobalMod.ToUpperAFT(xmlElement.InnerText)
 							End If
-							If unitName = "RATED" Then
+							If Not errorCheck AndAlso unitName = "RATED" Then
 								xmlElement2 = xmlElement.ParentNode
 								i = 0
 								Do While i < xmlElement2.ChildNodes.Count And Not ContinueSearching
@@ -431,7 +431,7 @@ Partial Friend Class AEXDataTransferForm
 							Else
 								unitName = GlobalMod.ToUpperAFT(xmlElement.InnerText)
 							End If
-							If unitName = "RATED" Then
+							If Not errorCheck AndAlso unitName = "RATED" Then
 								xmlElement2 = xmlElement.ParentNode
 								i = 0
 								Do While i < xmlElement2.ChildNodes.Count And Not ContinueSearching
@@ -595,7 +595,7 @@ Partial Friend Class AEXDataTransferForm
 							Else
 								unitName = GlobalMod.ToUpperAFT(xmlElement.InnerText)
 							End If
-							If unitName = "MAXIMUM" Then
+							If Not errorCheck AndAlso unitName = "MAXIMUM" Then
 								xmlElement2 = xmlElement.ParentNode
 								i = 0
 								Do While i < xmlElement2.ChildNodes.Count And Not ContinueSearching

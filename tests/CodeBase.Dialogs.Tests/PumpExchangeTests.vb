@@ -231,6 +231,32 @@ Public Class PumpExchangeTests
         Assert.Contains(Messages, Function(m) m.Contains("(4x3-10) is already in the database"))
     End Sub
 
+    ' An export with the model's rated results (the host's solver output; zero here) to a datasheet
+    ' with no rated condition and no performance data: the file is written, and the hydraulic
+    ' power's unit goes into a new performance element.
+    <Fact>
+    Public Sub ExportWithOutputToADatasheetWithoutARatedConditionAddsThePerformance()
+        Dim Original = Path.Combine(Path.GetTempPath(), "aex" & Guid.NewGuid().ToString("N") & ".xml"), Exported = Original & ".exported.xml"
+        File.WriteAllText(Original, Datasheet.Replace(">Rated<", ">Normal<").Replace("eqRot:performance>", "eqRot:performanceData>"))
+        NewPumpModel()
+        COMPDATA.OutputData.IsThereOutput = True
+        Try
+            Using Dialog As New AEXDataTransferForm
+                Dialog.ShowExportPump()
+                FORMMDI.FileDialogAnswer = Original
+                Dialog.BTN_ImportPumpData.PerformClick()
+                FORMMDI.FileDialogAnswer = Exported
+                Dialog.BTN_OK.PerformClick()
+            End Using
+        Finally
+            COMPDATA.OutputData.IsThereOutput = False
+        End Try
+        Dim Written As New System.Xml.XmlDocument
+        Written.Load(Exported)
+        Dim Power = CType(Written.SelectSingleNode("//*[local-name()='ratedHydraulicPower']"), System.Xml.XmlElement)
+        Assert.Equal("performance hp", Power.ParentNode.LocalName & " " & Power.GetAttribute("symbol"))
+    End Sub
+
     ' Export writes the loaded datasheet, with the model's rated results (none here: no solver),
     ' to the file named in the save dialog; importing that file gives the pump the same data, in
     ' the rated and the verification case, as the datasheet it came from.
