@@ -265,7 +265,7 @@ Partial Friend Class AEXDataTransferForm
 								' not added.
 								If Not ContinueSearching Then
 									' add the segment eqRot:availableNPSH
-									xmlElement4 = xmlDoc.CreateElement("eqRot:availableNPSH")
+									xmlElement4 = xmlDoc.CreateElement("eqRot:availableNPSH", xmlElement2.NamespaceURI)
 									xmlElement4.SetAttribute("symbol", TransferBasisCode)
 									i = 0
 									Do While i < xmlElement2.ChildNodes.Count And Not ContinueSearching
@@ -358,7 +358,7 @@ Partial Friend Class AEXDataTransferForm
 								Loop
 								If Not ContinueSearching Then
 									' add the segment eqRot:head
-									xmlElement4 = xmlDoc.CreateElement("eqRot:head")
+									xmlElement4 = xmlDoc.CreateElement("eqRot:head", xmlElement2.NamespaceURI)
 									xmlElement4.SetAttribute("symbol", TransferBasisCode)
 									i = 0
 									Do While i < xmlElement2.ChildNodes.Count And Not ContinueSearching
@@ -449,7 +449,7 @@ Partial Friend Class AEXDataTransferForm
 								Loop
 								If Not ContinueSearching Then
 									' add the segment eqRot:inletP
-									xmlElement4 = xmlDoc.CreateElement("eqRot:inletP")
+									xmlElement4 = xmlDoc.CreateElement("eqRot:inletP", xmlElement2.NamespaceURI)
 									xmlElement4.SetAttribute("basis", TransferBasisBack)
 									xmlElement4.SetAttribute("symbol", TransferBasisCode)
 									i = 0
@@ -510,7 +510,7 @@ Partial Friend Class AEXDataTransferForm
 						' pump.
 						If xmlElement Is Nothing Then
 							xmlElement2 = xmlDoc.GetElementsByTagName("eqRot:centrifugalPump").Item(ErrorIndex)
-							xmlElement4 = xmlDoc.CreateElement("eqRot:performance")
+							xmlElement4 = xmlDoc.CreateElement("eqRot:performance", xmlElement2.NamespaceURI)
 							xmlElement3 = xmlDoc.GetElementsByTagName("eqRot:centrifugalPump/eqRot:verticallySuspendedPump").Item(ErrorIndex)
 							If xmlElement3 Is Nothing Then
 								xmlElement3 = xmlDoc.GetElementsByTagName("eqRot:centrifugalPump/eqRot:weightPumpBaseplateDriver").Item(ErrorIndex)
@@ -531,7 +531,7 @@ Partial Friend Class AEXDataTransferForm
 							' ratedHydraulicPower can be added under it. A newly created
 							' performance holds only this child.
 							xmlElement = xmlDoc.GetElementsByTagName("eqRot:centrifugalPump/eqRot:performance").Item(ErrorIndex)
-							xmlElement2 = xmlDoc.CreateElement("eqRot:ratedHydraulicPower")
+							xmlElement2 = xmlDoc.CreateElement("eqRot:ratedHydraulicPower", xmlElement.NamespaceURI)
 							xmlElement2.SetAttribute("symbol", TransferBasisCode)
 							'.. add in eqRot:ratedHydraulicPower
 							xmlElement.AppendChild(xmlElement2)
@@ -544,7 +544,7 @@ Partial Friend Class AEXDataTransferForm
 							xmlElement2 = xmlDoc.GetElementsByTagName("eqRot:centrifugalPump/eqRot:performance/eqRot:ratedHydraulicPower").Item(ErrorIndex)
 							If xmlElement2 Is Nothing Then
 								' add the segment ratedHydraulicPower
-								xmlElement4 = xmlDoc.CreateElement("eqRot:ratedHydraulicPower")
+								xmlElement4 = xmlDoc.CreateElement("eqRot:ratedHydraulicPower", xmlElement.NamespaceURI)
 								xmlElement4.SetAttribute("symbol", TransferBasisCode)
 								xmlElement3 = xmlDoc.GetElementsByTagName("eqRot:centrifugalPump/eqRot:performance/eqRot:ratedPower").Item(ErrorIndex)
 								If xmlElement3 Is Nothing Then
@@ -611,7 +611,7 @@ Partial Friend Class AEXDataTransferForm
 								Loop
 								If Not ContinueSearching Then
 									' add the segment eqRot:inletP
-									xmlElement4 = xmlDoc.CreateElement("eqRot:inletP")
+									xmlElement4 = xmlDoc.CreateElement("eqRot:inletP", xmlElement2.NamespaceURI)
 									xmlElement4.SetAttribute("basis", TransferBasisBack)
 									xmlElement4.SetAttribute("symbol", TransferBasisCode)
 									i = 0

@@ -233,7 +233,7 @@ Public Class PumpExchangeTests
 
     ' An export with the model's rated results (the host's solver output; zero here) to a datasheet
     ' with no rated condition and no performance data: the file is written, and the hydraulic
-    ' power's unit goes into a new performance element.
+    ' power's unit goes into a new performance element in the datasheet's own namespace.
     <Fact>
     Public Sub ExportWithOutputToADatasheetWithoutARatedConditionAddsThePerformance()
         Dim Original = Path.Combine(Path.GetTempPath(), "aex" & Guid.NewGuid().ToString("N") & ".xml"), Exported = Original & ".exported.xml"
@@ -253,8 +253,8 @@ Public Class PumpExchangeTests
         End Try
         Dim Written As New System.Xml.XmlDocument
         Written.Load(Exported)
-        Dim Power = CType(Written.SelectSingleNode("//*[local-name()='ratedHydraulicPower']"), System.Xml.XmlElement)
-        Assert.Equal("performance hp", Power.ParentNode.LocalName & " " & Power.GetAttribute("symbol"))
+        Dim Power = CType(Written.GetElementsByTagName("ratedHydraulicPower", "urn:eqRot").Item(0), System.Xml.XmlElement)
+        Assert.Equal("eqRot:performance hp", Power.ParentNode.Name & " " & Power.GetAttribute("symbol"))
     End Sub
 
     ' Export writes the loaded datasheet, with the model's rated results (none here: no solver),
