@@ -123,6 +123,19 @@ Public Class PumpExchangeTests
         End Using
     End Sub
 
+    ' A datasheet whose fluid and operating conditions hold no rated entry: the rated case names
+    ' the pump and marks its design flow unspecified, and the verification case, with the curves
+    ' unavailable, leaves the pump's configurations as they were.
+    <Fact>
+    Public Sub DatasheetWithoutARatedConditionLeavesTheRatedDataUnspecified()
+        Dim Original = Path.Combine(Path.GetTempPath(), "aex" & Guid.NewGuid().ToString("N") & ".xml")
+        File.WriteAllText(Original, Datasheet.Replace(">Rated<", ">Normal<"))
+        NewPumpModel()
+        Import(Original, False)
+        Import(Original, True)
+        Assert.Equal({"P-101A", "None", "0"}, {JctObj(3).Name, JctObj(3).JPump.DesignFlowHeadUnits, CStr(JctObj(3).JPump.NumConfigs)})
+    End Sub
+
     ' A model without a pump junction: the export dialog still opens and sets itself up, with no
     ' pump to pick and no output to show.
     <Fact>
@@ -258,6 +271,32 @@ Public Class PumpExchangeTests
         Answer.Dispose()
         Assert.Equal(1, NumCustomJcts)
         Assert.Contains(Messages, Function(m) m.Contains("(4x3-10) is already in the database"))
+    End Sub
+
+    ' An export with the model's rated results (the host's solver output; zero here) to a datasheet
+    ' with no rated condition and no performance data: the file is written, and the hydraulic
+    ' power's unit goes into a new performance element in the datasheet's own namespace.
+    <Fact>
+    Public Sub ExportWithOutputToADatasheetWithoutARatedConditionAddsThePerformance()
+        Dim Original = Path.Combine(Path.GetTempPath(), "aex" & Guid.NewGuid().ToString("N") & ".xml"), Exported = Original & ".exported.xml"
+        File.WriteAllText(Original, Datasheet.Replace(">Rated<", ">Normal<").Replace("eqRot:performance>", "eqRot:performanceData>"))
+        NewPumpModel()
+        COMPDATA.OutputData.IsThereOutput = True
+        Try
+            Using Dialog As New AEXDataTransferForm
+                Dialog.ShowExportPump()
+                FORMMDI.FileDialogAnswer = Original
+                Dialog.BTN_ImportPumpData.PerformClick()
+                FORMMDI.FileDialogAnswer = Exported
+                Dialog.BTN_OK.PerformClick()
+            End Using
+        Finally
+            COMPDATA.OutputData.IsThereOutput = False
+        End Try
+        Dim Written As New System.Xml.XmlDocument
+        Written.Load(Exported)
+        Dim Power = CType(Written.GetElementsByTagName("ratedHydraulicPower", "urn:eqRot").Item(0), System.Xml.XmlElement)
+        Assert.Equal("eqRot:performance hp", Power.ParentNode.Name & " " & Power.GetAttribute("symbol"))
     End Sub
 
     ' Export writes the loaded datasheet, with the model's rated results (none here: no solver),
