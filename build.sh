@@ -1,7 +1,9 @@
 #!/usr/bin/env bash
 # Builds every part that is in the build and runs every test: bash build.sh
 # net48 tests run under mono with xunit's console runner (under xvfb-run where it is there, for
-# WinForms); netstandard/net tests run with dotnet test. Ends with the line "N passed, N failed".
+# WinForms), one test at a time: Mono's WinForms and libgdiplus share one X display and are not safe
+# across threads. A run that hangs is stopped after 15 minutes. netstandard/net tests run with
+# dotnet test. Ends with the line "N passed, N failed".
 set -u
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
@@ -77,7 +79,7 @@ runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.conso
 xvfb=""; command -v xvfb-run >/dev/null && xvfb="xvfb-run -a -n $((200 + RANDOM % 500))"
 for t in "${mono_tests[@]}"; do
   echo "== test $t"
-  $xvfb mono "$runner" "$t" -noshadow 2>&1 | tee "$log"
+  $xvfb timeout -k 30 900 mono "$runner" "$t" -noshadow -parallel none 2>&1 | tee "$log"
   line=$(grep -E "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+" "$log" | tail -1)
   if [ -z "$line" ]; then echo "TESTS DID NOT RUN: $t"; status=1; failed=$((failed + 1)); continue; fi
   total=$(sed -E 's/.*Total: ([0-9]+).*/\1/' <<<"$line"); err=$(sed -E 's/.*Errors: ([0-9]+).*/\1/' <<<"$line")
