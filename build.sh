@@ -76,7 +76,8 @@ for p in "${projects[@]}"; do
 done
 
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
-xvfb=""; command -v xvfb-run >/dev/null && xvfb="xvfb-run -a -n $((200 + RANDOM % 500))"
+# -noreset: the display stays up when its first client (libgdiplus reading the DPI) lets go of it.
+xvfb=""; command -v xvfb-run >/dev/null && xvfb="xvfb-run -a -n $((200 + RANDOM % 500)) -s -noreset"
 for t in "${mono_tests[@]}"; do
   echo "== test $t"
   $xvfb timeout -k 30 900 mono "$runner" "$t" -noshadow -parallel none 2>&1 | tee "$log"
