@@ -123,6 +123,16 @@ Public Class PumpExchangeTests
         End Using
     End Sub
 
+    Private Shared Sub Export(Original As String, Exported As String)
+        Using Dialog As New AEXDataTransferForm
+            Dialog.ShowExportPump()
+            FORMMDI.FileDialogAnswer = Original
+            Dialog.BTN_ImportPumpData.PerformClick()
+            FORMMDI.FileDialogAnswer = Exported
+            Dialog.BTN_OK.PerformClick()
+        End Using
+    End Sub
+
     ' A datasheet whose fluid and operating conditions hold no rated entry: the rated case names
     ' the pump and marks its design flow unspecified, and the verification case, with the curves
     ' unavailable, leaves the pump's configurations as they were.
@@ -283,13 +293,7 @@ Public Class PumpExchangeTests
         NewPumpModel()
         COMPDATA.OutputData.IsThereOutput = True
         Try
-            Using Dialog As New AEXDataTransferForm
-                Dialog.ShowExportPump()
-                FORMMDI.FileDialogAnswer = Original
-                Dialog.BTN_ImportPumpData.PerformClick()
-                FORMMDI.FileDialogAnswer = Exported
-                Dialog.BTN_OK.PerformClick()
-            End Using
+            Export(Original, Exported)
         Finally
             COMPDATA.OutputData.IsThereOutput = False
         End Try
@@ -313,13 +317,7 @@ Public Class PumpExchangeTests
         Import(Original, True)
         Dim Imported = PumpData()
         Assert.Equal("P-101A;0.038 m3/sec;m3/hr;meters;Percent;1;45.7/0/1.5;0/0.88/0;-0.0021/-0.0034/0.00035;0.997 S.G. water;0.89 centipoise;0.0317 bar", Imported)
-        Using Dialog As New AEXDataTransferForm
-            Dialog.ShowExportPump()
-            FORMMDI.FileDialogAnswer = Original
-            Dialog.BTN_ImportPumpData.PerformClick()
-            FORMMDI.FileDialogAnswer = Exported
-            Dialog.BTN_OK.PerformClick()
-        End Using
+        Export(Original, Exported)
         NewPumpModel()
         Import(Exported, False)
         Import(Exported, True)
